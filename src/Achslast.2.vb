@@ -1,0 +1,4 @@
+Partial Public Class Achslast
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class Control_3Achs_Frontkran
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents TextKran As TextBox
+    Friend WithEvents TextKran_A As TextBox
+    Friend WithEvents Label145 As Label
+    Friend WithEvents Label146 As Label
+    Friend WithEvents Label147 As Label
+    Friend WithEvents Label148 As Label
+    Friend WithEvents LabelZeichnungA As Label
+    Friend WithEvents TextTheoRadstand As TextBox
+    Friend WithEvents Label142 As Label
+    Friend WithEvents TextAufbauWB2 As TextBox
+    Friend WithEvents Label138 As Label
+    Friend WithEvents Label139 As Label
+    Friend WithEvents Label140 As Label
+    Friend WithEvents TextAufbauWB As TextBox
+    Friend WithEvents Label136 As Label
+    Friend WithEvents TextZulHA2 As TextBox
+    Friend WithEvents Label137 As Label
+    Friend WithEvents Label133 As Label
+    Friend WithEvents LabelZeichnungWBT As Label
+    Friend WithEvents LabelZeichnungWB2 As Label
+    Friend WithEvents PictureBox3 As PictureBox
+    Friend WithEvents PictureBox2 As PictureBox
+    Friend WithEvents Label61 As Label
+    Friend WithEvents Label25 As Label
+    Friend WithEvents Label31 As Label
+    Friend WithEvents TextCheckedBerechnung As TextBox
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents ButtonStartCalc As Button
+    Friend WithEvents Label48 As Label
+    Friend WithEvents Label33 As Label
+    Friend WithEvents LabelZeichnungWB As Label
+    Friend WithEvents LabelZeichnungUeberhang As Label
+    Friend WithEvents LabelZeichnungX2 As Label
+    Friend WithEvents LabelZeichnungX1 As Label
+    Friend WithEvents LabelProzUeberhang As Label
+    Friend WithEvents LabelZeichnungZ As Label
+    Friend WithEvents LabelZeichnungLaenge As Label
+    Friend WithEvents TextLeerVA As TextBox
+    Friend WithEvents Label67 As Label
+    Friend WithEvents Label66 As Label
+    Friend WithEvents Label63 As Label
+    Friend WithEvents TextBeschreibung2 As TextBox
+    Friend WithEvents TextBeschreibung1 As TextBox
+    Friend WithEvents TextFahrerBeschreibung As TextBox
+    Friend WithEvents Label54 As Label
+    Friend WithEvents Label44 As Label
+    Friend WithEvents TextBeschreibung2X1 As TextBox
+    Friend WithEvents Label45 As Label
+    Friend WithEvents Label46 As Label
+    Friend WithEvents TextBeschreibung1X1 As TextBox
+    Friend WithEvents Label47 As Label
+    Friend WithEvents TextFahrerX1 As TextBox
+End Class
