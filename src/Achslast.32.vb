@@ -9,10 +9,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class Achslast
     Inherits System.Windows.Forms.Form
 
-#Region "GDI"
-    Private Declare Function GetDeviceCaps Lib "gdi32" _
-     (ByVal hdc As IntPtr, ByVal nIndex As Integer) As Integer
-#End Region
 
     ''' <summary>
     ''' Returns the bare file name of a sheet title. "Unbenannt" comes back unchanged; anything else

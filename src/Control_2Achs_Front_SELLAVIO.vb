@@ -127,7 +127,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
 
     End Sub
 
-    Private Sub Control_2Achs_Front_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Front_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Datum wird eingefügt
         TextDatum.Text = Date.Today

@@ -78,7 +78,7 @@ Partial Public Class Control_2Achs_Front_Unterfalt
 #End Region
 
 #Region " Ready2Start "
-    Private Sub Control_2Achs_Front_Unterfalt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Front_Unterfalt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TextDatum.Text = Today    ' aktuelles Datum
         TextKunde.Focus()         ' Fokus auf 1. Textbox
         CheckBoxSpeichern.Checked = False  ' Checkbox Speichern Deaktivieren

@@ -53,7 +53,7 @@ Partial Public Class Control_2Achs_Frontkran
     ''' Resets the control to a fresh state: today's date, focus on the customer, and nothing
     ''' flagged for saving.
     ''' </summary>
-    Private Sub Control_2Achs_Frontkran_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Frontkran_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'initialisiert, wenn Benutzersteuerelement aktiviert wird, statt alten Werten
         ' aktuelles Datum anzeigen, Focus auf Kundeneinträge setzen
         ' SpeichernCheckBox auf Unchecked

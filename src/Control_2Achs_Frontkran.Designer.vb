@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_2Achs_Frontkran
     Inherits System.Windows.Forms.UserControl
 
@@ -197,6 +198,10 @@ Partial Class Control_2Achs_Frontkran
         Me.TextKran = New System.Windows.Forms.TextBox
         Me.TextKran_A = New System.Windows.Forms.TextBox
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsUeberhang = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Label22 = New System.Windows.Forms.Label
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.Panel1 = New System.Windows.Forms.Panel
@@ -2242,4 +2247,5 @@ Partial Class Control_2Achs_Frontkran
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -102,7 +102,7 @@ End Class
 #Region "2-Achs Heckkran Berechnungen"
 Partial Public Class Control_2Achs_Heckkran
 
-    Private Sub Control_2Achs_Heckkran_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Heckkran_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'TextBoxen ausfüllen
         TextDatum.Text = Date.Today
         TextKunde.Focus()

@@ -30,7 +30,7 @@ Partial Public Class Control_2Achs_Kuehl
 
 #Region "Steuerelement - LOAD/SAVE"
 
-    Private Sub Control_2Achs_Kuehl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Kuehl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The implicit Date-to-String conversion follows the current culture's date format.
         TextDatum.Text = DateTime.Today

@@ -104,7 +104,7 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 #End Region
 
 #Region "Load-Procedure"
-    Private Sub Control_2Achs_Kuehl_SELLAVIO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Kuehl_SELLAVIO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Datum vom Computer holen
         Me.TextDatum.Text = Date.Today
         Me.TextKunde.Focus()

@@ -1,7 +1,7 @@
 Partial Public Class Control_2Achs_Normal
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Today's date has no time part, so only the date appears, in the current culture's
         ' format.
         TextDatum.Text = Date.Today

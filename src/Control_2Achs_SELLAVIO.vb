@@ -103,7 +103,7 @@ Partial Public Class Control_2Achs_SELLAVIO
 
     End Sub
 
-    Private Sub Control_2Achs_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Control_2Achs_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Initialisierung
         TextDatum.Text = Date.Today 'Datum vorbelegen

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_2Achs_Sattel_Front
     Inherits System.Windows.Forms.UserControl
 
@@ -112,6 +113,9 @@ Partial Class Control_2Achs_Sattel_Front
         Me.Label138 = New System.Windows.Forms.Label
         Me.Label139 = New System.Windows.Forms.Label
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.GroupBox2 = New System.Windows.Forms.GroupBox
         Me.Label17 = New System.Windows.Forms.Label
@@ -2212,4 +2216,5 @@ Partial Class Control_2Achs_Sattel_Front
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

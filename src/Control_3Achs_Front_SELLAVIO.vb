@@ -112,7 +112,7 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
     ''' The date is set in code, which raises no KeyPress, so the form starts as unchanged with the
     ''' save box cleared.
     ''' </summary>
-    Private Sub Control_3Achs_Front_SELLAVIO_Load(sender As Object, e As EventArgs)
+    Private Sub Control_3Achs_Front_SELLAVIO_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         TextDatum.Text = Date.Today
         TextKunde.Focus()
         CheckBoxSpeichern.Checked = False

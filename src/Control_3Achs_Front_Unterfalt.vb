@@ -110,7 +110,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
     End Sub
 
     'Ladevorgang des Usercontrol
-    Private Sub Control_3Achs_Front_Unterfalt_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Control_3Achs_Front_Unterfalt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The date is converted to text with the current culture's format.
         TextDatum.Text = Date.Today
         TextKunde.Focus()

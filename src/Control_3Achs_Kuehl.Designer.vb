@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_3Achs_Kuehl
     Inherits System.Windows.Forms.UserControl
 
@@ -62,6 +63,10 @@ Partial Class Control_3Achs_Kuehl
         Me.LabelZeichnungA = New System.Windows.Forms.Label
         Me.TextTheoRadstand = New System.Windows.Forms.TextBox
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsUeberhang = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Label145 = New System.Windows.Forms.Label
         Me.TextKuehlGewicht = New System.Windows.Forms.TextBox
         Me.Label22 = New System.Windows.Forms.Label
@@ -2347,4 +2352,34 @@ Partial Class Control_3Achs_Kuehl
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents TextAufbauLaenge As System.Windows.Forms.TextBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label23 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents TextAufbauZ As System.Windows.Forms.TextBox
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
 End Class

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_3Achs_Kuehl_SELLAVIO
     Inherits System.Windows.Forms.UserControl
 
@@ -214,6 +215,10 @@ Partial Class Control_3Achs_Kuehl_SELLAVIO
         Me.Label70 = New System.Windows.Forms.Label
         Me.Label108 = New System.Windows.Forms.Label
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsUeberhang = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.Label43 = New System.Windows.Forms.Label
@@ -2496,4 +2501,5 @@ Partial Class Control_3Achs_Kuehl_SELLAVIO
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_3Achs_Kuehl_Unterfalt
     Inherits System.Windows.Forms.UserControl
 
@@ -216,6 +217,10 @@ Partial Class Control_3Achs_Kuehl_Unterfalt
         Me.Label2 = New System.Windows.Forms.Label()
         Me.LabelDatum = New System.Windows.Forms.Label()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsUeberhang = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Panel1.SuspendLayout()
         Me.GroupBox3.SuspendLayout()
         Me.GroupBox2.SuspendLayout()
@@ -2436,4 +2441,5 @@ Partial Class Control_3Achs_Kuehl_Unterfalt
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -1,3 +1,4 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class Control_3Achs_Normal
     Inherits System.Windows.Forms.UserControl
 
@@ -65,6 +66,10 @@ Partial Class Control_3Achs_Normal
         Me.Label2 = New System.Windows.Forms.Label()
         Me.LabelDatum = New System.Windows.Forms.Label()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
+        Me.ErrTxtIconsGG = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsHA = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsUeberhang = New System.Windows.Forms.ErrorProvider(Me.components)
+        Me.ErrTxtIconsVA = New System.Windows.Forms.ErrorProvider(Me.components)
         Me.Label29 = New System.Windows.Forms.Label()
         Me.Label30 = New System.Windows.Forms.Label()
         Me.TextAufbauLaenge = New System.Windows.Forms.TextBox()
@@ -2274,4 +2279,5 @@ Partial Class Control_3Achs_Normal
 
     End Sub
 
+    Private components As System.ComponentModel.IContainer
 End Class

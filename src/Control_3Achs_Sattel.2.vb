@@ -93,7 +93,7 @@ Partial Public Class Control_3Achs_Sattel
     End Sub
 
     '---------------------------------------------------------------------
-    Private Sub Control_3Achs_Sattel_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Control_3Achs_Sattel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '---------------------------------------------------------------------
 
         TextDatum.Text = Date.Today
