@@ -562,7 +562,7 @@ Partial Public Class Achslast
         Dim tmpHoleHier As Microsoft.Win32.RegistryKey
         tmpHoleHier = OpenMode.CreateSubKey("DefaultIcon")
         ' The icon file is expected in the program directory, next to the executable.
-        tmpHoleHier.SetValue(Nothing, System.AppDomain.CurrentDomain.BaseDirectory & "axl_icon.ICO", Microsoft.Win32.RegistryValueKind.Unknown)
+        tmpHoleHier.SetValue(Nothing, System.AppDomain.CurrentDomain.BaseDirectory & "axl_icon.ICO", Microsoft.Win32.RegistryValueKind.String)
 
         tmpHoleHier = OpenMode.CreateSubKey("shell\open\command")
         ' The document path is passed as a quoted "%1" so that paths containing spaces reach the

@@ -1,6 +1,5 @@
 Imports System.Drawing.Printing
 Imports System.IO
-Imports PdfSharp
 Imports PdfSharp.Drawing
 Imports PdfSharp.Pdf
 

@@ -3,7 +3,6 @@ Option Explicit On
 
 Imports System.Drawing.Printing
 Imports System.Drawing.Drawing2D
-Imports PdfSharp
 Imports PdfSharp.Drawing
 Imports PdfSharp.Pdf
 

@@ -67,4 +67,9 @@ Module basProductAkt_CryptProgCode
         MakeActivationKey = ProgCodeProf(strHash)
     End Function
 
+    Function SecureHash(ByRef sText As String) As String
+        Dim bytHash() As Byte = System.Security.Cryptography.SHA256.Create().ComputeHash(System.Text.Encoding.UTF8.GetBytes(sText))
+        SecureHash = BitConverter.ToString(bytHash).Replace("-", "")
+    End Function
+
 End Module
