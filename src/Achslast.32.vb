@@ -422,5 +422,617 @@ Partial Public Class Achslast
             End Try
         End If
     End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Kuehl SELLAVIO document.
+    ''' </summary>
+    Private Sub Print2AKuehlSELLAVIO()
+        PrintDocument2AKuehlSELLAVIO.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2AKuehlSELLAVIO.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2AKuehlSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2AKuehlSELLAVIO()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Kuehl Unterfalt document.
+    ''' </summary>
+    Private Sub Print2AKuehlUnterfalt()
+        PrintDocument2AKuehlUnterfalt.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2AKuehlUnterfalt.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2AKuehlUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2AKuehlUnterfalt()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Front Unterfalt document.
+    ''' </summary>
+    Private Sub Print2AFrontUnterfalt()
+        PrintDocument2AFrontUnterfalt.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2AFrontUnterfalt.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2AFrontUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2AFrontUnterfalt()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Front SELLAVIO document.
+    ''' </summary>
+    Private Sub Print2AFrontSELLAVIO()
+        PrintDocument2AFrontSELLAVIO.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2AFrontSELLAVIO.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2AFrontSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2AFrontSELLAVIO()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Sattel document.
+    ''' </summary>
+    Private Sub Print2ASattel()
+        PrintDocument2ASattel.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2ASattel.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2ASattel.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2ASattel.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2ASattel.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2ASattel.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2ASattel.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2ASattel()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the Sattel Front document.
+    ''' </summary>
+    Private Sub Print2ASattelFront()
+        PrintDocument2ASattelFront.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument2ASattelFront.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument2ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument2ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument2ASattelFront.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument2ASattelFront.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument2ASattelFront.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview2ASattelFront()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Normal document.
+    ''' </summary>
+    Private Sub Print3ANormal()
+        PrintDocument3ANormal.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3ANormal.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3ANormal.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3ANormal.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3ANormal.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3ANormal.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3ANormal.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3ANormal()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Unterfalt document.
+    ''' </summary>
+    Private Sub Print3AUnterfalt()
+        PrintDocument3AUnterfalt.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AUnterfalt.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AUnterfalt()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle SELLAVIO document.
+    ''' </summary>
+    Private Sub Print3ALBW()
+        PrintDocument3ALBW.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3ALBW.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3ALBW.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3ALBW.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3ALBW.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3ALBW.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3ALBW.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3ALBW()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Heckkran document.
+    ''' </summary>
+    Private Sub Print3AHeckkran()
+        PrintDocument3AHeckkran.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AHeckkran.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AHeckkran.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AHeckkran.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AHeckkran.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AHeckkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AHeckkran.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AHeckkran()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Kuehl document.
+    ''' </summary>
+    Private Sub Print3AKuehl()
+        PrintDocument3AKuehl.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AKuehl.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AKuehl.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AKuehl.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AKuehl.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AKuehl.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AKuehl.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AKuehl()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Frontkran document.
+    ''' </summary>
+    Private Sub Print3AFrontkran()
+        PrintDocument3AFrontkran.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AFrontkran.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AFrontkran.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AFrontkran.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AFrontkran.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AFrontkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AFrontkran.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AFrontkran()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Kuehl SELLAVIO document.
+    ''' </summary>
+    Private Sub Print3AKuehlSELLAVIO()
+        PrintDocument3AKuehlSELLAVIO.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AKuehlSELLAVIO.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AKuehlSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AKuehlSELLAVIO()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Kuehl Unterfalt document.
+    ''' </summary>
+    Private Sub Print3AKuehlUnterfalt()
+        PrintDocument3AKuehlUnterfalt.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AKuehlUnterfalt.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AKuehlUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AKuehlUnterfalt()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Front SELLAVIO document.
+    ''' </summary>
+    Private Sub Print3AFrontSELLAVIO()
+        PrintDocument3AFrontSELLAVIO.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AFrontSELLAVIO.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AFrontSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AFrontSELLAVIO()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Front Unterfalt document.
+    ''' </summary>
+    Private Sub Print3AFrontUnterfalt()
+        PrintDocument3AFrontUnterfalt.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3AFrontUnterfalt.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3AFrontUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3AFrontUnterfalt()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Sattel document.
+    ''' </summary>
+    Private Sub Print3ASattel()
+        PrintDocument3ASattel.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3ASattel.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3ASattel.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3ASattel.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3ASattel.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3ASattel.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3ASattel.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3ASattel()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
+    ''' <summary>
+    ''' Same sequence as Print2ANormal, for the 3-axle Sattel Front document.
+    ''' </summary>
+    Private Sub Print3ASattelFront()
+        PrintDocument3ASattelFront.PrinterSettings.DefaultPageSettings.Landscape = True
+        PrintDialog1.PrinterSettings = PrintDocument3ASattelFront.PrinterSettings
+        PrintDialog1.PrinterSettings.Copies = 1
+        PrintDialog1.AllowSomePages = True
+        PrintDialog1.UseEXDialog = True
+        If (PrintDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
+            PrintDocument3ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
+            Dim copies As Short
+            Dim i As Short
+            Try
+                copies = PrintDialog1.PrinterSettings.Copies
+                PrintDocument3ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
+                PrintDocument3ASattelFront.DocumentName = RegisterKarte.SelectedTab.Name
+                PrintDocument3ASattelFront.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
+                Dim g As Graphics = PrintDocument3ASattelFront.PrinterSettings.CreateMeasurementGraphics()
+                Dim hdc As IntPtr = g.GetHdc
+                offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
+                offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
+                BlattBreite = GetDeviceCaps(hdc, 4)
+                BlattHoehe = GetDeviceCaps(hdc, 6)
+                g.ReleaseHdc(hdc)
+                For i = 1 To copies
+                    PrinterPreview3ASattelFront()
+                Next i
+            Catch ex As Exception
+                MsgBox("Printing operation failed..." _
+                & vbCrLf & ex.Message)
+            End Try
+        End If
+    End Sub
 
 End Class

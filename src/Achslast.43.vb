@@ -1,11 +1,6 @@
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Drawing.Printing
-Imports PdfSharp.Drawing
-Imports PdfSharp.Pdf
-Imports PdfSharp
-Imports PdfSharp.Fonts
-Imports PdfSharp.Internal
 Imports Microsoft.VisualBasic.Compatibility
 
 Partial Public Class Achslast
