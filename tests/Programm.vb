@@ -9,13 +9,13 @@ Friend Module Programm
     ''' answerer clicks "Weiter" there, which runs the trial check.
     ''' </summary>
     Function Hauptfenster() As Achslast
-        If Not My.Forms.Achslast.Visible Then
+        If Not Achslastberechnung.My.MyProject.Forms.Achslast.Visible Then
             Using New Dialoge(Sub(f) If TypeOf f Is frmStartUpTrial Then CType(f, frmStartUpTrial).cmdGoOnTrial.PerformClick())
-                My.Forms.Achslast.Show()
+                Achslastberechnung.My.MyProject.Forms.Achslast.Show()
             End Using
         End If
-        Assert.False(My.Forms.Achslast.GESPERRT)
-        Return My.Forms.Achslast
+        Assert.False(Achslastberechnung.My.MyProject.Forms.Achslast.GESPERRT)
+        Return Achslastberechnung.My.MyProject.Forms.Achslast
     End Function
 
 End Module
