@@ -1,0 +1,84 @@
+''' <summary>
+''' BERECHNEN on the 24 calculation controls, each on a new tab from Datei › Neues Projekt.
+''' </summary>
+Public Class ControlsTests
+
+    ' Type | StartDialog check boxes | LabelVA HA GG with 2 axles | with 3 axles (shared/NOTES.md).
+    Private Shared ReadOnly Typen As String() = {
+        "Normal||5434 4141 9575|5713 3862 9575",
+        "SELLAVIO|SELLAVIO|5367 4508 9875|5694 4181 9875",
+        "Unterfalt|Unterfalt|5367 4508 9875|5694 4181 9875",
+        "Heckkran|Heckkran|5256 4819 10075|5624 4451 10075",
+        "Frontkran|Frontkran|5667 4408 10075|5981 4094 10075",
+        "Kuehl|Kuehlgeraet|5607 4168 9775|5890 3885 9775",
+        "Kuehl_SELLAVIO|Kuehlgeraet SELLAVIO|5540 4535 10075|5871 4204 10075",
+        "Kuehl_Unterfalt|Kuehlgeraet Unterfalt|5540 4535 10075|5871 4204 10075",
+        "Front_SELLAVIO|Frontkran SELLAVIO|5580 4795 10375|5945 4430 10375",
+        "Front_Unterfalt|Frontkran Unterfalt|5580 4795 10375|5945 4430 10375",
+        "Sattel|Sattel|7900 1675 9575|4582 4993 9575",
+        "Sattel_Front|Sattel Frontkran|8333 1742 10075|7517 2558 10075"}
+
+    ' Text box (without "Text") and value; boxes a type lacks are skipped.
+    Private Const Eingabe As String = "ZulVA 7100 ZulHA 11500 ZulHA2 11500 ZulGG 18000 LeerVA 4500 LeerHA 2000 " &
+        "AufbauWB 4500 AufbauWB2 1350 AufbauGew 3000 AufbauLaenge 5000 AufbauZ 700 FahrerGewicht 75 FahrerX1 500 " &
+        "BeschreibungGew1 0 Beschreibung1X1 0 BeschreibungGew2 0 Beschreibung2X1 0 BeschreibungGew3 0 Beschreibung3X1 0 " &
+        "SELLAVIOGewicht 300 SELLAVIO_A 200 SELLAVIO_Y 300 KuehlGewicht 200 Kuehl_A 100 KranGewicht 500 Kran_A 400 Kran_Y 300"
+
+    Private Shared Function NeuesProjekt(ByVal Achsen As Integer, ByVal Kaesten As String) As UserControl
+        Dim Haupt As Achslast = Hauptfenster()
+        Using New Dialoge(Sub(f)
+                              If Not TypeOf f Is StartDialog Then Return
+                              If Achsen = 3 Then CType(f, StartDialog).RadioButton_3A.Checked = True
+                              For Each k In Kaesten.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
+                                  CType(f.Controls.Find("Check_" & k, True)(0), CheckBox).Checked = True
+                              Next
+                              CType(f, StartDialog).OK_Button.PerformClick()
+                          End Sub)
+            Haupt.NeuToolStripMenuItem.PerformClick()
+        End Using
+        Return Haupt.RegisterKarte.SelectedTab.Controls(0)
+    End Function
+
+    Private Shared Sub Eingeben(ByVal c As Control)
+        Dim w = Eingabe.Split(" "c)
+        For i = 0 To w.Length - 1 Step 2
+            For Each t In c.Controls.Find("Text" & w(i), True) : t.Text = w(i + 1) : Next
+        Next
+    End Sub
+
+    ' Presses BERECHNEN; returns LabelVA, LabelHA, LabelGG and the messages shown.
+    Private Shared Function Berechnen(ByVal c As Control, ByVal d As Dialoge) As String
+        CType(c.Controls.Find("ButtonStartCalc", True)(0), Button).PerformClick()
+        Return String.Join(" ", {"LabelVA", "LabelHA", "LabelGG"}.Select(Function(n) c.Controls.Find(n, True)(0).Text)) &
+            String.Concat(d.Gesehen)
+    End Function
+
+    <Fact>
+    Public Sub BerechnenZeigtDieAchslastenAllerFahrzeugtypen()
+        Dim Soll As New List(Of String), Ist As New List(Of String)
+        For Each Zeile In Typen
+            Dim z = Zeile.Split("|"c)
+            For Achsen = 2 To 3
+                Dim c = NeuesProjekt(Achsen, z(1))
+                Using d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
+                    Eingeben(c)
+                    Soll.Add("Control_" & Achsen & "Achs_" & z(0) & " " & z(Achsen))
+                    Ist.Add(c.GetType().Name & " " & Berechnen(c, d))
+                End Using
+            Next
+        Next
+        Assert.Equal(Soll, Ist)
+    End Sub
+
+    <Fact>
+    Public Sub BerechnenOhnePflichtfeldMeldetFehlendeWerte()
+        Dim c = NeuesProjekt(2, "")
+        Using d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
+            Eingeben(c)
+            c.Controls.Find("TextZulVA", True)(0).Text = ""
+            Assert.Equal("____ ____ ____AXLE-LOAD 2.0 - fehlende Werte: Es fehlen noch folgende Werte für die Berechnung:" &
+                         vbCr & vbCr & "zul. Achslast Vorderachse" & vbCr, Berechnen(c, d))
+        End Using
+    End Sub
+
+End Class
