@@ -167,7 +167,7 @@ Partial Public Class Achslast
 
                     ' A missing logo file is skipped without notice. An existing file that is not
                     ' a readable image makes New Bitmap throw and ends in ErrorHandler.
-                    If IO.File.Exists(txt) = False Then
+                    If System.IO.File.Exists(txt) = False Then
 
 
                     Else
@@ -742,7 +742,7 @@ Partial Public Class Achslast
                 ' Retries while the existing file is held open elsewhere. Cancel only ends the
                 ' loop: the save below still runs and, if the file is still locked, fails into
                 ' ErrorHandler.
-                If IO.File.Exists(PDFDialog.FileName) = True Then
+                If System.IO.File.Exists(PDFDialog.FileName) = True Then
                     While FileInUse(PDFDialog.FileName)
 
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & PDFDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then

@@ -8,6 +8,9 @@ Partial Public Class Achslast
 
 #Region "PDF_Erstellung"
 
+    ' Points per millimetre (PDF units are points, 72 per inch).
+    Private Const mmInPoint As Double = 72 / 25.4
+
     ''' <summary>
     ''' Builds a one-page landscape A4 PDF from the values currently shown on the form, asks for the
     ''' target file, saves it and optionally opens it. Nothing is created when the dialog is

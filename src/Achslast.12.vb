@@ -1,5 +1,4 @@
 Imports System.IO
-Imports PdfSharp
 Imports PdfSharp.Drawing
 Imports PdfSharp.Pdf
 
@@ -7,6 +6,10 @@ Partial Public Class Achslast
     Inherits System.Windows.Forms.Form
 
 #Region "Funktionen für PDF-Erzeugung AKuehl "
+
+    ' Points per millimetre and per centimetre (PDF units are points, 72 per inch).
+    Private Const DotPixel As Double = 72 / 25.4
+    Private Const CMDot As Double = 72 / 2.54
 
     Private Sub PDF2AKuehl()
         'AXLE-LOAD 2.0
@@ -72,8 +75,8 @@ Partial Public Class Achslast
 
                 ' Create a new page
                 pPage = doc.AddPage()
-                pPage.Size = PageSize.A4
-                pPage.Orientation = PageOrientation.Landscape
+                pPage.Size = PdfSharp.PageSize.A4
+                pPage.Orientation = PdfSharp.PageOrientation.Landscape
 
                 ' i and j keep the full page width and height for absolute positions from the
                 ' right and bottom edges. wx and hy are reduced copies used only for the frame

@@ -57,7 +57,7 @@ Partial Public Class Achslast
                 Datei = Datei & "settings.dat"
                 ' settings.dat lives next to the executable. A missing file is first created with
                 ' defaults, so ReadContentsFromFile always has a file to read.
-                If IO.File.Exists(Datei) = False Then
+                If System.IO.File.Exists(Datei) = False Then
                     Einstellung = New EinstellungenDialog
                     Einstellung.ErzeugeStandardEinstellungsFile(Datei)
                 End If
@@ -127,7 +127,7 @@ Partial Public Class Achslast
                 ' An empty FirmenLogo setting, or a path that does not exist, skips the logo
                 ' without notice.
                 If strFirmenName <> String.Empty Then
-                    If IO.File.Exists(strFirmenName) = True Then
+                    If System.IO.File.Exists(strFirmenName) = True Then
                         ' A file that is not a readable image makes the Bitmap constructor throw,
                         ' which jumps to ES and abandons the whole report.
                         img = New System.Drawing.Bitmap(strFirmenName)
@@ -572,7 +572,7 @@ Partial Public Class Achslast
                 ' If FileInUse reports the target as open elsewhere, the user is asked to close it
                 ' and retry. Cancel only ends the prompt; the Save below still runs, and if the
                 ' file is still locked, its failure lands in ES.
-                If IO.File.Exists(SaveFileDialog1.FileName) = True Then
+                If System.IO.File.Exists(SaveFileDialog1.FileName) = True Then
                     Do While FileInUse(SaveFileDialog1.FileName) = True
                         Dim AB As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & SaveFileDialog1.FileName & Chr(13) & Chr(13) & " und anschliessend auf " & Chr(34) & "Wiederholen" & Chr(34) & " drücken",
                                            "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation)

@@ -13,6 +13,11 @@ Partial Public Class Achslast
 
 #Region "Fahrzeugtyp 3A normal"
 
+    ' Centimetres to points (PDF units are points, 72 per inch).
+    Private Function ConvertCMToInch(ByVal cm As Double) As Double
+        Return cm * 72 / 2.54
+    End Function
+
     ''' <summary>
     ''' Builds a one-page A4 landscape PDF for the three-axle normal vehicle type from the values
     ''' currently shown on the form. It reads the company name and logo from settings.dat next to

@@ -9,6 +9,14 @@ Partial Public Class Achslast
 
 #Region "Funktionen Achslast 3A+Kühl"
 
+ ' Points per millimetre (PDF units are points, 72 per inch).
+ Private Const pdfZeichenEinheit As Double = 72 / 25.4
+
+ ' Centimetres to points.
+ Private Function CentimeterToPixel(ByVal cm As Double) As Double
+  Return cm * 72 / 2.54
+ End Function
+
  ''' <summary>
  ''' Builds and saves a one-page A4 landscape PDF for the three-axle vehicle with a refrigeration
  ''' unit. All values are read from the form's labels and text boxes. After saving, it offers to
@@ -140,7 +148,7 @@ Partial Public Class Achslast
   ' empty and the file exists. Its right edge is 0.7 cm from the page edge and its top is at 1.7
   ' cm.
   If FirmenName <> String.Empty Then      'Firmenlogo einsetzen
-   If IO.File.Exists(FirmenName) Then
+   If System.IO.File.Exists(FirmenName) Then
     LogoBild = New System.Drawing.Bitmap(FirmenName)
     If LogoBild IsNot Nothing Then
      breiteXGraph = LogoBild.Width

@@ -9,6 +9,9 @@ Partial Public Class Achslast
 
 #Region "PRINT"
 #Region "createPrintPdfVorlage"
+    ' Points per centimetre (PDF units are points, 72 per inch).
+    Private Const u_Einheit As Double = 72 / 2.54
+
     ''' <summary>
     ''' Builds a one-page landscape A4 PDF of the axle-load calculation from the current state of
     ''' the form's controls, saves it to a file the user picks, and offers to open it. Nearly every

@@ -877,7 +877,7 @@ Partial Public Class Achslast
                     ' Opens the file with the program Windows associates with PDF. If that start
                     ' fails, the error handler reports a failed PDF even though the file has
                     ' already been saved.
-                    Diagnostics.Process.Start(.FileName)
+                    System.Diagnostics.Process.Start(.FileName)
                 End If
 
             End If 'Speichern OK Dialog

@@ -1,15 +1,16 @@
 Imports Microsoft.VisualBasic.Compatibility
 Imports System.IO
 Imports System.Data.OleDb
-Imports PdfSharp.Pdf
 Imports PdfSharp.Drawing
-Imports PdfSharp
 
 Partial Public Class Achslast
     Inherits System.Windows.Forms.Form
 
 #Region "PDF Creating Front SELLAVIO Achslastberechnung"
 
+
+    ' Points per centimetre (PDF units are points, 72 per inch).
+    Private Const PDF_CM As Double = 72 / 2.54
 
     Private Sub PDF3AFrontSELLAVIO()
         ' Any exception after this point jumps to Err_Handler: an unreadable settings file, a logo
@@ -66,7 +67,7 @@ Partial Public Class Achslast
                 'Add a New Page side
                 Dim NewPDFPageSide As PdfSharp.Pdf.PdfPage = newPDF.AddPage()
                 NewPDFPageSide.Size = PdfSharp.PageSize.A4
-                NewPDFPageSide.Orientation = PageOrientation.Landscape
+                NewPDFPageSide.Orientation = PdfSharp.PageOrientation.Landscape
 
                 ' Page sizes are stored as Integer, so the A4 point sizes are rounded to whole
                 ' points. All positions below are based on these rounded values.

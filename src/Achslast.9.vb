@@ -1,6 +1,5 @@
 Imports System.Runtime.InteropServices
 Imports System.IO
-Imports PdfSharp
 Imports PdfSharp.Drawing
 Imports PdfSharp.Fonts
 Imports PdfSharp.Pdf
@@ -47,12 +46,12 @@ Partial Public Class Achslast
 
 
                 ' Create a new PDF document
-                Dim document As New Pdf.PdfDocument()
+                Dim document As New PdfSharp.Pdf.PdfDocument()
                 document.Info.Title = "AXLE-LOAD 2.0"
                 document.Info.Author = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
                 document.Info.Subject = "Achslastberechnung"
                 document.Info.Keywords = "AXLE-LOAD 2.0, www.renvora.at , Achslastberechnung, axle load calculation"
-                Dim page As Pdf.PdfPage = document.AddPage()
+                Dim page As PdfSharp.Pdf.PdfPage = document.AddPage()
                 page.Size = pdfsharp.PageSize.A4
                 page.Orientation = pdfsharp.PageOrientation.Landscape
 

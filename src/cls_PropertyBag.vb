@@ -206,6 +206,10 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
         End Try
     End Function
 
+    Public Function GetValue(Of T)(ByVal key As UserTypeNode, ByVal ParamArray Nodes() As UserTypeNode) As T
+        Return CType(CObj(GetValue(key, Nodes)), T)
+    End Function
+
     Private Function GetValueRecursiveWithHash(ByRef ValueKey As UserTypeNode, _
                                     ByRef ParentHash As cls_NHashTable, _
                                     ByVal Stufe As Integer, _
