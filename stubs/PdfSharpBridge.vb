@@ -1,4 +1,4 @@
-' Stand-in for the System.Drawing overloads of PdfSharp.Drawing.XGraphics that only the old Windows GDI build of
+' Stand-in for the System.Drawing overloads of XGraphics that only the old Windows GDI build of
 ' PDFsharp had (its implicit Font/Brush/Pen/Image conversions); the PDFsharp 6.2.4 served here has
 ' none. Holds only the call shapes the PDF routines use: it converts the System.Drawing values and
 ' hands them on to PDFsharp. PDFsharp 6 also needs a font resolver; every family is served from
@@ -58,10 +58,13 @@ Module PdfSharpBridge
         Return gfx.MeasureString(s, ToXFont(font))
     End Function
 
-    ' Drawn at its natural size: pixels at the image's resolution, in points.
+    ' Drawn at its natural size: pixels at the image's resolution, in points. Mono reports 0 dpi
+    ' for a bitmap made in memory, where Windows gives it the screen's 96.
     <System.Runtime.CompilerServices.Extension()>
     Public Sub DrawImage(ByVal gfx As PdfSharp.Drawing.XGraphics, ByVal image As Image, ByVal x As Double, ByVal y As Double)
-        gfx.DrawImage(ToXImage(image), x, y, image.Width * 72 / image.HorizontalResolution, image.Height * 72 / image.VerticalResolution)
+        Dim dpiX As Single = If(image.HorizontalResolution > 0, image.HorizontalResolution, 96)
+        Dim dpiY As Single = If(image.VerticalResolution > 0, image.VerticalResolution, 96)
+        gfx.DrawImage(ToXImage(image), x, y, image.Width * 72 / dpiX, image.Height * 72 / dpiY)
     End Sub
 
     <System.Runtime.CompilerServices.Extension()>
