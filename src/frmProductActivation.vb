@@ -31,6 +31,8 @@ Public Class frmProductActivation
 
 #Region "OpenEmail Methode"
     Private Function OpenEmail(ByVal sAddress As String) As Boolean
+        ' Without shell32.dll (Mono) the call throws; the result then stays False.
+        On Error Resume Next
         ' ShellExecute returns a value above 32 on success; 1 opens the mail program in a normal
         ' window.
         Return CBool(ShellExecute(0, "open", "mailto:" & sAddress, "", "", 1) > 32)
@@ -224,6 +226,8 @@ Juhe:   For i = 0 To picProductAktivierung.UBound
     End Sub
 
     Private Sub lblWEBAdresse_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lblWEBAdresse.Click
+        ' Without a browser to open the address, Process.Start throws.
+        On Error Resume Next
         System.Diagnostics.Process.Start("http://www.vendor.example/bestellung.html")
     End Sub
 #End Region
