@@ -18,10 +18,9 @@ Public Class ControlsTests
         "Sattel|Sattel|7900 1675 9575|4582 4993 9575",
         "Sattel_Front|Sattel Frontkran|8333 1742 10075|7517 2558 10075"}
 
-    ' Text box (without "Text") and value; boxes a type lacks are skipped.
+    ' Text box (without "Text") and value; boxes a type lacks are skipped, the empty rows count as 0.
     Private Const Eingabe As String = "ZulVA 7100 ZulHA 11500 ZulHA2 11500 ZulGG 18000 LeerVA 4500 LeerHA 2000 " &
         "AufbauWB 4500 AufbauWB2 1350 AufbauGew 3000 AufbauLaenge 5000 AufbauZ 700 FahrerGewicht 75 FahrerX1 500 " &
-        "BeschreibungGew1 0 Beschreibung1X1 0 BeschreibungGew2 0 Beschreibung2X1 0 BeschreibungGew3 0 Beschreibung3X1 0 " &
         "SELLAVIOGewicht 300 SELLAVIO_A 200 SELLAVIO_Y 300 KuehlGewicht 200 Kuehl_A 100 KranGewicht 500 Kran_A 400 Kran_Y 300"
 
     Private Shared Function NeuesProjekt(ByVal Achsen As Integer, ByVal Kaesten As String) As UserControl
