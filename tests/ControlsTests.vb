@@ -18,11 +18,6 @@ Public Class ControlsTests
         "Sattel|Sattel|7900 1675 9575|4582 4993 9575",
         "Sattel_Front|Sattel Frontkran|8333 1742 10075|7517 2558 10075"}
 
-    ' Text box (without "Text") and value; boxes a type lacks are skipped, the empty rows count as 0.
-    Private Const Eingabe As String = "ZulVA 7100 ZulHA 11500 ZulHA2 11500 ZulGG 18000 LeerVA 4500 LeerHA 2000 " &
-        "AufbauWB 4500 AufbauWB2 1350 AufbauGew 3000 AufbauLaenge 5000 AufbauZ 700 FahrerGewicht 75 FahrerX1 500 " &
-        "SELLAVIOGewicht 300 SELLAVIO_A 200 SELLAVIO_Y 300 KuehlGewicht 200 Kuehl_A 100 KranGewicht 500 Kran_A 400 Kran_Y 300"
-
     Private Shared Function NeuesProjekt(ByVal Achsen As Integer, ByVal Kaesten As String) As UserControl
         Dim Haupt As Achslast = Hauptfenster()
         Using New Dialoge(Sub(f)
@@ -37,13 +32,6 @@ Public Class ControlsTests
         End Using
         Return Haupt.RegisterKarte.SelectedTab.Controls(0)
     End Function
-
-    Private Shared Sub Eingeben(ByVal c As Control)
-        Dim w = Eingabe.Split(" "c)
-        For i = 0 To w.Length - 1 Step 2
-            For Each t In c.Controls.Find("Text" & w(i), True) : t.Text = w(i + 1) : Next
-        Next
-    End Sub
 
     ' Presses BERECHNEN; returns LabelVA, LabelHA, LabelGG and the messages shown.
     Private Shared Function Berechnen(ByVal c As Control, ByVal d As Dialoge) As String

@@ -13,21 +13,10 @@ Public Class PrintTests
         GetType(Achslast).GetField("BlattBreite", Privat).SetValue(Fenster, 297.0)
         GetType(Achslast).GetField("BlattHoehe", Privat).SetValue(Fenster, 210.0)
         Dim Arten = "Normal LBW Unterfalt Heckkran Frontkran Kuehl KuehlSELLAVIO KuehlUnterfalt FrontSELLAVIO FrontUnterfalt Sattel SattelFront".Split(" "c)
-        Dim Werte = ("ZulVA 7100 ZulHA 11500 ZulHA2 11500 ZulGG 18000 LeerVA 4500 LeerHA 2000 AufbauWB 4500 AufbauWB2 1350 " &
-            "AufbauGew 3000 AufbauLaenge 5000 AufbauZ 700 FahrerGewicht 75 FahrerX1 500 SELLAVIOGewicht 300 SELLAVIO_A 200 " &
-            "SELLAVIO_Y 300 KuehlGewicht 200 Kuehl_A 100 KranGewicht 500 Kran_A 400 Kran_Y 300").Split(" "c)
         For Art = 0 To 23
-            ' What the start dialog's OK runs (OpenStartDialog), with the dialog's selection.
-            GetType(Achslast).GetMethod("ErzeugeNeueTabPage", Privat).Invoke(Fenster, {Art})
-            Dim Rechnung = Fenster.RegisterKarte.SelectedTab.Controls(0)
-            For i = 0 To Werte.Length - 1 Step 2
-                For Each Feld In Rechnung.Controls.Find("Text" & Werte(i), True)
-                    Feld.Text = Werte(i + 1)
-                Next
-            Next
+            Dim Rechnung = Berechnet(Art)
             ' Every handler shows its own error message and returns, so no dialog means no error.
             Using Blatt As New Drawing.Bitmap(1169, 827), Seite = Drawing.Graphics.FromImage(Blatt), d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
-                CType(Rechnung.Controls.Find("ButtonStartCalc", True)(0), Button).PerformClick()
                 Assert.Equal("TRUE", Rechnung.Controls.Find("TextCheckedBerechnung", True)(0).Text)
                 GetType(Achslast).GetMethod("PrintDocument" & (2 + Art \ 12) & "A" & Arten(Art Mod 12) & "_PrintPage", Privat).Invoke(Fenster,
                     {Fenster, New Drawing.Printing.PrintPageEventArgs(Seite, New Drawing.Rectangle(100, 100, 969, 627), New Drawing.Rectangle(0, 0, 1169, 827), New Drawing.Printing.PageSettings)})

@@ -18,6 +18,33 @@ Friend Module Programm
         Return Achslastberechnung.My.MyProject.Forms.Achslast
     End Function
 
+    ' Reference input of shared/NOTES.md: text box (without "Text") and value.
+    Const Referenzeingabe As String = "ZulVA 7100 ZulHA 11500 ZulHA2 11500 ZulGG 18000 LeerVA 4500 LeerHA 2000 " &
+        "AufbauWB 4500 AufbauWB2 1350 AufbauGew 3000 AufbauLaenge 5000 AufbauZ 700 FahrerGewicht 75 FahrerX1 500 " &
+        "SELLAVIOGewicht 300 SELLAVIO_A 200 SELLAVIO_Y 300 KuehlGewicht 200 Kuehl_A 100 KranGewicht 500 Kran_A 400 Kran_Y 300"
+
+    ' Types the reference input; boxes a type lacks are skipped, the empty rows count as 0.
+    Sub Eingeben(ByVal Rechnung As Control)
+        Dim w = Referenzeingabe.Split(" "c)
+        For i = 0 To w.Length - 1 Step 2
+            For Each t In Rechnung.Controls.Find("Text" & w(i), True) : t.Text = w(i + 1) : Next
+        Next
+    End Sub
+
+    ' A new tab of the type (0 to 23), made as the start dialog's OK makes it (ErzeugeNeueTabPage),
+    ' with the reference input typed and BERECHNEN pressed (no message may appear).
+    Function Berechnet(ByVal Art As Integer) As Control
+        Dim Fenster = Hauptfenster()
+        GetType(Achslast).GetMethod("ErzeugeNeueTabPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Fenster, {Art})
+        Dim Rechnung = Fenster.RegisterKarte.SelectedTab.Controls(0)
+        Eingeben(Rechnung)
+        Using d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
+            CType(Rechnung.Controls.Find("ButtonStartCalc", True)(0), Button).PerformClick()
+            Assert.Empty(d.Gesehen)
+        End Using
+        Return Rechnung
+    End Function
+
 End Module
 
 ''' <summary>
