@@ -176,6 +176,8 @@ Partial Public Class Achslast
 
 		tpage = RegisterKarte.SelectedTab
 		tcount = RegisterKarte.TabPages.Count
+		' Mono's TabControl throws when the removed page holds the focus.
+		Me.ActiveControl = RegisterKarte
 		If tcount <= 1 Then
 			Me.BackColor = Color.FromArgb(128, 128, 128)
 			RegisterKarte.TabPages.Remove(tpage)
