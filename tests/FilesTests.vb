@@ -11,15 +11,8 @@ Public Class FilesTests
         Dim Pfad = IO.Path.Combine(IO.Path.GetTempPath(), "Rundweg.axl")
         Dim Felder = "TextKunde TextZulVA TextZulHA TextZulGG TextLeerVA TextLeerHA TextAufbauWB TextAufbauGew TextAufbauZ TextAufbauLaenge TextFahrerX1 LabelVA LabelHA LabelGG".Split(" "c)
         Dim Stand = Function() String.Join(" ", Felder.Select(Function(n) Fenster.RegisterKarte.SelectedTab.Controls(0).Controls.Find(n, True)(0).Text))
-        Using New Dialoge(Sub(f) If TypeOf f Is StartDialog Then CType(f, StartDialog).OK_Button.PerformClick())
-            Fenster.NeuToolStripMenuItem.PerformClick()
-        End Using
-        Dim Seite = Fenster.RegisterKarte.SelectedTab
-        Dim Werte = "Rundweg 7100 11500 18000 4500 2000 4500 3000 700 5000 500".Split(" "c)
-        For i = 0 To Werte.Length - 1
-            Seite.Controls(0).Controls.Find(Felder(i), True)(0).Text = Werte(i)
-        Next
-        CType(Seite.Controls(0).Controls.Find("ButtonStartCalc", True)(0), Button).PerformClick()
+        Dim Seite = Berechnet(0).Parent
+        Seite.Controls(0).Controls.Find("TextKunde", True)(0).Text = "Rundweg"
         Dim Vorher = Stand()
         Assert.EndsWith("5434 4141 9575", Vorher)
         ' The state Speichern unter leaves after its dialog: the file name as the tab's Name.
