@@ -26,6 +26,10 @@ Module PdfSharpBridge
         Return New PdfSharp.Drawing.XSolidBrush(PdfSharp.Drawing.XColor.FromArgb(CType(brush, SolidBrush).Color.ToArgb()))
     End Function
 
+    Private Function ToXPen(ByVal pen As Pen) As PdfSharp.Drawing.XPen
+        Return New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(pen.Color.ToArgb()), pen.Width)
+    End Function
+
     Private Function ToXImage(ByVal image As Image) As PdfSharp.Drawing.XImage
         Dim stream As New System.IO.MemoryStream
         image.Save(stream, System.Drawing.Imaging.ImageFormat.Png)
@@ -74,12 +78,12 @@ Module PdfSharpBridge
 
     <System.Runtime.CompilerServices.Extension()>
     Public Sub DrawLine(ByVal gfx As PdfSharp.Drawing.XGraphics, ByVal pen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal x2 As Double, ByVal y2 As Double)
-        gfx.DrawLine(New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(pen.Color.ToArgb()), pen.Width), x1, y1, x2, y2)
+        gfx.DrawLine(ToXPen(pen), x1, y1, x2, y2)
     End Sub
 
     <System.Runtime.CompilerServices.Extension()>
     Public Sub DrawRectangle(ByVal gfx As PdfSharp.Drawing.XGraphics, ByVal pen As Pen, ByVal x As Double, ByVal y As Double, ByVal width As Double, ByVal height As Double)
-        gfx.DrawRectangle(New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(pen.Color.ToArgb()), pen.Width), x, y, width, height)
+        gfx.DrawRectangle(ToXPen(pen), x, y, width, height)
     End Sub
 
 End Module
