@@ -14,7 +14,7 @@ Partial Public Class Achslast
     ''' literals are centimetres times 28.3464566929 pt/cm, e.g. 14.17 = 0.5 cm and 170.08 = 6 cm.
     ''' </summary>
     Private Sub PDF2AUnterfalt()
-        ' Any runtime error below jumps to ErrorHandler and only a generic message is shown.
+        ' Any runtime error below jumps to ErrorHandler, which shows the error description.
         ' Examples are an unreadable logo file, a long Label35 text without a comma, or a failed
         ' save. If this happens before doc.Save, no file is written.
         On Error GoTo ErrorHandler
@@ -61,10 +61,10 @@ Partial Public Class Achslast
         Dim ausgang As String
 
         With PDFDialog
-            ' The selected tab's Name serves as the start folder, and an empty name falls back to
-            ' C:\. The same name is passed on to build the suggested file name.
+            ' The folder of the selected tab's Name (the file path) is the start folder, and an
+            ' empty name falls back to C:\. The same name is passed on to build the suggested file name.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -227,6 +227,7 @@ Partial Public Class Achslast
                                 gfx.DrawImage(img, x - iBildBreite - 19.84251968503937, 48.18897637795276, iBildBreite, iBildHoehe)
                             End If
                         End If
+                        img.Dispose()
                     End If
                 End If
 
@@ -733,20 +734,19 @@ Partial Public Class Achslast
                 gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 654.8031496062993, 340.15748031496065, XStringFormat)
 
 
-                ' Adds the extension if the dialog returned a name without it; the check is
-                ' case-sensitive.
-                If PDFDialog.FileName.EndsWith(".pdf") = False Then
+                ' Adds the extension if the dialog returned a name without it; the check
+                ' ignores case.
+                If PDFDialog.FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) = False Then
                     PDFDialog.FileName += ".pdf"
                 End If
 
-                ' Retries while the existing file is held open elsewhere. Cancel only ends the
-                ' loop: the save below still runs and, if the file is still locked, fails into
-                ' ErrorHandler.
+                ' Retries while the existing file is held open elsewhere. Cancel ends the export
+                ' without saving.
                 If System.IO.File.Exists(PDFDialog.FileName) = True Then
                     While FileInUse(PDFDialog.FileName)
 
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & PDFDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
 
                     End While
@@ -770,7 +770,7 @@ Partial Public Class Achslast
 
 ErrorHandler:
 
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Stop)
 
     End Sub
 #End Region
