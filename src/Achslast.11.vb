@@ -23,16 +23,16 @@ Partial Public Class Achslast
         Dim offsetRectangle As Rectangle
         ' From here on, any runtime error jumps to Err_Handle. That includes errors in the dialog,
         ' the settings read, the drawing and Save. Nothing after the failing statement runs, and
-        ' the user sees only a generic message.
+        ' the user sees the error description.
         On Error GoTo Err_Handle
         Dim label As Label
         Dim dialog As New SaveFileDialog
 
         With dialog
-            ' The selected tab's Name is used as the start folder. An empty name falls back to
-            ' C:\.
+            ' The folder of the selected tab's Name (the file path) is the start folder. An empty
+            ' name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -169,6 +169,7 @@ Partial Public Class Achslast
                                 End If
                                 gfx.DrawImage(tempImage, PDFSeitenBreite - bildorgwidth - 7 * mmInPoint, 17 * mmInPoint, bildorgwidth, bildorgheight)
                             End If
+                            tempImage.Dispose()
                         End If
                     End If
                 End If
@@ -635,7 +636,7 @@ Partial Public Class Achslast
                 Title = PrintGetLabel("LabelZeichnungY")
                 gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 243 * mmInPoint, 49 * mmInPoint, format)
                 Title = PrintGetLabel("LabelZeichnungA")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular))
+                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 lhValue = CStr(CSng(Laenge.Width))
                 ' LabelZeichnungA is right-aligned, ending at 235 * mmInPoint.
                 gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 235 * mmInPoint - lhValue, 68 * mmInPoint)
@@ -667,14 +668,13 @@ Partial Public Class Achslast
                 gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 231 * mmInPoint, 120 * mmInPoint, format)
 
                 'Save the document...
-                If Not dialog.FileName.EndsWith(".pdf") Then dialog.FileName += ".pdf" ' wenn manuell eingegeben
+                If Not dialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then dialog.FileName += ".pdf" ' wenn manuell eingegeben
                 ' A file held open by another program cannot be overwritten, so the user is asked
-                ' to close it and retry. Cancel only ends the wait. Save still runs, and if the
-                ' file is still open, that failure ends in Err_Handle.
+                ' to close it and retry. Cancel ends the export without saving.
                 If File.Exists(dialog.FileName) Then
                     'DateiName kann nicht ueberschrieben werden, wenn sie noch geoeffnet ist !!
                     While FileInUse(dialog.FileName)
-                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & dialog.FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit While
+                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & dialog.FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     End While
                 End If
                 document.Save(dialog.FileName)
@@ -691,8 +691,8 @@ Partial Public Class Achslast
         ' Keeps the successful path from falling into the error handler.
         Exit Sub
 Err_Handle:
-        ' The message carries no detail of the error that occurred.
-        eMessage = "Create PDF operation failed..." & Chr(13) & Chr(13)
+        ' The message carries the description of the error that occurred.
+        eMessage = "Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description
         MessageBox.Show(eMessage, "AXLE-LOAD 2.0 - Create PDF operation failed", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
     End Sub
 
