@@ -34,10 +34,10 @@ Partial Public Class Achslast
         Dim hy As Integer = 0
 
         With SFD
-            ' The selected tab's Name serves both as the start folder and as input to the
+            ' The selected tab's Name (the file path) gives both the start folder and the
             ' suggested file name. An empty Name falls back to C:\ as the start folder.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -191,6 +191,7 @@ Partial Public Class Achslast
                                 End If
                             End If
                         End If
+                        FirmenLogo.Dispose()
                     End If
                 End If
 
@@ -595,18 +596,17 @@ Partial Public Class Achslast
                 Dateiname = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
                 gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 23.1 * CMDot, 12 * CMDot, fmt)
 
-                ' EndsWith compares case-sensitively, so a name ending in ".PDF" also gets ".pdf"
+                ' EndsWith ignores case, so only a name without a ".pdf" ending gets ".pdf"
                 ' appended. The in-use check and the save both use the adjusted name.
-                If .FileName.EndsWith(".pdf") = False Then
+                If .FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) = False Then
                     .FileName = .FileName & ".pdf"
                 End If
 
                 If File.Exists(.FileName) = True Then
-                    ' Cancel only leaves this loop. The save below still runs, and if it fails,
-                    ' the error goes to Fehler1 instead of being skipped quietly.
+                    ' Cancel ends the export without saving.
                     While FileInUse(.FileName)
                         'File is used
-                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & .FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Cancel Then Exit While
+                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & .FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Cancel Then Exit Sub
                     End While
                 End If
 
@@ -626,7 +626,7 @@ Fehler1:
         ' This line is reached only through On Error, because Exit Sub above ends the normal path.
         ' An error from Process.Start also lands here, after the PDF has already been saved, so
         ' the message can show even though the file exists.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 #End Region
