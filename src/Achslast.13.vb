@@ -10,8 +10,8 @@ Partial Public Class Achslast
     'Kran Variation
     '#######################################################################################################
     Private Sub PDF2AFrontkran()
-        ' Any runtime error in this routine jumps to err_PDFCreate, which shows one generic
-        ' message. An error before PdfDocument.Save means no file is written. An error after it
+        ' Any runtime error in this routine jumps to err_PDFCreate, which shows the error
+        ' description. An error before PdfDocument.Save means no file is written. An error after it
         ' leaves the file saved but not opened.
         On Error GoTo err_PDFCreate
         Dim SFD As New SaveFileDialog
@@ -43,10 +43,10 @@ Partial Public Class Achslast
 
 
         With SFD
-            ' The selected tab's Name is used as the start folder; an empty Name falls back to
-            ' C:\.
+            ' The folder of the selected tab's Name (the file path) is the start folder; an empty
+            ' Name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -196,6 +196,7 @@ Partial Public Class Achslast
                             End If
                             g.DrawImage(tmpImage, seitenbreite - poBreite - XUnit.FromMillimeter(7).Inch * 72, XUnit.FromMillimeter(17).Inch * 72, poBreite, poHoehe)
                         End If
+                        tmpImage.Dispose()
                     End If
 
                 End If
@@ -586,7 +587,7 @@ Partial Public Class Achslast
                 g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(212).Inch * 72, XUnit.FromMillimeter(112).Inch * 72, xFormat)
                 ''ZEICHNUNG HA VA
                 htmlString = PrintGetLabel("LabelZeichnungZ")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 8))
+                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 LenghtString = CSng(s1.Width)
                 ' Z is right-aligned so it ends at 137 mm.
                 g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(137).Inch * 72 - CDbl(LenghtString), XUnit.FromMillimeter(52).Inch * 72)
@@ -636,17 +637,15 @@ Partial Public Class Achslast
 
 
 
-                ' EndsWith compares case-sensitively, so a name ending in ".PDF" gets ".pdf"
-                ' appended as well.
-                If SFD.FileName.EndsWith(".pdf") = False Then SFD.FileName = SFD.FileName & ".pdf"
+                ' EndsWith ignores case here, so a name ending in ".PDF" is kept as it is.
+                If SFD.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then SFD.FileName = SFD.FileName & ".pdf"
                 'save in the selected folder
 
                 If File.Exists(SFD.FileName) Then
-                    ' Loops while another program holds the file. Cancel only leaves the loop.
-                    ' Save still runs, and if the file is still locked the error handler reports
-                    ' the failure.
+                    ' Loops while another program holds the file. Cancel ends the export without
+                    ' saving.
                     While FileInUse(SFD.FileName)
-                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & SFD.FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.Cancel Then Exit While
+                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & SFD.FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
                     End While
                 End If
 
@@ -664,7 +663,7 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the error handler below.
         Exit Sub
 err_PDFCreate:
-        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 #End Region
