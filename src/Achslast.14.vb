@@ -12,14 +12,14 @@ Partial Public Class Achslast
 
     Private Sub PDF2AKuehlSELLAVIO()
         ' Any runtime error in the whole export, including reading settings, drawing, saving and
-        ' starting the viewer, jumps to the label at the end. The user then sees one generic
-        ' message with no detail.
+        ' starting the viewer, jumps to the label at the end. The user then sees a message with
+        ' the error description.
         On Error GoTo err
         With New SaveFileDialog
-            ' The selected tab's Name is used as the start folder of the dialog. An empty name
-            ' falls back to the root of drive C.
+            ' The folder of the selected tab's Name (the file path) is the start folder of the
+            ' dialog. An empty name falls back to the root of drive C.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -175,6 +175,7 @@ Partial Public Class Achslast
                                 End If
                             End If
                         End If
+                        Image1.Dispose()
                     End If
                 End If
                 ' The footer shows the current date and time, formatted by the current culture,
@@ -624,7 +625,7 @@ Partial Public Class Achslast
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 252 * 2.834645669291339, 49 * 2.834645669291339, format)
 
                 Txt = PrintGetLabel("LabelZeichnungA2")
-                messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 8))
+                messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 Dim2 = CSng(messure.Width)
                 ' A2 ends at 249 mm: its measured width is subtracted from that position.
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 249 * 2.834645669291339 - Dim2, 83 * 2.834645669291339)
@@ -667,17 +668,16 @@ Partial Public Class Achslast
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 233 * 2.834645669291339, 120 * 2.834645669291339, format)
                 ' The saved path always ends in ".pdf", even if the dialog returned a name without
                 ' it.
-                If Not (.FileName.EndsWith(".pdf")) Then
+                If Not (.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase)) Then
                     .FileName = .FileName & ".pdf"
                 End If
                 If File.Exists(.FileName) Then
                     ' While the target file is held open by another program, the user is asked to
-                    ' close it. Retry checks again. Cancel only ends the waiting; the save below
-                    ' still runs, and if it fails the error handler reports it.
+                    ' close it. Retry checks again. Cancel ends the export without saving.
                     While FileInUse(.FileName)
                         Select Case MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & .FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning)
                             Case Windows.Forms.DialogResult.Cancel
-                                Exit While
+                                Exit Sub
                             Case Else
                                 'Retry - weiter wie bisher
                         End Select
@@ -697,7 +697,7 @@ Partial Public Class Achslast
 err:
         ' This is reached only through the error handler, because the normal path leaves the
         ' method just above.
-        Windows.Forms.MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Windows.Forms.MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class
