@@ -11,7 +11,7 @@ Partial Public Class Achslast
     ''' box.
     ''' </summary>
     Private Sub PDF2AKuehlUnterfalt()
-        ' Any runtime error from here on jumps to Fehler and shows one generic message. This
+        ' Any runtime error from here on jumps to Fehler and shows its description. This
         ' includes the settings file, a bad logo file, a missing comma in Label35 and the
         ' final Save. Nothing is saved unless execution reaches document.Save, and no
         ' exception leaves this method.
@@ -22,7 +22,7 @@ Partial Public Class Achslast
 
         With DateiDialogLadespalten
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
 
             Else
                 .InitialDirectory = "C:\"
@@ -198,6 +198,7 @@ Partial Public Class Achslast
                                 End If
                             End If
                         End If
+                        imageLogo.Dispose()
                     End If
                 End If
 
@@ -749,17 +750,14 @@ Partial Public Class Achslast
                 aFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
                 gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 23.1 * 10 * mmInPoint, 120 * mmInPoint, sf)
 
-                ' The check is case-sensitive, so a name ending in ".PDF" also gets ".pdf"
-                ' appended.
-                If Not DateiDialogLadespalten.FileName.EndsWith(".pdf") Then
+                ' The check ignores case, so a name ending in ".PDF" is kept as chosen.
+                If Not DateiDialogLadespalten.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     DateiDialogLadespalten.FileName = DateiDialogLadespalten.FileName & ".pdf"
                 End If
 
                 ' test, ob die Datei bereits verwendet wird
                 If File.Exists(DateiDialogLadespalten.FileName) Then
-                    ' Retry checks the lock again. Cancel only leaves the loop, so Save is
-                    ' still attempted. If the file is still open, Save fails and control goes
-                    ' to Fehler.
+                    ' Retry checks the lock again. Cancel ends the export without saving.
                     While FileInUse(DateiDialogLadespalten.FileName)
                         Dim Msg As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & _
                         DateiDialogLadespalten.FileName & _
@@ -770,7 +768,7 @@ Partial Public Class Achslast
                         MessageBoxIcon.Warning)
 
                         If Msg = System.Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -797,9 +795,8 @@ Partial Public Class Achslast
         Exit Sub
 
 Fehler:
-        ' The error details are not shown. The user only learns that the export failed, and
-        ' the unsaved document is discarded.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The error description is shown, and the unsaved document is discarded.
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
     End Sub
