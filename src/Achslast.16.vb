@@ -34,10 +34,10 @@ Partial Public Class Achslast
         On Error GoTo ERRORHANDLER
         ' PDF-File erstellen
         With sfd
-            ' The selected tab's Name serves as the start folder; only an empty name falls back to
-            ' C:\.
+            ' The folder of the selected tab's Name (the file path) is the start folder; only an
+            ' empty name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -189,6 +189,7 @@ Partial Public Class Achslast
                                 gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * 2.834645669291339), 48.18897637795276, intWidth, intHeihgt)
                             End If
                         End If
+                        objPicture.Dispose()
                     End If
                 End If
 
@@ -525,7 +526,7 @@ Partial Public Class Achslast
                 strFirmenName = "HA"
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 212, 2.834645669291339R * 112, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungZ")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular)).Width)
+                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
                 ' Z is right-aligned on 137 mm and A2 on 247 mm. The other drawing labels are
                 ' centred on or start at their x.
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 137 - CDbl(strBreite), 2.834645669291339R * 52)
@@ -534,7 +535,7 @@ Partial Public Class Achslast
                 strFirmenName = PrintGetLabel("LabelZeichnungY")
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 146, 2.834645669291339R * 49, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungA2")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular)).Width)
+                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 247 - CDbl(strBreite), 2.834645669291339R * 84)
                 strFirmenName = PrintGetLabel("LabelZeichnungA1")
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 156, 2.834645669291339R * 68)
@@ -565,19 +566,18 @@ Partial Public Class Achslast
                 strFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
                 gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 231, 2.834645669291339R * 120, fmt)
 
-                ' EndsWith is case-sensitive here, so a name ending in ".PDF" also gets ".pdf"
-                ' added.
-                If Not sfd.FileName.EndsWith(".pdf") Then
+                ' EndsWith ignores case here, so a name ending in ".PDF" gets no second
+                ' extension.
+                If Not sfd.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     sfd.FileName &= ".pdf"
                 End If
 
                 ' Asks the user to close a file that is still open, for example in a viewer, and
-                ' then checks again. Cancel only leaves the loop; saving is still attempted, and a
-                ' file that is still locked raises into the error handler.
+                ' then checks again. Cancel ends the export without saving.
                 If File.Exists(sfd.FileName) Then
                     While FileInUse(sfd.FileName)
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & sfd.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -597,8 +597,8 @@ Partial Public Class Achslast
         Exit Sub
 
 ERRORHANDLER:
-        ' The error details are not shown and there is no Resume, so the method ends here.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The error description is shown and there is no Resume, so the method ends here.
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
     End Sub
