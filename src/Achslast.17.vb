@@ -17,7 +17,7 @@ Partial Public Class Achslast
     ''' is finished.
     ''' </summary>
     Private Sub PDF2AFrontSELLAVIO()
-        ' Any runtime error from here on jumps to ErrorHandler, which shows one generic message
+        ' Any runtime error from here on jumps to ErrorHandler, which shows the error description
         ' and ends the Sub. This includes a missing control, an unreadable settings file or a
         ' failed save.
         On Error GoTo ErrorHandler
@@ -54,10 +54,10 @@ Partial Public Class Achslast
         Dim eigesettings As EinstellungenDialog
 
         With Datei
-            ' The selected tab's Name serves as the start folder, and an empty Name falls back to
-            ' C:\. The proposed file name is built from the same tab Name.
+            ' The folder of the selected tab's Name (the file path) is the start folder, and an
+            ' empty Name falls back to C:\. The proposed file name is built from the same tab Name.
             If Me.RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = Me.RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(Me.RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -252,6 +252,8 @@ Partial Public Class Achslast
                             End If
 
                         End If
+
+                        bild.Dispose()
 
                     End If
 
@@ -1105,7 +1107,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 139.9606299212599,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 139.9606299212599 * 2.834645669291339,
                                459.2125984251969)
                 'Aufbau GG
                 FirmenName = ""
@@ -1307,7 +1309,7 @@ Partial Public Class Achslast
 
                 sgrafix = gfx.MeasureString(FirmenName,
                                             New System.Drawing.Font("Microsoft Sans Serif", 8,
-                                                                    System.Drawing.FontStyle.Regular))
+                                                                    System.Drawing.FontStyle.Bold))
                 ' The Z value is right-aligned to end at 137 mm, 52 mm from the top.
                 sText = sgrafix.Width
 
@@ -1351,7 +1353,7 @@ Partial Public Class Achslast
 
                 sgrafix = gfx.MeasureString(FirmenName,
                                             New System.Drawing.Font("Microsoft Sans Serif", 8,
-                                                                    System.Drawing.FontStyle.Regular))
+                                                                    System.Drawing.FontStyle.Bold))
                 ' The A2 value is right-aligned to end at 247 mm, 84 mm from the top; A1 starts at
                 ' 156 mm, 68 mm from the top.
                 sText = sgrafix.Width
@@ -1457,9 +1459,8 @@ Partial Public Class Achslast
                                120 * 2.834645669291339, format)
 
 
-                ' The comparison is case-sensitive, so a name ending in ".PDF" gets ".pdf"
-                ' appended as well.
-                If Datei.FileName.EndsWith(".pdf") = False Then
+                ' The comparison ignores case, so a name ending in ".PDF" is kept as it is.
+                If Datei.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
                     Datei.FileName += ".pdf"
                 End If
 
@@ -1479,7 +1480,7 @@ Partial Public Class Achslast
                                     System.Windows.Forms.MessageBoxIcon.Warning)
 
                         If bdl = System.Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
 
                     End While
@@ -1504,11 +1505,11 @@ Partial Public Class Achslast
         ' Leaves before the ErrorHandler label so that a successful run, or a cancelled save
         ' dialog, does not fall through into the error message.
         Exit Sub
-' Reached only through On Error. The error details are not shown, and the page drawn so far is not
+' Reached only through On Error. The error description is shown; the page drawn so far is not
 ' saved, because saving happens only at the end.
 ErrorHandler:
         System.Windows.Forms.MessageBox.Show(
-            "Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed",
+            "Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed",
             System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
 
     End Sub
