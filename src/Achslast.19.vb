@@ -13,7 +13,7 @@ Partial Public Class Achslast
     ''' through the PrintGet helpers, so the PDF shows whatever the form currently displays.
     ''' </summary>
     Private Sub PDF2ASattelFront()
-        ' Any runtime error from here on jumps to ES and shows one generic message, including
+        ' Any runtime error from here on jumps to ES and shows its description, including
         ' errors in the helper calls and in the save. An error after Pdf.Save, such as in
         ' Process.Start, still shows the failure message although the file exists.
         On Error GoTo ES
@@ -38,10 +38,10 @@ Partial Public Class Achslast
         Dim CM As Integer
         Dim Einstellung As EinstellungenDialog
         With SaveFileDialog1
-            ' The selected tab's Name serves both as the start folder and as input for the default
-            ' file name. An empty Name falls back to C:\.
+            ' The selected tab's Name (the calculation's file path) gives both the start folder
+            ' and the default file name. An empty Name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -180,6 +180,7 @@ Partial Public Class Achslast
                                 End If
                                 xgr.DrawImage(img, StandardBreite - BildbreiteOrgina - (7 / 25.4 * 72), (17 / 25.4 * 72), BildbreiteOrgina, BildhoeheOrgina)
                             End If
+                            img.Dispose()
                         End If
                     End If
                 End If
@@ -541,7 +542,7 @@ Partial Public Class Achslast
                 xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (200 / 25.4 * 72), (112 / 25.4 * 72), FormatZeile)
 
                 strFirmenName = PrintGetLabel("LabelZeichnungZ")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8))
+                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
                 strMessage = CSng(GroesseFormatString.Width)
                 ' Right-aligned so the Z value ends at 137 mm.
                 xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (137 / 25.4 * 72) - CDbl(strMessage), (52 / 25.4 * 72))
@@ -566,18 +567,17 @@ Partial Public Class Achslast
                 xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (167 / 25.4 * 72), (121 / 25.4 * 72), FormatZeile)
 
                 ' Save the document...
-                If SaveFileDialog1.FileName.EndsWith(".pdf") = False Then
+                If SaveFileDialog1.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
                     SaveFileDialog1.FileName = SaveFileDialog1.FileName & ".pdf"
                 End If
                 ' If FileInUse reports the target as open elsewhere, the user is asked to close it
-                ' and retry. Cancel only ends the prompt; the Save below still runs, and if the
-                ' file is still locked, its failure lands in ES.
+                ' and retry. Cancel ends the export without saving.
                 If System.IO.File.Exists(SaveFileDialog1.FileName) = True Then
                     Do While FileInUse(SaveFileDialog1.FileName) = True
                         Dim AB As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & SaveFileDialog1.FileName & Chr(13) & Chr(13) & " und anschliessend auf " & Chr(34) & "Wiederholen" & Chr(34) & " drücken",
                                            "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation)
                         If AB = Windows.Forms.DialogResult.Cancel Then
-                            Exit Do
+                            Exit Sub
                         End If
                     Loop
                 End If
@@ -593,8 +593,8 @@ Partial Public Class Achslast
         ' Keeps the normal path from falling through into the error handler.
         Exit Sub
 ES:
-        ' The message carries no error detail, because Err is not read.
-        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message carries the error description from Err.
+        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 #End Region ' Code
