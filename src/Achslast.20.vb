@@ -25,7 +25,7 @@ Partial Public Class Achslast
     ''' save dialog ends the routine without output.
     ''' </summary>
     Private Sub PDF3ANormal()
-        ' Any runtime error from here on jumps to create_failed. That shows one generic message
+        ' Any runtime error from here on jumps to create_failed. That shows the error description
         ' and leaves the routine, so a half-built document is never saved.
         On Error GoTo create_failed
 
@@ -59,10 +59,10 @@ Partial Public Class Achslast
 
 
         With fd
-            ' The selected tab's Name is used as the start folder. An empty name falls back to
-            ' C:\.
+            ' The folder of the selected tab's Name (the calculation's file path) is used as the
+            ' start folder. An empty name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -228,6 +228,7 @@ Partial Public Class Achslast
                             gfx.DrawImage(img, Seitenbreite - ImgWidth - ConvertCMToInch(0.7), ConvertCMToInch(1.7), ImgWidth, ImgHeight)
                         End If
                     End If
+                    img.Dispose()
 
                 End If
             End If
@@ -742,13 +743,12 @@ Partial Public Class Achslast
 
             ' The extension is appended when the chosen name does not end in ".pdf", so the saved
             ' file and the file opened afterwards are the same path.
-            If Not fd.FileName.EndsWith(".pdf") Then
+            If Not fd.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                 fd.FileName = fd.FileName & ".pdf"
             End If
             ' If a file is used, then wait until the user close the file
             If File.Exists(fd.FileName) Then
-                ' Retry checks the file again. Cancel leaves the loop, and saving is still
-                ' attempted.
+                ' Retry checks the file again. Cancel ends the export without saving.
                 While FileInUse(fd.FileName)
                     Dim Knopf As System.Windows.Forms.DialogResult
 
@@ -758,7 +758,7 @@ Partial Public Class Achslast
                                              " und anschliessend auf ""Wiederholen"" drücken", _
                                              "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation)
                     If Knopf = DialogResult.Cancel Then
-                        Exit While
+                        Exit Sub
                     End If
                 End While
             End If
@@ -788,8 +788,8 @@ Partial Public Class Achslast
         ' Errorcontrolling
 create_failed:
         ' Show error output
-        MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
-        ' Every error ends here with the same message. The user is not told which step failed.
+        MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13) + Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' Every error ends here with the same message and the error description.
         Exit Sub
 
     End Sub
