@@ -20,7 +20,7 @@ Partial Public Class Achslast
     ''' <summary>
     ''' Builds the one-page landscape A4 report from the values currently shown on the form and
     ''' saves it where the user chooses. Any runtime error anywhere in the method jumps to PDFError,
-    ''' which shows one generic message. If that happens before the save step, no file is written.
+    ''' which shows the error description. If that happens before the save step, no file is written.
     ''' </summary>
     Private Sub PDF3AUnterfalt()
 
@@ -34,7 +34,7 @@ Partial Public Class Achslast
             'wenn gerade kein Kunde gespeichert ist das Programme Verzeichnis öffnen
             'sonst das Kundenverzeichnis
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name 'wenn ein Kunde gespeichert ist, wird das automatisch der richtige Pfad sein
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name) 'wenn ein Kunde gespeichert ist, wird das automatisch der richtige Pfad sein
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -249,6 +249,7 @@ Partial Public Class Achslast
 
 
                             End If
+                            PDFImage.Dispose()
 
                         End If
                     End If
@@ -763,17 +764,16 @@ Partial Public Class Achslast
                 PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (225 / 0.3527777777777778), (122.4 / 0.3527777777777778), Format1)
 
                 '##########################  SPEICHERN  ################################################
-                If FileDialog.FileName.EndsWith(".pdf") = False Then
+                If FileDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
                     FileDialog.FileName = FileDialog.FileName + ".pdf"
                 End If
 
                 If System.IO.File.Exists(FileDialog.FileName) Then
                     ' An existing file that is still open elsewhere cannot be overwritten, so the
-                    ' user is asked to close it and retry. Cancel only leaves the loop; Save still
-                    ' runs. If the file is still locked, that error ends in PDFError.
+                    ' user is asked to close it and retry. Cancel ends the export without saving.
                     While FileInUse(FileDialog.FileName) = True
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & FileDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -792,8 +792,8 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the error handler below.
         Exit Sub
 PDFError:
-        ' The Err details are not shown; the user only learns that creating the report failed.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message shows the Err description.
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 End Class 'Achslast
