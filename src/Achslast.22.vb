@@ -18,7 +18,7 @@ Partial Public Class Achslast
     ''' literals are whole millimetres: 14.17 = 5 mm, 28.35 = 10 mm, 56.69 = 20 mm, 141.73 = 50 mm.
     ''' </summary>
     Private Sub PDF3ALBW()
-        ' Any runtime error jumps to Fehler, which shows one generic message. Nothing is written
+        ' Any runtime error jumps to Fehler, which shows the error description. Nothing is written
         ' until Pdfdoc.Save near the end, so a failure before that point leaves no file.
         On Error GoTo Fehler
         Dim SaveFileDialog1 As New SaveFileDialog
@@ -29,10 +29,10 @@ Partial Public Class Achslast
         Dim hoehe As Integer
 
         With SaveFileDialog1
-            ' The selected tab's Name is used as the start folder, with C:\ as the fallback when
-            ' it is empty.
+            ' The folder of the selected tab's Name (the calculation's file path) is used as the
+            ' start folder, with C:\ as the fallback when the Name is empty.
             If Me.RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = Me.RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(Me.RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -254,6 +254,9 @@ Partial Public Class Achslast
                                 GraficObj.DrawImage(bild, PageWidth2 - breite - 19.84251968503937, 48.18897637795276, breite, hoehe)
 
                             End If ''Überprüfen ob Bildbreite größer als 141.7322834645669 (50mm = 141.732283464567Points)
+
+                            bild.Dispose()
+                            bild = Nothing
 
                         End If
 
@@ -678,7 +681,7 @@ Partial Public Class Achslast
 
                 'A
                 Text = PrintGetLabel("LabelZeichnungA")
-                StringWidth = CSng(GraficObj.MeasureString(Text, New Font("Microsoft Sans Serif", 8)).Width)
+                StringWidth = CSng(GraficObj.MeasureString(Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
                 ' Right-aligned so that A ends at 241 mm.
                 GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 683.1496062992127 - CDbl(StringWidth), 243.77952755905514)
 
@@ -733,20 +736,18 @@ Partial Public Class Achslast
                 GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 637.7952755905512, 346.9606299212599, stringFormat)
 
                 'Save and Check if FileName ends with "*.pdf"
-                If .FileName.EndsWith(".pdf") = False Then
+                If .FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
                     .FileName = .FileName + ".pdf"
                 End If
 
                 'Überprüfen ob File in ReadonlyMode ist (PDF-Viewer) 
                 If File.Exists(.FileName) = True Then
-                    ' Retry checks the lock again. Cancel only leaves the loop, and Save is still
-                    ' attempted, so a file that is still open makes Save fail into the error
-                    ' message.
+                    ' Retry checks the lock again. Cancel ends the export without saving.
                     While FileInUse(.FileName) = True
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" + Chr(13) _
                            + .FileName + Chr(13) + Chr(13) + " und anschliessend auf " + Chr(34) + "Wiederholen" + Chr(34) + " drücken", _
                            "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
 
                         'cancel=abbruch
@@ -768,9 +769,8 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the Fehler handler below.
         Exit Sub
 
-' The error number and description are not shown. The user only learns that creating the PDF
-' failed.
-Fehler: MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13), _
+' The error description is shown; the error number is not.
+Fehler: MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13) + Err.Description, _
     "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
