@@ -19,7 +19,7 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PDF3AHeckkran()
         Dim r As Rectangle
-        ' Any runtime error below jumps to Label1 and ends the export with one generic message.
+        ' Any runtime error below jumps to Label1 and ends the export with its description.
         ' This covers reading settings, loading the logo, splitting Label35 and saving. The
         ' document built so far is dropped unsaved.
         On Error GoTo Label1
@@ -32,6 +32,7 @@ Partial Public Class Achslast
         Dim bildbreite As Integer
         Dim bildHöhe As Integer
         Dim bild As System.Drawing.Image = Nothing
+        Dim logo As System.Drawing.Image = Nothing
         Dim m_doc As PdfDocument
         Dim m_settings As cls_PropertyBag(Of String, String)
         Dim gfx As XGraphics
@@ -55,7 +56,7 @@ Partial Public Class Achslast
         With PDFDateiName
             'Set the properties of the save file dialog
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -144,6 +145,7 @@ Partial Public Class Achslast
                         ' A file that is not a readable image raises here and ends the export at
                         ' Label1.
                         bild = New Bitmap(Firma)
+                        logo = bild
                         If bild IsNot Nothing Then
                             vorherbildbreite = bild.Width
                             vorherbildHöhe = bild.Height
@@ -574,7 +576,7 @@ Partial Public Class Achslast
                 text = PrintGetLabel("LabelZeichnungY")
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), (239.5 / 25.4 * 72), (50 / 25.4 * 72), f)
                 text = PrintGetLabel("LabelZeichnungA")
-                textsize = gfx.MeasureString(text, New Font("Microsoft Sans Serif", 8))
+                textsize = gfx.MeasureString(text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 sWidth = CSng(textsize.Width)
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), (231 / 25.4 * 72) - sWidth, (69.5 / 25.4 * 72))
                 text = PrintGetLabel("Label33")
@@ -609,16 +611,17 @@ Partial Public Class Achslast
 
                 ' The extension is appended before the in-use check, so the check and the save
                 ' both use the final name.
-                If Not .FileName.EndsWith(".pdf") Then
+                If Not .FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     .FileName = .FileName & ".pdf"
                 End If
+                If logo IsNot Nothing Then logo.Dispose()
+                logo = Nothing
                 If File.Exists(.FileName) Then
-                    ' This repeats while FileInUse reports the file. Cancel only leaves the loop:
-                    ' the save below is still attempted, and any error it raises is handled at
-                    ' Label1.
+                    ' This repeats while FileInUse reports the file. Cancel ends the export
+                    ' without saving.
                     While FileInUse(.FileName)
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & .FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -634,7 +637,8 @@ Partial Public Class Achslast
         Exit Sub
 
 Label1:
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, _
+        If logo IsNot Nothing Then logo.Dispose()
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, _
         "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Stop)
     End Sub
 
