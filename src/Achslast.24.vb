@@ -34,10 +34,10 @@ Partial Public Class Achslast
   Dim FirmenName As String = ""
   Dim saveFileDialog1 As SaveFileDialog = PrintDialog1
   With saveFileDialog1
-   ' The selected tab's Name serves as the initial folder. C:\ is used only when that name is
-   ' empty.
+   ' The folder of the selected tab's Name (the calculation's file path) serves as the initial
+   ' folder. C:\ is used only when that name is empty.
    If RegisterKarte.SelectedTab.Name <> String.Empty Then
-    .InitialDirectory = RegisterKarte.SelectedTab.Name
+    .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
    Else
     .InitialDirectory = "C:\"
    End If
@@ -658,16 +658,18 @@ Partial Public Class Achslast
 
   'erste Seite Die Zusammenfassung
   'Alle Zeichnungslabels sind jetzt beschrieben
-  If Not saveFileDialog1.FileName.EndsWith(".pdf") Then
+  If Not saveFileDialog1.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
    saveFileDialog1.FileName += ".pdf"
   End If
+  If LogoBild IsNot Nothing Then
+   LogoBild.Dispose()
+  End If
 
-  ' Retry checks the lock again. Cancel only leaves the loop, and Save is still attempted. If the
-  ' file is still locked, Save fails and the error handler shows its message.
+  ' Retry checks the lock again. Cancel ends the export without saving.
   If System.IO.File.Exists(saveFileDialog1.FileName) Then
    While FileInUse(saveFileDialog1.FileName)
     If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" + Chr(13) + saveFileDialog1.FileName + Chr(13) + Chr(13) + " und anschliessend auf " + """Wiederholen""" + " drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then
-     Exit While
+     GoTo Ende
     End If
    End While
   End If
@@ -684,15 +686,15 @@ Partial Public Class Achslast
    PDFviewer.Start()
   End If
 
-' Both the cancelled dialog and a successful save end here. Exit Sub keeps them from running into
+' The cancelled dialogs and a successful save end here. Exit Sub keeps them from running into
 ' the error handler.
 Ende:
   PrintDialog1 = Nothing
   Exit Sub
-' This is reached only through On Error. The message gives no detail about the cause.
+' This is reached only through On Error. The message gives the error description.
 Exception1:
   'handles description error
-  MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+  MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13) + Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
  End Sub
 #End Region
 
