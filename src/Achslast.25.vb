@@ -49,9 +49,10 @@ Partial Public Class Achslast
         Dim rechteck As Rectangle
 
         With SaveFileDialog1
-            ' The selected tab's Name serves as the start folder. An empty Name falls back to C:\.
+            ' The folder of the selected tab's Name (the calculation's file path) serves as the
+            ' start folder. An empty Name falls back to C:\.
             If Not RegisterKarte.SelectedTab.Name = String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -221,6 +222,7 @@ Partial Public Class Achslast
                             End If
                         End If
                     End If
+                    imgFirmenLogo.Dispose()
                 End If
 
                 'Datum und DateiName
@@ -643,7 +645,7 @@ Partial Public Class Achslast
 
                 'Z
                 Firmenname = PrintGetLabel("LabelZeichnungZ")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular)).Width
+                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width
                 gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 13.4 * 28.3464567 - zeitwidth, 5.25 * 28.3464567)
                 'AL----------------------------------
                 Firmenname = PrintGetLabel("LabelZeichnungLaenge")
@@ -697,23 +699,21 @@ Partial Public Class Achslast
                 gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 22.5 * 28.3464567, 12.24 * 28.3464567, xStringFormat)
 
 
-                ' EndsWith is case-sensitive, so a name ending in ".PDF" gets a second extension,
-                ' for example "Blatt.PDF.pdf".
-                If Not SaveFileDialog1.FileName.EndsWith(".pdf") Then
+                ' EndsWith ignores case, so a name ending in ".PDF" keeps its extension, for
+                ' example "Blatt.PDF".
+                If Not SaveFileDialog1.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     SaveFileDialog1.FileName = SaveFileDialog1.FileName & ".pdf"
                 End If
 
 
                 'Bei offener Datei nochmals zum Speichern auffordern
                 If File.Exists(SaveFileDialog1.FileName) Then
-                    ' Retry repeats the lock check. Cancel only leaves the loop; the save below is
-                    ' still attempted, and if the file is still locked, Save raises an error that
-                    ' goes to the handler.
+                    ' Retry repeats the lock check. Cancel ends the export without saving.
                     While FileInUse(SaveFileDialog1.FileName)
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & _
                                                           SaveFileDialog1.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", _
                                                           "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, _
-                                                          MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then Exit While
+                                                          MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     End While
                 End If
 
@@ -733,8 +733,8 @@ Partial Public Class Achslast
         SaveFileDialog1 = Nothing
         Exit Sub
 err_Renamed:
-        ' The message carries no error detail; every failure in the method lands here.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message carries the error description; every failure in the method lands here.
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 End Class
