@@ -19,8 +19,8 @@ Partial Public Class Achslast
     ''' together.
     ''' </summary>
     Private Sub PDF3AKuehlSELLAVIO()
-        ' Any runtime error in this method jumps to ERR_Renamed and shows one generic message. The
-        ' error text is not shown and nothing after the failing line runs. A failure before
+        ' Any runtime error in this method jumps to ERR_Renamed and shows a message with the
+        ' error text, and nothing after the failing line runs. A failure before
         ' pdfDoc.Save therefore leaves no file written, for example while reading settings,
         ' loading the logo or splitting Label35.
         On Error GoTo ERR_Renamed
@@ -28,9 +28,9 @@ Partial Public Class Achslast
         Dim FirmenName As String = ""
 
         With SfdPDF
-            ' The selected tab's Name is used as the start folder when it is not empty, otherwise
-            ' C:\.
-            If RegisterKarte.SelectedTab.Name <> String.Empty Then : .InitialDirectory = RegisterKarte.SelectedTab.Name
+            ' The folder of the selected tab's Name (the calculation's file path) is used as the
+            ' start folder when the Name is not empty, otherwise C:\.
+            If RegisterKarte.SelectedTab.Name <> String.Empty Then : .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else : .InitialDirectory = "C:\"
             End If
             .Filter = "PDF (*.pdf)|*.pdf"
@@ -177,6 +177,7 @@ Partial Public Class Achslast
                             gr.DrawImage(bmp, LastPage_width - ImgW - (0.7 * u_Einheit), 1.7 * u_Einheit, ImgW, ImgH)
                         End If
                     End If
+                    bmp.Dispose()
                 End If
                 '-----------------------------------------
 
@@ -966,9 +967,9 @@ Partial Public Class Achslast
                   SchriftGr_, 6.75 * u_Einheit)
                 ' ----------------
                 Datum = PrintGetLabel("LabelZeichnungA2")
-                ' LabelZeichnungA2 is right-aligned so it ends at 24.1 units. It is measured in
-                ' regular 8 pt but drawn in bold 8 pt.
-                Dim cwLabelZeichnungA As String = CStr(CSng(gr.MeasureString(Datum, New System.Drawing.Font("Microsoft Sans Serif", 8)).Width))
+                ' LabelZeichnungA2 is right-aligned so it ends at 24.1 units. It is measured and
+                ' drawn in bold 8 pt.
+                Dim cwLabelZeichnungA As String = CStr(CSng(gr.MeasureString(Datum, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold)).Width))
                 sheetFont = New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold)
                 SchriftGr_ = 24.1 * u_Einheit
                 gr.DrawString(Datum, sheetFont, _
@@ -1055,19 +1056,18 @@ Partial Public Class Achslast
                   CType(New System.Drawing.SolidBrush(System.Drawing.Color.Black), System.Drawing.Brush), _
                   SchriftGr_, 12.24 * u_Einheit, sf)
                 '---------------------------------------------------------------------
-                If .FileName.EndsWith(".pdf") = False Then
+                If .FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
                     .FileName = CStr(.FileName & ".pdf")
                 End If
 
                 If File.Exists(.FileName) = True Then
                     ' The dialog repeats until FileInUse reports the file free or the user
-                    ' cancels. Cancel only leaves the loop: saving is still attempted, and a file
-                    ' that is still open makes Save fail into the error handler.
+                    ' cancels. Cancel ends the export without saving.
                     While FileInUse(.FileName)
                         If System.Windows.Forms.MessageBox.Show( _
                        "Folgende PDF-Datei bitte schliessen:" & Chr(13) & .FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", _
                          "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Cancel Then
-                            Exit While
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -1083,7 +1083,7 @@ Partial Public Class Achslast
                 If i = MsgBoxResult.Yes Then
                     ' The file is opened through the shell with whatever program is associated
                     ' with .pdf. An error here, such as no associated program, still shows the
-                    ' generic failure message, although the file was already saved.
+                    ' failure message, although the file was already saved.
                     System.Diagnostics.Process.Start(.FileName)
                 End If
             End If
@@ -1092,7 +1092,7 @@ Partial Public Class Achslast
         ' the failure message as well.
         Exit Sub
 ERR_Renamed:
-        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 #End Region
 #End Region
