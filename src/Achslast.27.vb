@@ -17,7 +17,7 @@ Partial Public Class Achslast
     Private Sub PDF3AKuehlUnterfalt()
         ' Any runtime error from here on jumps to FEHLERBEARBEITUNG. That includes an unreadable
         ' logo file, a failed comma split, a locked target file and a failed viewer start. The
-        ' user then sees only the generic failure box, with no error detail, and nothing after the
+        ' user then sees the failure box with the error description, and nothing after the
         ' failing step is drawn or saved.
         On Error GoTo FEHLERBEARBEITUNG
 
@@ -54,9 +54,9 @@ Partial Public Class Achslast
             'SET-Startpfad
             '
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                ' The selected tab's Name is used as the starting folder, and an empty Name falls
-                ' back to C:\.
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                ' The folder of the selected tab's Name (the calculation's file path) is used as
+                ' the starting folder, and an empty Name falls back to C:\.
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -264,6 +264,7 @@ Partial Public Class Achslast
                             End If
 
                         End If
+                        PictureNew.Dispose()
 
                     End If
 
@@ -847,9 +848,9 @@ Partial Public Class Achslast
                 '
                 'BITTE FILENAME PRÜFEN OB ".pdf" angehängt ist, wenn nicht hinzufügen
                 '
-                If .FileName.EndsWith(".pdf") = False Then
-                    ' EndsWith compares case-sensitively here, so a name ending in ".PDF" also
-                    ' gets ".pdf" appended.
+                If .FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) = False Then
+                    ' EndsWith ignores case here, so a name ending in ".PDF" is kept as it
+                    ' is.
                     .FileName = .FileName + ".pdf"
                 End If
 
@@ -857,14 +858,12 @@ Partial Public Class Achslast
                 ' Abprüfung ob Datei schon offen
                 '
                 If System.IO.File.Exists(.FileName) Then
-                    ' Retry checks the lock again. Cancel only leaves the loop, and the save below
-                    ' is still attempted, so a file that is still locked makes the save raise an
-                    ' error and the failure box appears. When the file does not exist yet, no
-                    ' check is made.
+                    ' Retry checks the lock again. Cancel ends the export without saving. When the
+                    ' file does not exist yet, no check is made.
                     Do While FileInUse(.FileName)
-                        'Wenn Dialog abgebrochen wird, dann beenden Do Loop
+                        'Wenn Dialog abgebrochen wird, dann Export beenden
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & .FileName & Chr(13) & Chr(13) & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.Cancel Then
-                            Exit Do
+                            Exit Sub
                         End If
                     Loop
                 End If
@@ -890,7 +889,7 @@ Partial Public Class Achslast
         '###############################
 FEHLERBEARBEITUNG:
         '###############################
-        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 #End Region
