@@ -22,10 +22,10 @@ Partial Public Class Achslast
         'Create Save File Dialog
         Dim SaveFileDialog As New SaveFileDialog
         With SaveFileDialog
-            ' The selected tab's Name is both the start folder and the basis for the suggested
-            ' file name. An empty Name falls back to C:\.
+            ' The selected tab's Name (the calculation's file path) gives both the start folder
+            ' and the suggested file name. An empty Name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -191,6 +191,7 @@ Partial Public Class Achslast
 
                             End If
                         End If
+                        PDF_Logo.Dispose()
                     End If
                 End If
 
@@ -643,7 +644,7 @@ Partial Public Class Achslast
                 graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 20.9, PDF_CM * 11.44, TmpZF)
 
                 FirmenName = Me.PrintGetLabel("LabelZeichnungZ")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8))
+                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 HoleProjektNummer = CSng(TmpStringSize.Width)
                 ' Z is right-aligned to end at 13.4 PDF_CM. A2 further down likewise ends at 24.1
                 ' PDF_CM.
@@ -657,7 +658,7 @@ Partial Public Class Achslast
                 FirmenName = Me.PrintGetLabel("LabelZeichnungY2")
                 graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.5, PDF_CM * 5, TmpZF)
                 FirmenName = Me.PrintGetLabel("LabelZeichnungA2")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8))
+                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 HoleProjektNummer = CSng(TmpStringSize.Width)
                 graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.1 - CDbl(HoleProjektNummer), PDF_CM * 8.65)
 
@@ -700,13 +701,12 @@ Partial Public Class Achslast
 
                 'End of Side Page
                 'Save Pdf to disc
-                If Not SaveFileDialog.FileName.EndsWith(".pdf") Then SaveFileDialog.FileName = SaveFileDialog.FileName & ".pdf"
+                If Not SaveFileDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then SaveFileDialog.FileName = SaveFileDialog.FileName & ".pdf"
                 If System.IO.File.Exists(SaveFileDialog.FileName) Then
-                    ' FileInUse is checked again after every Retry. Cancel only ends the waiting:
-                    ' Save below is still attempted. If the file is still held open, Save raises,
-                    ' the generic error message appears and nothing is written.
+                    ' FileInUse is checked again after every Retry. Cancel ends the export without
+                    ' saving.
                     While FileInUse(SaveFileDialog.FileName) = True
-                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & SaveFileDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit While
+                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & SaveFileDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     End While
                 End If
                 ' The file is saved only after the whole page is drawn, so an earlier error leaves
@@ -727,8 +727,8 @@ Partial Public Class Achslast
         ' Leaves before the handler label, so a successful run does not show the error message.
         Exit Sub
 Err_Handler:
-        ' The message carries no details of the exception that caused it.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message carries the description of the error that caused it.
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Exit Sub
     End Sub
 #End Region
