@@ -14,7 +14,7 @@ Partial Public Class Achslast
 
     Private Sub PDF3AFrontUnterfalt()
 
-        ' Any runtime error below jumps to ERR_Handler, which shows one generic message.
+        ' Any runtime error below jumps to ERR_Handler, which shows the error description.
         ' document.Save is the last drawing-related step, so an error while drawing leaves no file
         ' written. Errors in Save or Process.Start land in the handler as well.
         On Error GoTo ERR_Handler
@@ -24,7 +24,7 @@ Partial Public Class Achslast
 
         With fileDlg
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -182,6 +182,7 @@ Partial Public Class Achslast
                         End If
 
                     End If 'If (Not img Is Nothing)
+                    img.Dispose()
                 End If   'If FirmenName <> String.Empty AndAlso File.Exists(FirmenName)
 
                 'Datum ganz unten links mit PDF File Name
@@ -766,7 +767,7 @@ Partial Public Class Achslast
                 graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 592.4409448818898, 324.2834645669292, format)
 
                 FirmenName = PrintGetLabel("LabelZeichnungZ")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8))
+                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 sF = CSng(fs.Width)
 
                 'LabelZeichnungZ
@@ -782,7 +783,7 @@ Partial Public Class Achslast
                 graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 436.5354330708662, 197.00787401574806)
 
                 FirmenName = PrintGetLabel("LabelZeichnungA2")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8))
+                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 sF = CSng(fs.Width)
 
                 graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 683.1496062992127 - sF, 246.6141732283465)
@@ -831,16 +832,15 @@ Partial Public Class Achslast
                 graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 637.7952755905512, 346.9606299212599, format)
 
                 'Der pdf File endung hinzufügen
-                If Not fileDlg.FileName.EndsWith(".pdf") Then
+                If Not fileDlg.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     fileDlg.FileName += ".pdf"
                 End If
 
                 If System.IO.File.Exists(fileDlg.FileName) Then
-                    ' This repeats until FileInUse reports the file free. Cancel only leaves the
-                    ' loop and Save is still attempted; if the file is still locked, that error
-                    ' goes to ERR_Handler.
+                    ' This repeats until FileInUse reports the file free. Cancel ends the export
+                    ' without saving.
                     While FileInUse(fileDlg.FileName)
-                        If System.Windows.Forms.MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & fileDlg.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit While
+                        If System.Windows.Forms.MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & fileDlg.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     End While
                 End If
                 'muss geschrieben werden, um die Namensänderung zu übernehmen
@@ -861,7 +861,7 @@ Partial Public Class Achslast
         ' failure message after every successful export.
         Exit Sub 'Notwendig
 ERR_Handler:
-        System.Windows.Forms.MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        System.Windows.Forms.MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 #End Region
