@@ -29,6 +29,7 @@ Partial Public Class Achslast
 	Private Sub AboutFenster(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ÜberAchslastToolStripMenuItem.Click
 		Dim boxInfo As New InfoBox
 		boxInfo.ShowDialog()
+		boxInfo.Dispose()
 	End Sub
 
 	Private Sub MenueOpenStartDialog(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NeuToolStripMenuItem.Click
@@ -141,12 +142,14 @@ Partial Public Class Achslast
 			Selektion = dialog.SetBerechnungsArt
 			ErzeugeNeueTabPage(Selektion)
 		End If
+		dialog.Dispose()
 	End Sub
 
 	Private Sub OpenEinstellungsDialog()
 		Dim dialog As New EinstellungenDialog
 		If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
 		End If
+		dialog.Dispose()
 	End Sub
 
 	''' <summary>
@@ -201,6 +204,7 @@ Partial Public Class Achslast
 			' caption in Text.
 			SchreibeTitelInHauptfenster(RegisterKarte.SelectedTab.Name)
 		End If
+		tpage.Dispose()
 	End Sub
 
 	''' <summary>
