@@ -9,8 +9,8 @@ Partial Public Class Achslast
 
 
         ' Any run-time error below, including one in Save or in starting the viewer, jumps to the
-        ' single message at the end. The cause is not shown, and nothing is written if the error
-        ' comes before Save.
+        ' single message at the end. The message shows the error description, and nothing is
+        ' written if the error comes before Save.
         On Error GoTo Err_PDF3ASattelFront
         Dim MyDialog As New SaveFileDialog
         ' Holds every text drawn below in turn, not only the company name.
@@ -23,10 +23,10 @@ Partial Public Class Achslast
 
 
         With MyDialog
-            ' The name of the selected tab serves as the start folder and as input for the
+            ' The name of the selected tab (the file path) gives the start folder and the
             ' proposed file name. An empty name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -182,6 +182,7 @@ Partial Public Class Achslast
                                 gr1.DrawImage(pic, bm - pbwidth - 19.84251968503937, 48.18897637795276, pbwidth, pbheight)
                             End If
                         End If
+                        pic.Dispose()
                     End If
                 End If
 
@@ -587,7 +588,7 @@ Partial Public Class Achslast
                 gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 573.732283464567, 324.2834645669292, MyXStringFormat)
 
                 FirmenName = PrintGetLabel("LabelZeichnungZ")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8))
+                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 breite = CSng(sz.Width)
                 gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 379.8425196850394 - breite, 148.8188976377953)
 
@@ -625,17 +626,16 @@ Partial Public Class Achslast
                 FirmenName = PrintGetLabel("LabelZeichnungWBT")
                 gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 453.5433070866142, 346.9606299212599, MyXStringFormat)
 
-                ' Adds the extension when the chosen name lacks it. The check is case-sensitive.
-                If MyDialog.FileName.EndsWith(".pdf") = False Then MyDialog.FileName += ".pdf"
+                ' Adds the extension when the chosen name lacks it. The check ignores case.
+                If MyDialog.FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) = False Then MyDialog.FileName += ".pdf"
 
                 ' Saving over a file that is open in a viewer fails, so the user is asked to close
-                ' it first. Cancel only leaves the loop: Save below still runs and, if the file is
-                ' still locked, ends in the error handler.
+                ' it first. Cancel ends the export without saving.
                 If File.Exists(MyDialog.FileName) = True Then
 
                     Do While FileInUse(MyDialog.FileName) = True
                         Dim ret As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & MyDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation)
-                        If ret = Windows.Forms.DialogResult.Cancel Then Exit Do
+                        If ret = Windows.Forms.DialogResult.Cancel Then Exit Sub
                     Loop
                 End If
 
@@ -655,6 +655,6 @@ Partial Public Class Achslast
         Exit Sub
 
 Err_PDF3ASattelFront:
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 End Class
