@@ -33,8 +33,8 @@ Partial Public Class Achslast
         End Select
     End Function
     ''' <summary>
-    ''' Tries to open the file exclusively with FileShare.None. Any IOException counts as "in use",
-    ''' and FileNotFoundException is an IOException, so a missing file also returns True.
+    ''' Tries to open the file exclusively with FileShare.None. Any other IOException counts as "in use",
+    ''' but a missing file (FileNotFoundException) returns False.
     ''' UnauthorizedAccessException is not caught and reaches the caller.
     ''' </summary>
     Function FileInUse(ByVal FN As String) As Boolean
@@ -43,6 +43,8 @@ Partial Public Class Achslast
                 f.Close()
                 Return False
             End Using
+        Catch fnfEx As FileNotFoundException
+            Return False
         Catch ioEx As IOException
             Return True
         End Try
@@ -228,8 +230,8 @@ Partial Public Class Achslast
                 PrintDocument2ANormal.PrinterSettings = PrintDialog1.PrinterSettings
                 ' The tab's Name becomes the job name shown in the print queue.
                 PrintDocument2ANormal.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2ANormal.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2ANormal.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 ' While the HDC is held, g must not be used for drawing. It is released before the
                 ' preview loop.
                 Dim hdc As IntPtr = g.GetHdc
@@ -241,6 +243,7 @@ Partial Public Class Achslast
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2ANormal()
                 Next i
@@ -267,14 +270,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2ALBW.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2ALBW.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2ALBW.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2ALBW.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2ALBW()
                 Next i
@@ -301,14 +305,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AUnterfalt()
                 Next i
@@ -336,14 +341,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AHeckkran.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AHeckkran.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AHeckkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AHeckkran.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AHeckkran()
                 Next i
@@ -370,14 +376,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AKuehl.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AKuehl.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AKuehl.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AKuehl.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AKuehl()
                 Next i
@@ -405,14 +412,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AFrontkran.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AFrontkran.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AFrontkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AFrontkran.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AFrontkran()
                 Next i
@@ -439,14 +447,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AKuehlSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AKuehlSELLAVIO()
                 Next i
@@ -473,14 +482,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AKuehlUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AKuehlUnterfalt()
                 Next i
@@ -507,14 +517,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AFrontUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AFrontUnterfalt()
                 Next i
@@ -541,14 +552,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2AFrontSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2AFrontSELLAVIO()
                 Next i
@@ -575,14 +587,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2ASattel.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2ASattel.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2ASattel.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2ASattel.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2ASattel()
                 Next i
@@ -609,14 +622,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument2ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument2ASattelFront.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument2ASattelFront.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument2ASattelFront.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview2ASattelFront()
                 Next i
@@ -643,14 +657,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3ANormal.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3ANormal.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3ANormal.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3ANormal.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3ANormal()
                 Next i
@@ -677,14 +692,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AUnterfalt()
                 Next i
@@ -711,14 +727,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3ALBW.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3ALBW.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3ALBW.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3ALBW.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3ALBW()
                 Next i
@@ -745,14 +762,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AHeckkran.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AHeckkran.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AHeckkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AHeckkran.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AHeckkran()
                 Next i
@@ -779,14 +797,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AKuehl.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AKuehl.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AKuehl.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AKuehl.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AKuehl()
                 Next i
@@ -813,14 +832,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AFrontkran.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AFrontkran.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AFrontkran.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AFrontkran.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AFrontkran()
                 Next i
@@ -847,14 +867,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AKuehlSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AKuehlSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AKuehlSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AKuehlSELLAVIO()
                 Next i
@@ -881,14 +902,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AKuehlUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AKuehlUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AKuehlUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AKuehlUnterfalt()
                 Next i
@@ -915,14 +937,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AFrontSELLAVIO.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AFrontSELLAVIO.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AFrontSELLAVIO.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AFrontSELLAVIO()
                 Next i
@@ -949,14 +972,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3AFrontUnterfalt.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3AFrontUnterfalt.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3AFrontUnterfalt.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3AFrontUnterfalt()
                 Next i
@@ -983,14 +1007,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3ASattel.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3ASattel.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3ASattel.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3ASattel.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3ASattel()
                 Next i
@@ -1017,14 +1042,15 @@ Partial Public Class Achslast
                 copies = PrintDialog1.PrinterSettings.Copies
                 PrintDocument3ASattelFront.PrinterSettings = PrintDialog1.PrinterSettings
                 PrintDocument3ASattelFront.DocumentName = RegisterKarte.SelectedTab.Name
-                PrintDocument3ASattelFront.PrinterSettings.CreateMeasurementGraphics.PageUnit = GraphicsUnit.Millimeter
                 Dim g As Graphics = PrintDocument3ASattelFront.PrinterSettings.CreateMeasurementGraphics()
+                g.PageUnit = GraphicsUnit.Millimeter
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
                 BlattBreite = GetDeviceCaps(hdc, 4)
                 BlattHoehe = GetDeviceCaps(hdc, 6)
                 g.ReleaseHdc(hdc)
+                g.Dispose()
                 For i = 1 To copies
                     PrinterPreview3ASattelFront()
                 Next i
