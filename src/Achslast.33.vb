@@ -14,8 +14,8 @@ Partial Public Class Achslast
     Private Sub PrintDocument2ANormal_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2ANormal.PrintPage
 
         ' Any runtime error jumps to errorhandling. That includes a failed settings or logo read,
-        ' a missing control or a bad split. The rest of the page is then not drawn and only a
-        ' message box is shown.
+        ' a missing control or a bad split. The rest of the page is then not drawn, the print job
+        ' is cancelled and a message box is shown.
         On Error GoTo errorhandling
 
         'Seitenzähler incrementieren
@@ -173,6 +173,8 @@ Partial Public Class Achslast
                         End If
                         e.Graphics.DrawImage(MyImage, (Bounds_Rand.Right - x - 2), (Bounds_Rand.Top + 2), x, y)
                     End If
+                    MyImage.Dispose()
+                    MyImage = Nothing
                 End If
 
             End If
@@ -597,9 +599,10 @@ Partial Public Class Achslast
         Return
 
 errorhandling:
-        ' Shown once per failed page. Nothing is retried, and whatever was drawn before the error
-        ' is still printed.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' Shown once per failed page with the error description. Nothing is retried, and the print
+        ' job is cancelled, so a partly drawn page is not printed.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
