@@ -165,6 +165,8 @@ Partial Public Class Achslast
                         ' Bild auf der zu druckenden Seite ausgeben
                         e.Graphics.DrawImage(pic, Res2.Right - iNewPicWidth - 2, Res2.Top + 2, iNewPicWidth, iNewPicHeight) ' kleiner drucken
                     End If
+                    pic.Dispose()
+                    pic = Nothing
                 End If
             End If
         End If
@@ -525,9 +527,10 @@ Partial Public Class Achslast
         ' page.
         Exit Sub
 PrintError:
-        ' Any runtime error on this page ends up here. Whatever was drawn before the error stays
-        ' on the page.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' Any runtime error on this page ends up here. The print job is cancelled, so a partly
+        ' drawn page is not printed.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 #End Region ' Druckroutinen
 End Class
