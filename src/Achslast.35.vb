@@ -15,8 +15,8 @@ Partial Public Class Achslast
 
     Private Sub PrintDocument2AHeckkran_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2AHeckkran.PrintPage
         ' Any runtime error in this handler, such as an unreadable logo file or a long Label35
-        ' text without a comma, jumps to Fehlerbehandlung. Whatever was drawn up to then stays on
-        ' the page, and nothing after the failing line is printed.
+        ' text without a comma, jumps to Fehlerbehandlung. Nothing after the failing line is
+        ' drawn, and the print job is cancelled there.
         On Error GoTo Fehlerbehandlung
 
         ' iCurrPage is not declared in this handler, so it keeps its count from one PrintPage call
@@ -172,6 +172,7 @@ Partial Public Class Achslast
                         End If
                     End If
                 End If
+                PictLogoS.Dispose()
             End If
         End If
         ''Datum / Dateiname (als Info)
@@ -592,7 +593,7 @@ Partial Public Class Achslast
         s = PrintGetLabel("LabelZeichnungY")
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 238, BlattRandPrint.Top + 29, textPos)
         s = PrintGetLabel("LabelZeichnungA")
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 8)), System.Drawing.SizeF)
+        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), System.Drawing.SizeF)
         textWidth1 = strSize1.Width
         ' This label is right-aligned on 230 mm instead of centred.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 230 - textWidth1, BlattRandPrint.Top + 45)
@@ -628,8 +629,10 @@ Partial Public Class Achslast
         Exit Sub
 Fehlerbehandlung:
         ' HasMorePages is never set, so the job ends after this page, on error as well. iCurrPage
-        ' has already been increased by then.
-        MessageBox.Show("The printing operation failed..." & Chr(13) & Chr(13) & "", "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        ' has already been increased by then. The print job is cancelled, so a partly drawn page
+        ' is not printed.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Hand)
         Exit Sub
 
     End Sub
