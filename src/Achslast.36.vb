@@ -154,6 +154,7 @@ Partial Public Class Achslast
                         e.Graphics.DrawImage(prImageLogo, PrintRect.Right - printTempB - 2, PrintRect.Top + 2, printTempB, printTempH)
                     End If
                 End If
+                prImageLogo.Dispose()
             End If
         End If
         'schöne Datumsanzeige
@@ -567,10 +568,10 @@ Partial Public Class Achslast
         e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 207, PrintRect.Top + 92, oStringFormat)
 
         firmenName = PrintGetLabel("LabelZeichnungZ")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 8))
+        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         dblTextLength = stringSizeTemp.Width
-        ' The width is measured in the regular face but the text is drawn bold. Its right edge
-        ' therefore lands slightly past x 132.
+        ' The width is measured in the bold face the text is drawn in, so its right edge lands on
+        ' x 132.
         e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CSng(132 - CDbl(dblTextLength)), PrintRect.Top + 29)
 
         firmenName = PrintGetLabel("LabelZeichnungLaenge")
@@ -616,9 +617,10 @@ Partial Public Class Achslast
         ' Exit Sub keeps a successful page from falling through into the error message at L0.
         Exit Sub
 L0:
-        ' After the message the handler returns normally. HasMorePages stays false, so the job
-        ' ends with whatever was already drawn on the page.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' After the message the handler returns normally. The print job is cancelled, so a partly
+        ' drawn page is not printed.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class
