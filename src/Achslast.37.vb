@@ -17,8 +17,8 @@ Partial Public Class Achslast
     ''' frame. e.HasMorePages is never set, so the document always ends after this page.
     ''' </summary>
     Private Sub PrintDocument2AKuehl_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2AKuehl.PrintPage
-        ' Any runtime error while drawing jumps to ErrHandler. Whatever was drawn before the error
-        ' stays on the page.
+        ' Any runtime error while drawing jumps to ErrHandler, which cancels the print job, so a
+        ' partly drawn page is not printed.
         On Error GoTo ErrHandler
         ' Counts how often this handler has run; nothing drawn on the page depends on it.
         iCurrPage += 1
@@ -167,6 +167,7 @@ Partial Public Class Achslast
                 End If
 
             End If
+            img.Dispose()
 
         End If
 
@@ -532,8 +533,9 @@ Partial Public Class Achslast
         Exit Sub
 
 ErrHandler:
-        ' The error is reported only by this fixed message and is not rethrown.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The print job is cancelled and the error description is shown. It is not rethrown.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
     End Sub
