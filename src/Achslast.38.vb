@@ -14,8 +14,8 @@ Partial Public Class Achslast
     ''' one page.
     ''' </summary>
     Private Sub PrintDocument2AKuehlUnterfalt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2AKuehlUnterfalt.PrintPage
-        ' Any runtime error on this page jumps to the handler at the end. Whatever was drawn
-        ' before the error stays on the page.
+        ' Any runtime error on this page jumps to the handler at the end. The print job is then
+        ' cancelled, so a partly drawn page is not printed.
         On Error GoTo PrintDocument2AKuehlUnterfalt_PrintPageError
 
         ' The counter is only increased here. It is never reset.
@@ -195,6 +195,7 @@ Partial Public Class Achslast
                     End If
                     g.DrawImage(Logo, rImageSize.Right - iWidth - 2, rImageSize.Top + 2, iWidth, iHeight)
                 End If
+                Logo.Dispose()
             End If
         End If
 
@@ -832,8 +833,10 @@ Partial Public Class Achslast
 
 PrintDocument2AKuehlUnterfalt_PrintPageError:
 
-        ' Only a message is shown. The error itself is not reported and not raised again.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The print job is cancelled and a message with the error description is shown. The error
+        ' is not raised again.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
