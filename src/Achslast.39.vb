@@ -4,8 +4,8 @@ Partial Public Class Achslast
 
     ''' <summary>
     ''' Prints the single axle-load page. HasMorePages is left False, so the job ends after this
-    ''' page. Any runtime error jumps to Fehler, which shows a message and leaves the page with
-    ''' whatever was drawn up to that point.
+    ''' page. Any runtime error jumps to Fehler, which shows a message and cancels the print job,
+    ''' so a partly drawn page is not printed.
     ''' </summary>
     Private Sub PrintDocument2AFrontUnterfalt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2AFrontUnterfalt.PrintPage
 
@@ -187,6 +187,8 @@ Partial Public Class Achslast
                 End If
 
             End If
+            imgPicture.Dispose()
+            imgPicture = Nothing
         End If
         '#############################################################################################
 
@@ -595,7 +597,7 @@ Partial Public Class Achslast
         e.Graphics.DrawString(strDrawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 207, recFrameMain.Top + 92, drawFormat)
 
         strDrawText = PrintGetLabel("LabelZeichnungZ")
-        width = CStr(e.Graphics.MeasureString(strDrawText, New Font("Microsoft Sans Serif", 8)).Width)
+        width = CStr(e.Graphics.MeasureString(strDrawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
         ' Z is right-aligned to end at 132 mm. Most other drawing labels are centred on their x
         ' through drawFormat.
         e.Graphics.DrawString(strDrawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 132 - width, recFrameMain.Top + 29)
@@ -609,7 +611,7 @@ Partial Public Class Achslast
 
         strDrawText = PrintGetLabel("LabelZeichnungA2")
         'Bestimmen der width, damit in ei.normalen Weißraum geschrieben werden kann, Rand = 1mm
-        width = CStr(e.Graphics.MeasureString(strDrawText, New Font("Microsoft Sans Serif", 8)).Width)
+        width = CStr(e.Graphics.MeasureString(strDrawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
         ' A2 is right-aligned to end at 241 mm.
         e.Graphics.DrawString(strDrawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 241 - width, recFrameMain.Top + 61)
         strDrawText = PrintGetLabel("Label33")
@@ -649,9 +651,10 @@ Partial Public Class Achslast
         Exit Sub
 
 Fehler:
-        ' After the message the handler returns. The page is still output with the content drawn
-        ' before the error.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The print job is cancelled, so a partly drawn page is not printed. After the message the
+        ' handler returns.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
