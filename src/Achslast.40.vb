@@ -210,6 +210,7 @@ Partial Public Class Achslast
             End If
             e.Graphics.DrawImage(CurrentPic, DrawRect.Right - BmpLogoX - 2, DrawRect.Top + 2, BmpLogoX, BmpLogoY)
           End If
+          CurrentPic.Dispose()
         End If
       End If
     End If
@@ -790,8 +791,10 @@ Partial Public Class Achslast
     Exit Sub
 
 Err_Handler:
-    ' Err is not read, so every failure shows the same message.
-    MessageBox.Show("The printing operation failed..." & vbCr & vbCr, _
+    ' The print job is cancelled, so a partly drawn page is not printed. The message shows the
+    ' error description.
+    e.Cancel = True
+    MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, _
                     "AXLE-LOAD 2.0 - Printing operation failed", _
                     MessageBoxButtons.OK, _
                     MessageBoxIcon.Error)
