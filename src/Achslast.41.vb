@@ -11,8 +11,8 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PrintDocument2ASattelFront_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2ASattelFront.PrintPage
 
-        ' Any runtime error jumps to ErrorHandler and leaves the page partly drawn, for example a
-        ' logo file that cannot be loaded as a Bitmap. HasMorePages is never set, so this always
+        ' Any runtime error, for example a logo file that cannot be loaded as a Bitmap, jumps to
+        ' ErrorHandler, which cancels the print job. HasMorePages is never set, so this always
         ' prints a single page.
         On Error GoTo ErrorHandler
 
@@ -146,6 +146,7 @@ Partial Public Class Achslast
                     End If
                     e.Graphics.DrawImage(bm, rectDruck.Right - width - 2, rectDruck.Top + 2, width, height)
                 End If
+                bm.Dispose()
             End If
         End If
 
@@ -536,10 +537,10 @@ Partial Public Class Achslast
         e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 195, rectDruck.Top + 92, LGZeich)
 
         sTitel = PrintGetLabel("LabelZeichnungZ")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 8))
+        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         sBreite = CStr(s.Width)
-        ' The right edge is placed at x = 132 using the width of the regular 8 pt font, although
-        ' the text is drawn bold.
+        ' The right edge is placed at x = 132 using the width of the bold 8 pt font the text is
+        ' drawn in.
         e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 132 - sBreite, rectDruck.Top + 29)
 
         sTitel = PrintGetLabel("LabelZeichnungLaenge")
@@ -568,9 +569,9 @@ Partial Public Class Achslast
         ' This keeps the normal path from running into the error message.
         Exit Sub
 ErrorHandler:
-        ' The error is only shown and nothing is rethrown, so the print job still ends after this
-        ' page.
-        MessageBox.Show("The printing operation failed..." + vbCr + vbCr, _
+        ' The print job is cancelled and the error is only shown; nothing is rethrown.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." + vbCr + vbCr + Err.Description, _
                                "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, _
                                MessageBoxIcon.Error)
 
