@@ -14,9 +14,8 @@ Partial Public Class Achslast
     ''' match the controls on the form.
     ''' </summary>
     Private Sub PrintDocument3ANormal_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3ANormal.PrintPage
-        ' Any runtime error in this handler jumps to mycatch and shows a message box. Whatever was
-        ' not yet drawn is missing, and the page is still output with what was drawn before the
-        ' error.
+        ' Any runtime error in this handler jumps to mycatch, which cancels the print job, so a
+        ' partly drawn page is not printed, and shows a message box.
         On Error GoTo mycatch
 
         Dim sString As String = ""
@@ -172,6 +171,7 @@ Partial Public Class Achslast
                     End If
                     e.Graphics.DrawImage(imageBox, AllowedRectangle.Right - BildBreite - 2, AllowedRectangle.Top + 2, BildBreite, BildHoehe)
                 End If
+                imageBox.Dispose()
             End If
         End If
 
@@ -942,6 +942,7 @@ Partial Public Class Achslast
         ' Keeps a successful run from falling into the error handler below.
         Exit Sub
 mycatch:
-        MessageBox.Show(("The printing operation failed..." + vbCr + vbCr), "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        e.Cancel = True
+        MessageBox.Show(("The printing operation failed..." + vbCr + vbCr + Err.Description), "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 End Class
