@@ -15,9 +15,9 @@ Partial Public Class Achslast
     Private Sub PrintDocument3AUnterfalt_PrintPage(ByVal sender As Object, _
       ByVal e As System.Drawing.Printing.PrintPageEventArgs) _
       Handles PrintDocument3AUnterfalt.PrintPage
-        ' Any runtime error in this handler jumps to PrintErr. The message box is shown and
-        ' nothing after the failing step is drawn. e.HasMorePages is never set, so the job always
-        ' ends after this one page.
+        ' Any runtime error in this handler jumps to PrintErr. The message box is shown, nothing
+        ' after the failing step is drawn and the job is cancelled. e.HasMorePages is never set, so
+        ' the job always ends after this one page.
         On Error GoTo PrintErr
 
         ' This counts PrintPage calls; nothing in this handler resets it.
@@ -191,6 +191,7 @@ Partial Public Class Achslast
                             e.Graphics.DrawImage(img, (RectDinA4.Right - BildX) - 2, RectDinA4.Top + 2, BildX, BildY)
                         End If
                     End If
+                    img.Dispose()
                 End If
             End If
         End If
@@ -933,7 +934,8 @@ Partial Public Class Achslast
         Exit Sub
 PrintErr:
         ' Fehler
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, _
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, _
           "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
