@@ -20,7 +20,7 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PrintDocument3ALBW_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3ALBW.PrintPage
         ' Any runtime error jumps to errhand and the rest of the page is skipped. The handler
-        ' still returns normally, so the page is printed with whatever was drawn before the error.
+        ' then cancels the job, so the partly drawn page is not printed.
         On Error GoTo errhand
 
         ' Counts pages across calls, and nothing here resets it.
@@ -182,6 +182,7 @@ Partial Public Class Achslast
                         e.Graphics.DrawImage(Bild, Ausgaberechteck.Right - BildAusgabeBreitePx - 2, Ausgaberechteck.Top + 2, _
                           BildAusgabeBreitePx, BildAusgabeHoehePx)
                     End If
+                    Bild.Dispose()
                 End If
             End If
         End If
@@ -745,7 +746,8 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the error message.
         Exit Sub
 errhand:
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, _
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, _
         "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
