@@ -179,6 +179,7 @@ Partial Public Class Achslast
                             End If
                         End If
                     End If
+                    ImagePrint.Dispose()
                 End If
             End If
 
@@ -583,9 +584,10 @@ Partial Public Class Achslast
         Exit Sub
 
 L0:
-        ' The handler then returns normally and neither e.Cancel nor e.HasMorePages is set.
-        ' Whatever was drawn before the error is still output as the page.
-        MessageBox.Show("The printing operation failed..." & ControlChars.Cr & ControlChars.Cr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The handler sets e.Cancel, so the print job is cancelled and the partly drawn page
+        ' is not output.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & ControlChars.Cr & ControlChars.Cr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class
