@@ -11,8 +11,7 @@ Partial Public Class Achslast
 
     ''' <summary>
     ''' Draws the one printed page. All positions are millimetres relative to the frame's top-left
-    ''' corner. Any runtime error jumps to endHere, so the page keeps only what was drawn before the
-    ''' failure.
+    ''' corner. Any runtime error jumps to endHere, which cancels the partly drawn page.
     ''' </summary>
     Private Sub PrintDocument3AKuehl_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3AKuehl.PrintPage
         On Error GoTo endHere
@@ -159,6 +158,8 @@ Partial Public Class Achslast
                         e.Graphics.DrawImage(imgBMP, rect.Right - resizedWidth - 2, rect.Top + 2, resizedWidth, resizedHeight)
                     End If
 
+                    imgBMP.Dispose()
+                    imgBMP = Nothing
                 End If
             End If
         End If
@@ -609,7 +610,8 @@ Partial Public Class Achslast
 endHere:
         ' Shown for any failure on this page. e.HasMorePages is never set, so the print job ends
         ' after this page either way.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 End Class
