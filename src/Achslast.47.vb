@@ -20,9 +20,8 @@ Partial Public Class Achslast
     'ACHSLAST
     Private Sub PrintDocument3AFrontkran_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3AFrontkran.PrintPage
         ' Draws the single three-axle front-crane page. Any runtime error jumps to the Exception
-        ' label, which shows a message and returns normally. The page is then output with whatever
-        ' was drawn up to the failing call. e.HasMorePages is never set, so the job always ends
-        ' after this page.
+        ' label, which shows a message and cancels the job, so the partly drawn page is not
+        ' output. e.HasMorePages is never set, so the job always ends after this page.
         On Error GoTo Exception
 
         Dim FirmenName As String = ""
@@ -179,6 +178,7 @@ Partial Public Class Achslast
                         e.Graphics.DrawImage(imgLogo, mbrect.Right - iMaxBreite - 2, mbrect.Top + 2, iMaxBreite, iMaxHoehe)
                     End If
                 End If
+                imgLogo.Dispose()
             End If
         End If
 
@@ -876,8 +876,9 @@ Partial Public Class Achslast
         ' Ends the normal path so it does not run on into the error handler.
         Exit Sub
 Exception:
-        ' The message carries no error detail, and the error itself is not passed on.
-        MessageBox.Show("The printing operation failed..." + vbCr + vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message carries the error detail; the error itself is not passed on.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." + vbCr + vbCr + Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 #End Region 'Front_3A
