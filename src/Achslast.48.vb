@@ -181,6 +181,7 @@ Partial Public Class Achslast
                         End If
                         e.Graphics.DrawImage(PictureBox, Rectangle.Right - BildWidth - 2, Rectangle.Top + 2, BildWidth, BildHeight)
                     End If
+                    PictureBox.Dispose()
                 End If
             End If
         End If
@@ -779,7 +780,7 @@ Partial Public Class Achslast
 
         ' Right-aligned so that the text ends at x 235.6.
         strInput = PrintGetLabel("LabelZeichnungA2")
-        newSizeF = e.Graphics.MeasureString(strInput, New Font("Microsoft Sans Serif", 8))
+        newSizeF = e.Graphics.MeasureString(strInput, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         SizeFWidth = newSizeF.Width
 
         e.Graphics.DrawString(strInput, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
@@ -844,7 +845,8 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the error handler.
         Exit Sub
 Fehler:
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, _
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, _
                             "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Exit Sub
     End Sub
