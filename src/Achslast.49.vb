@@ -10,8 +10,8 @@ Partial Public Class Achslast
   ''' boxes at print time.
   ''' </summary>
   Private Sub PrintDocument3AKuehlUnterfalt_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3AKuehlUnterfalt.PrintPage
-    ' Any runtime error skips the rest of the page and jumps to Fehler. The page then holds only
-    ' what was drawn up to that point.
+    ' Any runtime error skips the rest of the page and jumps to Fehler, which cancels the partly
+    ' drawn page.
     On Error GoTo Fehler
     Dim ARect, RectDatum As New Rectangle
     ' This is the form's page counter. It is not reset in this handler.
@@ -145,6 +145,7 @@ Partial Public Class Achslast
             End If
             e.Graphics.DrawImage(Image1, RectDatum.Right - ImageWidth - 2, RectDatum.Top + 2, ImageWidth, ImageHeigth)
           End If
+          Image1.Dispose()
         End If
       End If
     End If
@@ -493,9 +494,10 @@ Partial Public Class Achslast
     e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 219, RectDatum.Top + 99.5, objStringFormat)
     Exit Sub
 Fehler:
-    ' This message appears after any error in this handler. The page still comes out with whatever
-    ' was drawn before the error.
-    MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+    ' This message appears after any error in this handler. The job is cancelled, so the partly
+    ' drawn page does not come out.
+    e.Cancel = True
+    MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
   End Sub
 
 End Class
