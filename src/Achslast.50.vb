@@ -199,6 +199,7 @@ Partial Public Class Achslast
                     e.Graphics.DrawImage(MyImage, BoxGroesse.Right - MX - 2, BoxGroesse.Top + 2, MX, MY)
                 End If
             End If
+            MyImage.Dispose()
         End If
 
         '-------------------------------------------------------------
@@ -657,7 +658,7 @@ Partial Public Class Achslast
         '-------------------------------------------------------------
         'LABEL A2
         Filename = PrintGetLabel("LabelZeichnungA2")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8))
+        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         LG = CStr(textSize.Width)
         e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - LG, CDbl(BoxGroesse.Top + 62.5))
 
@@ -709,7 +710,8 @@ Partial Public Class Achslast
         Exit Sub
 DruckFehler:
         ' The message is shown only once, because On Error stays on this label.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - " + "Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - " + "Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
     End Sub
 
