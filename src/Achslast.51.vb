@@ -20,8 +20,7 @@ Partial Public Class Achslast
         Dim rect As Rectangle
         Dim rectM As Rectangle
         ' Any runtime error from here on jumps to Fehler. The remaining elements are skipped, no
-        ' exception reaches the print controller, and the page keeps whatever was drawn before the
-        ' failing statement.
+        ' exception reaches the print controller, and the partly drawn page is cancelled.
         On Error GoTo Fehler
         ' Counts every call of this handler; it is not reset here.
         iCurrPage = iCurrPage + 1
@@ -189,6 +188,8 @@ Partial Public Class Achslast
                         End If
                     End If
                 End If
+                pic.Dispose()
+                pic = Nothing
             End If
         End If
 
@@ -709,7 +710,7 @@ Partial Public Class Achslast
         strFirmenName = PrintGetLabel("LabelZeichnungA1")
         e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, rectM.Top + 46.2)
         strFirmenName = PrintGetLabel("LabelZeichnungA2")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8))
+        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         w = len.Width
         e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - w, rectM.Top + 63)
 
@@ -769,9 +770,10 @@ Partial Public Class Achslast
         ' failure message after every successful page.
         Return
 Fehler:
-        ' Shown once per failed page. The error itself is neither reported nor rethrown, and since
-        ' HasMorePages stays false the print job then ends.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' Shown once per failed page with the error text. The error is not rethrown; the print job
+        ' is cancelled.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 
