@@ -17,8 +17,8 @@ Partial Public Class Achslast
     ''' layout, with all values read from the form's controls.
     ''' </summary>
     Private Sub PrintDocument3ASattel_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument3ASattel.PrintPage
-        ' Any runtime error jumps to L0, which only shows a message. e.HasMorePages is never set,
-        ' so the job ends with this page, and whatever was already drawn still prints.
+        ' Any runtime error jumps to L0, which shows a message and cancels the job, so the partly
+        ' drawn page is not printed. e.HasMorePages is never set, so the job ends with this page.
         On Error GoTo L0
 
         iCurrPage += 1
@@ -143,6 +143,7 @@ Partial Public Class Achslast
                     End If
                     e.Graphics.DrawImage(img, useBox.Right - scaleX - 2, useBox.Top + 2, scaleX, scaleY)
                 End If
+                img.Dispose()
             End If
         End If
 
@@ -469,7 +470,8 @@ Partial Public Class Achslast
 L0:
         ' e.Graphics is left translated and clipped. This is harmless only because each page gets
         ' a fresh Graphics.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
 
     End Sub
 
