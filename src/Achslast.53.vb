@@ -194,6 +194,7 @@ Partial Public Class Achslast
                 End If
 
             End If
+            irgImage.Dispose()
         End If
 
         ' Date and time in the current culture's format, followed by the selected tab's name,
@@ -679,9 +680,9 @@ Partial Public Class Achslast
 
 ErrorHandler:
 
-        ' No error details are shown and e.Cancel is not set, so the print job is not cancelled by
-        ' this routine.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The error details are shown and e.Cancel is set, so the partly drawn page is not printed.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Exit Sub
 
