@@ -9,7 +9,7 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PDF2ANormal()
 
-        ' Any runtime error from here on jumps to fehler, which shows one generic message. Nothing
+        ' Any runtime error from here on jumps to fehler, which shows the error description. Nothing
         ' is saved unless the code reaches doc_Export.Save, so a failure in the drawing aborts the
         ' whole export.
         On Error GoTo fehler
@@ -20,10 +20,10 @@ Partial Public Class Achslast
         With speicherndialog
 
 
-            ' The selected tab's Name is used as the starting folder. An empty Name falls back to
-            ' the drive root.
+            ' The folder of the selected tab's Name (the calculation's file path) is the starting
+            ' folder. An empty Name falls back to the drive root.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
 
             Else
                 .InitialDirectory = "C:\"
@@ -246,6 +246,7 @@ Partial Public Class Achslast
 
                             End If
 
+                            img_Export.Dispose()
                         End If
 
                     End If
@@ -925,17 +926,15 @@ Partial Public Class Achslast
 
                 ' Ensures the saved file has a .pdf extension even when the dialog returns a name
                 ' without one.
-                If Not .FileName.EndsWith(".pdf") Then
+                If Not .FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     .FileName = .FileName & ".pdf"
                 End If
                 'behebt Abstürze, wenn mehrere gleichnamige pdfs erstellt werden und die letzte offen ist
                 If System.IO.File.Exists(.FileName) Then
-                    ' Retry checks the file again. Cancel only leaves the loop, and the save below
-                    ' still runs. If the file is still held open, that save's error lands in
-                    ' fehler.
+                    ' Retry checks the file again. Cancel ends the export without saving.
                     Do While (FileInUse(.FileName))
                         If System.Windows.Forms.MessageBox.Show("Folgende PDF-Datei bitte schliessen:" + Chr(13) + .FileName + Chr(13) + Chr(13) + " und anschliessend auf " + Chr(34) + "Wiederholen" + Chr(34) + " drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then
-                            Exit Do
+                            Exit Sub
                         End If
 
                     Loop
@@ -963,7 +962,7 @@ Partial Public Class Achslast
         Exit Sub
 fehler:
 
-        MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." + Chr(13) + Chr(13) + Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
 
     End Sub
