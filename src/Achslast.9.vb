@@ -17,9 +17,9 @@ Partial Public Class Achslast
 
         Dim sPDFFileDialog As New SaveFileDialog
         With sPDFFileDialog
-            ' The selected tab's Name is used as the start folder; an empty Name falls back to
-            ' C:\.
-            If RegisterKarte.SelectedTab.Name <> String.Empty Then .InitialDirectory = RegisterKarte.SelectedTab.Name Else .InitialDirectory = "C:\"
+            ' The folder of the selected tab's Name (the calculation's file path) is the start
+            ' folder; an empty Name falls back to C:\.
+            If RegisterKarte.SelectedTab.Name <> String.Empty Then .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name) Else .InitialDirectory = "C:\"
             .Filter = "PDF (*.pdf)|*.pdf"
             .Title = "PDF-File"
             ' The suggested file name depends on the selected tab.
@@ -169,6 +169,7 @@ Partial Public Class Achslast
                                     gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, nImageOrygWidth, nImageOrygHeight)
                                 End If
                             End If
+                            fm.Dispose()
                         End If
                     End If
                 End If
@@ -608,7 +609,7 @@ Partial Public Class Achslast
                 gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 252 * 2.834645669291339, 49 * 2.834645669291339, sf)
                 'Rechnung A
                 DimText = PrintGetLabel("LabelZeichnungA")
-                siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular))
+                siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 siz2 = CSng(siz.Width)
                 ' Right-aligned so the text ends at 249 mm.
                 gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 249 * 2.834645669291339 - siz2, 83 * 2.834645669291339)
@@ -650,13 +651,12 @@ Partial Public Class Achslast
 
                 'Datei speichern
 
-                If Not sPDFFileDialog.FileName.EndsWith(".pdf") Then sPDFFileDialog.FileName &= ".pdf"
+                If Not sPDFFileDialog.FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) Then sPDFFileDialog.FileName &= ".pdf"
 
                 If File.Exists(sPDFFileDialog.FileName) Then
                     While FileInUse(sPDFFileDialog.FileName)
-                        ' Cancel only leaves the retry loop; Save below still runs, and if the
-                        ' file is still locked it raises an error that lands in PDFErstellFehler.
-                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & sPDFFileDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then Exit While
+                        ' Cancel ends the export without saving.
+                        If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & sPDFFileDialog.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Warning) = DialogResult.Cancel Then Exit Sub
                     End While
                 End If
 
@@ -674,9 +674,9 @@ Partial Public Class Achslast
         Exit Sub
         'Fehler aufgefangen
 PDFErstellFehler:
-        ' Every runtime error in this method ends here with the same message, including one from
+        ' Every runtime error in this method ends here with its description, including one from
         ' Process.Start after the file has already been saved.
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 End Class
