@@ -22,8 +22,8 @@ Partial Public Class Achslast
 
 
     Private Sub PrintDocument2AFrontSELLAVIO_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2AFrontSELLAVIO.PrintPage
-        ' Any runtime error anywhere below jumps to L0. The page is then output with whatever was
-        ' drawn before the error. HasMorePages is never set, so the job always ends after this one
+        ' Any runtime error anywhere below jumps to L0. The print job is then cancelled, so the
+        ' partly drawn page is not output. HasMorePages is never set, so the job always ends after this one
         ' page.
         On Error GoTo L0
 
@@ -180,6 +180,7 @@ Partial Public Class Achslast
                             End If
                         End If
                     End If
+                    image2.Dispose()
                 End If
             End If
         End If
@@ -588,7 +589,7 @@ Partial Public Class Achslast
         Firmenname = PrintGetLabel("LabelZeichnungA1")
         e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 150, printAreaInMm.Top + 45)
         Firmenname = PrintGetLabel("LabelZeichnungA2")
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8))
+        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
         textlaengeGes = CStr(stringSize.Width)
         e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 241 - textlaengeGes, printAreaInMm.Top + 61)
 
@@ -627,8 +628,9 @@ Partial Public Class Achslast
         Exit Sub
 
 L0:
-        ' After the message, the sub ends normally and the partly drawn page is still printed.
-        MessageBox.Show("The printing operation failed..." + vbCr + vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' After the message, the print job is cancelled so the partly drawn page is not printed.
+        MessageBox.Show("The printing operation failed..." + vbCr + vbCr + Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        e.Cancel = True
 
     End Sub
 
