@@ -13,8 +13,8 @@ Partial Public Class Achslast
     'Erzeugt Seite für den Druck
     Private Sub PrintDocument2ALBW_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument2ALBW.PrintPage
         ' Draws the single printed page: frame, footer, logo, header data, legend, the three
-        ' weight columns and the drawing dimensions. Any runtime error jumps to Fehler. The page
-        ' is then left half drawn, and HasMorePages stays False, so printing stops after it.
+        ' weight columns and the drawing dimensions. Any runtime error jumps to Fehler, which
+        ' cancels the half-drawn page. HasMorePages stays False, so printing stops after it.
         On Error GoTo Fehler
         ' The counter is increased on every PrintPage call, including preview rendering, and is
         ' not reset in this handler.
@@ -161,6 +161,7 @@ Partial Public Class Achslast
                 End If
                 e.Graphics.DrawImage(bintermediate, zeichneArea.Right - neu_with - 2, zeichneArea.Top + 2, neu_with, neu_Height)
             End If
+            bintermediate.Dispose()
         End If
         ' The footer shows the current date and time, formatted by the current culture, plus the
         ' selected tab's Name (not its Text). It is drawn 1 mm below the frame.
@@ -806,8 +807,9 @@ Partial Public Class Achslast
         ' This exit keeps the normal path from falling into the error handler.
         Exit Sub
 Fehler:
-        ' Err is not read, so the message never tells which step failed.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        ' The message shows Err.Description; the job is cancelled.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Printing operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 
 #End Region
