@@ -4,6 +4,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Front_SELLAVIO
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
     ' ####################################################################################
     ' Button zum Starten der Berechnung
     Private Sub ButtonStartCalc_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
@@ -68,7 +70,8 @@ Handles ButtonStartCalc.Click
 
         ZusaetzlicheGewichteAbfragen()
 
-        Dim FontBold As New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim FontBold As Font = fontBoldBerechnung
 
         ' Grösse und Schwerpunkt der einzelnen Gewichte in Textboxen (oben rechts) eintragen
 
@@ -345,6 +348,7 @@ Handles ButtonStartCalc.Click
             ' Eine Datei mit Standardeinstellungen erzeugen, wenn noch keine Datei existiert
             Dim dlgEinst As New EinstellungenDialog
             dlgEinst.ErzeugeStandardEinstellungsFile(dateiname)
+            dlgEinst.Dispose()
         End If
         '
         ' Globale Einstellungen einlesen
@@ -407,8 +411,10 @@ Handles ButtonStartCalc.Click
                     Label35.Text &= ", Mindest-VA-Last (" & CStr(ds.GetValue("Integer", "Mind_VA_2A")) & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If ResVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
 
