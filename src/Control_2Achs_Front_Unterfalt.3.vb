@@ -147,12 +147,19 @@ Partial Public Class Control_2Achs_Front_Unterfalt
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
         If Me.TextLeerVA.Text = "" Then
-            ' Clearing the total here does not reset the results.
+            ' Clearing the total here also resets the results.
             Me.TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         If Me.TextLeerHA.Text = "" Then
             Me.TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+        If Not IsNumeric(Me.TextLeerVA.Text) OrElse Not IsNumeric(Me.TextLeerHA.Text) Then
+            Me.TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         Dim Summe As Long
@@ -160,11 +167,11 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         Dim LeerHA As Long
         ' The old total is read before it is overwritten, so the results are reset only when the
         ' sum really changes.
-        Dim AltGG As Integer = 0
+        Dim AltGG As Long = 0
         If Me.TextLeerGG.Text <> "" Then
-            AltGG = CInt(Me.TextLeerGG.Text)
+            AltGG = CLng(Me.TextLeerGG.Text)
         End If
-        ' CLng throws on non-numeric text; Long keeps the sum from overflowing an Integer.
+        ' Both texts are numeric here; Long keeps the sum from overflowing an Integer.
         LeerVA = CLng(Me.TextLeerVA.Text)
         LeerHA = CLng(Me.TextLeerHA.Text)
         ' Example: 3200 kg front plus 2800 kg rear gives 6000 kg; if 6000 was already shown, the
