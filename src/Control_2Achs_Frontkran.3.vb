@@ -8,6 +8,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Frontkran
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "Eingebende Werte prüfen und Berechnung"
 
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
@@ -82,7 +84,8 @@ Partial Public Class Control_2Achs_Frontkran
         'Abfrage, ob zusätzliche Gewichte gegeben sind (Fahrer, Sonstiges)
         ZusaetzlicheGewichteAbfragen()
 
-        Dim fontBold As New Font(Label66.Font, System.Drawing.FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, System.Drawing.FontStyle.Bold)
+        Dim fontBold As Font = fontBoldBerechnung
         Dim Fahrer_G As Integer
         Dim Fahrer_X1 As Integer
         Dim Fahrer_X2 As Integer
@@ -399,6 +402,7 @@ Partial Public Class Control_2Achs_Frontkran
         If Not File.Exists(NewsettingsFilePath) Then
             Dim myEinstellungenDialog As New EinstellungenDialog
             myEinstellungenDialog.ErzeugeStandardEinstellungsFile(NewsettingsFilePath)
+            myEinstellungenDialog.Dispose()
         End If
         'Hier werden nun alle Einstellungen als Text eingelesen.
         Settings.ReadContentsFromFile(NewsettingsFilePath)
@@ -451,8 +455,10 @@ Partial Public Class Control_2Achs_Frontkran
                     Label35.Text = Label35.Text + ", Mindest-VA-Last (" + CStr(Settings.GetValue("Integer", "Mind_VA_2A")) + "% vom GG) nicht erreicht!" 'neweinstellungen
                 Else
                     Label69.ForeColor = Drawing.Color.Black
-                    Label57.ForeColor = Drawing.Color.Black
-                    Label35.ForeColor = Drawing.Color.Black
+                    If Reserve_VA >= 0 Then
+                        Label57.ForeColor = Drawing.Color.Black
+                        Label35.ForeColor = Drawing.Color.Black
+                    End If
                 End If
             End If
         Else
