@@ -4,6 +4,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Heckkran
     Inherits UserControl
 
+    Private fontBoldBerechnung As Font
+
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
         ' Any runtime error in this handler, including one raised inside a called function, jumps
         ' to L0. L0 clears the results, shows a message and marks the calculation as not done.
@@ -82,7 +84,8 @@ Partial Public Class Control_2Achs_Heckkran
         Call ZusaetzlicheGewichteAbfragen()
 
         'Ergebnisfonts
-        Font_ergebnis = New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Font_ergebnis = fontBoldBerechnung
 
         'Gewichte berechnen und ausgeben:
         '********************************
@@ -408,6 +411,7 @@ Partial Public Class Control_2Achs_Heckkran
         If IO.File.Exists(Dateipfad_Einstellungen) = False Then
             Dim ofrmEinstellungen As New EinstellungenDialog()
             ofrmEinstellungen.ErzeugeStandardEinstellungsFile(Dateipfad_Einstellungen)
+            ofrmEinstellungen.Dispose()
         End If
 
         obj_Einstellungen.ReadContentsFromFile(Dateipfad_Einstellungen)
@@ -473,8 +477,10 @@ Partial Public Class Control_2Achs_Heckkran
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & obj_Einstellungen.GetValue("Integer", New String() {"Mind_VA_2A"}) & "% vom GG) nicht erreicht!"
                 Else 'muss weiß Zahl mit Hintergrund sein
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If GW_DiffVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else
