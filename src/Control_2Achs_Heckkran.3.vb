@@ -151,16 +151,24 @@ Partial Public Class Control_2Achs_Heckkran
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
         Dim LeerGG, LeerVa, leerHa As Long
-        Dim DeltaBAX As Integer
+        Dim DeltaBAX As Long
 
         'Prüfung der Eingabe
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -169,11 +177,10 @@ Partial Public Class Control_2Achs_Heckkran
         ' This must be read before TextLeerGG is rewritten below. When the total is empty,
         ' DeltaBAX stays 0, so the first computed total other than 0 clears the results.
         If TextLeerGG.Text <> "" Then
-            DeltaBAX = CInt(TextLeerGG.Text)
+            DeltaBAX = CLng(TextLeerGG.Text)
         End If
 
-        ' CLng throws on text that is not numeric, such as "abc". Adding as Long keeps large
-        ' entries from overflowing.
+        ' Both texts are numeric here. Adding as Long keeps large entries from overflowing.
         LeerVa = CLng(TextLeerVA.Text)
         leerHa = CLng(TextLeerHA.Text)
         LeerGG = LeerVa + leerHa
