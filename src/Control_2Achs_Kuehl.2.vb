@@ -119,20 +119,24 @@ Partial Public Class Control_2Achs_Kuehl
             Exit Sub
         End If
 
-        ' This must run before the subtraction. It turns empty extra-weight fields into 0, because
-        ' CDbl on an empty string throws.
-        Call ZusaetzlicheGewichteAbfragen()
-
         ' The previous value is remembered so the result is cleared only when the remaining weight
         ' actually changes.
-        Dim _AufVorher As Integer = 0
+        Dim _AufVorher As Double = 0
+        Try
+            ' This must run before the subtraction. It turns empty extra-weight fields into 0, because
+            ' CDbl on an empty string throws.
+            Call ZusaetzlicheGewichteAbfragen()
 
-        If TextAufbauGew.Text <> "" Then
-            _AufVorher = TextAufbauGew.Text()
-        End If
+            If TextAufbauGew.Text <> "" Then
+                _AufVorher = TextAufbauGew.Text()
+            End If
 
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextKuehlGewicht.Text) - CDbl(TextFahrerGewicht.Text) _
-                          - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text)
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextKuehlGewicht.Text) - CDbl(TextFahrerGewicht.Text) _
+                              - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder means the fixed weights exceed the permitted total. The field and
         ' the result are cleared so no calculation runs on it.
