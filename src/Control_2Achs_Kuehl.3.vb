@@ -7,6 +7,8 @@ Imports System.Drawing.Text
 Partial Public Class Control_2Achs_Kuehl
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
 
         ' Any failed conversion in this method or in the two check functions it calls, such as
@@ -84,7 +86,8 @@ Partial Public Class Control_2Achs_Kuehl
         Call ZusaetzlicheGewichteAbfragen()
 
         'Bold font for results and remain data
-        fontBoldLabels = New System.Drawing.Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New System.Drawing.Font(Label66.Font, FontStyle.Bold)
+        fontBoldLabels = fontBoldBerechnung
 
         ' Driver weight
         Dim intWertGewFahrer As Integer
@@ -382,6 +385,7 @@ Partial Public Class Control_2Achs_Kuehl
             dialogSettings = New EinstellungenDialog
 
             dialogSettings.ErzeugeStandardEinstellungsFile(strAppPath)
+            dialogSettings.Dispose()
         End If
 
         'Read the configuration data
@@ -455,8 +459,10 @@ Partial Public Class Control_2Achs_Kuehl
 
                 Else
                     Label69.ForeColor = System.Drawing.Color.Black
-                    Label57.ForeColor = System.Drawing.Color.Black
-                    Label35.ForeColor = System.Drawing.Color.Black
+                    If dZulrestVA >= 0 Then
+                        Label57.ForeColor = System.Drawing.Color.Black
+                        Label35.ForeColor = System.Drawing.Color.Black
+                    End If
                 End If
             End If
         Else
