@@ -163,19 +163,25 @@ Partial Public Class Control_2Achs_Kuehl
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
         'Die Achslasten werden addiert und anschließend wird das Benutzergewicht überschrieben.
         If TextLeerVA.Text = "" Then
-            ' With either axle box empty, the total is blanked and ClearErgebnis is not called, so
-            ' earlier results stay on screen.
+            ' With either axle box empty or not numeric, the total is blanked and the results are
+            ' cleared.
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub 'wenn VA zurückgesetzt wird
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub 'wenn HA zurückgesetzt wird
+        ElseIf Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
         Else
             'Ich kann mein GG auch hier so berchnen und habe somit auch einen vergleich, um zu sehen ob das von Benutzer eingeben GG stimmt oder nicht
             Dim Gcalc As Long
-            Dim InitGG As Integer = 0
-            If TextLeerGG.Text <> "" Then InitGG = CInt(TextLeerGG.Text)
-            ' CLng throws on text that is not a number, such as a lone minus sign while typing.
+            Dim InitGG As Long = 0
+            If TextLeerGG.Text <> "" Then InitGG = CLng(TextLeerGG.Text)
+            ' Both texts are numeric here.
             Dim VA As Long = CLng(TextLeerVA.Text)
             Dim HA As Long = CLng(TextLeerHA.Text)
             Gcalc = VA + HA
