@@ -3,6 +3,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Kuehl_SELLAVIO
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "Voraussetzung für die Berechnung prüfen"
 
 
@@ -117,7 +119,8 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
         ZusaetzlicheGewichteAbfragen()
 
         'Labels auf VIEW sollen Bold geschrieben werden
-        Dim FontBold As New Font(Me.Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Me.Label66.Font, FontStyle.Bold)
+        Dim FontBold As Font = fontBoldBerechnung
 
 
         'Gewicht Fahrer
@@ -442,6 +445,7 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
         If Not File.Exists(BagFile) Then
             Dim Einstellungen As New EinstellungenDialog
             Einstellungen.ErzeugeStandardEinstellungsFile(BagFile)
+            Einstellungen.Dispose()
         End If
 
         PropBag.ReadContentsFromFile(BagFile)
@@ -491,8 +495,10 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
                     Me.Label35.Text &= ", Mindest-VA-Last (" & PropBag.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Me.Label69.ForeColor = Color.Black
-                    Me.Label57.ForeColor = Color.Black
-                    Me.Label35.ForeColor = Color.Black
+                    If Ergebnis_Re_VA >= 0 Then
+                        Me.Label57.ForeColor = Color.Black
+                        Me.Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else
