@@ -17,6 +17,8 @@ Imports System.Windows.Forms
 Partial Public Class Control_2Achs_Kuehl_Unterfalt
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "GUI Calculate "
 
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As EventArgs) Handles ButtonStartCalc.Click
@@ -112,7 +114,8 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         'Zusaätzliche Gewichte abfragen (checkboxen)
         ZusaetzlicheGewichteAbfragen()
 
-        Dim myFont As New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim myFont As Font = fontBoldBerechnung
 
         'Fahrer Ladung berechnen
         If CDbl(Me.TextFahrerGewicht.Text) > 0 Then
@@ -362,6 +365,7 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         If System.IO.File.Exists(dbPfad) = False Then
             Dim f As New EinstellungenDialog
             f.ErzeugeStandardEinstellungsFile(dbPfad)
+            f.Dispose()
         End If
         DB.ReadContentsFromFile(dbPfad)
         '########################################
@@ -414,8 +418,10 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & DB.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Black
-                    Label57.ForeColor = Black
-                    Label35.ForeColor = Black
+                    If BerechnungN >= 0 Then
+                        Label57.ForeColor = Black
+                        Label35.ForeColor = Black
+                    End If
                 End If
             End If
         Else
