@@ -3,6 +3,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Normal
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "Berechnung"
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
         ' Any failing conversion jumps to NewError, including errors raised inside
@@ -88,7 +90,8 @@ Partial Public Class Control_2Achs_Normal
 
         'Initialisierung aller Variablen
         Dim tmp_fahrer_1 As Integer 'Gewicht positionsbezogen
-        Dim font_Bold As New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim font_Bold As Font = fontBoldBerechnung
 
         '----------------------------------------------------------------------------------------------------------
         '+++++++++++ FAHRER +++++++++++++++
@@ -378,6 +381,7 @@ Partial Public Class Control_2Achs_Normal
         If System.IO.File.Exists(FilePath) = False Then
             Dim frm_Dialog As New EinstellungenDialog
             frm_Dialog.ErzeugeStandardEinstellungsFile(FilePath)
+            frm_Dialog.Dispose()
         End If
 
         'Kontrolllesen aus Einstellungen
@@ -438,8 +442,10 @@ Partial Public Class Control_2Achs_Normal
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & bag.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If differenzVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
 
             End If
