@@ -6,6 +6,8 @@ Imports PdfSharp.Pdf
 Partial Public Class Control_2Achs_SELLAVIO
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object,
                                       ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
 
@@ -89,8 +91,8 @@ Partial Public Class Control_2Achs_SELLAVIO
         ZusaetzlicheGewichteAbfragen()
 
         ' Jetzt Berechnung der Achslasten
-        Prozent_Schriftgroesse_2A = New Drawing.Font(Me.Label66.Font,
-        FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Drawing.Font(Me.Label66.Font, FontStyle.Bold)
+        Prozent_Schriftgroesse_2A = fontBoldBerechnung
 
         ' Fahrer
         Dim FW_2A, FX1_2A, FX2_2A, Sonst1_FW_2A, Sonst1_FX1_2A, Sonst1_FX2_2A As Integer
@@ -411,6 +413,7 @@ Partial Public Class Control_2Achs_SELLAVIO
 
             Dim d1 As New EinstellungenDialog
             d1.ErzeugeStandardEinstellungsFile(SettingsFileVar)
+            d1.Dispose()
         End If
 
 
@@ -491,8 +494,10 @@ Partial Public Class Control_2Achs_SELLAVIO
                 Else
                     'Rot zurückfärben
                     Me.Label69.ForeColor = System.Drawing.Color.Black
-                    Me.Label57.ForeColor = System.Drawing.Color.Black
-                    Me.Label35.ForeColor = System.Drawing.Color.Black
+                    If iVA_2A_d >= 0 Then
+                        Me.Label57.ForeColor = System.Drawing.Color.Black
+                        Me.Label35.ForeColor = System.Drawing.Color.Black
+                    End If
                 End If
             End If
         Else
