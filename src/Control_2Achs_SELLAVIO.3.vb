@@ -177,26 +177,34 @@ Partial Public Class Control_2Achs_SELLAVIO
     ''' Recomputes the unladen total for every keystroke in either axle box.
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        Dim VorherigeSummeLeergewichte As Integer = 0
+        Dim VorherigeSummeLeergewichte As Long = 0
         Dim SummeLeergewichte As Long
         Dim VA, HA As Long
 
-        ' With either axle empty the total is blanked and the shown results are kept.
+        ' With either axle empty or not numeric the total is blanked and the results are cleared.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         ' The old total must be read before it is overwritten, or the change check below could
         ' never detect a difference.
-        If TextLeerGG.Text <> "" Then VorherigeSummeLeergewichte = CInt(TextLeerGG.Text)
+        If TextLeerGG.Text <> "" Then VorherigeSummeLeergewichte = CLng(TextLeerGG.Text)
 
-        ' CLng throws on text that is not a number, such as a lone minus sign.
+        ' Both boxes hold numbers here, since other text is handled above.
         VA = CLng(TextLeerVA.Text)
         HA = CLng(TextLeerHA.Text)
 
