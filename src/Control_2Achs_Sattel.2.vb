@@ -7,6 +7,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Sattel
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
     ''' <summary>
     ''' Blank or zero weights are written back as 0, and their X1 fields are reset to 0. This lets
     ''' the later CDbl checks in ButtonStartCalc_Click parse every field. It only covers the driver
@@ -107,7 +109,8 @@ Partial Public Class Control_2Achs_Sattel
         Call ZusaetzlicheGewichteAbfragen()
 
         'Schriftart deklarieren
-        Groesse = New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Groesse = fontBoldBerechnung
 
 
         Dim GesFahrer, GesGew1, GesGew2, GesGew3 As Integer
@@ -368,6 +371,7 @@ Partial Public Class Control_2Achs_Sattel
         If File.Exists(Einstellungen_Str) = False Then
             Dim DI As New EinstellungenDialog
             DI.ErzeugeStandardEinstellungsFile(Einstellungen_Str)
+            DI.Dispose()
         End If
         Einstellungen_Settings.ReadContentsFromFile(Einstellungen_Str)
 
@@ -415,8 +419,10 @@ Partial Public Class Control_2Achs_Sattel
                     Label35.Text &= ", Mindest-VA-Last (" & Einstellungen_Settings.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If ReserveVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else
