@@ -101,32 +101,39 @@ Partial Public Class Control_2Achs_Sattel
     End Sub
 
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' Both axle weights must be filled in. Otherwise the total is emptied, and the results
-        ' stay as they are because ClearErgebnis is not called on this path.
+        ' Both axle weights must be filled in with numbers. Otherwise the total is emptied and
+        ' the results are cleared.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         Dim LeerVA As Long
         Dim LeerHA As Long
         Dim LeerGG As Long
-        Dim AlteBerechHatGGWert As Integer = 0
+        Dim AlteBerechHatGGWert As Long = 0
 
 
         ' The previous total must be read here, before it is overwritten below, or the comparison
         ' would always see the new value.
         If TextLeerGG.Text <> "" Then
-            AlteBerechHatGGWert = CInt(TextLeerGG.Text)
+            AlteBerechHatGGWert = CLng(TextLeerGG.Text)
         End If
 
-        ' Text that is not a number makes CLng raise an InvalidCastException, so the total is not
-        ' updated.
+        ' Both texts are numeric here.
         LeerVA = CLng(TextLeerVA.Text)
         LeerHA = CLng(TextLeerHA.Text)
         LeerGG = LeerVA + LeerHA
