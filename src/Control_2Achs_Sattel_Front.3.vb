@@ -4,6 +4,8 @@ Imports PdfSharp.Pdf
 Partial Public Class Control_2Achs_Sattel_Front
     Inherits UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "Berechnung"
 
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
@@ -63,7 +65,8 @@ Partial Public Class Control_2Achs_Sattel_Front
         ZusaetzlicheGewichteAbfragen()
 
         'Schrift - FONT zurücksetzen
-        Dim FontNeu As New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim FontNeu As Font = fontBoldBerechnung
 
         Dim FahrerW_1, Sonst1_W_1, Sonst2_W_1, Kran_W_1 As Integer
         Dim FahrerW_2, Sonst1_W_2, Sonst2_W_2, Kran_W_2 As Integer
@@ -337,6 +340,7 @@ Partial Public Class Control_2Achs_Sattel_Front
             Dim NewSettingsFile As EinstellungenDialog
             NewSettingsFile = New EinstellungenDialog
             NewSettingsFile.ErzeugeStandardEinstellungsFile(Einstellungsdatei)
+            NewSettingsFile.Dispose()
         End If
 
         Einstellungen.ReadContentsFromFile(Einstellungsdatei)
@@ -395,8 +399,10 @@ Partial Public Class Control_2Achs_Sattel_Front
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & Einstellungen.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If Differenz_VA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else
