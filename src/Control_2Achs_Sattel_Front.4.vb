@@ -102,28 +102,35 @@ Partial Public Class Control_2Achs_Sattel_Front
     ''' text.
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' Blanking the total on this path does not reset the results.
+        ' Blanking the total on this path also resets the results.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Return
+        End If
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         End If
 
         Dim tmp_GG As Long
         Dim LeerHA As Long
         Dim LeerVA As Long
-        Dim old_GG As Integer
+        Dim old_GG As Long
 
         old_GG = 0
         If Not TextLeerGG.Text = "" Then
-            ' The previous total must fit the Integer range, or CInt throws on the next edit.
-            old_GG = CInt(TextLeerGG.Text)
+            ' The previous total is read back in the same Long range it was computed in.
+            old_GG = CLng(TextLeerGG.Text)
         End If
 
-        ' CLng throws on text that is not a number, and rounds any fraction to a whole value.
+        ' Both texts are numeric here; CLng rounds any fraction to a whole value.
         LeerVA = CLng(TextLeerVA.Text)
         LeerHA = CLng(TextLeerHA.Text)
         tmp_GG = LeerVA + LeerHA
