@@ -144,29 +144,35 @@ Partial Public Class Control_2Achs_Unterfalt
         If TextLeerVA.Text = "" Then
             'Leergewicht ist nun ungenau -> "Löschen"
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             'Leergewicht ist nun ungenau -> "Löschen"
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         Dim GG As Long
-        Dim TempGG As Integer = 0
+        Dim TempGG As Long = 0
         Dim VA As Long
         Dim HA As Long
 
-        ' The old total must be read before it is overwritten below. Non-numeric text here makes
-        ' CInt throw, and a total beyond the Integer range throws an OverflowException even though
-        ' VA and HA are read as Long.
+        ' The old total must be read before it is overwritten below, in the same Long range it
+        ' was computed in.
         If TextLeerGG.Text <> "" Then
-            TempGG = CInt(TextLeerGG.Text)
+            TempGG = CLng(TextLeerGG.Text)
         End If
 
-        ' CLng throws on text that is not a number, such as letters. A number with decimals is
-        ' rounded to a whole number.
+        ' Both texts are numeric here. A number with decimals is rounded to a whole number.
         VA = CLng(TextLeerVA.Text)
         HA = CLng(TextLeerHA.Text)
 
