@@ -150,7 +150,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         ZusaetzlicheGewichteAbfragen()
 
 
-        Dim BoldFont As New Drawing.Font(Label66.Font, FontStyle.Bold)
+        Static BoldFont As New Drawing.Font(Label66.Font, FontStyle.Bold)
 
         ' CDbl throws on empty or non-numeric text, which leads to L0.
         If CDbl(TextFahrerGewicht.Text) > 0 Then
@@ -422,6 +422,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
             'Nein: Standard-File erzeugen 
             Dim tmp_Einstellungen As New EinstellungenDialog
             tmp_Einstellungen.ErzeugeStandardEinstellungsFile(strPfad)
+            tmp_Einstellungen.Dispose()
         End If
         TempEinstellungen.ReadContentsFromFile(strPfad)
 
@@ -473,8 +474,6 @@ Partial Public Class Control_3Achs_Front_Unterfalt
                     Label35.Text &= ", Mindest-VA-Last (" & TempEinstellungen.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Drawing.Color.Black
-                    Label57.ForeColor = Drawing.Color.Black
-                    Label35.ForeColor = Drawing.Color.Black
                 End If
             End If
         Else
