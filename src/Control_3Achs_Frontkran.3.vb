@@ -347,10 +347,12 @@ Partial Public Class Control_3Achs_Frontkran
         ' The total is only meaningful with both axle values, so one empty field blanks it.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -362,8 +364,15 @@ Partial Public Class Control_3Achs_Frontkran
             zwAnzeigEingabe = CInt(TextLeerGG.Text)
         End If
 
-        zwLeerVA = CLng(TextLeerVA.Text)
-        zwLeerHA = CLng(TextLeerHA.Text)
+        ' Text that is not a number leaves the total empty, as an empty field does.
+        Try
+            zwLeerVA = CLng(TextLeerVA.Text)
+            zwLeerHA = CLng(TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
         ' Example: 5200 kg front and 4800 kg rear give an empty weight of 10000 kg. Long keeps the
         ' sum from overflowing before it is shown.
         zwGG = zwLeerVA + zwLeerHA
@@ -410,12 +419,24 @@ Partial Public Class Control_3Achs_Frontkran
             zwAnzeigeEingabe = CInt(TextTheoRadstand.Text)
         End If
 
-        zwAufbauWb = CInt(TextAufbauWB.Text)
-        zwAufbauWb2 = CInt(TextAufbauWB2.Text)
-        zwZulHA = CInt(TextZulHA.Text)
-        zwZulHA2 = CInt(TextZulHA2.Text)
+        ' Text that is not a number leaves WBT blank, as an empty field does.
+        Try
+            zwAufbauWb = CInt(TextAufbauWB.Text)
+            zwAufbauWb2 = CInt(TextAufbauWB2.Text)
+            zwZulHA = CInt(TextZulHA.Text)
+            zwZulHA2 = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
         Dim zwTheoRadstand As Integer
+
+        ' Without any rear axle load there is no weighting, so WBT stays blank.
+        If zwZulHA + zwZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
 
         ' The theoretical wheelbase is WB1 plus the part of WB2 weighted by the second rear axle's
         ' share of both rear axle loads. Example: WB1 3500, WB2 1350, HA 9500, HA2 9500 gives 1350
