@@ -160,7 +160,7 @@ Partial Public Class Control_3Achs_Kuehl
         ' one before, so the cursor ends on the last missing field checked.
         Dim leer As Boolean = False
         Dim TextLeer As String = "Es fehlen noch folgende Werte für die Berechnung:" & Chr(13) & Chr(13)
-        Dim Aufbaugewicht_alt As Integer = 0
+        Dim Aufbaugewicht_alt As Double = 0
 
 
         If Me.TextZulGG.Text = "" Then
@@ -189,18 +189,23 @@ Partial Public Class Control_3Achs_Kuehl
             Exit Sub
         End If
 
-        ' Blank extra weights must become 0 first, because CDbl below cannot convert an empty
-        ' string.
-        Call ZusaetzlicheGewichteAbfragen()
+        Try
+            ' Blank extra weights must become 0 first, because CDbl below cannot convert an empty
+            ' string.
+            Call ZusaetzlicheGewichteAbfragen()
 
-        If Me.TextAufbauGew.Text <> "" Then
-            ' The previous value is kept so the result is cleared only if the new value differs.
-            Aufbaugewicht_alt = CInt(Me.TextAufbauGew.Text)
-        End If
+            If Me.TextAufbauGew.Text <> "" Then
+                ' The previous value is kept so the result is cleared only if the new value differs.
+                Aufbaugewicht_alt = CDbl(Me.TextAufbauGew.Text)
+            End If
 
-        ' Remaining weight for body and payload. Example: 26000 - 9500 - 75 - 200 - 0 - 800 =
-        ' 15425 kg.
-        Me.TextAufbauGew.Text = CDbl(Me.TextZulGG.Text) - CDbl(Me.TextLeerGG.Text) - CDbl(Me.TextFahrerGewicht.Text) - CDbl(Me.TextBeschreibungGew1.Text) - CDbl(Me.TextBeschreibungGew2.Text) - CDbl(Me.TextKuehlGewicht.Text)
+            ' Remaining weight for body and payload. Example: 26000 - 9500 - 75 - 200 - 0 - 800 =
+            ' 15425 kg.
+            Me.TextAufbauGew.Text = CDbl(Me.TextZulGG.Text) - CDbl(Me.TextLeerGG.Text) - CDbl(Me.TextFahrerGewicht.Text) - CDbl(Me.TextBeschreibungGew1.Text) - CDbl(Me.TextBeschreibungGew2.Text) - CDbl(Me.TextKuehlGewicht.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder means the fixed weights exceed the permitted total. The field is
         ' blanked and the result cleared, instead of storing the negative value.
