@@ -86,7 +86,7 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
 
         ZusaetzlicheGewichteAbfragen()
 
-        Dim Ergebnissfont As New Font(Label66.Font, FontStyle.Bold)
+        Static Ergebnissfont As New Font(Label66.Font, FontStyle.Bold)
         Dim Gewicht_Fahrer_aux, Beschreibung1Gew_aux, Kuehlgewicht_aux, SELLAVIO_gewicht_aux As Integer
         Dim Gewicht_Fahrer, Fahrer_x1, Fahrer_x2 As Integer
         Dim Gewicht_Beschr1, Beschr1_x1, Beschr1_x2 As Integer
@@ -323,6 +323,7 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         If IO.File.Exists(SettingsFilePath) = False Then
             Dim Einstellungsdialog As New EinstellungenDialog
             Einstellungsdialog.ErzeugeStandardEinstellungsFile(SettingsFilePath)
+            Einstellungsdialog.Dispose()
         End If
         Settings.ReadContentsFromFile(SettingsFilePath)
 
@@ -371,8 +372,6 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
                     Label35.Text = Label35.Text & ", " & "Mindest-VA-Last (" & Settings.GetValue("Integer", {"Mind_VA_3A"}) & "% vom GG)" & " nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
