@@ -281,9 +281,11 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         ' missing-data check.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -297,8 +299,15 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
             AlterErgebnisWert = TextLeerGG.Text
         End If
 
-        LeerVA = TextLeerVA.Text
-        LeerHA = TextLeerHA.Text
+        ' Text that is not a number leaves the total empty, as an empty box does.
+        Try
+            LeerVA = TextLeerVA.Text
+            LeerHA = TextLeerHA.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
 
         ' Example: front 4800 kg and rear 3200 kg give an empty weight of 8000 kg.
         LeerGG = LeerVA + LeerHA
@@ -343,10 +352,21 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
             AlterErgebnisWert = TextTheoRadstand.Text
         End If
 
-        WB1 = TextAufbauWB.Text
-        WB2 = TextAufbauWB2.Text
-        ZulHA1 = TextZulHA.Text
-        ZulHA2 = TextZulHA2.Text
+        ' Text that is not a number leaves the wheelbase empty, as an empty box does.
+        Try
+            WB1 = TextAufbauWB.Text
+            WB2 = TextAufbauWB2.Text
+            ZulHA1 = TextZulHA.Text
+            ZulHA2 = TextZulHA2.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
+
+        If ZulHA1 + ZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
 
         ' The second wheelbase is weighted by the rear axle 2 share of the combined rear load. For
         ' example, WB1 3900, WB2 1350, HA1 11500, HA2 7500 give 3900 + 1350 × 7500 / 19000 =
