@@ -159,11 +159,14 @@ Partial Public Class Control_3Achs_Normal
         Dim LEERVA As Long
         Dim altLEERGG As Integer
 
-        ' If either empty axle weight is missing, no total is shown rather than a partial sum.
+        ' If either empty axle weight is missing, no total is shown rather than a partial sum, and
+        ' the results are cleared.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
         Else
             If TextLeerGG.Text <> "" Then               'ist vorher schon ein GG angegeben gewesen?
                 altLEERGG = CInt(TextLeerGG.Text)
@@ -171,9 +174,16 @@ Partial Public Class Control_3Achs_Normal
                 altLEERGG = 0
             End If
 
-            ' Any non-numeric text other than an empty string makes CLng throw.
-            LEERVA = CLng(TextLeerVA.Text)
-            LEERHA = CLng(TextLeerHA.Text)
+            ' Any non-numeric text other than an empty string makes CLng throw. Such text leaves
+            ' the total empty, as an empty box does.
+            Try
+                LEERVA = CLng(TextLeerVA.Text)
+                LEERHA = CLng(TextLeerHA.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                TextLeerGG.Text = ""
+                ClearErgebnis()
+                Return
+            End Try
             LEERGG = LEERVA + LEERHA
 
             ' Writing to TextLeerGG does not raise this handler again, because only the VA and HA
@@ -220,16 +230,26 @@ Partial Public Class Control_3Achs_Normal
             End If
 
             ' Only empty boxes are caught above. Any other text that is not a whole number makes
-            ' CInt throw, and this runs on every keystroke in the four watched boxes.
-            theoAufbauWB = CInt(TextAufbauWB.Text)
-            theoAufbauWB2 = CInt(TextAufbauWB2.Text)
-            theoZulHA = CInt(TextZulHA.Text)
-            theoZulHA2 = CInt(TextZulHA2.Text)
+            ' CInt throw, and this runs on every keystroke in the four watched boxes. Such text
+            ' leaves the wheelbase empty, as an empty box does.
+            Try
+                theoAufbauWB = CInt(TextAufbauWB.Text)
+                theoAufbauWB2 = CInt(TextAufbauWB2.Text)
+                theoZulHA = CInt(TextZulHA.Text)
+                theoZulHA2 = CInt(TextZulHA2.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                TextTheoRadstand.Text = ""
+                Return
+            End Try
             ' The theoretical wheelbase is WB1 plus WB2 weighted by the second rear axle's share
             ' of the two rear axle loads. For example, HA 10000 and HA2 10000 with WB1 3500 and
             ' WB2 1350 give 1350 * 10000 / 20000 = 675, so 3500 + 675 = 4175. The product is
             ' formed in Integer and the "/" yields a Double, which CInt rounds to the nearest
-            ' whole number. If HA + HA2 is zero, the quotient is NaN or infinite and CInt throws.
+            ' whole number. If HA + HA2 is zero, no quotient exists and the wheelbase stays empty.
+            If theoZulHA + theoZulHA2 = 0 Then
+                TextTheoRadstand.Text = ""
+                Return
+            End If
             theoRadstand = CInt(((theoZulHA2 * theoAufbauWB2) / (theoZulHA + theoZulHA2)) + theoAufbauWB)
 
             TextTheoRadstand.Text = CType(theoRadstand, String)
