@@ -55,7 +55,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         Dim Prozentueller_Anteil_HA As Double
         Dim Prozentueller_Anteil_GG As Double
 
-        Dim f_calculated As Font
+        Static f_calculated As Font
         Dim AufbauGewichtZ As Integer
         Dim tempstr_path_and_filename As String
         Dim tempbool_Datei_Existiert As Boolean
@@ -110,7 +110,7 @@ Partial Public Class Control_3Achs_SELLAVIO
 
         Call ZusaetzlicheGewichteAbfragen()
 
-        f_calculated = New Font(Label66.Font, System.Drawing.FontStyle.Bold)
+        If f_calculated Is Nothing Then f_calculated = New Font(Label66.Font, System.Drawing.FontStyle.Bold)
 
         ' Zero or negative weights are skipped and shown as "---". Text that is not a number makes
         ' CDbl fail and goes to the error handler.
@@ -366,6 +366,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         If tempbool_Datei_Existiert = False Then  ' Wenn es keine Einstellungsdatei gibt
             SettingsDiag_When_Needed = New EinstellungenDialog
             SettingsDiag_When_Needed.ErzeugeStandardEinstellungsFile(tempstr_path_and_filename) ' Lege sie hiermit an
+            SettingsDiag_When_Needed.Dispose()
         End If
         EinstellungsListe.ReadContentsFromFile(tempstr_path_and_filename)
 
@@ -403,7 +404,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Prozentueller_Anteil_Mind_VA = Math.Round(NeueVorderAchsLast * 100 / NeuesGesamtGewicht, 1)
             If Prozentueller_Anteil_Mind_VA < EinstellungsListe.GetValue("Integer", "Mind_VA_3A") Then
                 ' The minimum-load warning appears only while the front-axle percentage is
-                ' strictly below VA_3A. At exactly VA_3A the Else branch sets the labels to black.
+                ' strictly below VA_3A. At or above VA_3A the Else branch keeps the overload colours.
                 If Prozentueller_Anteil_VA < EinstellungsListe.GetValue("Integer", "VA_3A") Then
                     ErrTxtIconsVA.SetIconAlignment(Me.Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Me.Label57, -15)
@@ -414,8 +415,6 @@ Partial Public Class Control_3Achs_SELLAVIO
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & EinstellungsListe.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = System.Drawing.Color.Black
-                    Label57.ForeColor = System.Drawing.Color.Black
-                    Label35.ForeColor = System.Drawing.Color.Black
                 End If
             End If
         Else
