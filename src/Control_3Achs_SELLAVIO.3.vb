@@ -242,13 +242,14 @@ Partial Public Class Control_3Achs_SELLAVIO
     End Sub
 
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' If either input is empty, the sum is cleared and no ClearErgebnis runs. The old results
-        ' stay visible until a complete sum changes.
+        ' If either input is empty or not a number, the sum and the results are cleared.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         Else
             Dim intVorkommaErgLnks As Long
@@ -261,9 +262,16 @@ Partial Public Class Control_3Achs_SELLAVIO
             End If
 
             ' Empty weight = front axle empty + rear axles empty. Example: 6200 + 4800 = 11000.
-            ' CLng throws on non-numeric text.
-            Dim intVorkommaZerlegLnks As Long = CLng(TextLeerVA.Text)
-            intNachkommaErg = CLng(TextLeerHA.Text)
+            ' Non-numeric text, on which CLng throws, leaves the sum empty.
+            Dim intVorkommaZerlegLnks As Long
+            Try
+                intVorkommaZerlegLnks = CLng(TextLeerVA.Text)
+                intNachkommaErg = CLng(TextLeerHA.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                TextLeerGG.Text = ""
+                ClearErgebnis()
+                Exit Sub
+            End Try
             intVorkommaErgLnks = intVorkommaZerlegLnks + intNachkommaErg
             TextLeerGG.Text = CStr(intVorkommaErgLnks)
             TextLeerGG.ForeColor = Color.Black
@@ -277,8 +285,8 @@ Partial Public Class Control_3Achs_SELLAVIO
 
     ''' <summary>
     ''' The axle load fields are handled here as well because the rear axle loads weight the second
-    ''' wheelbase. Any of the four inputs changing can change WBT. CInt throws on text that is not a
-    ''' whole-number string, such as partial input while typing.
+    ''' wheelbase. Any of the four inputs changing can change WBT. Text that CInt cannot convert,
+    ''' such as partial input while typing, clears WBT until the input is valid.
     ''' </summary>
     Private Sub TheoretischenRadstandBerechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextAufbauWB2.TextChanged, TextAufbauWB.TextChanged, TextZulHA2.TextChanged, TextZulHA.TextChanged
         'vorher checken ob Eingaben leer sind 
@@ -311,16 +319,25 @@ Partial Public Class Control_3Achs_SELLAVIO
             IntAltWert = CInt(TextTheoRadstand.Text)
         End If
 
-        intWB1 = CInt(TextAufbauWB.Text)
-        intWB2 = CInt(TextAufbauWB2.Text)
+        Try
+            intWB1 = CInt(TextAufbauWB.Text)
+            intWB2 = CInt(TextAufbauWB2.Text)
 
 
-        intZulHA = CInt(TextZulHA.Text)
-        intZulHA2 = CInt(TextZulHA2.Text)
+            intZulHA = CInt(TextZulHA.Text)
+            intZulHA2 = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
         ' WBT = WB1 + WB2 · ZulHA2 / (ZulHA + ZulHA2). Example: WB1 3800, WB2 1350, both rear
         ' axles 11500 gives 3800 + 675 = 4475. If ZulHA2 is 0, WBT equals WB1. If both rear axle
-        ' loads are 0, 0/0 gives NaN and CInt throws. CInt rounds to the nearest whole number,
+        ' loads are 0, WBT stays empty. CInt rounds to the nearest whole number,
         ' with halves going to the even number.
+        If intZulHA + intZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
         intErg = CInt(((intZulHA2 * intWB2) / (intZulHA + intZulHA2) + intWB1))
         TextTheoRadstand.Text = CStr(intErg)
         TextTheoRadstand.ForeColor = Color.Black
