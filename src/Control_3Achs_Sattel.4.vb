@@ -131,15 +131,16 @@ Partial Public Class Control_3Achs_Sattel
     ''' Berechnung der Leermassen (neue Gesammt gewicht Anzeige)
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' Emptying either weight only blanks the total and returns before ClearErgebnis, so the
-        ' result labels keep their values.
+        ' Emptying either weight blanks the total and clears the results.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -154,9 +155,15 @@ Partial Public Class Control_3Achs_Sattel
             SaveC = CInt(TextLeerGG.Text)
         End If
 
-        ' CLng throws on non-numeric text, so both boxes must hold whole numbers.
-        A = CLng(TextLeerVA.Text)
-        B = CLng(TextLeerHA.Text)
+        ' CLng throws on non-numeric text, which blanks the total as an empty box does.
+        Try
+            A = CLng(TextLeerVA.Text)
+            B = CLng(TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
 
         C = A + B
 
@@ -212,17 +219,29 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         ' All four inputs must be integer text. CInt throws InvalidCastException on anything else,
-        ' and nothing in this handler catches it.
-        D = CInt(TextAufbauWB.Text)
-        F = CInt(TextAufbauWB2.Text)
+        ' which blanks the wheelbase as an empty box does.
+        Dim A As Integer
+        Dim B As Integer
+        Try
+            D = CInt(TextAufbauWB.Text)
+            F = CInt(TextAufbauWB2.Text)
 
-        Dim A As Integer = CInt(TextZulHA.Text)
-        Dim B As Integer = CInt(TextZulHA2.Text)
+            A = CInt(TextZulHA.Text)
+            B = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
         ' Worked example: A=11500, B=11500, D=3600, F=1350 gives 11500*1350/23000 + 3600 = 675 +
         ' 3600 = 4275. B*F is Integer arithmetic, so a product above Integer.MaxValue raises
         ' OverflowException. "/" then yields a Double, and CInt rounds halves to even. If A+B is
-        ' zero, the division gives NaN or infinity and CInt throws.
+        ' zero, the wheelbase is blanked and nothing is divided.
+        If A + B = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
+
         X = CInt((B * F) / (A + B) + D)
 
         C = X
