@@ -156,13 +156,14 @@ Partial Public Class Control_3Achs_Sattel_Front
 
         'val==empty
         If TextLeerVA.Text = "" Then
-            ' Returning here skips ClearErgebnis, so earlier results stay shown while an input is
-            ' blank.
+            ' A blank input also clears the earlier results.
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         End If
 
@@ -180,8 +181,14 @@ Partial Public Class Control_3Achs_Sattel_Front
         End If
 
         'get parameters
-        EmpVA = Me.TextLeerVA.Text
-        EmpHA = Me.TextLeerHA.Text
+        Try
+            EmpVA = Me.TextLeerVA.Text
+            EmpHA = Me.TextLeerHA.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Return
+        End Try
 
         'calculate
         leergewicht = EmpVA + EmpHA
@@ -237,12 +244,24 @@ Partial Public Class Control_3Achs_Sattel_Front
         End If
 
         'get parameters
-        WheelBase1 = Me.TextAufbauWB.Text
-        WheelBase2 = Me.TextAufbauWB2.Text
-        ' The ratings and wheelbases must be numeric text in Integer range. A product
-        ' ZulHA2*WheelBase2 above Integer range throws OverflowException.
-        Dim ZulHA As Integer = Me.TextZulHA.Text
-        Dim ZulHA2 As Integer = Me.TextZulHA2.Text
+        ' The ratings and wheelbases must be numeric text in Integer range, else the wheelbase
+        ' stays empty, as it does when both ratings are 0. A product ZulHA2*WheelBase2 above
+        ' Integer range throws OverflowException.
+        Dim ZulHA As Integer
+        Dim ZulHA2 As Integer
+        Try
+            WheelBase1 = Me.TextAufbauWB.Text
+            WheelBase2 = Me.TextAufbauWB2.Text
+            ZulHA = Me.TextZulHA.Text
+            ZulHA2 = Me.TextZulHA2.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Return
+        End Try
+        If ZulHA + ZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Return
+        End If
 
         'calculate
         RadstandTheo = (ZulHA2 * WheelBase2) / (ZulHA + ZulHA2) + WheelBase1
