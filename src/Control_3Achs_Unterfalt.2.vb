@@ -43,7 +43,7 @@ Partial Public Class Control_3Achs_Unterfalt
         Dim DezOne As Double
         Dim DezTwo As Double
         Dim DezThree As Double
-        Dim PCFontBold As Font
+        Static PCFontBold As Font
 
         ' Error icons are only set on a breach below and never cleared there, so last run's icons
         ' must be removed first.
@@ -111,7 +111,7 @@ Partial Public Class Control_3Achs_Unterfalt
         ZusaetzlicheGewichteAbfragen()
 
         'Alle Werte mit Font-Bold für VA, HA, GG
-        PCFontBold = New Font(Label66.Font, FontStyle.Bold)
+        If PCFontBold Is Nothing Then PCFontBold = New Font(Label66.Font, FontStyle.Bold)
         Dim fahrerGewichtBold As Integer
         Dim beschreibungGew1Bold As Integer
         Dim beschreibungGew2Bold As Integer
@@ -375,6 +375,7 @@ Partial Public Class Control_3Achs_Unterfalt
         If Not System.IO.File.Exists(file) Then
             Dim dialog As New EinstellungenDialog
             dialog.ErzeugeStandardEinstellungsFile(file)
+            dialog.Dispose()
         End If
 
         Einstellungen.ReadContentsFromFile(file)
@@ -439,8 +440,6 @@ Partial Public Class Control_3Achs_Unterfalt
 
                 Else
                     Label69.ForeColor = System.Drawing.Color.Black
-                    Label57.ForeColor = System.Drawing.Color.Black
-                    Label35.ForeColor = System.Drawing.Color.Black
                 End If
 
             End If
