@@ -205,15 +205,26 @@ Partial Public Class Control_3Achs_Unterfalt
             intTheorRadstand = CInt(Me.TextTheoRadstand.Text)
         End If
 
-        ' Non-numeric text in these boxes makes CInt throw.
-        Dim intAufbauWB1 As Integer = CInt(Me.TextAufbauWB.Text)
-        Dim intAufbauwb2 As Integer = CInt(Me.TextAufbauWB2.Text)
+        ' Non-numeric text in these boxes makes CInt throw, which empties the result as for an
+        ' empty input.
+        Dim intAufbauWB1 As Integer
+        Dim intAufbauwb2 As Integer
+        Dim intZulHA1 As Integer
+        Dim intZulHA2 As Integer
+        Try
+            intAufbauWB1 = CInt(Me.TextAufbauWB.Text)
+            intAufbauwb2 = CInt(Me.TextAufbauWB2.Text)
+            intZulHA1 = CInt(Me.TextZulHA.Text)
+            intZulHA2 = CInt(Me.TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            Me.TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
         Dim intNeueWb2 As Integer
 
-        ' If both permitted rear axle loads are 0, the quotient is not finite and CInt throws.
-        Dim intZulHA1 As Integer = CInt(Me.TextZulHA.Text)
-        Dim intZulHA2 As Integer = CInt(Me.TextZulHA2.Text)
+        ' If the permitted rear axle loads add up to 0, the result is emptied as for an empty input.
+        If intZulHA1 + intZulHA2 = 0 Then Me.TextTheoRadstand.Text = "" : Exit Sub
 
         ' Theoretical wheelbase is the first wheelbase plus the share of the second that the rear
         ' axle 2 carries. Example: HA 9000, HA2 9000, WB2 1350, WB1 3600 gives 9000*1350/18000 +
@@ -236,8 +247,8 @@ Partial Public Class Control_3Achs_Unterfalt
         'Alle Texboxen explizit prüfen!
         'Entprechend alle Textboxen aufzählen
 
-        If Me.TextLeerVA.Text = "" Then Me.TextLeerGG.Text = "" : Exit Sub
-        If Me.TextLeerHA.Text = "" Then Me.TextLeerGG.Text = "" : Exit Sub
+        If Me.TextLeerVA.Text = "" Then Me.TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
+        If Me.TextLeerHA.Text = "" Then Me.TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
 
         Dim gesLeerGewicht, leerGewichtVA, leerGewichtHA As Long
         Dim intLeerGewicht As Integer = 0
@@ -246,8 +257,15 @@ Partial Public Class Control_3Achs_Unterfalt
         If Me.TextLeerGG.Text <> "" Then
             intLeerGewicht = CInt(Me.TextLeerGG.Text)
         End If
-        leerGewichtVA = CLng(Me.TextLeerVA.Text)
-        leerGewichtHA = CLng(Me.TextLeerHA.Text)
+        ' Non-numeric text empties the total as an empty box does.
+        Try
+            leerGewichtVA = CLng(Me.TextLeerVA.Text)
+            leerGewichtHA = CLng(Me.TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            Me.TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
 
         gesLeerGewicht = leerGewichtVA + leerGewichtHA
         ' TextLeerGG is not a trigger of this handler, so this write causes no recursion.
