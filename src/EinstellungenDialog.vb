@@ -144,6 +144,7 @@ Public Class EinstellungenDialog
                 Dim Firmenlogo As New Bitmap(PfadFirmenLogo.Text)
                 'Bitmap auf Vorschaubild anpassen, statt einfach zu skalieren
                 Dim logo_angepasst As Bitmap = BildAnpassen(Firmenlogo, 150, 100)
+                If logo_angepasst IsNot Firmenlogo Then Firmenlogo.Dispose()
                 Vorschaubild.Image = logo_angepasst
             Else
                 PfadFirmenLogo.Text = ""
@@ -359,7 +360,7 @@ Public Class EinstellungenDialog
     ''' <summary>
     ''' Allows only the digits 0 to 9 and Backspace, so no sign or decimal point can be typed.
     ''' </summary>
-    Private Sub TextBoxenEreignisse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextUeberhang2A.KeyPress, TextHA2A.KeyPress, TextVA2A.KeyPress, TextGG2A.KeyPress, TextMindVALast2A.KeyPress
+    Private Sub TextBoxenEreignisse(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextUeberhang2A.KeyPress, TextHA2A.KeyPress, TextVA2A.KeyPress, TextGG2A.KeyPress, TextMindVALast2A.KeyPress, TextUeberhang3A.KeyPress, TextHA3A.KeyPress, TextVA3A.KeyPress, TextGG3A.KeyPress, TextMindVALast3A.KeyPress
 
         Dim myChar As Char = e.KeyChar
 
@@ -437,7 +438,10 @@ Public Class EinstellungenDialog
             Dim AusgangsBild As New Bitmap(DateiName)
             'Bitmap auf Vorschaubild anpassen, statt einfach zu skalieren
             Dim logo_angepasst As Bitmap = BildAnpassen(AusgangsBild, 150, 100)
+            If logo_angepasst IsNot AusgangsBild Then AusgangsBild.Dispose()
+            Dim altesBild As Image = Vorschaubild.Image
             Vorschaubild.Image = logo_angepasst
+            If altesBild IsNot Nothing Then altesBild.Dispose()
             PfadFirmenLogo.Text = DateiName
         End If
 
@@ -463,7 +467,7 @@ Public Class EinstellungenDialog
             .RestoreDirectory = True
             .Title = "Auswahl Firmenlogo"
             If Me.PfadFirmenLogo.Text <> String.Empty Then
-                .InitialDirectory = Me.PfadFirmenLogo.Text
+                .InitialDirectory = Path.GetDirectoryName(Me.PfadFirmenLogo.Text)
             Else
                 .InitialDirectory = "C:\"
             End If
