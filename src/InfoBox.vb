@@ -44,6 +44,8 @@ Public NotInheritable Class InfoBox
                     myOSversion = "WinNT4"
                 Case 5
                     myOSversion = IIf(myVersion.Version.Minor = 0, "Win2000", "WinXP")
+                Case Is > 5
+                    myOSversion = "WinNT" & myVersion.Version.Major & "." & myVersion.Version.Minor
             End Select
         ElseIf myPlatform = PlatformID.Win32Windows Then
             'Windows 95/98/ME
