@@ -16,11 +16,11 @@ Partial Friend Class MyApplication
             ' letztes Element ist der Dateityp
             strFileName = Argument
             strArray = strFileName.Split(New Char() {"."c})
-            ' A name without a dot gives the whole name here, and the following compare is
-            ' case-sensitive, so only a lowercase "axl" ending opens a file.
+            ' A name without a dot gives the whole name here, and the following compare
+            ' ignores case, so an "axl" ending in any case opens a file.
             Extension = strArray(strArray.Length - 1)
             ' prüfen, ob Argument eine axl-Datei ist
-            If String.Compare("axl", Extension) = 0 Then
+            If String.Compare("axl", Extension, True) = 0 Then
                 ' prüfen, ob die gleiche Datei schon offen ist
                 If Not Achslastberechnung.Achslast.CheckObGleicheDateiSchonOffen(Argument) Then
                     Achslastberechnung.Achslast.DateiOeffnen(False, Argument)
