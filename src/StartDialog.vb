@@ -1,5 +1,7 @@
 Public Class StartDialog
 
+    Private ReadOnly eigeneSchriften As New Dictionary(Of Control, Font)
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -18,6 +20,14 @@ Public Class StartDialog
         ' CheckedChanged, which bolds it and draws the first truck picture, and gives
         ' SetBerechnungsArt a selected axle count.
         RadioButton_2A.Checked = True
+    End Sub
+
+    Private Sub SetzeSchrift(ByVal ctrl As Control, ByVal stil As FontStyle)
+        Dim alt As Font = Nothing
+        Dim neu As New Font(ctrl.Font, stil)
+        ctrl.Font = neu
+        If eigeneSchriften.TryGetValue(ctrl, alt) Then alt.Dispose()
+        eigeneSchriften(ctrl) = neu
     End Sub
 
     ''' <summary>
@@ -144,11 +154,9 @@ Public Class StartDialog
         If RadioButton_2A.Checked Then
             ' Bold marks a selected option. The new Font is built from the current one so that
             ' only the style changes.
-            Dim fnt As Font = New Font(RadioButton_2A.Font, FontStyle.Bold)
-            RadioButton_2A.Font = fnt
+            SetzeSchrift(RadioButton_2A, FontStyle.Bold)
         Else
-            Dim fnt As Font = New Font(RadioButton_2A.Font, FontStyle.Regular)
-            RadioButton_2A.Font = fnt
+            SetzeSchrift(RadioButton_2A, FontStyle.Regular)
         End If
         Setze2ABilder()
     End Sub
@@ -156,11 +164,9 @@ Public Class StartDialog
     Private Sub RadioButton_3A_Changed(ByVal sender As Object, ByVal e As System.EventArgs) _
         Handles RadioButton_3A.CheckedChanged
         If RadioButton_3A.Checked Then
-            Dim fnt As Font = New Font(RadioButton_3A.Font, FontStyle.Bold)
-            RadioButton_3A.Font = fnt
+            SetzeSchrift(RadioButton_3A, FontStyle.Bold)
         Else
-            Dim fnt As Font = New Font(RadioButton_3A.Font, FontStyle.Regular)
-            RadioButton_3A.Font = fnt
+            SetzeSchrift(RadioButton_3A, FontStyle.Regular)
         End If
         Setze3ABilder()
     End Sub
@@ -173,14 +179,12 @@ Public Class StartDialog
     ''' </summary>
     Private Sub Check_Kuehlgeraet_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Kuehlgeraet.CheckedChanged
         If Check_Kuehlgeraet.Checked = True Then
-            Dim fnt As Font = New Font(Check_Kuehlgeraet.Font, FontStyle.Bold)
-            Check_Kuehlgeraet.Font = fnt
+            SetzeSchrift(Check_Kuehlgeraet, FontStyle.Bold)
             Check_Frontkran.Checked() = False
             Check_Heckkran.Checked() = False
             Check_Sattel.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_Kuehlgeraet.Font, FontStyle.Regular)
-            Check_Kuehlgeraet.Font = fnt
+            SetzeSchrift(Check_Kuehlgeraet, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
@@ -195,14 +199,12 @@ Public Class StartDialog
     ''' </summary>
     Private Sub Check_SELLAVIO_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_SELLAVIO.CheckedChanged
         If Check_SELLAVIO.Checked = True Then
-            Dim fnt As Font = New Font(Check_SELLAVIO.Font, FontStyle.Bold)
-            Check_SELLAVIO.Font = fnt
+            SetzeSchrift(Check_SELLAVIO, FontStyle.Bold)
             Check_Unterfalt.Checked() = False
             Check_Heckkran.Checked() = False
             Check_Sattel.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_SELLAVIO.Font, FontStyle.Regular)
-            Check_SELLAVIO.Font = fnt
+            SetzeSchrift(Check_SELLAVIO, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
@@ -213,14 +215,12 @@ Public Class StartDialog
 
     Private Sub Check_Unterfalt_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Unterfalt.CheckedChanged
         If Check_Unterfalt.Checked = True Then
-            Dim fnt As Font = New Font(Check_Unterfalt.Font, FontStyle.Bold)
-            Check_Unterfalt.Font = fnt
+            SetzeSchrift(Check_Unterfalt, FontStyle.Bold)
             Check_SELLAVIO.Checked() = False
             Check_Heckkran.Checked() = False
             Check_Sattel.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_Unterfalt.Font, FontStyle.Regular)
-            Check_Unterfalt.Font = fnt
+            SetzeSchrift(Check_Unterfalt, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
@@ -234,16 +234,14 @@ Public Class StartDialog
     ''' </summary>
     Private Sub Check_Heckkran_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Heckkran.CheckedChanged
         If Check_Heckkran.Checked = True Then
-            Dim fnt As Font = New Font(Check_Heckkran.Font, FontStyle.Bold)
-            Check_Heckkran.Font = fnt
+            SetzeSchrift(Check_Heckkran, FontStyle.Bold)
             Check_Unterfalt.Checked() = False
             Check_SELLAVIO.Checked() = False
             Check_Kuehlgeraet.Checked() = False
             Check_Frontkran.Checked() = False
             Check_Sattel.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_Heckkran.Font, FontStyle.Regular)
-            Check_Heckkran.Font = fnt
+            SetzeSchrift(Check_Heckkran, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
@@ -258,13 +256,11 @@ Public Class StartDialog
     ''' </summary>
     Private Sub Check_Frontkran_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Frontkran.CheckedChanged
         If Check_Frontkran.Checked = True Then
-            Dim fnt As Font = New Font(Check_Frontkran.Font, FontStyle.Bold)
-            Check_Frontkran.Font = fnt
+            SetzeSchrift(Check_Frontkran, FontStyle.Bold)
             Check_Kuehlgeraet.Checked() = False
             Check_Heckkran.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_Frontkran.Font, FontStyle.Regular)
-            Check_Frontkran.Font = fnt
+            SetzeSchrift(Check_Frontkran, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
@@ -278,16 +274,14 @@ Public Class StartDialog
     ''' </summary>
     Private Sub Check_Sattel_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check_Sattel.CheckedChanged
         If Check_Sattel.Checked = True Then
-            Dim fnt As Font = New Font(Check_Sattel.Font, FontStyle.Bold)
-            Check_Sattel.Font = fnt
+            SetzeSchrift(Check_Sattel, FontStyle.Bold)
             Check_Kuehlgeraet.Checked() = False
             Check_Heckkran.Checked() = False
             Check_Unterfalt.Checked() = False
             Check_SELLAVIO.Checked() = False
             Check_Kuehlgeraet.Checked() = False
         Else
-            Dim fnt As Font = New Font(Check_Sattel.Font, FontStyle.Regular)
-            Check_Sattel.Font = fnt
+            SetzeSchrift(Check_Sattel, FontStyle.Regular)
         End If
         If RadioButton_2A.Checked Then
             Setze2ABilder()
