@@ -80,7 +80,7 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
 
         Try
 
-            If Stufe > UBound(Nodes) - 1 Then
+            If Stufe > UBound(Nodes) Then
                 ParentHash.Values.Clear()
                 Exit Sub
             End If
@@ -238,6 +238,7 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
 
         Try
             AddValueRecursiveWithHash(value, key, MainHash, 0, Nodes)
+            AddValue = True
         Catch
         End Try
 
@@ -280,8 +281,9 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
         Dim sw As StreamWriter = Nothing
 
         Try
+            Dim data As String = Contents
             sw = New StreamWriter(Path)
-            sw.Write(Contents)
+            sw.Write(data)
         Finally
             If sw IsNot Nothing Then sw.Close()
         End Try
@@ -327,7 +329,7 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
 
                 Return Convert.ToBase64String(mStream.ToArray)
             Catch
-
+                Throw
             End Try
         End Get
 
@@ -339,6 +341,7 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
 
                 MainHash = b.MainHash
             Catch
+                Throw
             End Try
         End Set
 
