@@ -8,7 +8,7 @@ Partial Public Class Achslast
     Private Sub PDF2ASattel()
         ' Builds the one-page landscape A4 report from the values currently shown on the form and
         ' saves it to the file chosen in the dialog. Any runtime error jumps to err_, which shows
-        ' one generic message. Nothing is written unless pdfDoc.Save at the end is reached.
+        ' the error description. Nothing is written unless pdfDoc.Save at the end is reached.
         On Error GoTo err_
 
         Dim pdfDoc As PdfSharp.Pdf.PdfDocument
@@ -43,10 +43,10 @@ Partial Public Class Achslast
         Dim FormEinstellungenDialog As EinstellungenDialog
 
         With fileDialog
-            ' The selected tab's Name doubles as the start folder and as the input for the
-            ' suggested file name. An empty Name falls back to C:\.
+            ' The selected tab's Name (the file path) gives the start folder and the suggested
+            ' file name. An empty Name falls back to C:\.
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -236,6 +236,7 @@ Partial Public Class Achslast
                                     End If
                                 End If
                             End If
+                            bild.Dispose()
                         End If
                     End If
                 End If
@@ -1004,9 +1005,8 @@ Partial Public Class Achslast
                     16 * 28.34645669291339, 12.1 * 28.34645669291339, FormatTemp)
                 ' ######################################################################################
 
-                If Not fileDialog.FileName.EndsWith(".pdf") Then
-                    ' EndsWith is case-sensitive here, so a name ending in ".PDF" gets ".pdf"
-                    ' appended as well.
+                If Not fileDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
+                    ' EndsWith ignores case here, so a name ending in ".PDF" is kept as it is.
                     fileDialog.FileName = fileDialog.FileName & ".pdf"
                 End If
                 If System.IO.File.Exists(fileDialog.FileName) Then
@@ -1015,9 +1015,8 @@ Partial Public Class Achslast
                         If MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & Chr(13) & fileDialog.FileName & Chr(13) & _
                                            Chr(13) & " und anschliessend auf ""Wiederholen"" drücken" _
                                            , "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation) = DialogResult.Cancel Then
-                            ' Cancel only ends the wait. Save is still attempted, and if it fails
-                            ' the handler at err_ reports it.
-                            Exit While
+                            ' Cancel ends the export without saving.
+                            Exit Sub
                         End If
                     End While
                 End If
@@ -1034,9 +1033,9 @@ Partial Public Class Achslast
         ' Keeps the normal path from falling into the error message below.
         Exit Sub
 err_:
-        ' Any runtime error in the method ends up here. The message does not include the error
-        ' details.
-        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13), "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
+        ' Any runtime error in the method ends up here. The message includes the error
+        ' description.
+        MessageBox.Show("Create PDF operation failed..." & Chr(13) & Chr(13) & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, Windows.Forms.MessageBoxIcon.Error)
 
     End Sub
 
