@@ -20,7 +20,7 @@ Partial Public Class Achslast
         Dim printRect As Rectangle
         ' Any runtime error in this method jumps to Fehler, including one from the settings file,
         ' a missing control, the logo file, Save or opening the viewer. The message there carries
-        ' no error details and nothing after the failing statement runs, so a failure before
+        ' the error description and nothing after the failing statement runs, so a failure before
         ' vDoc.Save leaves no file.
         On Error GoTo Fehler
         Dim saver As New SaveFileDialog
@@ -34,7 +34,7 @@ Partial Public Class Achslast
         'Tab oder Register
         With saver
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
-                .InitialDirectory = RegisterKarte.SelectedTab.Name
+                .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
             Else
                 .InitialDirectory = "C:\"
             End If
@@ -181,6 +181,7 @@ Partial Public Class Achslast
                                     vGfx.DrawImage(picture, breite - X - 19.84251968503937, 48.18897637795276, CDbl(X), CDbl(Y))
                                 End If
                             End If
+                            picture.Dispose()
                         End If
                     End If
                 End If
@@ -591,19 +592,17 @@ Partial Public Class Achslast
                 FirmenName = PrintGetLabel("LabelZeichnungWBT")
                 vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 445.0393700787402, 346.9606299212599, MittendrinText)
 
-                ' EndsWith compares case-sensitively, so a name ending in ".PDF" gets a second
-                ' extension, e.g. "Bericht.PDF.pdf".
-                If Not saver.FileName.EndsWith(".pdf") Then
+                ' EndsWith ignores case, so a name ending in ".PDF" is kept as it is.
+                If Not saver.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
                     saver.FileName = saver.FileName & ".pdf"
                 End If
 
                 If IO.File.Exists(saver.FileName) Then
-                    ' Cancel only leaves the loop and Save still runs. If the file is still
-                    ' locked, Save fails and the generic message under Fehler appears instead.
+                    ' Cancel ends the export without saving.
                     Do While FileInUse(saver.FileName) = True
                         Dim dialog As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & saver.FileName & vbCr & vbCr & " und anschliessend auf ""Wiederholen"" drücken", "PDF-Datei noch geöffnet", MessageBoxButtons.RetryCancel, MessageBoxIcon.Exclamation)
                         If dialog = Windows.Forms.DialogResult.Cancel Then
-                            Exit Do
+                            Exit Sub
                         End If
                     Loop
                 End If
@@ -622,6 +621,6 @@ Partial Public Class Achslast
         ' Keeps the normal path from running into the error message below.
         Exit Sub
 Fehler:
-        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
 End Class
