@@ -151,6 +151,7 @@ Partial Public Class Achslast
                     ' and right edges.
                     e.Graphics.DrawImage(imgLogo, Rect3.Right - w - 2, Rect3.Top + 2, w, h)
                 End If
+                imgLogo.Dispose()
 
             End If
         End If
@@ -665,7 +666,7 @@ Partial Public Class Achslast
         e.Graphics.DrawString(m_szText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 135, Rect3.Top + 49)
 
         m_szText = PrintGetLabel("LabelZeichnungA2")
-        stringSize = e.Graphics.MeasureString(m_szText, New Font("Microsoft Sans Serif", 8))
+        stringSize = e.Graphics.MeasureString(m_szText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         breiteString = CStr(stringSize.Width)
         ' This value is right-aligned so that it ends at 244 mm.
         e.Graphics.DrawString(m_szText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 244 - breiteString, Rect3.Top + 61)
@@ -710,9 +711,10 @@ Partial Public Class Achslast
         ' This keeps the normal path from running into the error handler.
         Exit Sub
 errorhandler:
-        ' Whatever was drawn before the error is still output as the page. Since HasMorePages
-        ' stays False, printing stops after it.
-        MessageBox.Show("The printing operation failed..." & vbCr & vbCr, _
+        ' The print job is cancelled, so a partly drawn page is not printed. The message shows the
+        ' error description.
+        e.Cancel = True
+        MessageBox.Show("The printing operation failed..." & vbCr & vbCr & Err.Description, _
         "AXLE-LOAD 2.0 - Printing operation failed", _
         MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Sub
