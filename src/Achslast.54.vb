@@ -29,6 +29,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -44,6 +45,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -59,6 +61,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -74,6 +77,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -89,6 +93,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -104,6 +109,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -119,6 +125,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -134,6 +141,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -149,6 +157,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -164,6 +173,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -179,6 +189,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -194,6 +205,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -214,6 +226,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Unterfalt-Achslast-Formular--------------------
@@ -228,6 +241,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'SELLAVIO-Achslast-Formular--------------------
@@ -242,6 +256,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Heckkran-Achslast-Formular--------------------
@@ -256,6 +271,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -271,6 +287,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Frontkran-Achslast-Formular--------------------
@@ -285,6 +302,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -300,6 +318,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
@@ -315,6 +334,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'SELLAVIO-Achslast-Formular--------------------
@@ -329,6 +349,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Unterfalt-Achslast-Formular--------------------
@@ -343,6 +364,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Sattel-Achslast-Formular--------------------
@@ -357,6 +379,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 	'Sattel-Front-Achslast-Formular--------------------
@@ -371,6 +394,7 @@ Partial Public Class Achslast
 
 			.ShowDialog(Me)
 		End With
+		PPV.Dispose()
 
 	End Sub
 
