@@ -338,23 +338,30 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
 
         If (TextLeerVA.Text = "") Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If (TextLeerHA.Text = "") Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         ' The old total is read before it is overwritten, so the results are only cleared when the
         ' sum really changes.
-        Dim LeerGG As Integer = 0
-        ' Long is used so the sum of the two axle weights is formed in a wider type than the
-        ' Integer used for the old total.
+        Dim LeerGG As Long = 0
+        ' Long is used so the sum of the two axle weights does not overflow.
         Dim LeerVA, LeerHA As Long
 
         If (TextLeerGG.Text <> "") Then
-            LeerGG = CInt(TextLeerGG.Text)
+            LeerGG = CLng(TextLeerGG.Text)
         End If
 
         LeerVA = CLng(TextLeerVA.Text)
