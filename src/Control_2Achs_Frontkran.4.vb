@@ -144,16 +144,23 @@ Partial Public Class Control_2Achs_Frontkran
         Dim TempLeerHA As Long
         Dim TempLeerVA As Long
         Dim TempLeerGG As Long
-        Dim TempLeerGG_old As Integer = 0
+        Dim TempLeerGG_old As Long = 0
 
 
         'abfrage ob Text in textboxen leer ist
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End If
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -161,7 +168,7 @@ Partial Public Class Control_2Achs_Frontkran
         If TextLeerGG.Text <> "" Then
             ' The previous total is read before it is overwritten, so the comparison below can
             ' tell whether the sum changed.
-            TempLeerGG_old = CType(TextLeerGG.Text, Integer)
+            TempLeerGG_old = CType(TextLeerGG.Text, Long)
         End If
 
         'Gewichte im temp addieren
