@@ -186,27 +186,33 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextLeerHA.TextChanged, TextLeerVA.TextChanged
 
-        ' If either axle is empty, the total is blanked and the method returns without clearing
-        ' the results.
+        ' If either axle is empty or not numeric, the total is blanked and the results are
+        ' cleared.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Return
+        ElseIf Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Return
         End If
 
 
-        Dim LeerVorher As Integer = 0
+        Dim LeerVorher As Long = 0
         Dim GG As Long
         Dim VA As Long
         Dim HA As Long
 
         ' The old total is read before it is overwritten, so the code can tell whether the sum
         ' really changed.
-        If TextLeerGG.Text <> "" Then LeerVorher = CInt(TextLeerGG.Text)
+        If TextLeerGG.Text <> "" Then LeerVorher = CLng(TextLeerGG.Text)
 
-        ' Non-numeric text throws here. The values are added as Long.
+        ' Both texts are numeric here. The values are added as Long.
         VA = CLng(Me.TextLeerVA.Text)
         HA = CLng(Me.TextLeerHA.Text)
         GG = VA + HA
