@@ -158,21 +158,25 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
     ''' whenever that total changes.
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' If either axle box is empty, the total is blanked and the results are left as they are.
+        ' If either axle box is empty or not numeric, the total is blanked and the results are
+        ' cleared.
         If TextLeerVA.Text = "" Then
-            TextLeerGG.Text = "" : Exit Sub
+            TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
         End If
         If TextLeerHA.Text = "" Then
-            TextLeerGG.Text = "" : Exit Sub
+            TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
+        End If
+        If Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
         End If
 
         Dim LeerGewicht, LeerVA, LeerHA As Long
-        Dim vorhER As Integer = 0
+        Dim vorhER As Long = 0
         ' The old total is read before it is overwritten, so the change test below can compare
         ' against it.
         If TextLeerGG.Text <> "" Then vorhER = TextLeerGG.Text
 
-        ' Text is converted to Long implicitly; non-numeric input throws here.
+        ' Text is converted to Long implicitly; both texts are numeric here.
         LeerVA = TextLeerVA.Text
         LeerHA = TextLeerHA.Text
         ' Example: 2500 kg front + 3200 kg rear gives 5700 kg.
