@@ -119,9 +119,15 @@ Partial Public Class Control_2Achs_Normal
         'Sonderfall - Inhalt wird gelöscht
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         ElseIf TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        ElseIf Not IsNumeric(TextLeerVA.Text) OrElse Not IsNumeric(TextLeerHA.Text) Then
+            TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -129,12 +135,12 @@ Partial Public Class Control_2Achs_Normal
         Dim dLeerVA, dLeerHa As Long
         ' Holds the total from before this change. An empty total box counts as 0, so a new total
         ' of 0 does not clear the results.
-        Dim checkpoint As Integer = 0 'nur zum checken, ob sich der Inhalt der Textbox verändert hat
+        Dim checkpoint As Long = 0 'nur zum checken, ob sich der Inhalt der Textbox verändert hat
 
         If Not TextLeerGG.Text = "" Then
-            checkpoint = CInt(TextLeerGG.Text)
+            checkpoint = CLng(TextLeerGG.Text)
         End If
-        ' CLng throws InvalidCastException for text that is not a number.
+        ' Both texts are numeric here.
         dLeerVA = CLng(TextLeerVA.Text)
         dLeerHa = CLng(TextLeerHA.Text)
 
