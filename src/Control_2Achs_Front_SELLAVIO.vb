@@ -220,19 +220,24 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
             Exit Sub
         End If
 
-        'Zusatzgewichte ÜBERPRÜFEN
-        ZusaetzlicheGewichteAbfragen()
-
         'wenn noch nicht ausgefüllt, dann gleich 0 setzen, damit überschrieben werden kann
-        Dim Check2 = 0
-        ' The old value is kept so a changed result can be detected below; an empty box counts as
-        ' 0. The subtraction that follows relies on Option Strict Off to turn each text into a
-        ' number, so every box in it must hold digits. For example, 7490 - 4200 - 600 - 75 - 0 -
-        ' 1100 gives 1515.
-        If TextAufbauGew.Text <> "" Then Check2 = CInt(TextAufbauGew.Text)
+        Dim Check2 As Double = 0
+        Try
+            'Zusatzgewichte ÜBERPRÜFEN
+            ZusaetzlicheGewichteAbfragen()
 
-        'GEWICHT Aufbau: Gesamtgewicht - Fahrgestell Leergewicht - Gewicht Ladebordwand - Fahrergewicht - 2 Gewichte aus Liste -Kran
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextKranGewicht.Text
+            ' The old value is kept so a changed result can be detected below; an empty box counts as
+            ' 0. The subtraction that follows relies on Option Strict Off to turn each text into a
+            ' number, so every box in it must hold digits. For example, 7490 - 4200 - 600 - 75 - 0 -
+            ' 1100 gives 1515.
+            If TextAufbauGew.Text <> "" Then Check2 = CDbl(TextAufbauGew.Text)
+
+            'GEWICHT Aufbau: Gesamtgewicht - Fahrgestell Leergewicht - Gewicht Ladebordwand - Fahrergewicht - 2 Gewichte aus Liste -Kran
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextKranGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         'WENN falscher Wert abfangen
         'MessageBox WENN negativ Gewicht zu groß
