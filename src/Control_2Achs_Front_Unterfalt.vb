@@ -138,12 +138,17 @@ Partial Public Class Control_2Achs_Front_Unterfalt
             ' Fehlermeldung ausgeben
             MessageBox.Show(meldung, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            ZusaetzlicheGewichteAbfragen()  ' Abfrage ob zusätzliche Gewichte belegt sind
-            Dim altesGew As Integer = 0
-            If TextAufbauGew.Text <> "" Then altesGew = CInt(TextAufbauGew.Text)
+            Dim altesGew As Double = 0
+            Try
+                ZusaetzlicheGewichteAbfragen()  ' Abfrage ob zusätzliche Gewichte belegt sind
+                If TextAufbauGew.Text <> "" Then altesGew = CDbl(TextAufbauGew.Text)
 
-            ' Gewichtsberechnung
-            TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKranGewicht.Text))
+                ' Gewichtsberechnung
+                TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKranGewicht.Text))
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
 
             If CDbl(TextAufbauGew.Text) < 0 Then
                 MessageBox.Show("Gewicht Aufbau/Nutzlast: " & TextAufbauGew.Text & " kg" & Chr(13) & Chr(13) & _
