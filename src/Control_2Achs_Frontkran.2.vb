@@ -101,16 +101,21 @@ Partial Public Class Control_2Achs_Frontkran
             MessageBox.Show(Meldung, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        ' zusätzliche Gewichte in Ergebnisbox auf 0, damit die Aufbauberechnung stimmt
-        ZusaetzlicheGewichteAbfragen()
         ' Berechnung Aufbaugewicht
-        Dim AufbauGewV As Integer = 0
-        ' The previous value is kept so results are cleared only if the recomputation changes it.
-        If TextAufbauGew.Text <> "" Then AufbauGewV = CInt(TextAufbauGew.Text) 'für Vergleich falls neu eingegeben wurde
-        ' Worked example: 18000 - 9000 - 2500 - 75 - 0 - 0 = 6425, stored back as text. Every
-        ' operand must be numeric text, so ZusaetzlicheGewichteAbfragen has to run first to turn
-        ' empty extra-weight fields into "0".
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextKranGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text)
+        Dim AufbauGewV As Double = 0
+        Try
+            ' zusätzliche Gewichte in Ergebnisbox auf 0, damit die Aufbauberechnung stimmt
+            ZusaetzlicheGewichteAbfragen()
+            ' The previous value is kept so results are cleared only if the recomputation changes it.
+            If TextAufbauGew.Text <> "" Then AufbauGewV = CDbl(TextAufbauGew.Text) 'für Vergleich falls neu eingegeben wurde
+            ' Worked example: 18000 - 9000 - 2500 - 75 - 0 - 0 = 6425, stored back as text. Every
+            ' operand must be numeric text, so ZusaetzlicheGewichteAbfragen has to run first to turn
+            ' empty extra-weight fields into "0".
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextKranGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
         ' A negative remainder means the fixed weights exceed the permitted total. The field is
         ' emptied rather than left negative.
         If CDbl(TextAufbauGew.Text) < 0 Then
