@@ -154,27 +154,32 @@ Partial Public Class Control_2Achs_Heckkran
         If ErrorCheck = True Then
             MessageBox.Show(ErrorString, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            ' Must run before the subtraction, because it puts 0 into empty extra-weight fields
-            ' that the subtraction reads.
-            Me.ZusaetzlicheGewichteAbfragen()
             ' Keeps the previous body weight so that the results are cleared only if the new value
             ' differs from it.
-            Dim AufbauGewaltValue As Integer = 0
-            If Not TextAufbauGew.Text = "" Then
-                AufbauGewaltValue = TextAufbauGew.Text
-            End If
+            Dim AufbauGewaltValue As Double = 0
+            Try
+                ' Must run before the subtraction, because it puts 0 into empty extra-weight fields
+                ' that the subtraction reads.
+                Me.ZusaetzlicheGewichteAbfragen()
+                If Not TextAufbauGew.Text = "" Then
+                    AufbauGewaltValue = TextAufbauGew.Text
+                End If
 
-            ' Each Text is converted to a number by implicit conversion, and the difference is
-            ' written back as text. Example: 7490 - 3200 - 1100 - 75 - 0 - 0 gives 3115. An empty
-            ' field here would fail to convert, so the three checks above and the defaults filled
-            ' in just before must come first.
-            TextAufbauGew.Text = _
-            TextZulGG.Text - _
-            TextLeerGG.Text - _
-            TextKranGewicht.Text - _
-            TextFahrerGewicht.Text - _
-            TextBeschreibungGew1.Text - _
-            TextBeschreibungGew2.Text
+                ' Each Text is converted to a number by implicit conversion, and the difference is
+                ' written back as text. Example: 7490 - 3200 - 1100 - 75 - 0 - 0 gives 3115. An empty
+                ' field here would fail to convert, so the three checks above and the defaults filled
+                ' in just before must come first.
+                TextAufbauGew.Text = _
+                TextZulGG.Text - _
+                TextLeerGG.Text - _
+                TextKranGewicht.Text - _
+                TextFahrerGewicht.Text - _
+                TextBeschreibungGew1.Text - _
+                TextBeschreibungGew2.Text
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
 
             ' The text is compared numerically. A negative remainder means the weights taken away
             ' exceed the permitted gross weight, so the field and the results are cleared.
