@@ -183,20 +183,25 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
             Exit Sub
         End If
 
-        '.....zusätzliche Gewichte und Schwerpunkte vom Fahrer und allgemeine Gewichtsbeschreibung abfragen
-        ZusaetzlicheGewichteAbfragen()
-
         ' Keeps the previous body weight so results are cleared only when the recalculated value
         ' differs from it.
-        Dim checkduplicate As Integer = 0
-        If TextAufbauGew.Text <> "" Then
-            checkduplicate = TextAufbauGew.Text
-        End If
+        Dim checkduplicate As Double = 0
+        Try
+            '.....zusätzliche Gewichte und Schwerpunkte vom Fahrer und allgemeine Gewichtsbeschreibung abfragen
+            ZusaetzlicheGewichteAbfragen()
 
-        ' Four of these fields are checked as non-empty above, and ZusaetzlicheGewichteAbfragen
-        ' has put 0 into the two optional ones, so every operand converts to a number. Example:
-        ' 7490 - 4200 - 600 - 150 - 0 - 450 = 2090 kg left for body and payload.
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextKuehlGewicht.Text
+            If TextAufbauGew.Text <> "" Then
+                checkduplicate = TextAufbauGew.Text
+            End If
+
+            ' Four of these fields are checked as non-empty above, and ZusaetzlicheGewichteAbfragen
+            ' has put 0 into the two optional ones, so every operand converts to a number. Example:
+            ' 7490 - 4200 - 600 - 150 - 0 - 450 = 2090 kg left for body and payload.
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextKuehlGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative result means the extra weights, refrigeration unit and tail lift together
         ' exceed the permitted gross weight.
