@@ -161,22 +161,26 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
             Exit Sub
         End If
 
-        ' Turns blank driver and extra weights into 0 before the subtraction below reads them with
-        ' CDbl.
-        ZusaetzlicheGewichteAbfragen()
+        Dim AufbauGew As Double = 0 'Hilfsvariable für geändertes Aufbaugewicht
+        Try
+            ' Turns blank driver and extra weights into 0 before the subtraction below reads them with
+            ' CDbl.
+            ZusaetzlicheGewichteAbfragen()
 
-        Dim AufbauGew As Integer = 0 'Hilfsvariable für geändertes Aufbaugewicht
+            ' Keeps the previous body weight so the result is cleared only when the calculation
+            ' actually changes it.
+            If TextAufbauGew.Text <> "" Then
+                AufbauGew = CDbl(TextAufbauGew.Text) 'Hilfsvariable für geändertes Aufbaugewicht
+            End If
 
-        ' Keeps the previous body weight so the result is cleared only when the calculation
-        ' actually changes it.
-        If TextAufbauGew.Text <> "" Then
-            AufbauGew = CInt(TextAufbauGew.Text) 'Hilfsvariable für geändertes Aufbaugewicht
-        End If
-
-        ' Leftover weight is permitted total minus empty chassis, tail lift, driver, extra weight
-        ' and fridge unit, e.g. 7490 - 3200 - 350 - 75 - 0 - 600 = 3265 kg. CDbl of an empty field
-        ' would throw, so ZusaetzlicheGewichteAbfragen and the checks above must run first.
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKuehlGewicht.Text)
+            ' Leftover weight is permitted total minus empty chassis, tail lift, driver, extra weight
+            ' and fridge unit, e.g. 7490 - 3200 - 350 - 75 - 0 - 600 = 3265 kg. CDbl of an empty field
+            ' would throw, so ZusaetzlicheGewichteAbfragen and the checks above must run first.
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKuehlGewicht.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
+        End Try
 
         ' A negative leftover cannot be a body weight, so the field is emptied and the focus
         ' returned instead of keeping the value.
