@@ -79,23 +79,27 @@ Partial Public Class Control_2Achs_Normal
 
         End If
 
-        ' This must run before the subtraction below, which cannot convert empty extra-weight
-        ' fields.
-        Call ZusaetzlicheGewichteAbfragen()
+        Dim ZwErgebnisAufbauGewicht As Double = 0
+        Try
+            ' This must run before the subtraction below, which cannot convert empty extra-weight
+            ' fields.
+            Call ZusaetzlicheGewichteAbfragen()
 
-        Dim ZwErgebnisAufbauGewicht As Integer = 0
+            ' Keeps the old value so results are cleared only when the body weight really changes. The
+            ' text is converted to Double here, so non-numeric input throws.
+            If TextAufbauGew.Text <> "" Then ZwErgebnisAufbauGewicht = TextAufbauGew.Text
 
-        ' Keeps the old value so results are cleared only when the body weight really changes. The
-        ' text is converted to Integer here, so non-numeric input throws.
-        If TextAufbauGew.Text <> "" Then ZwErgebnisAufbauGewicht = TextAufbauGew.Text
-
-        ' Option Strict is off, so each Text is converted to a number before subtracting, and the
-        ' result is written back as text. For example, 7490 - 3200 - 75 - 0 - 0 - 0 gives "4215".
-        ' An empty or non-numeric field throws here, so the extra-weight fields must already hold
-        ' 0.
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - _
-            TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - _
-            TextBeschreibungGew3.Text
+            ' Option Strict is off, so each Text is converted to a number before subtracting, and the
+            ' result is written back as text. For example, 7490 - 3200 - 75 - 0 - 0 - 0 gives "4215".
+            ' An empty or non-numeric field throws here, so the extra-weight fields must already hold
+            ' 0.
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - _
+                TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - _
+                TextBeschreibungGew3.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' The string is compared numerically against 0.
         If TextAufbauGew.Text < 0 Then
