@@ -180,18 +180,23 @@ Partial Public Class Control_2Achs_SELLAVIO
 
         'sonst: Berechnung durchführen
 
-        Call ZusaetzlicheGewichteAbfragen() 'Fragt die ggf. fehlenden Werte von den zusätzlichen Gewichten ab, siehe Prozedur weiter unten
-
         'Altes Gewicht (falls ein neue berechnung durchgeführt wird)
-        Dim NutzlastTemp As Integer = 0 'temp. Zwischenspeicher
-        If TextAufbauGew.Text <> "" Then
-            ' Relies on implicit string-to-Integer conversion. The text holds only digits because
-            ' its KeyPress handler rejects every other character.
-            NutzlastTemp = TextAufbauGew.Text            'in Deutsch liegen nur ganzzahlige Werte vor, deshalb kann der Wert als Integer behandelt werden
-        End If
+        Dim NutzlastTemp As Double = 0 'temp. Zwischenspeicher
+        Try
+            Call ZusaetzlicheGewichteAbfragen() 'Fragt die ggf. fehlenden Werte von den zusätzlichen Gewichten ab, siehe Prozedur weiter unten
 
-        'Gewicht berechnen und in Eingabefeld eintragen
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text
+            If TextAufbauGew.Text <> "" Then
+                ' Relies on implicit string-to-Double conversion, so a fraction is kept for the
+                ' comparison below.
+                NutzlastTemp = TextAufbauGew.Text
+            End If
+
+            'Gewicht berechnen und in Eingabefeld eintragen
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
 
         'Sonderfall: negative Gewichte kann Aufbaugewicht nicht annehmen -> Entfernt vorhandener Eingaben, Fehlermeldung, Altes Gewicht löschen
         If TextAufbauGew.Text < 0 Then
