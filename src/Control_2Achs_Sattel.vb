@@ -198,17 +198,22 @@ TextLeerVA.KeyPress, TextLeerHA.KeyPress
             Exit Sub
         End If
 
-        ' This runs before the subtraction, which reads all four extra-weight fields.
-        ZusaetzlicheGewichteAbfragen()
+        Dim AufbauGewInt# = 0
+        Try
+            ' This runs before the subtraction, which reads all four extra-weight fields.
+            ZusaetzlicheGewichteAbfragen()
 
-        Dim AufbauGewInt% = 0
-        If TextAufbauGew.Text <> "" Then AufbauGewInt% = CInt(TextAufbauGew.Text)
+            If TextAufbauGew.Text <> "" Then AufbauGewInt# = CDbl(TextAufbauGew.Text)
 
-        ' Remaining fifth-wheel load is gross weight minus chassis empty weight and the four extra
-        ' weights. For example, 18000 - 7000 - 75 - 200 - 0 - 0 = 10725 kg. The result overwrites
-        ' whatever was typed into TextAufbauGew.
-        TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - _
-                                     CDbl(TextBeschreibungGew2.Text) - CDbl(TextBeschreibungGew3.Text))
+            ' Remaining fifth-wheel load is gross weight minus chassis empty weight and the four extra
+            ' weights. For example, 18000 - 7000 - 75 - 200 - 0 - 0 = 10725 kg. The result overwrites
+            ' whatever was typed into TextAufbauGew.
+            TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - _
+                                         CDbl(TextBeschreibungGew2.Text) - CDbl(TextBeschreibungGew3.Text))
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder means the extra weights exceed what the gross weight allows. The
         ' field is blanked and results are cleared instead of keeping a negative load.
@@ -223,7 +228,7 @@ TextLeerVA.KeyPress, TextLeerHA.KeyPress
         ' Results are cleared only when the new value differs from the old one. Recalculating the
         ' same figure keeps the existing results. An empty field followed by a computed 0 also
         ' keeps them.
-        If AufbauGewInt% <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
+        If AufbauGewInt# <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
         TextAufbauGew.Focus()
     End Sub
 
