@@ -80,7 +80,7 @@ Partial Public Class Control_2Achs_Sattel_Front
     ''' </summary>
     Private Sub ButtonAutomGewicht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim Fehler As Boolean = False
-        Dim AufbauGew As Integer = 0
+        Dim AufbauGew As Double = 0
 
         Dim meldung As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
         ' Each missing field takes focus in turn, so focus ends on the last missing one in this
@@ -90,21 +90,26 @@ Partial Public Class Control_2Achs_Sattel_Front
         If TextKranGewicht.Text = "" Then : Fehler = True : meldung = meldung & "Gewicht des Krans" & vbCr : TextKranGewicht.Focus() : End If
         If Fehler Then : MessageBox.Show(meldung, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub : End If
 
-        ' This must run before the subtraction. It turns empty extra-weight fields into 0, which
-        ' CDbl needs to convert them.
-        ZusaetzlicheGewichteAbfragen()
+        Try
+            ' This must run before the subtraction. It turns empty extra-weight fields into 0, which
+            ' CDbl needs to convert them.
+            ZusaetzlicheGewichteAbfragen()
 
-        ' Keeps the previous load, so the result is cleared only when the value actually changes.
-        If TextAufbauGew.Text <> "" Then : AufbauGew = CInt(TextAufbauGew.Text) : End If 'alten Wert zwischenspeichern
+            ' Keeps the previous load, so the result is cleared only when the value actually changes.
+            If TextAufbauGew.Text <> "" Then : AufbauGew = CDbl(TextAufbauGew.Text) : End If 'alten Wert zwischenspeichern
 
-        ' Example: 18000 permitted, 7500 empty, 2000 crane, 75 driver and 0 for both extras leaves
-        ' 8425 kg for the fifth wheel.
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) _
-        - CDbl(TextLeerGG.Text) _
-        - CDbl(TextKranGewicht.Text) _
-        - CDbl(TextFahrerGewicht.Text) _
-        - CDbl(TextBeschreibungGew1.Text) _
-        - CDbl(TextBeschreibungGew2.Text)
+            ' Example: 18000 permitted, 7500 empty, 2000 crane, 75 driver and 0 for both extras leaves
+            ' 8425 kg for the fifth wheel.
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) _
+            - CDbl(TextLeerGG.Text) _
+            - CDbl(TextKranGewicht.Text) _
+            - CDbl(TextFahrerGewicht.Text) _
+            - CDbl(TextBeschreibungGew1.Text) _
+            - CDbl(TextBeschreibungGew2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder means the fixed and extra weights exceed the permitted gross
         ' weight. The field is emptied instead of keeping an impossible load.
