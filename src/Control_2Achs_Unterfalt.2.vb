@@ -93,7 +93,7 @@ Partial Public Class Control_2Achs_Unterfalt
         Dim Fehlermeldung As String
         ' An empty field counts as 0, so an empty previous value and a new result of exactly 0 do
         ' not clear the result. CInt rounds a decimal value typed by hand.
-        Dim Aufbau_before_Berechnung As Integer = 0
+        Dim Aufbau_before_Berechnung As Double = 0
 
         ' Chr(13) oder Chr(10) sind für den Zeilenumbruch in der Meldungsbox zuständig
         Fehlermeldung = "Es fehlen noch folgende Werte für die Berechnung:" & Chr(13) & Chr(13)
@@ -125,15 +125,20 @@ Partial Public Class Control_2Achs_Unterfalt
             Exit Sub
         End If
 
-        ' Must run before the subtraction, because CDbl on an empty extra-weight field would
-        ' throw.
-        Call ZusaetzlicheGewichteAbfragen()
+        Try
+            ' Must run before the subtraction, because CDbl on an empty extra-weight field would
+            ' throw.
+            Call ZusaetzlicheGewichteAbfragen()
 
-        ' bisheriges wert zur Kontrolle speichern
-        If Not TextAufbauGew.Text = "" Then Aufbau_before_Berechnung = CInt(TextAufbauGew.Text)
+            ' bisheriges wert zur Kontrolle speichern
+            If Not TextAufbauGew.Text = "" Then Aufbau_before_Berechnung = CDbl(TextAufbauGew.Text)
 
-        ' verfügbare Nutzlast ermitteln
-        TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text))
+            ' verfügbare Nutzlast ermitteln
+            TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextSELLAVIOGewicht.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text))
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' wenn Minuswert ist, ist warscheinlich mit den zusätzlichen Gewichten etwas verrutscht (zu groß?)
         If CDbl(TextAufbauGew.Text) < 0 Then
