@@ -1,6 +1,8 @@
 Partial Public Class Control_2Achs_Front_Unterfalt
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
 
         ' Any runtime error below jumps to zeigefehler, which clears the results and sets
@@ -56,7 +58,8 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         ''Fahrer checken
         ZusaetzlicheGewichteAbfragen()
 
-        Dim StandardFont As New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim StandardFont As Font = fontBoldBerechnung
 
         ''Fahrergewicht verteilen/berechnen
         Dim FahrerGewicht As Integer
@@ -364,6 +367,7 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         If IO.File.Exists(SettingsFile) = False Then
             Dim myEinstellungsDialog As New EinstellungenDialog
             myEinstellungsDialog.ErzeugeStandardEinstellungsFile(SettingsFile)
+            myEinstellungsDialog.Dispose()
         End If
 
         settings.ReadContentsFromFile(SettingsFile)
@@ -416,8 +420,10 @@ Partial Public Class Control_2Achs_Front_Unterfalt
                     Label35.Text &= ", Mindest-VA-Last (" & settings.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else   ''Rückstellen, falls VA-Limit greift
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If DiffVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else     ''Rückstellen, falls Check_Mind_VA_2A = true
