@@ -7,6 +7,8 @@ Imports System.IO
 Partial Public Class Control_2Achs_Unterfalt
     Inherits System.Windows.Forms.UserControl
 
+    Private fontBoldBerechnung As Font
+
 #Region "Button Click Events"
 
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
@@ -90,7 +92,8 @@ Partial Public Class Control_2Achs_Unterfalt
 
         ZusaetzlicheGewichteAbfragen()
 
-        Dim bFont As Font = New Font(Label66.Font, FontStyle.Bold)
+        If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
+        Dim bFont As Font = fontBoldBerechnung
 
         ' Berechnung der Gewichtsverteilung der Anbauten.
         '------------------------------------------------
@@ -400,6 +403,7 @@ Partial Public Class Control_2Achs_Unterfalt
             'die Datei wurde nicht gefunden: die Datei standardmäßig anlegen damit geladen werden kann
             Dim oDiag As New EinstellungenDialog
             oDiag.ErzeugeStandardEinstellungsFile(sSettingsfile)
+            oDiag.Dispose()
         End If
         oStg.ReadContentsFromFile(sSettingsfile)
 
@@ -460,8 +464,10 @@ Partial Public Class Control_2Achs_Unterfalt
                         oStg.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
+                    If resVA >= 0 Then
+                        Label57.ForeColor = Color.Black
+                        Label35.ForeColor = Color.Black
+                    End If
                 End If
             End If
         Else
