@@ -111,7 +111,7 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Dim dummy_double As Double
         Dim dummy_double2 As Double
 
-        Dim x_font As Font
+        Static x_font As Font
 
         ' Fahrzeug-Daten:
         THA = CInt(TextZulHA.Text)
@@ -160,7 +160,7 @@ Partial Class Control_3Achs_Front_SELLAVIO
 
 
         ' Schriftart ändern:
-        x_font = New Font(Label66.Font, FontStyle.Bold)
+        If x_font Is Nothing Then x_font = New Font(Label66.Font, FontStyle.Bold)
 
         Dim FB_gew As Integer
         Dim FB_x1_gew As Integer
@@ -442,6 +442,7 @@ Partial Class Control_3Achs_Front_SELLAVIO
         If Not System.IO.File.Exists(strPath) Then
             PropertyTest = New EinstellungenDialog
             PropertyTest.ErzeugeStandardEinstellungsFile(strPath)
+            PropertyTest.Dispose()
         End If
         ' Properties einlesen:
         myPropertyBag.ReadContentsFromFile(strPath)
@@ -495,8 +496,6 @@ Partial Class Control_3Achs_Front_SELLAVIO
                     Label35.Text += ", Mindest-VA-Last (" & myPropertyBag.GetValue("Integer", "Mind_VA_3A") & "% vom GG)" & " nicht erreicht!"
                 Else ' Alles OK:
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else ' Min_VA nicht checken
