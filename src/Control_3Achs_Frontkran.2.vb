@@ -67,7 +67,7 @@ Partial Public Class Control_3Achs_Frontkran
         ZusaetzlicheGewichteAbfragen() 'Sub
 
         'Ergebnisse berechnen!
-        Dim Font_Plus_Bold As New Font(Label66.Font, FontStyle.Bold)
+        Static Font_Plus_Bold As New Font(Label66.Font, FontStyle.Bold)
         'Fahrer GEwicht verteilen und anzeigen
         Dim GeamtGewicht_Fahrer As Integer
         Dim Fahrer_X1 As Integer
@@ -356,6 +356,7 @@ Partial Public Class Control_3Achs_Frontkran
         If IO.File.Exists(settingspath) = False Then 'Prüfen ob es die Einstellungsdatei gibt und ggf. Standardeinstellungen erzeugen
             Dim myEDialo As New EinstellungenDialog
             myEDialo.ErzeugeStandardEinstellungsFile(settingspath)
+            myEDialo.Dispose()
         End If
         MitTB.ReadContentsFromFile(settingspath)
         Dim Grenze_ProzCheck_VA As Boolean
@@ -408,8 +409,6 @@ Partial Public Class Control_3Achs_Frontkran
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & MitTB.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
