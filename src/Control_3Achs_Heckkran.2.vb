@@ -37,7 +37,7 @@ Partial Public Class Control_3Achs_Heckkran
         Dim KranAnteil As Integer
 
         Dim VA_Proz_Red As Double
-        Dim fontNew As Font
+        Static fontNew As Font
 
         Dim L As Integer
         Dim ueb As Integer
@@ -100,7 +100,7 @@ Partial Public Class Control_3Achs_Heckkran
 
         ZusaetzlicheGewichteAbfragen()
 
-        fontNew = New Font(Label66.Font, FontStyle.Bold)
+        If fontNew Is Nothing Then fontNew = New Font(Label66.Font, FontStyle.Bold)
 
         Dim FahrerGewicht As Integer
         Dim FahrerX1 As Integer
@@ -361,6 +361,7 @@ Partial Public Class Control_3Achs_Heckkran
         If IO.File.Exists(strBasePath) = False Then
             Dim einstellungen As New EinstellungenDialog
             einstellungen.ErzeugeStandardEinstellungsFile(strBasePath)
+            einstellungen.Dispose()
         End If
         property_bag_cfg.ReadContentsFromFile(strBasePath)
 
@@ -422,8 +423,6 @@ Partial Public Class Control_3Achs_Heckkran
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & property_bag_cfg.GetValue("Integer", New String() {"Mind_VA_3A"}) & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
