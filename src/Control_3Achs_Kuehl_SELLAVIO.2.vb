@@ -72,9 +72,9 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 		'-------------------------------------------------
 
-		Dim F As Font
+		Static F As Font
 
-		F = New Font(Label66.Font, FontStyle.Bold)
+		If F Is Nothing Then F = New Font(Label66.Font, FontStyle.Bold)
 		'Gewichtsverteilung Fahrer berechnen
 		If TextFahrerGewicht.Text > 0 Then
 			Dim Gewicht_Fahrer As Integer = TextFahrerGewicht.Text
@@ -341,6 +341,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 			Dim objSettingsForm As EinstellungenDialog
 			objSettingsForm = New EinstellungenDialog
 			objSettingsForm.ErzeugeStandardEinstellungsFile(m_strSpeicherFile)
+			objSettingsForm.Dispose()
 		End If
 
 		objProperty_Bag.ReadContentsFromFile(m_strSpeicherFile)
@@ -389,8 +390,6 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 					Label35.Text = Label35.Text & ", Mindest-VA-Last (" & objProperty_Bag.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
 				Else
 					Label69.ForeColor = Color.Black
-					Label57.ForeColor = Color.Black
-					Label35.ForeColor = Color.Black
 				End If
 			End If
 		Else
