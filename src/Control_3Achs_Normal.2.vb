@@ -81,7 +81,7 @@ Partial Public Class Control_3Achs_Normal
 
         ZusaetzlicheGewichteAbfragen()
 
-        Dim myBold As New Font(Label66.Font, FontStyle.Bold)
+        Static myBold As New Font(Label66.Font, FontStyle.Bold)
 
         'Drawing of Fahrer
         Dim fahrergewicht As Integer
@@ -400,6 +400,7 @@ Partial Public Class Control_3Achs_Normal
         If IO.File.Exists(SettingsFilePath) = False Then
             Dim dialEinst As New EinstellungenDialog
             dialEinst.ErzeugeStandardEinstellungsFile(SettingsFilePath)
+            dialEinst.Dispose()
 
         End If
 
@@ -460,8 +461,6 @@ Partial Public Class Control_3Achs_Normal
 
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
