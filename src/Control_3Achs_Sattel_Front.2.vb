@@ -56,7 +56,7 @@ Partial Public Class Control_3Achs_Sattel_Front
         ZusaetzlicheGewichteAbfragen()
 
         'Fette Schriftart deklarieren
-        Dim BoldFont As New Font(Label66.Font, FontStyle.Bold)
+        Static BoldFont As New Font(Label66.Font, FontStyle.Bold)
 
         Dim gGewicht_Fahrer As Integer
         Dim gGewicht_Zusatz1 As Integer
@@ -303,6 +303,7 @@ Partial Public Class Control_3Achs_Sattel_Front
         If IO.File.Exists(strPathFromExe) = False Then
             Dim Erstellen As New EinstellungenDialog
             Erstellen.ErzeugeStandardEinstellungsFile(strPathFromExe)
+            Erstellen.Dispose()
         End If
         Einstellungen.ReadContentsFromFile(strPathFromExe)
 
@@ -355,8 +356,6 @@ Partial Public Class Control_3Achs_Sattel_Front
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & Einstellungen.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
