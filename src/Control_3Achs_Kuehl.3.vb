@@ -98,9 +98,9 @@ Partial Public Class Control_3Achs_Kuehl
 
         ZusaetzlicheGewichteAbfragen()
 
-        Dim ThemesLa As Font
+        Static ThemesLa As Font
 
-        ThemesLa = New Font(Label66.Font, Drawing.FontStyle.Bold)
+        If ThemesLa Is Nothing Then ThemesLa = New Font(Label66.Font, Drawing.FontStyle.Bold)
 
         Dim LadungFahrer As Integer
         Dim LadungSonst1 As Integer
@@ -408,6 +408,7 @@ Partial Public Class Control_3Achs_Kuehl
         If Not System.IO.File.Exists(pbfile) Then
             Dialog = New EinstellungenDialog
             Dialog.ErzeugeStandardEinstellungsFile(pbfile)
+            Dialog.Dispose()
         End If
 
         pb.ReadContentsFromFile(pbfile)
@@ -464,8 +465,6 @@ Partial Public Class Control_3Achs_Kuehl
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & CStr(pb.GetValue("Integer", "Mind_VA_3A")) & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
