@@ -74,7 +74,7 @@ Partial Public Class Control_3Achs_Sattel
         'Berechnung der zusätzlichen Gewichte:
         ZusaetzlicheGewichteAbfragen()
 
-        Dim LabelBoldFont As New System.Drawing.Font(Label66.Font, FontStyle.Bold)
+        Static LabelBoldFont As New System.Drawing.Font(Label66.Font, FontStyle.Bold)
 
         'Fahrer:
         Dim intFahrAs_HA1, intFahrAs_HA2, intFahrGewicht, intFahrX1, _
@@ -354,6 +354,7 @@ Partial Public Class Control_3Achs_Sattel
         If File.Exists(datenTxtPfad) = False Then
             oEDlg = New EinstellungenDialog()
             oEDlg.ErzeugeStandardEinstellungsFile(datenTxtPfad)
+            oEDlg.Dispose()
         End If
         gp.ReadContentsFromFile(datenTxtPfad)
 
@@ -402,8 +403,6 @@ Partial Public Class Control_3Achs_Sattel
                     Label35.Text &= ", Mindest-VA-Last (" & gp.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
-                    Label57.ForeColor = Color.Black
-                    Label35.ForeColor = Color.Black
                 End If
             End If
         Else
