@@ -286,10 +286,12 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
                        TextLeerHA.TextChanged
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         ' The old total is read before it is overwritten, so the check below sees whether the sum
@@ -298,8 +300,17 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
         If TextLeerGG.Text <> "" Then
             intOldLeer = CInt(TextLeerGG.Text)
         End If
-        Dim lngTmpLeerVA As Long = CLng(TextLeerVA.Text)
-        Dim lngTmpLeerHA As Long = CLng(TextLeerHA.Text)
+        Dim lngTmpLeerVA As Long
+        Dim lngTmpLeerHA As Long
+        ' Text that is not a number leaves the total empty, as an empty box does.
+        Try
+            lngTmpLeerVA = CLng(TextLeerVA.Text)
+            lngTmpLeerHA = CLng(TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
         Dim lngLeerGG As Long = lngTmpLeerVA + lngTmpLeerHA
         TextLeerGG.Text = CStr(lngLeerGG)
         'Status des Feldes gg und Label wieder auf normal
@@ -340,15 +351,29 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
         If TextTheoRadstand.Text <> "" Then
             intOldWBT = CInt(TextTheoRadstand.Text)
         End If
-        Dim inWB1 As Integer = CInt(TextAufbauWB.Text)
-        Dim inWB2 As Integer = CInt(TextAufbauWB2.Text)
+        Dim inWB1 As Integer
+        Dim inWB2 As Integer
         'Theo. Radstand ausrechnen
         Dim intWBT As Integer
-        Dim inZulHA1 As Integer = CInt(TextZulHA.Text)
-        Dim inZulHA2 As Integer = CInt(TextZulHA2.Text)
+        Dim inZulHA1 As Integer
+        Dim inZulHA2 As Integer
+        ' Text that is not a number leaves WBT empty, as an empty box does.
+        Try
+            inWB1 = CInt(TextAufbauWB.Text)
+            inWB2 = CInt(TextAufbauWB2.Text)
+            inZulHA1 = CInt(TextZulHA.Text)
+            inZulHA2 = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
         ' Example: WB1 3500, WB2 1350, HA1 9500, HA2 9500 gives 3500 + 675 = 4175. "/" works in
-        ' Double and CInt rounds to the nearest whole number, halves to even. HA1 + HA2 must not
-        ' be 0, or the result is not a finite number and CInt throws.
+        ' Double and CInt rounds to the nearest whole number, halves to even. If HA1 + HA2 is 0,
+        ' WBT stays empty.
+        If inZulHA1 + inZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
         intWBT = CInt(((inZulHA2 * inWB2) / (inZulHA1 + inZulHA2)) + inWB1)
         TextTheoRadstand.Text = CStr(intWBT)
         TextTheoRadstand.ForeColor = Color.Black
