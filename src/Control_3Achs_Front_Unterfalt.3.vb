@@ -338,11 +338,13 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         ' Wenn eine der Textboxen leer ist abbrechen
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -361,8 +363,15 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         ' Fahrgestellgewicht Leergewicht errechnen
 
-        Leer_VA = CLng(TextLeerVA.Text)
-        Leer_HA = CLng(TextLeerHA.Text)
+        ' Text that is not a number leaves the total empty, as an empty box does.
+        Try
+            Leer_VA = CLng(TextLeerVA.Text)
+            Leer_HA = CLng(TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
         ' Example: VA 4200 kg + HA 3100 kg gives 7300 kg for the empty chassis.
         LeerGG = Leer_VA + Leer_HA
 
@@ -416,19 +425,28 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         ' Theoretischen Radstand Wert errechnen
 
-        WB = CInt(TextAufbauWB.Text)
-        WB2 = CInt(TextAufbauWB2.Text)
-
         Dim ZulHA As Integer
         Dim ZulHA2 As Integer
 
-        ZulHA = CInt(TextZulHA.Text)
-        ZulHA2 = CInt(TextZulHA2.Text)
+        ' Text that is not a number leaves WBT empty, as an empty box does.
+        Try
+            WB = CInt(TextAufbauWB.Text)
+            WB2 = CInt(TextAufbauWB2.Text)
+            ZulHA = CInt(TextZulHA.Text)
+            ZulHA2 = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
         ' WBT = WB1 + WB2 * HA2 / (HA1 + HA2), the load-weighted point between the two rear axles.
         ' Example: WB1 3900, WB2 1350, HA1 11500, HA2 11500 gives 3900 + 675 = 4575. "/" yields a
-        ' Double, so CInt rounds the result to even on .5. If both rear axle loads are 0 the
-        ' division gives NaN and CInt throws.
+        ' Double, so CInt rounds the result to even on .5. If both rear axle loads are 0, WBT stays
+        ' empty.
+        If ZulHA + ZulHA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
         Rad = CInt(((ZulHA2 * WB2) / (ZulHA + ZulHA2)) + WB)
 
         ' und anzeigen
