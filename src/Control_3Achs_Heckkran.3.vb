@@ -267,11 +267,13 @@ Partial Public Class Control_3Achs_Heckkran
 
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -283,8 +285,15 @@ Partial Public Class Control_3Achs_Heckkran
         End If
 
 
-        VA = TextLeerVA.Text
-        HA = TextLeerHA.Text
+        ' Text that is not a number leaves the total empty, as an empty box does.
+        Try
+            VA = TextLeerVA.Text
+            HA = TextLeerHA.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
 
         ' Example: front 5200 and rear 6800 give 12000.
         GesamtLeergewicht = VA + HA
@@ -341,17 +350,26 @@ Partial Public Class Control_3Achs_Heckkran
         End If
 
 
-        WB1 = TextAufbauWB.Text
-        WB2 = TextAufbauWB2.Text
-        HA = TextZulHA.Text
-        HA2 = TextZulHA2.Text
+        ' Text that is not a number leaves WBT empty, as an empty box does.
+        Try
+            WB1 = TextAufbauWB.Text
+            WB2 = TextAufbauWB2.Text
+            HA = TextZulHA.Text
+            HA2 = TextZulHA2.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
 
         ' Places the rear axle group at the load-weighted point between axle 2 and axle 3,
         ' measured from axle 1. Example: WB1 3500, WB2 1350, rear loads 11500 and 11500 give
         ' 11500*1350/23000 = 675, so 4175. "/" yields a Double that is rounded on assignment to
-        ' Integer. If both rear loads are 0, the division gives NaN and the conversion throws
-        ' OverflowException.
+        ' Integer. If both rear loads are 0, WBT stays empty.
+        If HA + HA2 = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
         Radstand = ((HA2 * WB2) / (HA + HA2)) + WB1
 
 
