@@ -143,19 +143,25 @@ Partial Class Control_3Achs_Kuehl
     End Sub
 
     Private Sub LeerGewichtRechnen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' While either axle field is empty, the total stays blank and the old results are kept.
-        If TextLeerVA.Text = "" Then TextLeerGG.Text = "" : Exit Sub
-        If TextLeerHA.Text = "" Then TextLeerGG.Text = "" : Exit Sub
+        ' While either axle field is empty, the total stays blank and the old results are cleared.
+        If TextLeerVA.Text = "" Then TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
+        If TextLeerHA.Text = "" Then TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
         'Leergewicht berechnen
         Dim tempLeerGG As Integer = Nothing
         ' The old total is kept so that the results are cleared only when the sum actually
         ' changes. An empty field leaves the Integer at 0, so the first computed sum always clears
         ' them.
         If Not TextLeerGG.Text = "" Then tempLeerGG = CInt(TextLeerGG.Text)
-        Dim tempLeerVA As Long = CLng(TextLeerVA.Text)
-        Dim tempLeerHA As Long = CLng(TextLeerHA.Text)
+        Dim tempLeerVA As Long
+        Dim tempLeerHA As Long
+        Try
+            tempLeerVA = CLng(TextLeerVA.Text)
+            tempLeerHA = CLng(TextLeerHA.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = "" : ClearErgebnis() : Exit Sub
+        End Try
         ' The sum is built in Long from both axle texts. For example, 6000 + 4500 = 10500 kg.
-        ' Non-numeric text makes CLng throw.
+        ' Non-numeric text makes CLng throw, which leaves the total blank.
         Dim tempLeerGG2 As Long = tempLeerVA + tempLeerHA
         'letzter Schritt
         TextLeerGG.Text = CStr(tempLeerGG2)
@@ -178,16 +184,26 @@ Partial Class Control_3Achs_Kuehl
         ' value really changes. An empty field leaves this at 0, so the first computed value
         ' always clears them.
         If Not TextTheoRadstand.Text = "" Then tempTheoRadstand = CInt(TextTheoRadstand.Text)
-        Dim tempAufbauWB As Integer = CInt(TextAufbauWB.Text)
-        Dim tempAufbauWB2 As Integer = CInt(TextAufbauWB2.Text)
-        Dim tempZulHA As Integer = CInt(TextZulHA.Text)
-        Dim tempZulHA2 As Integer = CInt(TextZulHA2.Text)
+        Dim tempAufbauWB As Integer
+        Dim tempAufbauWB2 As Integer
+        Dim tempZulHA As Integer
+        Dim tempZulHA2 As Integer
+        ' Text that is not a number leaves WBT blank, as an empty input does.
+        Try
+            tempAufbauWB = CInt(TextAufbauWB.Text)
+            tempAufbauWB2 = CInt(TextAufbauWB2.Text)
+            tempZulHA = CInt(TextZulHA.Text)
+            tempZulHA2 = CInt(TextZulHA2.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = "" : Exit Sub
+        End Try
         Dim tempTheoRadstand2 As Integer
         ' The theoretical wheelbase is WB1 plus WB2 weighted by the second rear axle's share of
         ' both rear axle loads. For example, WB1 3600, WB2 1350, HA 11500 and HA2 7500 give 1350 *
         ' 7500 / 19000 = 532.9, so WBT = 4133. The "/" divides in floating point, and CInt then
-        ' rounds the whole sum, with halves going to the even number. If HA + HA2 is zero, the
-        ' result is not a finite number and CInt throws.
+        ' rounds the whole sum, with halves going to the even number. If HA + HA2 is zero, WBT
+        ' stays blank.
+        If tempZulHA + tempZulHA2 = 0 Then TextTheoRadstand.Text = "" : Exit Sub
         tempTheoRadstand2 = CInt((tempZulHA2 * tempAufbauWB2) / (tempZulHA + tempZulHA2) + tempAufbauWB)
         'letzter Schritt
         TextTheoRadstand.Text = CStr(tempTheoRadstand2)
