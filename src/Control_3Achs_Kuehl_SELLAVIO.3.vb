@@ -293,14 +293,15 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
     ''' errechnen des Leergewichts aus den Leer-Achslasten
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
-        ' An empty axle value clears the total and returns before ClearErgebnis, so the results
-        ' are left as they were.
+        ' An empty axle value clears the total and the results.
         If TextLeerVA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
         If TextLeerHA.Text = "" Then
             TextLeerGG.Text = ""
+            ClearErgebnis()
             Exit Sub
         End If
 
@@ -313,10 +314,16 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         End If
 
         Dim ZwiSpeicher1, ZwiSpeicher2, ZwiSpeicher3 As Long
-        ' Both boxes must hold numeric text or the assignment throws. Example: 4200 + 3800 gives
-        ' 8000.
-        ZwiSpeicher1 = TextLeerVA.Text
-        ZwiSpeicher2 = TextLeerHA.Text
+        ' Both boxes must hold numeric text or the assignment throws, which leaves the total
+        ' empty. Example: 4200 + 3800 gives 8000.
+        Try
+            ZwiSpeicher1 = TextLeerVA.Text
+            ZwiSpeicher2 = TextLeerHA.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextLeerGG.Text = ""
+            ClearErgebnis()
+            Exit Sub
+        End Try
         ZwiSpeicher3 = ZwiSpeicher1 + ZwiSpeicher2
 
         ' Writing TextLeerGG does not re-enter this handler, because it listens only to the two
@@ -374,15 +381,25 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
         Dim ZulHintenKleiner, ZulHintenGroesser As Integer
         Dim AchslastWB, AchslastWB2 As Integer
-        AchslastWB = TextAufbauWB.Text
-        AchslastWB2 = TextAufbauWB2.Text
-        ZulHintenKleiner = TextZulHA.Text
-        ZulHintenGroesser = TextZulHA2.Text
+        ' Text that is not a number leaves WBT empty, as an empty input does.
+        Try
+            AchslastWB = TextAufbauWB.Text
+            AchslastWB2 = TextAufbauWB2.Text
+            ZulHintenKleiner = TextZulHA.Text
+            ZulHintenGroesser = TextZulHA2.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End Try
 
         ' WBT = WB1 + WB2 × HA2 / (HA1 + HA2), so WB2 is split in proportion to the two rear axle
         ' loads. Example: WB1 3600, WB2 1350, HA1 11500, HA2 11500 gives 3600 + 675 = 4275. The
         ' product before "/" is Integer arithmetic and the division makes it Double. If HA1 + HA2
-        ' is 0, the result is NaN or infinite and the CInt on the next line throws.
+        ' is 0, WBT stays empty.
+        If ZulHintenKleiner + ZulHintenGroesser = 0 Then
+            TextTheoRadstand.Text = ""
+            Exit Sub
+        End If
         ZaehlerTheoRadstand = ZulHintenGroesser * AchslastWB2 / (ZulHintenKleiner + ZulHintenGroesser) + AchslastWB
 
         ' CInt rounds halves to the even neighbour, so 4274.5 becomes 4274 and 4275.5 becomes
