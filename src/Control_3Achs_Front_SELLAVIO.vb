@@ -140,7 +140,7 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
 
         Dim MussError As Boolean = False
         Dim MussErrorText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim AufbauGewichtText As Integer = 0
+        Dim AufbauGewichtText As Double = 0
 
         ' Every check runs so the message lists all missing values at once. Focus ends on the last
         ' missing field checked. Driver and extra weight are not required because
@@ -171,17 +171,22 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
             Return
         End If
 
-        ' This must run before the subtraction, which calls CDbl on the driver and extra-weight
-        ' fields. CDbl("") would throw.
-        ZusaetzlicheGewichteAbfragen()
+        Try
+            ' This must run before the subtraction, which calls CDbl on the driver and extra-weight
+            ' fields. CDbl("") would throw.
+            ZusaetzlicheGewichteAbfragen()
 
-        If TextAufbauGew.Text = "" Then
-            AufbauGewichtText = 0
-        Else : AufbauGewichtText = CInt(TextAufbauGew.Text)
-        End If
+            If TextAufbauGew.Text = "" Then
+                AufbauGewichtText = 0
+            Else : AufbauGewichtText = CDbl(TextAufbauGew.Text)
+            End If
 
-        ' Example: 26000 - 11000 - 150 - 0 - 1800 - 700 = 12350 kg left for body or payload.
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKranGewicht.Text) - CDbl(TextSELLAVIOGewicht.Text)
+            ' Example: 26000 - 11000 - 150 - 0 - 1800 - 700 = 12350 kg left for body or payload.
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextKranGewicht.Text) - CDbl(TextSELLAVIOGewicht.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return
+        End Try
 
         ' The text is converted to a number for this comparison. A negative result is never kept:
         ' the field and the result are cleared.
