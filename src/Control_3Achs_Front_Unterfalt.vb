@@ -199,18 +199,23 @@ Partial Public Class Control_3Achs_Front_Unterfalt
             MessageBox.Show(FehlendeWerteCode, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
 
-            'Ist im Feld zusätzliche Gewichte nur "" bzw. 0 eingegeben, hole Fahrer und Gewicht Fahrer und setze auf 0 da nicht "" erlaubt
-            ZusaetzlicheGewichteAbfragen()
+            Dim BerechneteLast As Double = 0
+            Try
+                'Ist im Feld zusätzliche Gewichte nur "" bzw. 0 eingegeben, hole Fahrer und Gewicht Fahrer und setze auf 0 da nicht "" erlaubt
+                ZusaetzlicheGewichteAbfragen()
 
-            Dim BerechneteLast As Integer = 0
-            If Not TextAufbauGew.Text = "" Then
-                BerechneteLast = CInt(TextAufbauGew.Text)
-            End If
+                If Not TextAufbauGew.Text = "" Then
+                    BerechneteLast = CDbl(TextAufbauGew.Text)
+                End If
 
-            ' Remaining weight = permissible total minus empty chassis, driver, additional weight,
-            ' crane and tail lift. Example: 26000 - 11000 - 75 - 0 - 2500 - 600 = 11825 kg.
-            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - _
-                CDbl(TextKranGewicht.Text) - CDbl(TextSELLAVIOGewicht.Text)
+                ' Remaining weight = permissible total minus empty chassis, driver, additional weight,
+                ' crane and tail lift. Example: 26000 - 11000 - 75 - 0 - 2500 - 600 = 11825 kg.
+                TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - _
+                    CDbl(TextKranGewicht.Text) - CDbl(TextSELLAVIOGewicht.Text)
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
 
             If CDbl(TextAufbauGew.Text) < 0 Then
                 MessageBox.Show("Gewicht Aufbau/Nutzlast: " & TextAufbauGew.Text & " kg" & Chr(13) & Chr(13) _
@@ -222,7 +227,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
                 TextAufbauGew.Focus()
                 Exit Sub
             Else
-                ' The Integer from before the recalculation is compared with the new text, so
+                ' The value from before the recalculation is compared with the new text, so
                 ' results are cleared only when the remaining weight actually changed. Pressing
                 ' the button again with unchanged inputs keeps the results.
                 If Not BerechneteLast = TextAufbauGew.Text Then
