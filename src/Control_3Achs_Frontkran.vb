@@ -206,20 +206,25 @@ Partial Public Class Control_3Achs_Frontkran
             Exit Sub
         End If
 
-        ' Runs before the subtraction so that empty optional weights become 0 and the CDbl calls
-        ' below never see "". Example: 26000 total, 9000 unladen, 75 driver, 200 and 0 extra
-        ' weights, 3500 crane gives 26000 - 9000 - 75 - 200 - 0 - 3500 = 13225 kg left for body
-        ' and payload.
-        Call ZusaetzlicheGewichteAbfragen()
-        'alten Wert zwischenspeichern, um Veränderung festzustellen
-        Dim Aufbaugewicht_davor As Integer = 0
-        If TextAufbauGew.Text <> "" Then
-            ' The text is converted implicitly to Integer here; the compare below is then against
-            ' the new Double value.
-            Aufbaugewicht_davor = TextAufbauGew.Text
-        End If
-        'Gewichtsberechnung
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextKranGewicht.Text)
+        Dim Aufbaugewicht_davor As Double = 0
+        Try
+            ' Runs before the subtraction so that empty optional weights become 0 and the CDbl calls
+            ' below never see "". Example: 26000 total, 9000 unladen, 75 driver, 200 and 0 extra
+            ' weights, 3500 crane gives 26000 - 9000 - 75 - 200 - 0 - 3500 = 13225 kg left for body
+            ' and payload.
+            Call ZusaetzlicheGewichteAbfragen()
+            'alten Wert zwischenspeichern, um Veränderung festzustellen
+            If TextAufbauGew.Text <> "" Then
+                ' The text is converted implicitly to Double here, so a fraction is kept for the
+                ' compare below against the new value.
+                Aufbaugewicht_davor = TextAufbauGew.Text
+            End If
+            'Gewichtsberechnung
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextKranGewicht.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         'Überprüfung auf Fehler Aufbaugewicht
         If CDbl(TextAufbauGew.Text) < 0 Then
