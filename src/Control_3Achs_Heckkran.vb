@@ -149,13 +149,18 @@ Partial Public Class Control_3Achs_Heckkran
             MessageBox.Show(FehlendeWerteText, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        ZusaetzlicheGewichteAbfragen()
-        Dim Aufbaugewicht_alt As Integer = 0
-        ' The previous value is kept so that results are cleared only when the computed value
-        ' actually differs from it.
-        If TextAufbauGew.Text <> "" Then Aufbaugewicht_alt = CInt(TextAufbauGew.Text)
-        ' Example: 26000 - 11000 - 75 - 0 - 0 - 1500 gives 13425 kg for the body or payload.
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextKranGewicht.Text)
+        Dim Aufbaugewicht_alt As Double = 0
+        Try
+            ZusaetzlicheGewichteAbfragen()
+            ' The previous value is kept so that results are cleared only when the computed value
+            ' actually differs from it.
+            If TextAufbauGew.Text <> "" Then Aufbaugewicht_alt = CDbl(TextAufbauGew.Text)
+            ' Example: 26000 - 11000 - 75 - 0 - 0 - 1500 gives 13425 kg for the body or payload.
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextKranGewicht.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder means the extra weights, crane and empty weight exceed the
         ' permitted total, so the field and the results are blanked rather than keeping an
