@@ -175,16 +175,21 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
             Exit Sub
         End If
 
-        ' This must run before the subtraction. An empty extra-weight field would fail the
-        ' implicit string-to-number conversion, while 0 subtracts nothing.
-        Call ZusaetzlicheGewichteAbfragen()
-        Dim Gewicht As Integer = 0
-        ' The previous value is kept so that the result is only cleared when the computed weight
-        ' actually differs. An empty field counts as 0.
-        If TextAufbauGew.Text <> "" Then Gewicht = TextAufbauGew.Text
-        ' The text fields are converted to numbers implicitly, e.g. 26000 - 9500 - 150 - 0 - 800 -
-        ' 700 gives 14850. The four fields checked above cannot be empty here.
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextSELLAVIOGewicht.Text - TextKuehlGewicht.Text
+        Dim Gewicht As Double = 0
+        Try
+            ' This must run before the subtraction. An empty extra-weight field would fail the
+            ' implicit string-to-number conversion, while 0 subtracts nothing.
+            Call ZusaetzlicheGewichteAbfragen()
+            ' The previous value is kept so that the result is only cleared when the computed weight
+            ' actually differs. An empty field counts as 0.
+            If TextAufbauGew.Text <> "" Then Gewicht = TextAufbauGew.Text
+            ' The text fields are converted to numbers implicitly, e.g. 26000 - 9500 - 150 - 0 - 800 -
+            ' 700 gives 14850. The four fields checked above cannot be empty here.
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextSELLAVIOGewicht.Text - TextKuehlGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
 
         ' The text is compared numerically with 0. A negative value is never kept in the field.
