@@ -176,25 +176,29 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         End If
 
 
-        ' This must run before the subtraction. It turns empty extra-weight fields into 0, because
-        ' an empty text cannot be converted to a number.
-        ZusaetzlicheGewichteAbfragen()
-
         ' Keeps the weight from before the recalculation, so that the results are cleared only if
         ' it changes.
-        Dim AufbauGewichtAlt As Integer = 0
+        Dim AufbauGewichtAlt As Double = 0
 
-        If TextAufbauGew.Text <> "" Then
-            ' The key filter allows only digits and backspace in this field, so the text is
-            ' expected to convert to Integer.
-            AufbauGewichtAlt = TextAufbauGew.Text
-        End If
+        Try
+            ' This must run before the subtraction. It turns empty extra-weight fields into 0, because
+            ' an empty text cannot be converted to a number.
+            ZusaetzlicheGewichteAbfragen()
 
-        ' The text values are converted to numbers for the subtraction and the result is written
-        ' back as text. For example, 26000 - 9000 - 75 - 0 - 800 - 1200 gives 14925. An empty
-        ' weight field fails this conversion, which is why the required fields are checked first
-        ' and the extra weights are filled before this line.
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextSELLAVIOGewicht.Text - TextKuehlGewicht.Text
+            If TextAufbauGew.Text <> "" Then
+                ' The text is converted to Double, so a fraction is kept for the comparison below.
+                AufbauGewichtAlt = TextAufbauGew.Text
+            End If
+
+            ' The text values are converted to numbers for the subtraction and the result is written
+            ' back as text. For example, 26000 - 9000 - 75 - 0 - 800 - 1200 gives 14925. An empty
+            ' weight field fails this conversion, which is why the required fields are checked first
+            ' and the extra weights are filled before this line.
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextSELLAVIOGewicht.Text - TextKuehlGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' The text is compared as a number. For example, 10000 - 9000 - 500 - 300 - 200 - 100
         ' gives -100, which is rejected. The field and the old results are cleared, so a negative
