@@ -188,20 +188,25 @@ Partial Public Class Control_3Achs_Normal
             Exit Sub
         End If
 
-        ' Must run before the subtraction below, because it turns empty extra-weight fields into 0
-        ' and CDbl("") would throw.
-        ZusaetzlicheGewichteAbfragen()
+        ' Nothing for a Double is 0, so an empty field counts as an old value of 0.
+        Dim Altwert As Double = Nothing
 
-        ' Nothing for an Integer is 0, so an empty field counts as an old value of 0.
-        Dim Altwert As Integer = Nothing
+        Try
+            ' Must run before the subtraction below, because it turns empty extra-weight fields into 0
+            ' and CDbl("") would throw.
+            ZusaetzlicheGewichteAbfragen()
 
-        If TextAufbauGew.Text <> "" Then
-            Altwert = CInt(TextAufbauGew.Text)
-        End If
+            If TextAufbauGew.Text <> "" Then
+                Altwert = CDbl(TextAufbauGew.Text)
+            End If
 
-        ' Remaining body/payload weight, e.g. 26000 - 10500 - 75 - 200 - 0 - 0 = 15215 kg; the
-        ' Double result is written back as text.
-        TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextBeschreibungGew3.Text)
+            ' Remaining body/payload weight, e.g. 26000 - 10500 - 75 - 200 - 0 - 0 = 15215 kg; the
+            ' Double result is written back as text.
+            TextAufbauGew.Text = CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) - CDbl(TextFahrerGewicht.Text) - CDbl(TextBeschreibungGew1.Text) - CDbl(TextBeschreibungGew2.Text) - CDbl(TextBeschreibungGew3.Text)
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' A negative remainder is rejected: the field is emptied, old results are cleared and
         ' focus returns so the user can correct the extra weights.
