@@ -221,22 +221,27 @@ Partial Public Class Control_3Achs_SELLAVIO
             Exit Sub
         End If
 
-        'Falls andere Werte nicht gefüllt sind:
-        ZusaetzlicheGewichteAbfragen()
-
         'Soll nur berechnet werden wenn der Wert neu ist
-        Dim AlterAufbauwert As Integer = 0
-        ' The previous body weight is kept as a whole number so the results are cleared only when
-        ' the new value differs.
-        If TextAufbauGew.Text <> "" Then AlterAufbauwert = TextAufbauGew.Text
+        Dim AlterAufbauwert As Double = 0
+        Try
+            'Falls andere Werte nicht gefüllt sind:
+            ZusaetzlicheGewichteAbfragen()
 
-        ' The fields are subtracted as text and rely on VB's implicit string-to-number conversion.
-        ' Empty extra-weight fields were set to 0 just above, and the three required fields were
-        ' checked for empty. Example: 7500 - 3200 - 75 - 0 - 0 - 350 = 3875 kg left for body and
-        ' payload.
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text _
-                             - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text _
-                             - TextSELLAVIOGewicht.Text
+            ' The previous body weight is kept, fraction included, so the results are cleared only
+            ' when the new value differs.
+            If TextAufbauGew.Text <> "" Then AlterAufbauwert = TextAufbauGew.Text
+
+            ' The fields are subtracted as text and rely on VB's implicit string-to-number conversion.
+            ' Empty extra-weight fields were set to 0 just above, and the three required fields were
+            ' checked for empty. Example: 7500 - 3200 - 75 - 0 - 0 - 350 = 3875 kg left for body and
+            ' payload.
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text _
+                                 - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text _
+                                 - TextSELLAVIOGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         ' The text is compared as a number. A negative remainder means the extra weights and tail
         ' lift exceed the margin between permitted and empty weight.
