@@ -153,18 +153,22 @@ Partial Public Class Control_3Achs_Sattel
             Exit Sub
         End If
 
-        'zusätzliche Gewichte abfragen
-        ZusaetzlicheGewichteAbfragen()
-
         'altes Sattellast-Gewicht abfragen
-        Dim alterGewicht As Integer = 0
-        ' This converts the text to Integer implicitly. The KeyPress filter lets only digits and
-        ' Backspace into this field, so a typed value parses. The old value is kept so results are
-        ' cleared only when the computed weight actually changes.
-        If TextAufbauGew.Text <> "" Then alterGewicht = TextAufbauGew.Text
+        Dim alterGewicht As Double = 0
+        Try
+            'zusätzliche Gewichte abfragen
+            ZusaetzlicheGewichteAbfragen()
 
-        'Automatische Berechnung verbleibendes Gewicht:
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - TextBeschreibungGew3.Text
+            ' This converts the text to Double implicitly, so a fraction is kept. The old value is
+            ' kept so results are cleared only when the computed weight actually changes.
+            If TextAufbauGew.Text <> "" Then alterGewicht = TextAufbauGew.Text
+
+            'Automatische Berechnung verbleibendes Gewicht:
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - TextBeschreibungGew3.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+            Exit Sub
+        End Try
 
         'falsche Werte
         If TextAufbauGew.Text < 0 Then
