@@ -173,7 +173,7 @@ Partial Public Class Control_3Achs_Sattel_Front
     Private Sub ButtonAutomGewicht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim fehlermeldung As Boolean = False
         Dim meldungstext As String = "Es fehlen noch folgende Werte für die Berechnung:" + Chr(13) + Chr(13)
-        Dim ueberprufung As Integer = 0
+        Dim ueberprufung As Double = 0
 
         ' Only gross weight, empty weight and crane weight are required. The extra weights may be
         ' empty because they are set to 0 later.
@@ -201,20 +201,25 @@ Partial Public Class Control_3Achs_Sattel_Front
             MessageBox.Show(meldungstext, _
                             "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
-            'Überprüfung ob die Textboxen für die zusätzlichen Gewichte Eingaben haben sonst auf 0 setzen:
-            ZusaetzlicheGewichteAbfragen()
-            ' Keeps the previous fifth-wheel value so the result is only cleared when the new
-            ' value differs. If the box was empty, the previous value counts as 0.
-            If TextAufbauGew.Text <> "" Then
-                ueberprufung = TextAufbauGew.Text
-            End If
-            ' Worked example: 26000 gross - 9000 empty - 75 driver - 0 - 0 - 2500 crane gives
-            ' 14425 kg left for the fifth-wheel load.
-            TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) _
-                                       - CDbl(TextFahrerGewicht.Text) _
-                                       - CDbl(TextBeschreibungGew1.Text) _
-                                       - CDbl(TextBeschreibungGew2.Text) _
-                                       - CDbl(TextKranGewicht.Text))
+            Try
+                'Überprüfung ob die Textboxen für die zusätzlichen Gewichte Eingaben haben sonst auf 0 setzen:
+                ZusaetzlicheGewichteAbfragen()
+                ' Keeps the previous fifth-wheel value so the result is only cleared when the new
+                ' value differs. If the box was empty, the previous value counts as 0.
+                If TextAufbauGew.Text <> "" Then
+                    ueberprufung = TextAufbauGew.Text
+                End If
+                ' Worked example: 26000 gross - 9000 empty - 75 driver - 0 - 0 - 2500 crane gives
+                ' 14425 kg left for the fifth-wheel load.
+                TextAufbauGew.Text = CStr(CDbl(TextZulGG.Text) - CDbl(TextLeerGG.Text) _
+                                           - CDbl(TextFahrerGewicht.Text) _
+                                           - CDbl(TextBeschreibungGew1.Text) _
+                                           - CDbl(TextBeschreibungGew2.Text) _
+                                           - CDbl(TextKranGewicht.Text))
+            Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+                MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Exit Sub
+            End Try
             ' A negative remainder is not kept. The box is emptied and the result cleared so no
             ' calculation runs on it.
             If CDbl(TextAufbauGew.Text) < 0 Then
