@@ -196,22 +196,27 @@ Partial Public Class Control_3Achs_Unterfalt
             Exit Sub
         End If
 
-        ' Empty extra weights must be set to 0 before the subtraction below, because an empty text
-        ' cannot be converted to a number.
-        ZusaetzlicheGewichteAbfragen()
+        Dim aufbauGewicht As Double = 0
+        Try
+            ' Empty extra weights must be set to 0 before the subtraction below, because an empty text
+            ' cannot be converted to a number.
+            ZusaetzlicheGewichteAbfragen()
 
-        ' The remainder is permitted total minus empty chassis, driver, both extra weights and
-        ' tail lift. For example, 26000 - 10000 - 75 - 200 - 0 - 800 = 14925 kg.
-        Dim aufbauGewicht As Integer = 0
-        'Prüfen ob sich Aufbaugewicht geändert hat
-        If Not TextAufbauGew.Text = "" Then
-            ' Keeps the previous body weight so the results are cleared only when the computed
-            ' value differs from it.
-            aufbauGewicht = TextAufbauGew.Text
-        End If
+            ' The remainder is permitted total minus empty chassis, driver, both extra weights and
+            ' tail lift. For example, 26000 - 10000 - 75 - 200 - 0 - 800 = 14925 kg.
+            'Prüfen ob sich Aufbaugewicht geändert hat
+            If Not TextAufbauGew.Text = "" Then
+                ' Keeps the previous body weight so the results are cleared only when the computed
+                ' value differs from it.
+                aufbauGewicht = TextAufbauGew.Text
+            End If
 
-        'Aufbaugewicht berechnen
-        TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - TextSELLAVIOGewicht.Text
+            'Aufbaugewicht berechnen
+            TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextBeschreibungGew2.Text - TextSELLAVIOGewicht.Text
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MessageBox.Show("Ungültge Eingabe in einem Gewichtsfeld.", "AXLE-LOAD 2.0 - Eingabefehler", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End Try
 
         'Prüfen ob Aufbaugewicht unter Null (zu groß)
         If TextAufbauGew.Text < 0 Then
