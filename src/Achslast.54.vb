@@ -614,8 +614,8 @@ Partial Public Class Achslast
             ' This takes the text after the last dot: C:\Kunde.1\Plan.axl gives axl. An argument
             ' without a dot yields the whole argument.
             FileExt = Temp(Temp.Length - 1)
-            ' The comparison is case-sensitive, so Plan.AXL does not match the lowercase constant.
-            If String.Compare(DATEI_ENDUNG, FileExt) = 0 Then
+            ' The comparison ignores case, so Plan.AXL matches the lowercase constant too.
+            If String.Compare(DATEI_ENDUNG, FileExt, True) = 0 Then
                 ' Every matching argument is loaded in turn, unless the check reports the same
                 ' file as already open.
                 If CheckObGleicheDateiSchonOffen(aktArgument) = False Then

@@ -324,13 +324,12 @@ Partial Public Class Achslast
     Public Function GibtsSchonEinenDateinamen() As Boolean
         Dim Trenner As String()
         Dim strDateiEndung As String
-        ' Takes the text after the last "." of the tab Name. The compare is case-sensitive:
-        ' "Achse.axl" returns True, "Unbenannt" or "x.Unbenannt" returns False, and "Achse.AXL"
-        ' shows the message and returns False.
+        ' Takes the text after the last "." of the tab Name. The compare for the extension ignores
+        ' case: "Achse.axl" and "Achse.AXL" return True, "Unbenannt" or "x.Unbenannt" returns False.
         Dim str As String = RegisterKarte.SelectedTab.Name
         Trenner = str.Split(".")
         strDateiEndung = Trenner(Trenner.Length - 1)
-        If String.Compare(DATEI_ENDUNG, strDateiEndung) = 0 Then
+        If String.Compare(DATEI_ENDUNG, strDateiEndung, True) = 0 Then
             Return True
         ElseIf String.Compare("Unbenannt", strDateiEndung) = 0 Then
             Return False
