@@ -68,4 +68,26 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    ' Text pasted through a box's context menu passes the key filters. The remaining-weight button
+    ' then names the wrong input, an empty weight empties the total and the results, and two zero
+    ' rear axle loads leave the theoretical wheelbase empty; none of them throws.
+    <Fact>
+    Public Sub EingefuegterTextUndNullLastenWerfenNicht()
+        For Art = 0 To 23
+            Dim c = Berechnet(Art)
+            Dim Feld = Function(n As String) c.Controls.Find(n, True)(0)
+            Feld("TextFahrerGewicht").Text = "x"
+            Using d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
+                CType(Feld("Button1"), Button).PerformClick()
+                Assert.Equal({"AXLE-LOAD 2.0 - Eingabefehler: Ungültge Eingabe in einem Gewichtsfeld."}, d.Gesehen)
+            End Using
+            Feld("TextLeerVA").Text = "-"
+            Assert.Equal(c.GetType().Name & " |____", c.GetType().Name & " " & Feld("TextLeerGG").Text & "|" & Feld("LabelVA").Text)
+            If Art >= 12 Then
+                Feld("TextZulHA").Text = "0" : Feld("TextZulHA2").Text = "0"
+                Assert.Equal("", Feld("TextTheoRadstand").Text)
+            End If
+        Next
+    End Sub
+
 End Class

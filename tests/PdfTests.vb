@@ -33,6 +33,15 @@ Public Class PdfTests
                 Assert.Equal(1, Pdf.PageCount)
                 Assert.Equal("Testfirma PDF", Pdf.Info.Author) ' read from settings.dat, as is the name on the page
             End Using
+            ' A name typed with an upper-case extension is kept as it is, without a second ".pdf".
+            Using New Dialoge(Sub(f)
+                                  If f.Text <> "PDF-File" Then f.DialogResult = DialogResult.No : Return
+                                  f.Controls.OfType(Of ComboBox)()(1).Text = Datei & ".PDF"
+                                  CType(f.AcceptButton, Button).PerformClick()
+                              End Sub)
+                Fenster.AlsPDFExportierenToolStripMenuItem.PerformClick()
+            End Using
+            Assert.Equal({True, False}, {IO.File.Exists(Datei & ".PDF"), IO.File.Exists(Datei & ".PDF.pdf")})
         Next
         IO.Directory.Delete(Ordner, True)
         IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory & "settings.dat")
