@@ -144,8 +144,8 @@ Partial Public Class Achslast
                     iBildHoehe = 77
 
                     ' 2.8346 points per millimetre; Integer rounding gives 431 × 218 pt.
-                    iBildBreite = iBildBreite * 2.834645669291339
-                    iBildHoehe = iBildHoehe * 2.834645669291339
+                    iBildBreite = iBildBreite * mmInPoint
+                    iBildHoehe = iBildHoehe * mmInPoint
 
                     gfx.DrawImage(img, iGraphics_X, iGraphics_Y, iBildBreite, iBildHoehe)
 

@@ -78,8 +78,8 @@ Partial Public Class Achslast
                 ' The frame is the page less 10 mm in width and 20 mm in height. The result is
                 ' stored back into an Integer and rounded. Example: 842 − 28.35 gives 814, and 595
                 ' − 56.69 gives 538.
-                offsetWidth -= 10 * 2.834645669291339
-                offsetHeight -= 20 * 2.834645669291339
+                offsetWidth -= 10 * mmInPoint
+                offsetHeight -= 20 * mmInPoint
 
                 ' offsetRectangle is used only to carry the frame size into the DrawRectangle call
                 ' below.
@@ -106,8 +106,8 @@ Partial Public Class Achslast
                     Dim BildHoehe As Integer = 77
                     ' The drawing is sized 152 × 77 mm, converted to points: 431 × 218. Its
                     ' position 298, 142 is given directly in points and is not converted.
-                    BildBreite = CInt(BildBreite * 2.834645669291339)
-                    BildHoehe = CInt(BildHoehe * 2.834645669291339)
+                    BildBreite = CInt(BildBreite * mmInPoint)
+                    BildHoehe = CInt(BildHoehe * mmInPoint)
                     gfx.DrawImage(tempImage, xg, yg, BildBreite, BildHoehe)
                 End If
 
@@ -131,39 +131,39 @@ Partial Public Class Achslast
                             ' pixel size is treated as points and the aspect ratio is kept. A logo
                             ' already inside the box is drawn at its own size. It is placed 7 *
                             ' mmInPoint from the right page edge and 17 * mmInPoint from the top.
-                            If bildorgwidth <= 50 * 2.834645669291339 And bildorgheight <= 30 * 2.834645669291339 Then
+                            If bildorgwidth <= 50 * mmInPoint And bildorgheight <= 30 * mmInPoint Then
                                 gfx.DrawImage(tempImage, PDFSeitenBreite - bildorgwidth - 7 * mmInPoint, 17 * mmInPoint, bildorgwidth, bildorgheight)
-                            ElseIf bildorgwidth > 50 * 2.834645669291339 Then
+                            ElseIf bildorgwidth > 50 * mmInPoint Then
                                 ' bildorgwidth / (bildorgwidth / limit) is the limit itself, and
                                 ' the height is divided by the same factor. Example: a 400 × 100
                                 ' px logo gives a factor of 2.822, so it becomes 142 × 35.
-                                newwidth = CInt(bildorgwidth / (bildorgwidth / (50 * 2.834645669291339)))
-                                newheight = CInt(bildorgheight / (bildorgwidth / (50 * 2.834645669291339)))
+                                newwidth = CInt(bildorgwidth / (bildorgwidth / (50 * mmInPoint)))
+                                newheight = CInt(bildorgheight / (bildorgwidth / (50 * mmInPoint)))
                                 bildorgwidth = newwidth
                                 bildorgheight = newheight
                                 ' A logo that is still too tall after fitting the width is shrunk
                                 ' again by height. Example: 300 × 300 px first becomes 142 × 142,
                                 ' then 85 × 85.
-                                If newheight > 30 * 2.834645669291339 Then
+                                If newheight > 30 * mmInPoint Then
                                     Dim hilfs As Integer
-                                    hilfs = CInt(newheight / (newheight / (30 * 2.834645669291339)))
-                                    newwidth = CInt(newwidth / (newheight / (30 * 2.834645669291339)))
+                                    hilfs = CInt(newheight / (newheight / (30 * mmInPoint)))
+                                    newwidth = CInt(newwidth / (newheight / (30 * mmInPoint)))
                                     bildorgwidth = newwidth
                                     bildorgheight = hilfs
                                 End If
                                 gfx.DrawImage(tempImage, PDFSeitenBreite - bildorgwidth - 7 * mmInPoint, 17 * mmInPoint, bildorgwidth, bildorgheight)
-                            ElseIf bildorgheight > 30 * 2.834645669291339 Then
+                            ElseIf bildorgheight > 30 * mmInPoint Then
                                 ' Here only the height exceeds the box, and the width is scaled by
                                 ' the same factor. Example: 100 × 200 px gives a factor of 2.352,
                                 ' so it becomes 43 × 85.
-                                newwidth = CInt(bildorgwidth / (bildorgheight / (30 * 2.834645669291339)))
-                                newheight = CInt(bildorgheight / (bildorgheight / (30 * 2.834645669291339)))
+                                newwidth = CInt(bildorgwidth / (bildorgheight / (30 * mmInPoint)))
+                                newheight = CInt(bildorgheight / (bildorgheight / (30 * mmInPoint)))
                                 bildorgwidth = newwidth
                                 bildorgheight = newheight
-                                If newwidth > 50 * 2.834645669291339 Then
+                                If newwidth > 50 * mmInPoint Then
                                     Dim hilfs As Integer
-                                    hilfs = CInt(newheight / (newheight / (50 * 2.834645669291339)))
-                                    newwidth = CInt(newwidth / (newheight / (50 * 2.834645669291339)))
+                                    hilfs = CInt(newheight / (newheight / (50 * mmInPoint)))
+                                    newwidth = CInt(newwidth / (newheight / (50 * mmInPoint)))
                                     bildorgwidth = newwidth
                                     bildorgheight = hilfs
                                 End If

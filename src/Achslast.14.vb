@@ -70,13 +70,13 @@ Partial Public Class Achslast
                 ImageHoehe = CInt(page.Height)
 
                 ' 2.834645669291339 is 72 / 25.4, the number of PDF points per millimetre, so
-                ' every layout value written as "n * 2.834645669291339" is n millimetres. Here 10
+                ' every layout value written as "n * mmInPoint" is n millimetres. Here 10
                 ' mm (28.35 pt) is removed so the frame leaves 5 mm on the left and the right.
-                ImageBreite -= 10 * 2.834645669291339
+                ImageBreite -= 10 * mmInPoint
                 ' 20 mm is removed from the height because the frame starts 15 mm from the top and
                 ' must end 5 mm above the bottom edge. The values are rounded back to Integer,
                 ' e.g. 842 - 28.35 gives 814.
-                ImageHoehe -= 20 * 2.834645669291339
+                ImageHoehe -= 20 * mmInPoint
 
                 Dim Rect As New Rectangle
                 Rect.Width = ImageBreite
@@ -86,12 +86,12 @@ Partial Public Class Achslast
 
                 Dim myPen As New XPen(XColor.FromArgb(255, 0, 0))
 
-                gfx.DrawRectangle(New Pen(Color.Black), 5 * 2.834645669291339, 15 * 2.834645669291339, Rect.Width, Rect.Height)
+                gfx.DrawRectangle(New Pen(Color.Black), 5 * mmInPoint, 15 * mmInPoint, Rect.Width, Rect.Height)
 
                 ' This separator lies 18 mm above the bottom edge and runs between the 5 mm
                 ' margins. Below it sit the company name (10 mm from the bottom) and the footer
                 ' line (2 mm from the bottom).
-                gfx.DrawLine(New Pen(Color.Black), 5 * 2.834645669291339, Hoehe - 18 * 2.834645669291339, Breite - 5 * 2.834645669291339, Hoehe - 18 * 2.834645669291339)
+                gfx.DrawLine(New Pen(Color.Black), 5 * mmInPoint, Hoehe - 18 * mmInPoint, Breite - 5 * mmInPoint, Hoehe - 18 * mmInPoint)
 
                 ShpImage = PrintGetPicture("PictureBox2")
                 If Not (ShpImage Is Nothing) Then
@@ -104,15 +104,15 @@ Partial Public Class Achslast
                     BPosy = CInt(142)
                     BImageBreite = CInt(152)
                     BImageHoehe = CInt(77)
-                    BImageBreite *= 2.834645669291339
-                    BImageHoehe *= 2.834645669291339
+                    BImageBreite *= mmInPoint
+                    BImageHoehe *= mmInPoint
                     gfx.DrawImage(ShpImage, BPosX, BPosy, BImageBreite, BImageHoehe)
                 End If
                 ' Draw the text
                 Txt = einsdat.GetValue("Text", "FirmenName")
                 ' The company name is printed bold in the footer band, 10 mm from the left and 10
                 ' mm above the bottom edge.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), Brushes.Black, 10 * 2.834645669291339, Hoehe - 10 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), Brushes.Black, 10 * mmInPoint, Hoehe - 10 * mmInPoint)
                 Txt = ""
                 Txt = einsdat.GetValue("Text", "FirmenLogo")
                 If Txt <> String.Empty Then
@@ -132,45 +132,45 @@ Partial Public Class Achslast
                             ' already inside the box is drawn unscaled. Otherwise it is scaled
                             ' proportionally, and a too-wide logo is handled first even if it is
                             ' also too tall.
-                            If OriginalWidth <= 50 * 2.834645669291339 And OriginalHeight <= 30 * 2.834645669291339 Then
+                            If OriginalWidth <= 50 * mmInPoint And OriginalHeight <= 30 * mmInPoint Then
                                 ' The logo is right-aligned 7 mm from the right page edge and
                                 ' placed 17 mm from the top, 2 mm inside the top of the frame.
-                                gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, OriginalWidth, OriginalHeight)
+                                gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * mmInPoint, 17 * mmInPoint, OriginalWidth, OriginalHeight)
                             Else
-                                If OriginalWidth > 50 * 2.834645669291339 Then
+                                If OriginalWidth > 50 * mmInPoint Then
                                     ' Width is scaled down to exactly 50 mm and height by the same
                                     ' factor. Example: 400 x 100 px gives a factor of 400 / 141.73
                                     ' = 2.82, so the logo is drawn at 142 x 35 pt.
-                                    TI1 = CInt(OriginalWidth / (OriginalWidth / (50 * 2.834645669291339)))
-                                    TI4 = CInt(OriginalHeight / (OriginalWidth / (50 * 2.834645669291339)))
+                                    TI1 = CInt(OriginalWidth / (OriginalWidth / (50 * mmInPoint)))
+                                    TI4 = CInt(OriginalHeight / (OriginalWidth / (50 * mmInPoint)))
                                     OriginalWidth = TI1
                                     OriginalHeight = TI4
                                     ' If the logo is still taller than 30 mm after the width was
                                     ' fitted, it is scaled again so the height is exactly 30 mm,
                                     ' shrinking the width by the same factor.
-                                    If TI4 > 30 * 2.834645669291339 Then
-                                        Dim TI2 As Integer = CInt(TI4 / (TI4 / (30 * 2.834645669291339)))
-                                        Dim TI3 As Integer = CInt(TI1 / (TI4 / (30 * 2.834645669291339)))
+                                    If TI4 > 30 * mmInPoint Then
+                                        Dim TI2 As Integer = CInt(TI4 / (TI4 / (30 * mmInPoint)))
+                                        Dim TI3 As Integer = CInt(TI1 / (TI4 / (30 * mmInPoint)))
                                         OriginalWidth = TI3
                                         OriginalHeight = TI2
                                     End If
-                                    gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, OriginalWidth, OriginalHeight)
+                                    gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * mmInPoint, 17 * mmInPoint, OriginalWidth, OriginalHeight)
                                 Else
                                     ' This branch is reached only when the width fits but the
                                     ' height does not. Example: 100 x 400 px gives a factor of 400
                                     ' / 85.04 = 4.70, so the logo is drawn at 21 x 85 pt.
-                                    If OriginalHeight > 30 * 2.834645669291339 Then
-                                        TI1 = CInt(OriginalWidth / (OriginalHeight / (30 * 2.834645669291339)))
-                                        TI4 = CInt(OriginalHeight / (OriginalHeight / (30 * 2.834645669291339)))
+                                    If OriginalHeight > 30 * mmInPoint Then
+                                        TI1 = CInt(OriginalWidth / (OriginalHeight / (30 * mmInPoint)))
+                                        TI4 = CInt(OriginalHeight / (OriginalHeight / (30 * mmInPoint)))
                                         OriginalWidth = TI1
                                         OriginalHeight = TI4
-                                        If TI1 > 50 * 2.834645669291339 Then
-                                            Dim TI2 As Integer = CInt(TI4 / (TI4 / (50 * 2.834645669291339)))
-                                            Dim TI3 As Integer = CInt(TI1 / (TI4 / (50 * 2.834645669291339)))
+                                        If TI1 > 50 * mmInPoint Then
+                                            Dim TI2 As Integer = CInt(TI4 / (TI4 / (50 * mmInPoint)))
+                                            Dim TI3 As Integer = CInt(TI1 / (TI4 / (50 * mmInPoint)))
                                             OriginalWidth = TI3
                                             OriginalHeight = TI2
                                         End If
-                                        gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, OriginalWidth, OriginalHeight)
+                                        gfx.DrawImage(Image1, Breite - OriginalWidth - 7 * mmInPoint, 17 * mmInPoint, OriginalWidth, OriginalHeight)
                                     End If
                                 End If
                             End If
@@ -181,26 +181,26 @@ Partial Public Class Achslast
                 ' The footer shows the current date and time, formatted by the current culture,
                 ' followed by the chosen file name without its folder.
                 Txt = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, 5 * 2.834645669291339, Hoehe - 2 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, 5 * mmInPoint, Hoehe - 2 * mmInPoint)
                 Txt = "AXLE-LOAD 2.0"
                 Dim Dim2 As String
                 ' The version text is right-aligned by subtracting its measured width from the
                 ' right margin at 5 mm.
                 Dim messure As XSize = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 7))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, Breite - Dim2 - 5 * 2.834645669291339, Hoehe - 2 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, Breite - Dim2 - 5 * mmInPoint, Hoehe - 2 * mmInPoint)
 
                 Txt = "Achslastberechnung " & " " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 ' The title row sits 7 mm below the top of the frame. The customer, vehicle,
                 ' permitted loads, body, tail lift and refrigeration unit rows follow 5 mm apart,
                 ' from 27 to 52 mm.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), Brushes.Black, 10 * 2.834645669291339, 22 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), Brushes.Black, 10 * mmInPoint, 22 * mmInPoint)
 
                 Txt = PrintGetTextBox("TextKunde")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * 2.834645669291339, 27 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * mmInPoint, 27 * mmInPoint)
 
                 Txt = PrintGetTextBox("TextFzg")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * 2.834645669291339, 32 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * mmInPoint, 32 * mmInPoint)
 
                 Dim ZulVA As String
                 Dim ZulHA As String
@@ -220,115 +220,115 @@ Partial Public Class Achslast
                     ZulGG = "____"
                 End If
                 Txt = "Zul. Achslast VA: " & ZulVA & " kg | Zul. Achslast HA: " & ZulHA & " kg | Zul. GG: " & ZulGG & " kg"
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 37 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 37 * mmInPoint)
 
                 Txt = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * 2.834645669291339, 42 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * mmInPoint, 42 * mmInPoint)
 
                 Txt = ("Ladebordwand: " & PrintGetTextBox("TextSELLAVIO"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * 2.834645669291339, 47 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * mmInPoint, 47 * mmInPoint)
 
                 Txt = ("Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * 2.834645669291339, 52 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 10), Brushes.Black, 10 * mmInPoint, 52 * mmInPoint)
 
                 ' This legend explains the abbreviations used at the drawing. Its rows are 3 mm
                 ' apart, from 99 to 120 mm.
                 Txt = ("Z =" & vbTab & "Mitte VA bis Aufbaubeginn")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 99 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 99 * mmInPoint)
 
                 Txt = ("AL =" & vbTab & "Aufbaulänge außen")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 102 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 102 * mmInPoint)
 
                 Txt = ("Y =" & vbTab & "Breite der Ladebordwand")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 105 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 105 * mmInPoint)
 
                 Txt = ("WB =" & vbTab & "Radstand")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 108 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 108 * mmInPoint)
 
                 Txt = ("X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 111 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 111 * mmInPoint)
 
                 Txt = ("X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 114 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 114 * mmInPoint)
 
                 Txt = ("A1 =" & vbTab & "Schwerpunkt des Kühlgerätes")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 117 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 117 * mmInPoint)
 
                 Txt = ("A2 =" & vbTab & "Schwerpunkt der Ladebordwand")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * 2.834645669291339, 120 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 10 * mmInPoint, 120 * mmInPoint)
 
                 Txt = ("Gewichte")
                 ' The column headings sit at 10, 46, 128 and 210 mm. The values below are
                 ' right-aligned at 60, 138 and 221 mm respectively.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 10 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 10 * mmInPoint, 133 * mmInPoint)
 
                 Txt = ("Gesamt")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 46 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 46 * mmInPoint, 133 * mmInPoint)
 
                 Txt = ("VA")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 128 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 128 * mmInPoint, 133 * mmInPoint)
 
                 Txt = ("HA")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 210 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 210 * mmInPoint, 133 * mmInPoint)
 
                 ' This rule runs under the headings and stops 25 mm before the right edge. The
                 ' rule at 158 mm closes the six weight rows before the totals at 162 mm.
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * 2.834645669291339, 134 * 2.834645669291339, Breite - 25 * 2.834645669291339, 134 * 2.834645669291339)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, Breite - 25 * mmInPoint, 134 * mmInPoint)
 
                 ' The six row labels are 4 mm apart, from 137 to 157 mm. The values in the Gesamt,
                 ' VA and HA columns must use the same y values, so a row added here needs the same
                 ' step in all three columns.
                 Txt = (PrintGetLabel("Label80"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 137 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label85"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label90"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label95"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label100"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label105"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 157 * mmInPoint)
 
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * 2.834645669291339, 158 * 2.834645669291339, Breite - 25 * 2.834645669291339, 158 * 2.834645669291339)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, Breite - 25 * mmInPoint, 158 * mmInPoint)
 
                 ' Values are right-aligned at 60 mm by subtracting the measured text width, so
                 ' numbers of different length line up on their last digit.
                 Txt = (PrintGetLabel("Label115") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 137 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label113") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label111") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label109") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label77") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label73") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * 2.834645669291339 - Dim2, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 157 * mmInPoint)
                 Dim LabelGG As Windows.Forms.Label
                 LabelGG = PrintGetLabelSelf("LabelGG")
                 ' Overload is not computed here. It is taken from the form itself: a red ForeColor
@@ -337,39 +337,39 @@ Partial Public Class Achslast
                 If LabelGG.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 60 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 60 * mmInPoint - Dim2, 162 * mmInPoint)
 
                     Txt = PrintGetLabel("Label64")
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
                     ' Label64 is right-aligned to 55 mm and Label65 starts at 56 mm, so the pair
                     ' reads as one line split around a 1 mm gap.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 55 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 55 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label65")
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 56 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 56 * mmInPoint, 166 * mmInPoint)
                 Else
                     messure = gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 60 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 60 * mmInPoint - Dim2, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The warning picture sits 6 mm left of the start of the right-aligned
                         ' total, because the total ends at 60 mm and the picture at 54 mm minus
                         ' the same measured width.
-                        BPosX = CInt(54 * 2.834645669291339 - Dim2)
+                        BPosX = CInt(54 * mmInPoint - Dim2)
                         ' The warning picture is drawn at its own size, with its top 3 mm above
                         ' the total line at 162 mm.
-                        gfx.DrawImage(ShpImage, BPosX, 159 * 2.834645669291339)
+                        gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = PrintGetLabel("Label64")
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 55 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 55 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label65")
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 56 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 56 * mmInPoint, 166 * mmInPoint)
                 End If
 
 
@@ -377,231 +377,231 @@ Partial Public Class Achslast
                 ' The percentage line starts at 62 mm, 2 mm to the right of the right-aligned
                 ' total.
                 Txt = (PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 162 * mmInPoint)
 
                 ' These labels form two columns, at 62 and 90 mm, on the same rows as the weight
                 ' table.
                 Txt = (PrintGetLabel("Label127"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label132"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label126"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label131"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label125"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label130"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label124"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label129"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label118"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 157 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label128"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 157 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label78") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 137 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label83") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label88") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label93") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label98") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label103") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * 2.834645669291339 - Dim2, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 157 * mmInPoint)
 
                 Txt = ("Total:")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 162 * mmInPoint)
                 Dim Label_VA As Windows.Forms.Label
                 Label_VA = PrintGetLabelSelf("LabelVA")
                 If Label_VA.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 138 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 138 * mmInPoint - Dim2, 162 * mmInPoint)
 
                     Txt = (PrintGetLabel("Label57"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
                     ' This label is right-aligned to 133 mm and Label35 starts at 134 mm, the same
                     ' 1 mm split as in the Gesamt column.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 133 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 133 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label35")
                     ' Text shorter than 20 characters is printed on one line. Longer text is split
                     ' at commas: the first part stays on the line and the second goes 4 mm below
                     ' in red. Any further parts are not printed.
                     If Txt.Length < 20 Then
-                        gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * mmInPoint, 166 * mmInPoint)
                     Else
                         Dim T() As String
                         T = Txt.Split(",")
-                        gfx.DrawString(T(0), New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(T(0), New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * mmInPoint, 166 * mmInPoint)
                         ' In this black branch, the second part of a long Label35 starts at 125
                         ' mm, right of the warning picture at 120 mm.
-                        gfx.DrawString(T(1), New Font("Microsoft Sans Serif", 9), Brushes.Red, 125 * 2.834645669291339, 170 * 2.834645669291339)
+                        gfx.DrawString(T(1), New Font("Microsoft Sans Serif", 9), Brushes.Red, 125 * mmInPoint, 170 * mmInPoint)
                         ShpImage = PrintGetPicture("PictureBox3")
                         If Not (ShpImage Is Nothing) Then
-                            gfx.DrawImage(ShpImage, 120 * 2.834645669291339, 166 * 2.834645669291339)
+                            gfx.DrawImage(ShpImage, 120 * mmInPoint, 166 * mmInPoint)
                         End If
                     End If
                 Else
                     messure = gfx.MeasureString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 138 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 138 * mmInPoint - Dim2, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The same 6 mm offset is used as for the total weight, here measured from
                         ' the 138 mm right edge of the VA column.
-                        BPosX = CInt(132 * 2.834645669291339 - Dim2)
-                        gfx.DrawImage(ShpImage, BPosX, 159 * 2.834645669291339)
+                        BPosX = CInt(132 * mmInPoint - Dim2)
+                        gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = (PrintGetLabel("Label57"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 133 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 133 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label35")
                     If Txt.Length < 20 Then
-                        gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 134 * mmInPoint, 166 * mmInPoint)
                     Else
                         Dim T() As String
                         T = Txt.Split(",")
                         ' In the overloaded branch, the first part of a long Label35 is still
                         ' printed black; only the second part is red.
-                        gfx.DrawString(T(0), New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * 2.834645669291339, 166 * 2.834645669291339)
-                        gfx.DrawString(T(1), New Font("Microsoft Sans Serif", 9), Brushes.Red, 134 * 2.834645669291339, 170 * 2.834645669291339)
+                        gfx.DrawString(T(0), New Font("Microsoft Sans Serif", 9), Brushes.Black, 134 * mmInPoint, 166 * mmInPoint)
+                        gfx.DrawString(T(1), New Font("Microsoft Sans Serif", 9), Brushes.Red, 134 * mmInPoint, 170 * mmInPoint)
                         ShpImage = PrintGetPicture("PictureBox3")
                         If Not (ShpImage Is Nothing) Then
-                            gfx.DrawImage(ShpImage, 120 * 2.834645669291339, 166 * 2.834645669291339)
+                            gfx.DrawImage(ShpImage, 120 * mmInPoint, 166 * mmInPoint)
                         End If
                     End If
                 End If
 
                 ' The VA percentage starts at 140 mm, 2 mm to the right of the VA total.
                 Txt = (PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 140 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 140 * mmInPoint, 162 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label74") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 137 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label81") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 141 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label86") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 145 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label91") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 149 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label96") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 153 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label101") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                 Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * 2.834645669291339 - Dim2, 157 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 157 * mmInPoint)
                 Dim LabelHA As Windows.Forms.Label
                 LabelHA = PrintGetLabelSelf("LabelHA")
                 If LabelHA.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 221 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 221 * mmInPoint - Dim2, 162 * mmInPoint)
 
                     Txt = (PrintGetLabel("Label58"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
                     ' The label is right-aligned to 216 mm and Label53 starts at 217 mm, the same
                     ' 1 mm split as in the other columns.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 216 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 216 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label53")
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 217 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 217 * mmInPoint, 166 * mmInPoint)
                 Else
                     messure = gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 221 * 2.834645669291339 - Dim2, 162 * 2.834645669291339)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 221 * mmInPoint - Dim2, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The same 6 mm offset again, measured from the 221 mm right edge of the
                         ' HA column.
-                        BPosX = CInt(215 * 2.834645669291339 - Dim2)
-                        gfx.DrawImage(ShpImage, BPosX, 159 * 2.834645669291339)
+                        BPosX = CInt(215 * mmInPoint - Dim2)
+                        gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = (PrintGetLabel("Label58"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
                     Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 216 * 2.834645669291339 - Dim2, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 216 * mmInPoint - Dim2, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label53")
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 217 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 217 * mmInPoint, 166 * mmInPoint)
                 End If
 
                 ' The HA percentage starts at 223 mm, 2 mm to the right of the HA total.
                 Txt = (PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 223 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 223 * mmInPoint, 162 * mmInPoint)
                 ' With centre alignment, the x value given to DrawString is the centre of the
                 ' text, not its left edge. This is used for the axle names and the drawing
                 ' dimensions.
@@ -610,62 +610,62 @@ Partial Public Class Achslast
                 Txt = ("VA")
                 ' The axle names are centred at 130 and 212 mm, under the axles in the drawing
                 ' placed above.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 130 * 2.834645669291339, 112 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 130 * mmInPoint, 112 * mmInPoint, format)
 
                 Txt = ("HA")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 212 * 2.834645669291339, 112 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 212 * mmInPoint, 112 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungZ")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 135 * 2.834645669291339, 49 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 135 * mmInPoint, 49 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 194 * 2.834645669291339, 49 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 194 * mmInPoint, 49 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 252 * 2.834645669291339, 49 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 252 * mmInPoint, 49 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungA2")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 Dim2 = CSng(messure.Width)
                 ' A2 ends at 249 mm: its measured width is subtracted from that position.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 249 * 2.834645669291339 - Dim2, 83 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 249 * mmInPoint - Dim2, 83 * mmInPoint)
 
                 Txt = PrintGetLabel("LabelZeichnungA1")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 141 * 2.834645669291339, 72 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 141 * mmInPoint, 72 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label33"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 194 * 2.834645669291339, 81 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 194 * mmInPoint, 81 * mmInPoint, format)
 
                 Txt = (PrintGetLabel("Label61"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, 140 * 2.834645669291339, 96 * 2.834645669291339)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, 140 * mmInPoint, 96 * mmInPoint)
 
                 Txt = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 163 * 2.834645669291339, 116 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 163 * mmInPoint, 116 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 203 * 2.834645669291339, 116 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 203 * mmInPoint, 116 * mmInPoint, format)
 
                 Txt = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 173 * 2.834645669291339, 121 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 173 * mmInPoint, 121 * mmInPoint, format)
 
                 Dim LabelUeberhang As Windows.Forms.Label
                 LabelUeberhang = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' An overhang flagged red on the form is printed in red, with the warning picture
                 ' placed at the same x as the centred text.
                 If LabelUeberhang.ForeColor <> Color.Red Then
-                    gfx.DrawString(LabelUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 233 * 2.834645669291339, 116 * 2.834645669291339, format)
+                    gfx.DrawString(LabelUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 233 * mmInPoint, 116 * mmInPoint, format)
                 Else
-                    gfx.DrawString(LabelUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Red, 233 * 2.834645669291339, 116 * 2.834645669291339, format)
+                    gfx.DrawString(LabelUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Red, 233 * mmInPoint, 116 * mmInPoint, format)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
-                        gfx.DrawImage(ShpImage, 233 * 2.834645669291339, 110 * 2.834645669291339)
+                        gfx.DrawImage(ShpImage, 233 * mmInPoint, 110 * mmInPoint)
                     End If
                 End If
 
 
                 ' The overhang percentage is centred at 233 mm, 4 mm below the overhang value.
                 Txt = (PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63"))
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 233 * 2.834645669291339, 120 * 2.834645669291339, format)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8), Brushes.Black, 233 * mmInPoint, 120 * mmInPoint, format)
                 ' The saved path always ends in ".pdf", even if the dialog returned a name without
                 ' it.
                 If Not (.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase)) Then

@@ -15,7 +15,7 @@ Partial Public Class Achslast
     ''' <summary>
     ''' Builds the A3 landscape report as one PDF page and saves it where the user chooses. Every
     ''' position is given in millimetres times 2.834645669291339, the number of PDF points per
-    ''' millimetre (72 / 25.4), so "2.834645669291339R * 22" means 22 mm from the top or left page
+    ''' millimetre (72 / 25.4), so "mmInPoint * 22" means 22 mm from the top or left page
     ''' edge. Red on the form carries over: a value shown red on screen is drawn red in the PDF,
     ''' with the PictureBox3 image beside it.
     ''' </summary>
@@ -88,8 +88,8 @@ Partial Public Class Achslast
 
                 ' The frame is 10 mm narrower and 20 mm shorter than the page. Example: 1191 -
                 ' 28.35 = 1162.65, stored as 1163.
-                intSchwerpunktWidth -= 2.834645669291339R * 10
-                intSchwerpunktHeight -= 2.834645669291339R * 20
+                intSchwerpunktWidth -= mmInPoint * 10
+                intSchwerpunktHeight -= mmInPoint * 20
                 objRect.Width = intSchwerpunktWidth
                 objRect.Height = intSchwerpunktHeight
 
@@ -98,10 +98,10 @@ Partial Public Class Achslast
                 Dim RedPen As New XPen(XColor.FromArgb(255, 0, 0))
 
                 ' Draw the border
-                gfx.DrawRectangle(New Pen(Color.Black), 2.834645669291339R * 5, 2.834645669291339R * 15, objRect.Width, objRect.Height)
+                gfx.DrawRectangle(New Pen(Color.Black), mmInPoint * 5, mmInPoint * 15, objRect.Width, objRect.Height)
                 ' This rule lies 18 mm above the bottom edge and spans the 5 mm margins. It
                 ' separates the company name below it from the report body.
-                gfx.DrawLine(New Pen(Color.Black), 2.834645669291339R * 5, intPageHeight - (2.834645669291339R * 18), intPageWidth - (2.834645669291339R * 5), intPageHeight - (2.834645669291339R * 18))   ' Horizontal
+                gfx.DrawLine(New Pen(Color.Black), mmInPoint * 5, intPageHeight - (mmInPoint * 18), intPageWidth - (mmInPoint * 5), intPageHeight - (mmInPoint * 18))   ' Horizontal
 
                 ' Firmenlogo
                 objPicture = PrintGetPicture("PictureBox2")
@@ -114,8 +114,8 @@ Partial Public Class Achslast
                     Dim PictureBoxWidth As Integer = 152
                     Dim PictureBoxHeight As Integer = 77
 
-                    PictureBoxWidth *= 2.834645669291339R
-                    PictureBoxHeight *= 2.834645669291339R
+                    PictureBoxWidth *= mmInPoint
+                    PictureBoxHeight *= mmInPoint
                     gfx.DrawImage(objPicture, PictureBoxLeft, PictureBoxTop, PictureBoxWidth, PictureBoxHeight)
 
                 End If
@@ -123,7 +123,7 @@ Partial Public Class Achslast
                 ' Firmenname
                 strFirmenName = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenName"})
                 ' The company name sits 10 mm above the bottom edge, below the 18 mm rule.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 10, intPageHeight - (2.834645669291339R * 10))
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, intPageHeight - (mmInPoint * 10))
 
                 'Firmenlogo
                 strFirmenName = ""
@@ -152,7 +152,7 @@ Partial Public Class Achslast
                             ' the frame. The top sits at 48.19 points (17 mm), 2 mm below the
                             ' frame.
                             If (intWidth <= 141.732283464567) And (intHeihgt <= 85.0393700787402) Then
-                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * 2.834645669291339), 48.18897637795276, intWidth, intHeihgt)
+                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * mmInPoint), 48.18897637795276, intWidth, intHeihgt)
                             ElseIf (intWidth > 141.732283464567) Then
                                 intWidthNeu = intWidth / (intWidth / 141.732283464567)
                                 intHeihgtNeu = intHeihgt / (intWidth / 141.732283464567)
@@ -170,7 +170,7 @@ Partial Public Class Achslast
                                     intHeihgt = intHeihgtNeu
                                 End If
 
-                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * 2.834645669291339), 48.18897637795276, intWidth, intHeihgt)
+                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * mmInPoint), 48.18897637795276, intWidth, intHeihgt)
                             ElseIf (intHeihgt > 85.0393700787402) Then
                                 intWidthNeu = intWidth / (intHeihgt / 85.0393700787402)
                                 intHeihgtNeu = intHeihgt / (intHeihgt / 85.0393700787402)
@@ -186,7 +186,7 @@ Partial Public Class Achslast
                                     intHeihgt = intHeihgtNeu
                                 End If
 
-                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * 2.834645669291339), 48.18897637795276, intWidth, intHeihgt)
+                                gfx.DrawImage(objPicture, intPageWidth - intWidth - (7 * mmInPoint), 48.18897637795276, intWidth, intHeihgt)
                             End If
                         End If
                         objPicture.Dispose()
@@ -195,23 +195,23 @@ Partial Public Class Achslast
 
                 ' Footer in PDF
                 strFirmenName = Date.Now & "   " & GetFileNameWithoutPath(sfd.FileName)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 5, intPageHeight - (2.834645669291339R * 2))
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 5, intPageHeight - (mmInPoint * 2))
 
                 strFirmenName = "AXLE-LOAD 2.0"
                 ' The measured width right-aligns the program name so that it ends 5 mm before the
                 ' right page edge.
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), intPageWidth - CDbl(strBreite) - (2.834645669291339R * 5), intPageHeight - (2.834645669291339R * 2))
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), intPageWidth - CDbl(strBreite) - (mmInPoint * 5), intPageHeight - (mmInPoint * 2))
 
                 ' Titel
                 strFirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 ' The header block uses 5 mm rows from 22 mm down to 52 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 22)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 22)
 
                 strFirmenName = PrintGetTextBox("TextKunde")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 27)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 27)
                 strFirmenName = PrintGetTextBox("TextFzg")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 32)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 32)
 
                 Dim strVA As String = PrintGetTextBox("TextZulVA")
                 Dim strHA As String = PrintGetTextBox("TextZulHA")
@@ -222,84 +222,84 @@ Partial Public Class Achslast
                 If strHA = String.Empty Then strHA = "____"
                 If strGG = String.Empty Then strGG = "____"
                 strFirmenName = "Zul. Achslast VA: " & strVA & " kg" & " | " & "Zul. Achslast HA: " & strHA & " kg" & " | " & "Zul. GG: " & strGG & " kg"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 37)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 37)
 
                 ' Aufbau
                 strFirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 42)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 42)
                 ' Kran
                 strFirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 47)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 47)
                 strFirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 52)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 52)
 
                 ' Erklärung
                 strFirmenName = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend of the drawing abbreviations, 3 mm apart from 96 mm to 117 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 96)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 96)
                 strFirmenName = "Y =" & vbTab & "Breite des Krans"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 99)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 99)
                 strFirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 102)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 102)
                 strFirmenName = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 105)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 105)
                 strFirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 108)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 108)
                 strFirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 111)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 111)
                 strFirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 114)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 114)
                 strFirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 117)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 117)
 
                 ' The weights table has its column headings at 133 mm and rules at 134 mm and 158
                 ' mm. Its rows are 4 mm apart from 137 mm to 157 mm, and the totals row sits at
                 ' 162 mm.
                 strFirmenName = "Gewichte"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 133)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 133)
                 strFirmenName = "Gesamt"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 46, 2.834645669291339R * 133)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 46, mmInPoint * 133)
                 strFirmenName = "VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 128, 2.834645669291339R * 133)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 128, mmInPoint * 133)
                 strFirmenName = "HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 210, 2.834645669291339R * 133)
-                gfx.DrawLine(New Pen(Color.Black, 0.2F), 2.834645669291339R * 10, 2.834645669291339R * 134, intPageWidth - (2.834645669291339R * 25), 2.834645669291339R * 134)   ' Horizontal
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 210, mmInPoint * 133)
+                gfx.DrawLine(New Pen(Color.Black, 0.2F), mmInPoint * 10, mmInPoint * 134, intPageWidth - (mmInPoint * 25), mmInPoint * 134)   ' Horizontal
 
                 strFirmenName = PrintGetLabel("Label80")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 137)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 137)
                 strFirmenName = PrintGetLabel("Label85")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label90")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label95")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label100")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label105")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 157)
-                gfx.DrawLine(New Pen(Color.Black, 0.2F), 2.834645669291339R * 10, 2.834645669291339R * 158, intPageWidth - (2.834645669291339R * 25), 2.834645669291339R * 158)   ' Horizontal
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 157)
+                gfx.DrawLine(New Pen(Color.Black, 0.2F), mmInPoint * 10, mmInPoint * 158, intPageWidth - (mmInPoint * 25), mmInPoint * 158)   ' Horizontal
 
                 strFirmenName = PrintGetLabel("Label115") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                 ' Values in the Gesamt column are right-aligned on 60 mm by subtracting the
                 ' measured text width from the x position. The VA column aligns on 138 mm and the
                 ' HA column on 221 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 137)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 137)
                 strFirmenName = PrintGetLabel("Label113") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label111") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label109") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label77") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label73") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 157)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 157)
 
                 ' The overload state comes from the on-screen label, and only a ForeColor equal to
                 ' Color.Red takes the red branch. System.Drawing.Color equality also compares the
@@ -309,18 +309,18 @@ Partial Public Class Achslast
                 Dim LabelGG As Label = PrintGetLabelSelf("LabelGG")
                 If LabelGG.ForeColor <> Color.Red Then
                     strBreite = CStr(gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 162)
 
                     strFirmenName = PrintGetLabel("Label64")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label64 ends at 55 mm and Label65 starts at 56 mm, leaving a 1 mm gap
                     ' between the pair.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 55 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
                     strFirmenName = PrintGetLabel("Label65")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 56, 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 56, mmInPoint * 166)
                 Else
                     strBreite = CStr(gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 2.834645669291339R * 60 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 162)
 
                     objPicture = PrintGetPicture("PictureBox3")
                     If objPicture Is Nothing = False Then
@@ -329,83 +329,83 @@ Partial Public Class Achslast
                         ' its top at 159 mm above the 162 mm baseline. strBreite must still hold
                         ' the bold total's width at this point; measuring another text first would
                         ' move the image.
-                        Dim intluecke As Integer = 2.834645669291339R * 54 - CDbl(strBreite)
+                        Dim intluecke As Integer = mmInPoint * 54 - CDbl(strBreite)
 
-                        gfx.DrawImage(objPicture, intluecke, 2.834645669291339R * 159)
+                        gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
                     strFirmenName = PrintGetLabel("Label64")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 55 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
                     strFirmenName = PrintGetLabel("Label65")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 56, 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 56, mmInPoint * 166)
                 End If
                 strFirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 162)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 162)
 
                 ' Two left-aligned columns start at 62 mm and 90 mm, on the same 4 mm rows as the
                 ' weights.
                 strFirmenName = PrintGetLabel("Label127")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label132")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 90, 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label126")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label131")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 90, 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label125")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label130")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 90, 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label124")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label129")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 90, 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label118")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 62, 2.834645669291339R * 157)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 157)
                 strFirmenName = PrintGetLabel("Label128")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 90, 2.834645669291339R * 157)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 157)
 
                 strFirmenName = PrintGetLabel("Label78") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 137)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 137)
                 strFirmenName = PrintGetLabel("Label83") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label88") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label93") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label98") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label103") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 157)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 157)
 
                 strFirmenName = "Total:"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 10, 2.834645669291339R * 162)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 162)
                 Dim LabelVA As Label = PrintGetLabelSelf("LabelVA")
                 If LabelVA.ForeColor <> Color.Red Then
                     strBreite = CStr(gfx.MeasureString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 162)
 
                     strFirmenName = PrintGetLabel("Label57")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label57 ends at 133 mm and Label35 starts at 134 mm.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 133 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
 
                     ' Texts of 20 or more characters are split at the comma. The first part stays
                     ' on the 166 mm row, the second is drawn red 4 mm lower, and the warning image
@@ -413,108 +413,108 @@ Partial Public Class Achslast
                     ' splitAry(1) raises and the error handler ends the run without saving.
                     strFirmenName = PrintGetLabel("Label35")
                     If strFirmenName.Length < 20 Then
-                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 134, 2.834645669291339R * 166)
+                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
                     Else
                         Dim splitAry(-1) As String
                         splitAry = strFirmenName.Split(","c)
-                        gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 134, 2.834645669291339R * 166)
-                        gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 125, 2.834645669291339R * 170)
+                        gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
+                        gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 125, mmInPoint * 170)
 
                         objPicture = PrintGetPicture("PictureBox3")
                         If objPicture Is Nothing = False Then
-                            gfx.DrawImage(objPicture, 2.834645669291339R * 120, 2.834645669291339R * 166)
+                            gfx.DrawImage(objPicture, mmInPoint * 120, mmInPoint * 166)
                         End If
                     End If
                 Else
                     strBreite = CStr(gfx.MeasureString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 2.834645669291339R * 138 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 162)
 
                     objPicture = PrintGetPicture("PictureBox3")
                     If objPicture Is Nothing = False Then
                         ' Same 6 mm offset as in the Gesamt column, here measured from the 138 mm
                         ' right edge.
-                        Dim intluecke As Integer = 2.834645669291339R * 132 - CDbl(strBreite)
+                        Dim intluecke As Integer = mmInPoint * 132 - CDbl(strBreite)
 
-                        gfx.DrawImage(objPicture, intluecke, 2.834645669291339R * 159)
+                        gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
                     strFirmenName = PrintGetLabel("Label57")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 133 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
 
                     ' Same split rule as in the non-red branch, but here the second part starts at
                     ' 134 mm.
                     strFirmenName = PrintGetLabel("Label35")
                     If strFirmenName.Length < 20 Then
-                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 134, 2.834645669291339R * 166)
+                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 134, mmInPoint * 166)
                     Else
                         Dim splitAry(-1) As String
                         splitAry = strFirmenName.Split(","c)
-                        gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 134, 2.834645669291339R * 166)
-                        gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 134, 2.834645669291339R * 170)
+                        gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
+                        gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 134, mmInPoint * 170)
 
                         objPicture = PrintGetPicture("PictureBox3")
                         If objPicture Is Nothing = False Then
-                            gfx.DrawImage(objPicture, 2.834645669291339R * 120, 2.834645669291339R * 166)
+                            gfx.DrawImage(objPicture, mmInPoint * 120, mmInPoint * 166)
                         End If
                     End If
                 End If
 
 
                 strFirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 140, 2.834645669291339R * 162)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 140, mmInPoint * 162)
 
                 strFirmenName = PrintGetLabel("Label74") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 137)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 137)
                 strFirmenName = PrintGetLabel("Label81") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 141)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 141)
                 strFirmenName = PrintGetLabel("Label86") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 145)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 145)
                 strFirmenName = PrintGetLabel("Label91") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 149)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 149)
                 strFirmenName = PrintGetLabel("Label96") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 153)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 153)
                 strFirmenName = PrintGetLabel("Label101") & " kg"
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 157)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 157)
 
                 'LabelHA
                 Dim LabelHA As Label = PrintGetLabelSelf("LabelHA")
                 If LabelHA.ForeColor <> Color.Red Then
                     strBreite = CStr(gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 162)
 
                     strFirmenName = PrintGetLabel("Label58")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label58 ends at 216.2 mm and Label53 starts at 216.95 mm.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 216.2 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
                     strFirmenName = PrintGetLabel("Label53")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 216.95, 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.95, mmInPoint * 166)
                 Else
                     strBreite = CStr(gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 2.834645669291339R * 221 - CDbl(strBreite), 2.834645669291339R * 162)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 162)
 
                     objPicture = PrintGetPicture("PictureBox3")
                     If objPicture Is Nothing = False Then
                         ' Same 6 mm offset, here measured from the 221 mm right edge.
-                        Dim intluecke As Integer = 2.834645669291339R * 215 - CDbl(strBreite)
+                        Dim intluecke As Integer = mmInPoint * 215 - CDbl(strBreite)
 
-                        gfx.DrawImage(objPicture, intluecke, 2.834645669291339R * 159)
+                        gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
                     strFirmenName = PrintGetLabel("Label58")
                     strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 216.2 - CDbl(strBreite), 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
                     strFirmenName = PrintGetLabel("Label53")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 2.834645669291339R * 216.95, 2.834645669291339R * 166)
+                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.95, mmInPoint * 166)
                 End If
                 strFirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 223, 2.834645669291339R * 162)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 223, mmInPoint * 162)
 
                 ' Format for the drawing labels: the x value given with it is the horizontal
                 ' centre of the text.
@@ -522,49 +522,49 @@ Partial Public Class Achslast
                 fmt.Alignment = XStringAlignment.Center
 
                 strFirmenName = "VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 130, 2.834645669291339R * 112, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 130, mmInPoint * 112, fmt)
                 strFirmenName = "HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 212, 2.834645669291339R * 112, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 212, mmInPoint * 112, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungZ")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
                 ' Z is right-aligned on 137 mm and A2 on 247 mm. The other drawing labels are
                 ' centred on or start at their x.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 137 - CDbl(strBreite), 2.834645669291339R * 52)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 137 - CDbl(strBreite), mmInPoint * 52)
                 strFirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 199, 2.834645669291339R * 49, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 49, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 146, 2.834645669291339R * 49, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 146, mmInPoint * 49, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungA2")
                 strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 247 - CDbl(strBreite), 2.834645669291339R * 84)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 247 - CDbl(strBreite), mmInPoint * 84)
                 strFirmenName = PrintGetLabel("LabelZeichnungA1")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 156, 2.834645669291339R * 68)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 156, mmInPoint * 68)
                 strFirmenName = PrintGetLabel("Label33")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 199, 2.834645669291339R * 77, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 77, fmt)
                 strFirmenName = PrintGetLabel("Label61")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 155.1, 2.834645669291339R * 94)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 155.1, mmInPoint * 94)
 
                 strFirmenName = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 165, 2.834645669291339R * 116, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 165, mmInPoint * 116, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 205, 2.834645669291339R * 116, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 205, mmInPoint * 116, fmt)
                 strFirmenName = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 172, 2.834645669291339R * 121, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 172, mmInPoint * 121, fmt)
                 Dim LabelZeichnungUeberhang As Label = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' When the overhang is shown red, the warning image goes at 231 mm, 110 mm, above
                 ' the value centred at 116 mm.
                 If LabelZeichnungUeberhang.ForeColor <> Color.Red Then
-                    gfx.DrawString(LabelZeichnungUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 2.834645669291339R * 231, 2.834645669291339R * 116, fmt)
+                    gfx.DrawString(LabelZeichnungUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 231, mmInPoint * 116, fmt)
                 Else
-                    gfx.DrawString(LabelZeichnungUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 2.834645669291339R * 231, 2.834645669291339R * 116, fmt)
+                    gfx.DrawString(LabelZeichnungUeberhang.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 231, mmInPoint * 116, fmt)
                     objPicture = PrintGetPicture("PictureBox3")
                     If objPicture Is Nothing = False Then
-                        gfx.DrawImage(objPicture, 2.834645669291339R * 231, 2.834645669291339R * 110)
+                        gfx.DrawImage(objPicture, mmInPoint * 231, mmInPoint * 110)
                     End If
                 End If
 
                 strFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 2.834645669291339R * 231, 2.834645669291339R * 120, fmt)
+                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 231, mmInPoint * 120, fmt)
 
                 ' EndsWith ignores case here, so a name ending in ".PDF" gets no second
                 ' extension.

@@ -150,8 +150,8 @@ Partial Public Class Achslast
                     Dim logowidth As Integer = 152
                     Dim logoHeight As Integer = 77
 
-                    logowidth = logowidth * 2.834645669291339
-                    logoHeight = logoHeight * 2.834645669291339
+                    logowidth = logowidth * mmInPoint
+                    logoHeight = logoHeight * mmInPoint
 
                     gfx.DrawImage(bild, logox, logoy, logowidth, logoHeight)
 
@@ -590,7 +590,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 388.3464566929134) 'Mitte
+                               (60 * mmInPoint) - sText, 388.3464566929134) 'Mitte
 
                 'Kran VA
                 FirmenName = ""
@@ -604,7 +604,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 399.68503937007875)
+                               (60 * mmInPoint) - sText, 399.68503937007875)
 
                 'Fahrzeug VA
                 FirmenName = ""
@@ -618,7 +618,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 411.02362204724415)
+                               (60 * mmInPoint) - sText, 411.02362204724415)
 
                 'Fahrer VA
                 FirmenName = ""
@@ -632,7 +632,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 422.3622047244095)
+                               (60 * mmInPoint) - sText, 422.3622047244095)
 
                 'Fahrer + VA
                 FirmenName = ""
@@ -646,7 +646,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 433.70078740157487)
+                               (60 * mmInPoint) - sText, 433.70078740157487)
                 'Aufbau VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label73") & " kg"
@@ -659,7 +659,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * 2.834645669291339) - sText, 445.0393700787402)
+                               (60 * mmInPoint) - sText, 445.0393700787402)
 
                 'GG VA
                 FirmenName = ""
@@ -684,7 +684,7 @@ Partial Public Class Achslast
                     gfx.DrawString(lbl_gg.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (60 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (60 * mmInPoint) - sText, 459.2125984251969)
                     'Zusätzlich den erweiterungstext
                     FirmenName = Me.PrintGetLabel("Label64")
 
@@ -698,12 +698,12 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (54 * 2.834645669291339) - sText, 470.55118110236225)
+                                   (54 * mmInPoint) - sText, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label65"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   56 * 2.834645669291339, 470.55118110236225)
+                                   56 * mmInPoint, 470.55118110236225)
 
                 Else
 
@@ -717,7 +717,7 @@ Partial Public Class Achslast
                     gfx.DrawString(lbl_gg.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (60 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (60 * mmInPoint) - sText, 459.2125984251969)
 
                     ' Without an image in PictureBox3, only the red text marks the overload.
                     bild = Me.PrintGetPicture("PictureBox3")
@@ -726,7 +726,7 @@ Partial Public Class Achslast
                         ' The warning image sits left of the red total. Its x is 54 mm minus the
                         ' width of the bold total still held in sText, and its y is 477.17 - 27.01
                         ' = 450.16 points. lxo is Integer, so x is rounded.
-                        Dim lxo As Integer = (54 * 2.834645669291339) - sText
+                        Dim lxo As Integer = (54 * mmInPoint) - sText
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
                     End If
@@ -742,12 +742,12 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (54 * 2.834645669291339) - sText, 470.55118110236225)
+                                   (54 * mmInPoint) - sText, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label65"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   56 * 2.834645669291339, 470.55118110236225)
+                                   56 * mmInPoint, 470.55118110236225)
 
                 End If
 
@@ -758,7 +758,7 @@ Partial Public Class Achslast
                 ' Percentage text starts 2 mm right of the 60 mm column edge, on the totals row.
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 62 * 2.834645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 62 * mmInPoint,
                                459.2125984251969)
                 '----------------------------
                 'HA
@@ -776,7 +776,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * 2.834645669291339) - sText, 399.68503937007875)
+                               (62 * mmInPoint) - sText, 399.68503937007875)
                 'Leer
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label132")
@@ -784,7 +784,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               90 * 2.834645669291339, 399.68503937007875)
+                               90 * mmInPoint, 399.68503937007875)
                 'Kran HA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label126")
@@ -797,7 +797,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * 2.834645669291339) - sText, 411.02362204724415)
+                               (62 * mmInPoint) - sText, 411.02362204724415)
                 'Kran VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label131")
@@ -805,7 +805,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               90 * 2.834645669291339, 411.02362204724415)
+                               90 * mmInPoint, 411.02362204724415)
 
                 'Fahrzeug HA
                 FirmenName = ""
@@ -819,7 +819,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * 2.834645669291339) - sText, 422.3622047244095)
+                               (62 * mmInPoint) - sText, 422.3622047244095)
                 'Fahrzeug VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label130")
@@ -828,7 +828,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               90 * 2.834645669291339, 422.3622047244095)
+                               90 * mmInPoint, 422.3622047244095)
                 'Fahrer HA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label124")
@@ -841,7 +841,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * 2.834645669291339) - sText, 433.70078740157487)
+                               (62 * mmInPoint) - sText, 433.70078740157487)
                 'Fahrer VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label129")
@@ -849,7 +849,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               90 * 2.834645669291339, 433.70078740157487)
+                               90 * mmInPoint, 433.70078740157487)
                 'Aufbau HA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label118")
@@ -862,7 +862,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * 2.834645669291339) - sText, 445.0393700787402)
+                               (62 * mmInPoint) - sText, 445.0393700787402)
                 'Aufbau VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label128")
@@ -870,7 +870,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               90 * 2.834645669291339, 445.0393700787402)
+                               90 * mmInPoint, 445.0393700787402)
                 'GG VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label78") & " kg"
@@ -883,7 +883,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 388.3464566929134)
+                               (138 * mmInPoint) - sText, 388.3464566929134)
                 'Kran Hinterachse
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label83") & " kg"
@@ -896,7 +896,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 399.68503937007875)
+                               (138 * mmInPoint) - sText, 399.68503937007875)
                 'Fahrzeug VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label88") & " kg"
@@ -909,7 +909,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 411.02362204724415)
+                               (138 * mmInPoint) - sText, 411.02362204724415)
                 'Fahrer VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label93") & " kg"
@@ -922,7 +922,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 422.3622047244095)
+                               (138 * mmInPoint) - sText, 422.3622047244095)
                 'Fahrer HA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label98") & " kg"
@@ -935,7 +935,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 433.70078740157487)
+                               (138 * mmInPoint) - sText, 433.70078740157487)
                 'Aufbau VA
                 FirmenName = ""
                 FirmenName = Me.PrintGetLabel("Label103") & " kg"
@@ -948,7 +948,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * 2.834645669291339) - sText, 445.0393700787402)
+                               (138 * mmInPoint) - sText, 445.0393700787402)
                 'Gesamt
                 gfx.DrawString("Total:",
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
@@ -969,7 +969,7 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (138 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (138 * mmInPoint) - sText, 459.2125984251969)
                     'Divisionszelle
                     FirmenName = Me.PrintGetLabel("Label57")
 
@@ -994,7 +994,7 @@ Partial Public Class Achslast
                         gfx.DrawString(FirmenName,
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                System.Drawing.FontStyle.Regular),
-                                       New System.Drawing.SolidBrush(System.Drawing.Color.Black), 134 * 2.834645669291339,
+                                       New System.Drawing.SolidBrush(System.Drawing.Color.Black), 134 * mmInPoint,
                                        470.55118110236225)
                     Else
 
@@ -1006,7 +1006,7 @@ Partial Public Class Achslast
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                System.Drawing.FontStyle.Regular),
                                        New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                       134 * 2.834645669291339, 470.55118110236225)
+                                       134 * mmInPoint, 470.55118110236225)
 
                         gfx.DrawString(str(1),
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
@@ -1036,14 +1036,14 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (138 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (138 * mmInPoint) - sText, 459.2125984251969)
 
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
                         ' Same placement rule as for the gross weight, with the reference edge at
                         ' 132 mm (374.17 points) minus the width of the bold total.
-                        Dim lxo As Integer = (132 * 2.834645669291339) - sText
+                        Dim lxo As Integer = (132 * mmInPoint) - sText
 
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
@@ -1107,7 +1107,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 139.9606299212599 * 2.834645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 139.9606299212599 * mmInPoint,
                                459.2125984251969)
                 'Aufbau GG
                 FirmenName = ""
@@ -1121,7 +1121,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 388.3464566929134)
+                               (221.0934796381334 * mmInPoint) - sText, 388.3464566929134)
                 '------------------------
                 'Aufbau VA
                 FirmenName = ""
@@ -1135,7 +1135,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 399.68503937007875)
+                               (221.0934796381334 * mmInPoint) - sText, 399.68503937007875)
 
                 'Aufbau Mitte
 
@@ -1150,7 +1150,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 411.02362204724415)
+                               (221.0934796381334 * mmInPoint) - sText, 411.02362204724415)
 
                 'Fahrer VA + Aufbau + GG
                 FirmenName = ""
@@ -1164,7 +1164,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 422.3622047244095)
+                               (221.0934796381334 * mmInPoint) - sText, 422.3622047244095)
 
                 'Fahrer HA + Aufbau 
                 FirmenName = ""
@@ -1178,7 +1178,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 433.70078740157487)
+                               (221.0934796381334 * mmInPoint) - sText, 433.70078740157487)
 
                 'Fahrer + HA
                 FirmenName = ""
@@ -1192,7 +1192,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * 2.834645669291339) - sText, 445.0393700787402)
+                               (221.0934796381334 * mmInPoint) - sText, 445.0393700787402)
                 'HA
                 Dim lbl_ha As Label = Me.PrintGetLabelSelf("LabelHA")
 
@@ -1209,7 +1209,7 @@ Partial Public Class Achslast
                     gfx.DrawString(lbl_ha.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (221.0934796381334 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (221.0934796381334 * mmInPoint) - sText, 459.2125984251969)
 
                     ' Label58 ends at 216.39 mm and Label53 starts at 217.08 mm, so the two parts
                     ' meet with about 0.7 mm between them.
@@ -1223,11 +1223,11 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (216.39371983595116 * 2.834645669291339) - sText, 470.55118110236225)
+                                   (216.39371983595116 * mmInPoint) - sText, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label53"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                                   New System.Drawing.SolidBrush(System.Drawing.Color.Black), 217.08439703537655 * 2.834645669291339, 470.55118110236225)
+                                   New System.Drawing.SolidBrush(System.Drawing.Color.Black), 217.08439703537655 * mmInPoint, 470.55118110236225)
                 Else
                     FirmenName = lbl_ha.Text & " kg"
 
@@ -1239,14 +1239,14 @@ Partial Public Class Achslast
                     gfx.DrawString(lbl_ha.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (221.0934796381334 * 2.834645669291339) - sText, 459.2125984251969)
+                                   (221.0934796381334 * mmInPoint) - sText, 459.2125984251969)
 
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
                         ' Same placement rule, with the reference edge at 215 mm (609.45 points)
                         ' minus the width of the bold total.
-                        Dim lxo As Integer = (215 * 2.834645669291339) - sText
+                        Dim lxo As Integer = (215 * mmInPoint) - sText
 
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
@@ -1262,11 +1262,11 @@ Partial Public Class Achslast
                     gfx.DrawString(FirmenName,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (216.39371983595116 * 2.834645669291339) - sText, 470.55118110236225)
+                                   (216.39371983595116 * mmInPoint) - sText, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label53"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                                   New System.Drawing.SolidBrush(System.Drawing.Color.Red), 217.08439703537655 * 2.834645669291339, 470.55118110236225)
+                                   New System.Drawing.SolidBrush(System.Drawing.Color.Red), 217.08439703537655 * mmInPoint, 470.55118110236225)
 
                 End If
                 'prozent HA
@@ -1275,7 +1275,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (222.99606299212599 * 2.834645669291339), 459.2125984251969)
+                               (222.99606299212599 * mmInPoint), 459.2125984251969)
 
                 'Füge Taxbuchstaben beim Drehkranz ein VA /HA
                 format = New XStringFormat()
@@ -1290,8 +1290,8 @@ Partial Public Class Achslast
                 ' VA and HA markers are centred at 130.08 mm and 212.04 mm, 112 mm from the top.
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 130.0757874015748 * 2.834645669291339,
-                               112 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 130.0757874015748 * mmInPoint,
+                               112 * mmInPoint, format)
 
                 FirmenName = ""
                 FirmenName = "HA"
@@ -1299,7 +1299,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               212.03937007874015 * 2.834645669291339, 112 * 2.834645669291339, format)
+                               212.03937007874015 * mmInPoint, 112 * mmInPoint, format)
 
                 'Variablenwerte einfügen
 
@@ -1316,7 +1316,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (137 * 2.834645669291339) - sText, 147.40157480314963)
+                               (137 * mmInPoint) - sText, 147.40157480314963)
 
                 'Text der Varialbe Null (ehemals bei x2 Null setzen)
                 FirmenName = ""
@@ -1326,8 +1326,8 @@ Partial Public Class Achslast
                 ' LabelZeichnungLaenge is at 199 mm, Y1 at 146.03 mm and Y2 at 252 mm.
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * 2.834645669291339,
-                               49 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * mmInPoint,
+                               49 * mmInPoint, format)
 
                 'hole Y1 Text gesamt länge
                 FirmenName = ""
@@ -1335,8 +1335,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 146.03346456692915 * 2.834645669291339,
-                               49 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 146.03346456692915 * mmInPoint,
+                               49 * mmInPoint, format)
 
                 'hole Y2 Text Aufbau
                 FirmenName = ""
@@ -1344,7 +1344,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 252 * 2.834645669291339, 49 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 252 * mmInPoint, 49 * mmInPoint, format)
 
 
                 'hole A2 Text wert
@@ -1361,7 +1361,7 @@ Partial Public Class Achslast
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (247 * 2.834645669291339) - sText, 84 * 2.834645669291339)
+                               (247 * mmInPoint) - sText, 84 * mmInPoint)
 
                 'hole A1 Text Wert
                 FirmenName = ""
@@ -1369,7 +1369,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 156 * 2.834645669291339, 68 * 2.834645669291339)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 156 * mmInPoint, 68 * mmInPoint)
 
 
                 'hole X1 Text Hinweis
@@ -1378,8 +1378,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * 2.834645669291339,
-                               77 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * mmInPoint,
+                               77 * mmInPoint, format)
 
 
                 'Text für Zeichnung B1 holen-----------------------------------------------
@@ -1388,8 +1388,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 7, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 155 * 2.834645669291339,
-                               94 * 2.834645669291339)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 155 * mmInPoint,
+                               94 * mmInPoint)
 
                 'hole X1 Text Wert
                 FirmenName = ""
@@ -1399,8 +1399,8 @@ Partial Public Class Achslast
                 ' at 172 mm, 5 mm lower.
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 165 * 2.834645669291339,
-                               116 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 165 * mmInPoint,
+                               116 * mmInPoint, format)
 
                 'hole X2 Text Wert
                 FirmenName = ""
@@ -1408,8 +1408,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 205 * 2.834645669291339,
-                               116 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 205 * mmInPoint,
+                               116 * mmInPoint, format)
 
                 'hole WB Text Wert
                 FirmenName = ""
@@ -1417,8 +1417,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 172 * 2.834645669291339,
-                               121 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 172 * mmInPoint,
+                               121 * mmInPoint, format)
 
 
                 'Überhang Vorne
@@ -1430,20 +1430,20 @@ Partial Public Class Achslast
 
                     gfx.DrawString(lbl_ueber.Text,
                                    New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                                   New System.Drawing.SolidBrush(System.Drawing.Color.Black), 233 * 2.834645669291339,
-                                   116 * 2.834645669291339, format)
+                                   New System.Drawing.SolidBrush(System.Drawing.Color.Black), 233 * mmInPoint,
+                                   116 * mmInPoint, format)
 
                 Else
 
                     gfx.DrawString(lbl_ueber.Text,
                                    New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
-                                   New System.Drawing.SolidBrush(System.Drawing.Color.Red), 233 * 2.834645669291339,
-                                   116 * 2.834645669291339, format)
+                                   New System.Drawing.SolidBrush(System.Drawing.Color.Red), 233 * mmInPoint,
+                                   116 * mmInPoint, format)
 
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
-                        gfx.DrawImage(bild, 233 * 2.834645669291339, 110 * 2.834645669291339)
+                        gfx.DrawImage(bild, 233 * mmInPoint, 110 * mmInPoint)
 
                     End If
 
@@ -1455,8 +1455,8 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 233 * 2.834645669291339,
-                               120 * 2.834645669291339, format)
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 233 * mmInPoint,
+                               120 * mmInPoint, format)
 
 
                 ' The comparison ignores case, so a name ending in ".PDF" is kept as it is.

@@ -129,8 +129,8 @@ Partial Public Class Achslast
                     ' The box size is given in millimetres and converted at 72 / 25.4 = 2.8346 pt
                     ' per mm. Example: 146 x 77 mm gives 413.86 -> 414 by 218.27 -> 218 pt. The
                     ' position 298, 142 is already in points.
-                    bw_img_Export *= 2.834645669291339
-                    bh_img_Export *= 2.834645669291339
+                    bw_img_Export *= mmInPoint
+                    bh_img_Export *= mmInPoint
 
 
                     gfx_Export.DrawImage(img_Export, x_img_Export, y_img_Export, bw_img_Export, bh_img_Export)

@@ -63,11 +63,11 @@ Partial Public Class Achslast
                 Dim nImageHeigth As Int32 = page.Height.Value
 
                 ' 2.834645669291339 is 72 / 25.4, the number of PDF points in one millimetre, so
-                ' every "n * 2.834645669291339" in this method is a position or size in
+                ' every "n * mmInPoint" in this method is a position or size in
                 ' millimetres; 10 mm becomes about 28.35 points. The result is stored in Int32, so
                 ' it is rounded to whole points.
-                nImageWidth -= 10.0 * 2.834645669291339 'Skalierung 1mm=2.834645669291339
-                nImageHeigth -= 20.0 * 2.834645669291339
+                nImageWidth -= 10.0 * mmInPoint 'Skalierung 1mm=2.834645669291339
+                nImageHeigth -= 20.0 * mmInPoint
 
                 'Rechteck
                 Dim rect As New Rectangle
@@ -82,10 +82,10 @@ Partial Public Class Achslast
                 ' The frame starts 5 mm from the left and 15 mm from the top; with 10 mm taken off
                 ' the width and 20 mm off the height, it ends 5 mm from the right and bottom
                 ' edges.
-                gfx.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black), 5 * 2.834645669291339, 15 * 2.834645669291339, rect.Width, rect.Height)
+                gfx.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black), 5 * mmInPoint, 15 * mmInPoint, rect.Width, rect.Height)
 
                 'Line
-                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), 5 * 2.834645669291339, nHoehe - 18 * 2.834645669291339, nBreite - 5 * 2.834645669291339, nHoehe - 18 * 2.834645669291339)
+                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), 5 * mmInPoint, nHoehe - 18 * mmInPoint, nBreite - 5 * mmInPoint, nHoehe - 18 * mmInPoint)
 
                 Dim nImageOrygWidth As Int32
                 Dim nImageOrygHeight As Int32
@@ -98,14 +98,14 @@ Partial Public Class Achslast
                 ' the left and 50 mm from the top.
                 If Not fm Is Nothing Then
                     'Position 
-                    Dim LeftCorner As Int32 = 105 * 2.834645669291339
-                    Dim TopCorner As Int32 = 50 * 2.834645669291339
+                    Dim LeftCorner As Int32 = 105 * mmInPoint
+                    Dim TopCorner As Int32 = 50 * mmInPoint
 
                     fmWidth = 152
                     fmHeight = 77
                     'Umwandeln in mm
-                    fmWidth = fmWidth * 2.834645669291339
-                    fmHeight = fmHeight * 2.834645669291339
+                    fmWidth = fmWidth * mmInPoint
+                    fmHeight = fmHeight * mmInPoint
 
                     gfx.DrawImage(fm, LeftCorner, TopCorner, fmWidth, fmHeight)
 
@@ -114,7 +114,7 @@ Partial Public Class Achslast
 
                 'Firmenname links unten
                 FirmenName = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, nHoehe - 10 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, nHoehe - 10 * mmInPoint)
 
                 ' Eigenes Logo aus Firmeneinstellungen lesen
                 FirmenName = ""
@@ -133,40 +133,40 @@ Partial Public Class Achslast
 
 
                             'Skalierung messen
-                            If nImageOrygWidth <= 50 * 2.834645669291339 And nImageOrygHeight <= 30 * 2.834645669291339 Then
+                            If nImageOrygWidth <= 50 * mmInPoint And nImageOrygHeight <= 30 * mmInPoint Then
                                 ' The logo's right edge is 7 mm from the page edge and its top 17
                                 ' mm from the top, 2 mm inside the frame.
-                                gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, nImageOrygWidth, nImageOrygHeight)
+                                gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * mmInPoint, 17 * mmInPoint, nImageOrygWidth, nImageOrygHeight)
                             Else
-                                If nImageOrygWidth > 50 * 2.834645669291339 Then
+                                If nImageOrygWidth > 50 * mmInPoint Then
                                     'Skalierung Breite
-                                    nNewWidth = nImageOrygWidth / (nImageOrygWidth / (50 * 2.834645669291339))
-                                    nNewHigth = nImageOrygHeight / (nImageOrygWidth / (50 * 2.834645669291339))
+                                    nNewWidth = nImageOrygWidth / (nImageOrygWidth / (50 * mmInPoint))
+                                    nNewHigth = nImageOrygHeight / (nImageOrygWidth / (50 * mmInPoint))
                                     nImageOrygWidth = nNewWidth
                                     nImageOrygHeight = nNewHigth
-                                    If nNewHigth > 30 * 2.834645669291339 Then
+                                    If nNewHigth > 30 * mmInPoint Then
                                         'Hone neu skalieren
-                                        Dim nNewHeight2 As Int32 = nNewHigth / (nNewHigth / (30 * 2.834645669291339))
-                                        Dim nNewWidth2 As Int32 = nNewWidth / (nNewHigth / (30 * 2.834645669291339))
+                                        Dim nNewHeight2 As Int32 = nNewHigth / (nNewHigth / (30 * mmInPoint))
+                                        Dim nNewWidth2 As Int32 = nNewWidth / (nNewHigth / (30 * mmInPoint))
                                         nImageOrygWidth = nNewWidth2
                                         nImageOrygHeight = nNewHeight2
                                     End If
-                                    gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, nImageOrygWidth, nImageOrygHeight)
+                                    gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * mmInPoint, 17 * mmInPoint, nImageOrygWidth, nImageOrygHeight)
 
-                                ElseIf nImageOrygHeight > 30 * 2.834645669291339 Then
+                                ElseIf nImageOrygHeight > 30 * mmInPoint Then
                                     'Skalierung Hoehe
-                                    nNewWidth = nImageOrygWidth / (nImageOrygHeight / (30 * 2.834645669291339))
-                                    nNewHigth = nImageOrygHeight / (nImageOrygHeight / (30 * 2.834645669291339))
+                                    nNewWidth = nImageOrygWidth / (nImageOrygHeight / (30 * mmInPoint))
+                                    nNewHigth = nImageOrygHeight / (nImageOrygHeight / (30 * mmInPoint))
                                     nImageOrygWidth = nNewWidth
                                     nImageOrygHeight = nNewHigth
-                                    If nNewWidth > 50 * 2.834645669291339 Then
+                                    If nNewWidth > 50 * mmInPoint Then
                                         'Hone neu skalieren
-                                        Dim nNewHeight2 As Int32 = nNewHigth / (nNewHigth / (50 * 2.834645669291339))
-                                        Dim nNewWidth2 As Int32 = nNewWidth / (nNewHigth / (50 * 2.834645669291339))
+                                        Dim nNewHeight2 As Int32 = nNewHigth / (nNewHigth / (50 * mmInPoint))
+                                        Dim nNewWidth2 As Int32 = nNewWidth / (nNewHigth / (50 * mmInPoint))
                                         nImageOrygWidth = nNewWidth2
                                         nImageOrygHeight = nNewHeight2
                                     End If
-                                    gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * 2.834645669291339, 17 * 2.834645669291339, nImageOrygWidth, nImageOrygHeight)
+                                    gfx.DrawImage(fm, nBreite - nImageOrygWidth - 7 * mmInPoint, 17 * mmInPoint, nImageOrygWidth, nImageOrygHeight)
                                 End If
                             End If
                             fm.Dispose()
@@ -177,7 +177,7 @@ Partial Public Class Achslast
                 FirmenName = Date.Now & "   " & GetFileNameWithoutPath(sPDFFileDialog.FileName)
                 ' Date.Now is formatted with the current culture, followed by the chosen file name
                 ' without its folder.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 5 * 2.834645669291339, nHoehe - 2 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 5 * mmInPoint, nHoehe - 2 * mmInPoint)
 
                 'Copyright rechts unten
                 FirmenName = "AXLE-LOAD 2.0"
@@ -186,20 +186,20 @@ Partial Public Class Achslast
                 Dim noch As String = CSng(siz.Width)
                 ' Right-aligned: the measured text width is subtracted so the text ends 5 mm from
                 ' the right page edge.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), nBreite - noch - 5 * 2.834645669291339, nHoehe - 2 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), nBreite - noch - 5 * mmInPoint, nHoehe - 2 * mmInPoint)
 
                 'Überschrift links
                 FirmenName = "Achslastberechnung  " & PrintGetLabel("Label1")
                 ' The header lines below are spaced 5 mm apart, from 22 mm to 47 mm.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 22 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 22 * mmInPoint)
 
                 'Firma
                 FirmenName = PrintGetTextBox("TextKunde")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 27 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 27 * mmInPoint)
 
                 'Zugmaschine
                 FirmenName = PrintGetTextBox("TextFzg")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 32 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 32 * mmInPoint)
 
                 'Zulässige Achslasten
                 Dim VA, HA, GG As String
@@ -211,63 +211,63 @@ Partial Public Class Achslast
                 If HA = String.Empty Then HA = "____"
                 If GG = String.Empty Then GG = "____"
                 FirmenName = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast HA: " & HA & " kg | Zul. GG: " & GG & " kg"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 37 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 37 * mmInPoint)
 
                 'Aufbau
                 FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 42 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 42 * mmInPoint)
 
                 'Labordwand
                 FirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 47 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 47 * mmInPoint)
 
                 'Z-Erklärung
                 FirmenName = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend lines are spaced 3 mm apart, from 99 mm to 117 mm.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 99 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 99 * mmInPoint)
 
                 'AL-Erklärung
                 FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 102 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 102 * mmInPoint)
 
                 'Y-Erklärung
                 FirmenName = "Y =" & vbTab & "Breite der Ladebordwand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 105 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 105 * mmInPoint)
 
                 'WB-Erklärung
                 FirmenName = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 108 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 108 * mmInPoint)
 
                 'X1-Erklärung
                 FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 111 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 111 * mmInPoint)
                 'X2-Erklärung
                 FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 114 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 114 * mmInPoint)
 
                 'A-Erklärung
                 FirmenName = "A =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 117 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 117 * mmInPoint)
 
                 'Gewichte-Übersicht
                 FirmenName = "Gewichte"
                 ' Column headings at 46, 128 and 210 mm; the amounts below end at 60, 138 and 221
                 ' mm, so each heading sits to the left of its right-aligned numbers.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 133 * mmInPoint)
 
                 'Gesamtgewicht
                 FirmenName = "Gesamt"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 46 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 46 * mmInPoint, 133 * mmInPoint)
 
                 'Gewichte-Übersicht
                 FirmenName = "VA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 128 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 128 * mmInPoint, 133 * mmInPoint)
 
                 'Gewichte-Übersicht
                 FirmenName = "HA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 210 * 2.834645669291339, 133 * 2.834645669291339)
+                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 210 * mmInPoint, 133 * mmInPoint)
                 'Linie
-                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 * 2.834645669291339, 134 * 2.834645669291339, nBreite - 25 * 2.834645669291339, 134 * 2.834645669291339)
+                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, nBreite - 25 * mmInPoint, 134 * mmInPoint)
 
                 Dim DimText As String, siz2 As String
 
@@ -275,56 +275,56 @@ Partial Public Class Achslast
                 DimText = PrintGetLabel("Label80")
                 ' Weight rows are 4 mm apart, from 137 mm to 157 mm, between the rules at 134 and
                 ' 158 mm; totals follow at 162 mm and reasons at 166 and 170 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 137 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 137 * mmInPoint)
 
                 DimText = PrintGetLabel("Label85")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label90")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label95")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label100")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label105")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 157 * mmInPoint)
                 'Linie
-                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 * 2.834645669291339, 158 * 2.834645669291339, nBreite - 25 * 2.834645669291339, 158 * 2.834645669291339)
+                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, nBreite - 25 * mmInPoint, 158 * mmInPoint)
 
                 ' Right-aligned at 60 mm: the measured width of the amount including " kg" is
                 ' subtracted from the x position.
                 DimText = PrintGetLabel("Label115") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 137 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 137 * mmInPoint)
 
                 DimText = PrintGetLabel("Label113") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label111") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label109") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label77") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label73") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 157 * mmInPoint)
 
                 Dim lblGG As System.Windows.Forms.Label = PrintGetLabelSelf("LabelGG")
                 ' LabelGG's text and colour come from the form, so this branch decides on colour
@@ -333,89 +333,89 @@ Partial Public Class Achslast
                     siz = gfx.MeasureString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
                     ' Bold total at 162 mm, right-aligned at 60 mm like the rows above.
-                    gfx.DrawString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 60 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 60 * mmInPoint - siz2, 162 * mmInPoint)
 
                     DimText = PrintGetLabel("Label64")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
                     ' Label64 ends at 55 mm and Label65 starts at 56 mm, leaving a 1 mm gap
                     ' between the two parts.
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 55 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 55 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label65")
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 56 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 56 * mmInPoint, 166 * mmInPoint)
                 Else
                     siz = gfx.MeasureString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 60 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblGG.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 60 * mmInPoint - siz2, 162 * mmInPoint)
                     'Warndreieck
                     fm = PrintGetPicture("PictureBox3")
                     ' The warning triangle is placed 6 mm left of where the red total starts and 3
                     ' mm above its line, so it sits just before the number.
-                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(54.0 * 2.834645669291339 - siz2), 159.0 * 2.834645669291339)
+                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(54.0 * mmInPoint - siz2), 159.0 * mmInPoint)
 
                     DimText = PrintGetLabel("Label64")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 55 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 55 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label65")
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 56 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 56 * mmInPoint, 166 * mmInPoint)
                 End If
 
                 DimText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
                 ' The percentage starts at 62 mm, 2 mm right of the total column.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 162 * mmInPoint)
 
                 DimText = PrintGetLabel("Label127")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label132")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * 2.834645669291339, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * mmInPoint, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label126")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label131")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * 2.834645669291339, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * mmInPoint, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label125")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label130")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * 2.834645669291339, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * mmInPoint, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label124")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label129")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * 2.834645669291339, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * mmInPoint, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label118")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 62 * mmInPoint, 157 * mmInPoint)
 
                 DimText = PrintGetLabel("Label128")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * 2.834645669291339, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 90 * mmInPoint, 157 * mmInPoint)
 
                 'Achslasten
                 DimText = PrintGetLabel("Label78") & " kg"
@@ -423,35 +423,35 @@ Partial Public Class Achslast
                 siz2 = CSng(siz.Width)
                 ' Front axle column, right-aligned at 138 mm; rows match the total column line for
                 ' line.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 137 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 137 * mmInPoint)
 
                 DimText = PrintGetLabel("Label83") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label88") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label93") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label98") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label103") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 157 * mmInPoint)
 
                 DimText = "Total:"
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 162 * mmInPoint)
 
                 Dim lblVA As System.Windows.Forms.Label = PrintGetLabelSelf("LabelVA")
                 ' A red ForeColor on the form label marks an exceeded limit; the PDF repeats it
@@ -460,127 +460,127 @@ Partial Public Class Achslast
                 If lblVA.ForeColor <> Drawing.Color.Red Then
                     siz = gfx.MeasureString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 138 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 138 * mmInPoint - siz2, 162 * mmInPoint)
 
                     DimText = PrintGetLabel("Label57")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
                     ' Label57 ends at 133 mm and Label35 starts at 134 mm, the same 1 mm gap as in
                     ' the total column.
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 133 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 133 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label35")
                     'Aufsplittung der Grüde bei zu viel text
                     If DimText.Length < 20 Then
-                        gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * mmInPoint, 166 * mmInPoint)
                     Else
                         Dim vArr2() As String = DimText.Split(",")
-                        gfx.DrawString(vArr2(0), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(vArr2(0), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * mmInPoint, 166 * mmInPoint)
                         ' The second part of the reason and the triangle are drawn even when the
                         ' axle total itself is within limits.
-                        gfx.DrawString(vArr2(1), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 125 * 2.834645669291339, 170 * 2.834645669291339)
+                        gfx.DrawString(vArr2(1), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 125 * mmInPoint, 170 * mmInPoint)
                         'Warndreieck
                         fm = PrintGetPicture("PictureBox3")
-                        If Not fm Is Nothing Then gfx.DrawImage(fm, 120 * 2.834645669291339, 166 * 2.834645669291339)
+                        If Not fm Is Nothing Then gfx.DrawImage(fm, 120 * mmInPoint, 166 * mmInPoint)
                     End If
                 Else
                     siz = gfx.MeasureString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 138 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblVA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 138 * mmInPoint - siz2, 162 * mmInPoint)
                     'Warndreieck
                     fm = PrintGetPicture("PictureBox3")
                     ' Same placement as for the total: 6 mm left of the start of the red number
                     ' and 3 mm above it.
-                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(132 * 2.834645669291339 - siz2), 159 * 2.834645669291339)
+                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(132 * mmInPoint - siz2), 159 * mmInPoint)
 
                     DimText = PrintGetLabel("Label57")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 133 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 133 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label35")
                     'Aufsplittung der Gründe bei zu viel text
                     If DimText.Length < 20 Then
-                        gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 134 * 2.834645669291339, 166 * 2.834645669291339)
+                        gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 134 * mmInPoint, 166 * mmInPoint)
                     Else
                         Dim vArr2() As String = DimText.Split(",")
-                        gfx.DrawString(vArr2(0), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * 2.834645669291339, 166 * 2.834645669291339)
-                        gfx.DrawString(vArr2(1), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 134 * 2.834645669291339, 170 * 2.834645669291339)
+                        gfx.DrawString(vArr2(0), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 134 * mmInPoint, 166 * mmInPoint)
+                        gfx.DrawString(vArr2(1), New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 134 * mmInPoint, 170 * mmInPoint)
                         'Warndreieck
                         fm = PrintGetPicture("PictureBox3")
-                        If Not fm Is Nothing Then gfx.DrawImage(fm, 120 * 2.834645669291339, 166 * 2.834645669291339)
+                        If Not fm Is Nothing Then gfx.DrawImage(fm, 120 * mmInPoint, 166 * mmInPoint)
                     End If
                 End If
                 ' The front axle percentage starts at 140 mm, 2 mm right of its column.
                 DimText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 140 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 140 * mmInPoint, 162 * mmInPoint)
 
                 DimText = PrintGetLabel("Label74") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
                 ' Rear axle column, right-aligned at 221 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 137 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 137 * mmInPoint)
 
                 DimText = PrintGetLabel("Label81") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 141 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 141 * mmInPoint)
 
                 DimText = PrintGetLabel("Label86") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 145 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 145 * mmInPoint)
 
                 DimText = PrintGetLabel("Label91") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 149 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 149 * mmInPoint)
 
                 DimText = PrintGetLabel("Label96") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 153 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 153 * mmInPoint)
 
                 DimText = PrintGetLabel("Label101") & " kg"
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 siz2 = CSng(siz.Width)
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 157 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 157 * mmInPoint)
 
                 Dim lblHA As System.Windows.Forms.Label = PrintGetLabelSelf("LabelHA")
                 If lblHA.ForeColor <> Drawing.Color.Red Then
                     siz = gfx.MeasureString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 221 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 221 * mmInPoint - siz2, 162 * mmInPoint)
 
                     DimText = PrintGetLabel("Label58")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
                     ' Label58 ends at 216 mm and Label53 starts at 217 mm.
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 216 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 216 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label53")
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 217 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 217 * mmInPoint, 166 * mmInPoint)
                 Else
                     siz = gfx.MeasureString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 221 * 2.834645669291339 - siz2, 162 * 2.834645669291339)
+                    gfx.DrawString(lblHA.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 221 * mmInPoint - siz2, 162 * mmInPoint)
                     'Warndreieck
                     fm = PrintGetPicture("PictureBox3")
                     ' Triangle 6 mm left of the start of the red rear axle total and 3 mm above
                     ' it.
-                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(215 * 2.834645669291339 - siz2), 159 * 2.834645669291339)
+                    If Not fm Is Nothing Then gfx.DrawImage(fm, CInt(215 * mmInPoint - siz2), 159 * mmInPoint)
 
                     DimText = PrintGetLabel("Label58")
                     siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     siz2 = CSng(siz.Width)
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 216 * 2.834645669291339 - siz2, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 216 * mmInPoint - siz2, 166 * mmInPoint)
 
                     DimText = PrintGetLabel("Label53")
-                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 217 * 2.834645669291339, 166 * 2.834645669291339)
+                    gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Red), 217 * mmInPoint, 166 * mmInPoint)
                 End If
                 DimText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
                 ' The rear axle percentage starts at 223 mm, 2 mm right of its column.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 223 * 2.834645669291339, 162 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 223 * mmInPoint, 162 * mmInPoint)
 
                 Dim sf As New XStringFormat
                 ' With Center alignment the x given to DrawString is the middle of the text, not
@@ -590,64 +590,64 @@ Partial Public Class Achslast
                 'VA
                 DimText = "VA"
                 ' Axle markers centred at 130 and 212 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 130 * 2.834645669291339, 112 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 130 * mmInPoint, 112 * mmInPoint, sf)
 
                 'HA
                 DimText = "HA"
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 212 * 2.834645669291339, 112 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 212 * mmInPoint, 112 * mmInPoint, sf)
 
                 'Rechnung Z
                 DimText = PrintGetLabel("LabelZeichnungZ")
                 ' Dimension values on the drawing are centred at 135, 194 and 252 mm on one line
                 ' at 49 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 135 * 2.834645669291339, 49 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 135 * mmInPoint, 49 * mmInPoint, sf)
                 'Rechnung L
                 DimText = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 194 * 2.834645669291339, 49 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 194 * mmInPoint, 49 * mmInPoint, sf)
                 'Rechnung Y
                 DimText = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 252 * 2.834645669291339, 49 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 252 * mmInPoint, 49 * mmInPoint, sf)
                 'Rechnung A
                 DimText = PrintGetLabel("LabelZeichnungA")
                 siz = gfx.MeasureString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 siz2 = CSng(siz.Width)
                 ' Right-aligned so the text ends at 249 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 249 * 2.834645669291339 - siz2, 83 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 249 * mmInPoint - siz2, 83 * mmInPoint)
                 'X1
                 DimText = PrintGetLabel("Label33")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 194 * 2.834645669291339, 81 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 194 * mmInPoint, 81 * mmInPoint, sf)
                 'Winkel
                 DimText = PrintGetLabel("Label61")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 140 * 2.834645669291339, 96 * 2.834645669291339)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 140 * mmInPoint, 96 * mmInPoint)
                 'X1
                 DimText = PrintGetLabel("LabelZeichnungX1")
                 ' X1, X2 and WB values are centred between the axle markers, WB one line lower at
                 ' 121 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 163 * 2.834645669291339, 116 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 163 * mmInPoint, 116 * mmInPoint, sf)
                 'X2
                 DimText = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 203 * 2.834645669291339, 116 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 203 * mmInPoint, 116 * mmInPoint, sf)
                 'WB
                 DimText = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 173 * 2.834645669291339, 121 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 173 * mmInPoint, 121 * mmInPoint, sf)
                 'Überhang
                 Dim lblUEberhang As System.Windows.Forms.Label = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' Red means the overhang limit is exceeded; the value turns red and a triangle is
                 ' drawn at the same position.
                 If lblUEberhang.ForeColor <> Drawing.Color.Red Then
-                    gfx.DrawString(lblUEberhang.Text, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 233 * 2.834645669291339, 116 * 2.834645669291339, sf)
+                    gfx.DrawString(lblUEberhang.Text, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 233 * mmInPoint, 116 * mmInPoint, sf)
                 Else
-                    gfx.DrawString(lblUEberhang.Text, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 233 * 2.834645669291339, 116 * 2.834645669291339, sf)
+                    gfx.DrawString(lblUEberhang.Text, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 233 * mmInPoint, 116 * mmInPoint, sf)
                     'Warndreieck
 
                     'Bild drucken
                     fm = PrintGetPicture("PictureBox3")
-                    If Not fm Is Nothing Then gfx.DrawImage(fm, 233 * 2.834645669291339, 110 * 2.834645669291339)
+                    If Not fm Is Nothing Then gfx.DrawImage(fm, 233 * mmInPoint, 110 * mmInPoint)
                 End If
 
                 DimText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
                 ' The overhang percentage is centred under the overhang value at 233 mm.
-                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 233 * 2.834645669291339, 120 * 2.834645669291339, sf)
+                gfx.DrawString(DimText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 233 * mmInPoint, 120 * mmInPoint, sf)
 
                 'Datei speichern
 
