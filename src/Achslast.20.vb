@@ -142,8 +142,8 @@ Partial Public Class Achslast
                 Dim TmpWidth As Integer = 77
                 ' 2.834645669291339 equals 72 / 25.4. The Integer assignment rounds the results,
                 ' so 146 becomes 414 and 77 becomes 218.
-                TmpHeight = TmpHeight * 2.834645669291339
-                TmpWidth = TmpWidth * 2.834645669291339
+                TmpHeight = TmpHeight * mmInPoint
+                TmpWidth = TmpWidth * mmInPoint
 
                 gfx.DrawImage(img, TmpX, TmpY, TmpHeight, TmpWidth)
             End If

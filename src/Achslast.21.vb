@@ -150,8 +150,8 @@ Partial Public Class Achslast
                     ' millimetre, the inverse of 0.35278. After Integer rounding, 146 mm becomes
                     ' 414 pt and 77 mm becomes 218 pt. The position 298/142 is already in points,
                     ' about 105 mm / 50 mm.
-                    dfRight1 = dfRight1 * 2.834645669291339
-                    dfBottom1 = dfBottom1 * 2.834645669291339
+                    dfRight1 = dfRight1 * mmInPoint
+                    dfBottom1 = dfBottom1 * mmInPoint
 
                     PDFGrafik.DrawImage(PDFImage, dfleft1, dftop1, dfRight1, dfBottom1)
 

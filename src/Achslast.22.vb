@@ -167,8 +167,8 @@ Partial Public Class Achslast
                     PicWidth = 146 'mm
                     PicHeight = 77 'mm
 
-                    PicWidth = CInt(PicWidth * 2.834645669291339)
-                    PicHeight = CInt(PicHeight * 2.834645669291339)
+                    PicWidth = CInt(PicWidth * mmInPoint)
+                    PicHeight = CInt(PicHeight * mmInPoint)
 
                     GraficObj.DrawImage(bild, Left, Top, PicWidth, PicHeight)
 

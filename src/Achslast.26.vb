@@ -111,7 +111,7 @@ Partial Public Class Achslast
                     ' The size is given in millimetres and converted to points with 72 / 25.4 =
                     ' 2.8346…, so 146 mm gives 414 pt and 77 mm gives 218 pt. The position WpUp,
                     ' HpUp is used as points directly.
-                    WoUp = CInt(WoUp * 2.834645669291339) : HoUp = CInt(HoUp * 2.834645669291339)
+                    WoUp = CInt(WoUp * mmInPoint) : HoUp = CInt(HoUp * mmInPoint)
                     gr.DrawImage(pic, WpUp, HpUp, WoUp, HoUp)
                 End If
 

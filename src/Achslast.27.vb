@@ -156,8 +156,8 @@ Partial Public Class Achslast
                     NewDrawY = 77
 
                     'Konvertierung der Bildgrösse von mm in Points
-                    NewDrawX = NewDrawX * 2.834645669291339
-                    NewDrawY = NewDrawY * 2.834645669291339
+                    NewDrawX = NewDrawX * mmInPoint
+                    NewDrawY = NewDrawY * mmInPoint
 
                     ' The picture box image is stretched to 146 × 77 mm at x 298, y 142 pt. The
                     ' products 413.86 and 218.27 are rounded by the Integer variables to 414 × 218

@@ -110,8 +110,8 @@ Partial Public Class Achslast
                     ' picture is 146 x 77 mm. The Integer assignment rounds: 146 mm gives 414
                     ' points and 77 mm gives 218 points. The offset of 298/142 points is about 105
                     ' x 50 mm from the top left.
-                    XPic = XPic * 2.834645669291339
-                    YPic = YPic * 2.834645669291339
+                    XPic = XPic * mmInPoint
+                    YPic = YPic * mmInPoint
                     graphicSide.DrawImage(PDF_Logo, XOffset, YOffset, XPic, YPic)
                 End If
 

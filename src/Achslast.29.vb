@@ -114,8 +114,8 @@ Partial Public Class Achslast
 
                     ' The conversion uses 72 / 25.4 = 2.8346 pt per mm: 146 mm gives 413.9,
                     ' rounded to 414 pt, and 77 mm gives 218.3, rounded to 218 pt.
-                    w = w * 2.834645669291339
-                    h = h * 2.834645669291339
+                    w = w * mmInPoint
+                    h = h * mmInPoint
 
                     ' The picture is stretched to exactly w x h, whatever its own aspect ratio.
                     graph.DrawImage(img, x, y, w, h)

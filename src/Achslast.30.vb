@@ -105,8 +105,8 @@ Partial Public Class Achslast
                     Dim PicWidth As Integer = 146
                     Dim PicHeight As Integer = 77
 
-                    PicWidth = CInt(PicWidth * 2.834645669291339)
-                    PicHeight = CInt(PicHeight * 2.834645669291339)
+                    PicWidth = CInt(PicWidth * mmInPoint)
+                    PicHeight = CInt(PicHeight * mmInPoint)
                     vGfx.DrawImage(picture, PicX, PicY, PicWidth, PicHeight)
                 End If
 

@@ -106,8 +106,8 @@ Partial Public Class Achslast
                     ' gives 414 pt, 77 mm gives 218 pt), while al and at are already in points.
                     ' The picture then spans about x 298 to 712 and y 142 to 360, and the
                     ' dimension labels drawn further down are placed against that area.
-                    ar = CInt(ar * 2.834645669291339)
-                    ab = CInt(ab * 2.834645669291339)
+                    ar = CInt(ar * mmInPoint)
+                    ab = CInt(ab * mmInPoint)
                     gr1.DrawImage(pic, al, at, ar, ab)
                 End If
 
