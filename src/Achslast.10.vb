@@ -117,7 +117,7 @@ Partial Public Class Achslast
                 ' The frame is the page minus 1 cm in width and 2 cm in height. Drawn 0.5 cm from
                 ' the left and 1.5 cm from the top, it leaves 0.5 cm at the right and bottom. The
                 ' Integer result is rounded again, e.g. 842 − 28.35 = 813.65 is stored as 814.
-                pdf_width = pdf_width - 28.34645669291339
+                pdf_width = pdf_width - PDF_CM
                 pdf_height = pdf_height - 56.69291338582678
 
                 boxRect.Width = pdf_width
@@ -154,7 +154,7 @@ Partial Public Class Achslast
                 FirmenName = Settings.GetValue("Text", "FirmenName")
                 ' The company name sits 1 cm above the bottom edge, between the footer rule and
                 ' the bottom of the frame.
-                gfx.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, y - 28.34645669291339)
+                gfx.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, y - PDF_CM)
 
                 txt = ""
                 txt = Settings.GetValue("Text", "FirmenLogo")
@@ -248,13 +248,13 @@ Partial Public Class Achslast
                 ' Header lines start 2.2 cm from the top, 0.5 cm apart.
                 txt = "Achslastberechnung  " & PrintGetLabel("Label42") & " " & PrintGetLabel("Label1")
 
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 62.36220472440945)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
 
                 txt = PrintGetTextBox("TextKunde")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 76.53543307086615)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
                 txt = PrintGetTextBox("TextFzg")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 90.70866141732284)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
 
                 s = PrintGetTextBox("TextZulVA")
                 r = PrintGetTextBox("TextZulHA")
@@ -276,32 +276,32 @@ Partial Public Class Achslast
 
                 txt = "Zul. Achslast VA: " & s & " kg | Zul. Achslast HA: " & r & " kg | Zul. GG: " & gg & " kg"
 
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 104.88188976377954)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
                 txt = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 119.05511811023624)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
 
                 txt = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 133.22834645669292)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
 
                 ' Legend lines are 0.3 cm apart; vbTab separates symbol and meaning.
                 txt = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 289.13385826771656)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
                 txt = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 297.6377952755906)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
 
                 txt = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 306.1417322834646)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
                 txt = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 314.6456692913386)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
                 txt = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 323.1496062992126)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
                 txt = "A =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 331.65354330708664)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 ' Column headings for the weight table.
                 txt = "Gewichte"
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 377.0078740157481)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
 
                 txt = "Gesamt"
                 gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
@@ -312,23 +312,23 @@ Partial Public Class Achslast
 
                 ' Thin rules above and below the six weight rows, ending 2.5 cm before the right
                 ' page edge.
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 28.34645669291339, 379.8425196850394, x - 70.86614173228347, 379.8425196850394)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), PDF_CM, 379.8425196850394, x - 70.86614173228347, 379.8425196850394)
 
                 ' Six row captions 0.4 cm apart; the values in each row reuse the same y.
                 txt = PrintGetLabel("Label80")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 388.3464566929134)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
                 txt = PrintGetLabel("Label85")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 399.68503937007875)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
                 txt = PrintGetLabel("Label90")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 411.02362204724415)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
                 txt = PrintGetLabel("Label95")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 422.3622047244095)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
                 txt = PrintGetLabel("Label100")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 433.70078740157487)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
                 txt = PrintGetLabel("Label105")
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 445.0393700787402)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 28.34645669291339, 447.8740157480315, x - 70.86614173228347, 447.8740157480315)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), PDF_CM, 447.8740157480315, x - 70.86614173228347, 447.8740157480315)
 
                 ' Right-aligned value: s holds the measured text width as a string and is
                 ' subtracted from the 6 cm column edge. The VA and HA columns below do the same at
@@ -509,7 +509,7 @@ Partial Public Class Achslast
 
                 txt = "Total:"
 
-                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 459.2125984251969)
+                gfx.DrawString(txt, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
 
                 label = PrintGetLabelSelf("LabelVA")

@@ -114,7 +114,7 @@ Partial Public Class Achslast
                 heightclient = pdfseite.Height 'Unsere Höhe am A4 Blatt
 
                 'Rand ziehen
-                widthclient = widthclient - 28.34645669291339 '1cm
+                widthclient = widthclient - PDF_CM '1cm
                 heightclient = heightclient - 56.69291338582678 '2cm
 
                 ' The frame is drawn from (5 mm, 15 mm), so reducing the size by 1 cm and 2 cm
@@ -163,8 +163,8 @@ Partial Public Class Achslast
                 ' the page bottom.
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
-                               (pageheight - 28.34645669291339))
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
+                               (pageheight - PDF_CM))
                 '---------------------------------------
                 'Firmenlogo check 
                 FirmenName = ""
@@ -298,7 +298,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                62.36220472440945)
 
                 'Kundenname
@@ -308,7 +308,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                76.53543307086615)
 
                 'Kennzeichen / Fahrzeug
@@ -319,7 +319,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                90.70866141732284)
 
                 'Zulässige Achslasten
@@ -348,7 +348,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                104.88188976377954)
 
                 'Aufbau
@@ -357,7 +357,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                119.05511811023624)
 
                 'Kran
@@ -366,7 +366,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                133.22834645669292)
                 'SELLAVIO
                 FirmenName = ""
@@ -375,7 +375,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                147.40157480314963)
 
 
@@ -393,7 +393,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                263.6220472440945)
 
                 'Y1
@@ -402,7 +402,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                272.12598425196853)
 
                 'Aufbaulänge
@@ -411,7 +411,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                280.62992125984255)
                 'Y2
                 FirmenName = ""
@@ -419,7 +419,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                289.13385826771656)
                 'Radstand
                 FirmenName = ""
@@ -427,7 +427,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                297.6377952755906)
                 'Abstand Schwerpunkt Krans zu VA
                 FirmenName = ""
@@ -435,7 +435,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                306.1417322834646)
                 'Abstand Schwerpunkt Kran zu HA
                 FirmenName = ""
@@ -443,7 +443,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                314.6456692913386)
                 'Schwerpunkt Kran
                 FirmenName = ""
@@ -451,7 +451,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                323.1496062992126)
                 'Schwerpunkt SELLAVIO
                 FirmenName = ""
@@ -459,7 +459,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                331.65354330708664)
 
 
@@ -479,7 +479,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                377.0078740157481)
 
                 'Gesamt
@@ -509,7 +509,7 @@ Partial Public Class Achslast
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 595.2755905511812,
                                377.0078740157481)
                 'Linie Gesamt
-                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 28.34645669291339,
+                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), PDF_CM,
                              379.8425196850394, pageWidth - 70.86614173228347, 379.8425196850394)
 
                 'Leer
@@ -519,7 +519,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                388.3464566929134)
 
                 'Kran
@@ -529,7 +529,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                399.68503937007875)
                 'Fahrzeug
                 FirmenName = ""
@@ -538,7 +538,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                411.02362204724415)
                 'Fahrer
                 FirmenName = ""
@@ -547,7 +547,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                422.3622047244095)
                 'Fahrer +
                 FirmenName = ""
@@ -556,7 +556,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                433.70078740157487)
                 'Aufbau
                 FirmenName = ""
@@ -565,11 +565,11 @@ Partial Public Class Achslast
 
                 gfx.DrawString(FirmenName,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                445.0393700787402)
 
                 'Linie GG
-                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 28.34645669291339,
+                gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), PDF_CM,
                              447.8740157480315, pageWidth - 70.86614173228347, 447.8740157480315)
 
 
@@ -952,7 +952,7 @@ Partial Public Class Achslast
                 'Gesamt
                 gfx.DrawString("Total:",
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                459.2125984251969)
                 'VA
                 Dim lbl_va As Label = Me.PrintGetLabelSelf("LabelVA")

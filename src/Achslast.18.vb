@@ -92,11 +92,11 @@ Partial Public Class Achslast
                 rahmenbreite = pdfPage.Width
                 rahmenhoehe = pdfPage.Height
 
-                ' 28.34645669291339 is points per centimetre (72 / 2.54); every "n * 28.346..."
+                ' 28.34645669291339 is points per centimetre (72 / 2.54); every "n * PDF_CM"
                 ' below is n cm. The frame is 1 cm narrower and 2 cm lower than the page: 842 -
                 ' 28.35 = 813.65 -> 814, 595 - 56.69 = 538.31 -> 538.
-                rahmenbreite = rahmenbreite - 28.34645669291339
-                rahmenhoehe = rahmenhoehe - 2 * 28.34645669291339
+                rahmenbreite = rahmenbreite - PDF_CM
+                rahmenhoehe = rahmenhoehe - 2 * PDF_CM
 
                 ' Only Width and Height of this Rectangle are used. The frame origin is passed
                 ' separately when drawing.
@@ -111,17 +111,17 @@ Partial Public Class Achslast
 
                 ' Frame einzeichnen
                 pdfGraphx.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black), _
-                                        0.5 * 28.34645669291339, _
-                                        1.5 * 28.34645669291339, _
+                                        0.5 * PDF_CM, _
+                                        1.5 * PDF_CM, _
                                         rechteFrame.Width, _
                                         rechteFrame.Height)
 
                 ' Unterste Zeile - Begrenzung zeichnen (horizontale Linien)
                 pdfGraphx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), _
-                                        0.5 * 28.34645669291339, _
-                                        hoehe - 1.8 * 28.34645669291339, _
-                                        breite - 0.5 * 28.34645669291339, _
-                                        hoehe - 1.8 * 28.34645669291339)
+                                        0.5 * PDF_CM, _
+                                        hoehe - 1.8 * PDF_CM, _
+                                        breite - 0.5 * PDF_CM, _
+                                        hoehe - 1.8 * PDF_CM)
 
                 ' Logo ------------------------------------------------------------------------
                 bild = PrintGetPicture("PictureBox2")
@@ -138,8 +138,8 @@ Partial Public Class Achslast
                     ' 146 and 77 are taken as millimetres: 146 * 28.346 / 10 = 413.86 -> 414 pt
                     ' (14.6 cm), 77 -> 218 pt (7.7 cm). The picture spans roughly 10.5-25.1 cm
                     ' across and 5.0-12.7 cm down.
-                    bildBreite = CType(bildBreite * 28.34645669291339 / 10, Integer)
-                    bildHoehe = CType(bildHoehe * 28.34645669291339 / 10, Integer)
+                    bildBreite = CType(bildBreite * PDF_CM / 10, Integer)
+                    bildHoehe = CType(bildHoehe * PDF_CM / 10, Integer)
                     ' Drawn before any text, so the labels over the drawing stay visible.
                     pdfGraphx.DrawImage(bild, zählerX, zählerY, bildBreite, bildHoehe)
                 End If
@@ -152,8 +152,8 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(firmenname, _
                     New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    hoehe - 1 * 28.34645669291339)
+                    1 * PDF_CM, _
+                    hoehe - 1 * PDF_CM)
 
                 ' Firmenlogo wenn vorhanden drucken
                 ' -------------------------------------------------------------------------------
@@ -178,59 +178,59 @@ Partial Public Class Achslast
                             neueHoehe = sizeV
 
                             ' A logo that already fits is drawn at its pixel size without scaling.
-                            If sizeU <= 5 * 28.34645669291339 And sizeV <= 3 * 28.34645669291339 Then ' A/5
+                            If sizeU <= 5 * PDF_CM And sizeV <= 3 * PDF_CM Then ' A/5
                                 pdfGraphx.DrawImage(bild, _
-                                    breite - sizeU - 0.7 * 28.34645669291339, _
-                                    1.7 * 28.34645669291339, _
+                                    breite - sizeU - 0.7 * PDF_CM, _
+                                    1.7 * PDF_CM, _
                                     sizeU, _
                                     sizeV)
                             Else
                                 ' Too wide: scale uniformly so the width becomes 5 cm. For 600 x
                                 ' 300 px, the factor is 600 / 141.73 = 4.233, giving 142 x 71 pt,
                                 ' which fits the 85 pt height.
-                                If sizeU > 5 * 28.34645669291339 Then
+                                If sizeU > 5 * PDF_CM Then
                                     ' The result is rounded into an Integer, so the scaled width
                                     ' is 142 pt, a fraction over the 141.73 pt bound.
-                                    neueBreite = sizeU / (sizeU / (5 * 28.34645669291339))
-                                    neueHoehe = sizeV / (sizeU / (5 * 28.34645669291339))
+                                    neueBreite = sizeU / (sizeU / (5 * PDF_CM))
+                                    neueHoehe = sizeV / (sizeU / (5 * PDF_CM))
                                     sizeU = neueBreite
                                     sizeV = neueHoehe
                                     ' Still too tall after width scaling: scale again so the
                                     ' height becomes 3 cm. For 400 x 400 px, 142 x 142 becomes 85
                                     ' x 85 pt.
-                                    If neueHoehe > 3 * 28.34645669291339 Then
+                                    If neueHoehe > 3 * PDF_CM Then
                                         ' rahmenhoehe and rahmenbreite are reused as scratch
                                         ' values. The frame was already drawn from rechteFrame, so
                                         ' its size is not affected.
-                                        rahmenhoehe = neueHoehe / (neueHoehe / (3 * 28.34645669291339))
-                                        rahmenbreite = neueBreite / (neueHoehe / (3 * 28.34645669291339))
+                                        rahmenhoehe = neueHoehe / (neueHoehe / (3 * PDF_CM))
+                                        rahmenbreite = neueBreite / (neueHoehe / (3 * PDF_CM))
                                         sizeU = rahmenbreite
                                         sizeV = rahmenhoehe
                                     End If
                                     pdfGraphx.DrawImage(bild, _
-                                        breite - sizeU - 0.7 * 28.34645669291339, _
-                                        1.7 * 28.34645669291339, _
+                                        breite - sizeU - 0.7 * PDF_CM, _
+                                        1.7 * PDF_CM, _
                                     sizeU, _
                                     sizeV)
                                 Else
                                     ' Width fits but height does not: scale uniformly so the
                                     ' height becomes 3 cm. For 100 x 200 px, the factor is 200 /
                                     ' 85.04 = 2.35, giving 43 x 85 pt.
-                                    If sizeV > 3 * 28.34645669291339 Then
-                                        neueBreite = sizeU / (sizeV / (3 * 28.34645669291339))
-                                        neueHoehe = sizeV / (sizeV / (3 * 28.34645669291339))
+                                    If sizeV > 3 * PDF_CM Then
+                                        neueBreite = sizeU / (sizeV / (3 * PDF_CM))
+                                        neueHoehe = sizeV / (sizeV / (3 * PDF_CM))
                                         sizeU = neueBreite
                                         sizeV = neueHoehe
 
-                                        If neueBreite > 5 * 28.34645669291339 Then
-                                            rahmenhoehe = neueHoehe / (neueHoehe / (5 * 28.34645669291339))
-                                            rahmenbreite = neueBreite / (neueHoehe / (5 * 28.34645669291339))
+                                        If neueBreite > 5 * PDF_CM Then
+                                            rahmenhoehe = neueHoehe / (neueHoehe / (5 * PDF_CM))
+                                            rahmenbreite = neueBreite / (neueHoehe / (5 * PDF_CM))
                                             sizeU = rahmenbreite
                                             sizeV = rahmenhoehe
                                         End If
                                         pdfGraphx.DrawImage(bild, _
-                                        breite - sizeU - 0.7 * 28.34645669291339, _
-                                        1.7 * 28.34645669291339, _
+                                        breite - sizeU - 0.7 * PDF_CM, _
+                                        1.7 * PDF_CM, _
                                         sizeU, _
                                         sizeV)
                                     End If
@@ -249,7 +249,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 7), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    0.5 * 28.34645669291339, hoehe - 0.2 * 28.34645669291339)
+                    0.5 * PDF_CM, hoehe - 0.2 * PDF_CM)
 
                 ' --------------------------------------------------------
                 s = "AXLE-LOAD 2.0"
@@ -260,7 +260,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 7), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    breite - sv - 0.5 * 28.34645669291339, hoehe - 0.2 * 28.34645669291339)
+                    breite - sv - 0.5 * PDF_CM, hoehe - 0.2 * PDF_CM)
                 ' Letzte Zeile im PDF *********************************************************************
 
 
@@ -271,20 +271,20 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 2.2 * 28.34645669291339)
+                    1 * PDF_CM, 2.2 * PDF_CM)
                 ' Kunde **************************************************************************************************
                 s = PrintGetTextBox("TextKunde")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 10), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 2.7 * 28.34645669291339)
+                    1 * PDF_CM, 2.7 * PDF_CM)
 
                 ' Fahrzeug ------------------------------------------------------------------------------------------
                 s = PrintGetTextBox("TextFzg")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 10), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 3.2 * 28.34645669291339)
+                    1 * PDF_CM, 3.2 * PDF_CM)
 
                 ' zuläss. Achslasten eintragen,falls vorhanden -----------------------------------------------
                 Dim zulVA, zulHA, zulGG As String
@@ -307,14 +307,14 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 3.7 * 28.34645669291339)
+                    1 * PDF_CM, 3.7 * PDF_CM)
 
                 ' Aufbauart eintragen, falls vorhanden --------------------------------------------------------
                 s = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 10), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 4.2 * 28.34645669291339)
+                    1 * PDF_CM, 4.2 * PDF_CM)
 
                 ' Legende --------------------------------------------------------------------------------------
                 s = "SV =" & vbTab & "Sattelvormaß"
@@ -323,25 +323,25 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 10.8 * 28.34645669291339)
+                    1 * PDF_CM, 10.8 * PDF_CM)
                 ' -------------------------------------------------------------
                 s = "WB =" & vbTab & "Radstand"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 11.1 * 28.34645669291339)
+                    1 * PDF_CM, 11.1 * PDF_CM)
                 ' -------------------------------------------------------------
                 s = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 11.4 * 28.34645669291339)
+                    1 * PDF_CM, 11.4 * PDF_CM)
                 ' -------------------------------------------------------------
                 s = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 11.7 * 28.34645669291339)
+                    1 * PDF_CM, 11.7 * PDF_CM)
 
                 ' Überschrift Gewichte ------------------------------------------------------------------------
                 s = "Gewichte"
@@ -349,7 +349,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, 13.3 * 28.34645669291339)
+                    1 * PDF_CM, 13.3 * PDF_CM)
                 ' -----------------------------------------------------------------------------
                 s = "Gesamt"
                 ' Column headers: 1 + 18/5 = 4.6 cm (Gesamt), 1 + 59/5 = 12.8 cm (VA), 1 + 100/5 =
@@ -357,24 +357,24 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339 + 18 * 28.34645669291339 / 5, 13.3 * 28.34645669291339)
+                    1 * PDF_CM + 18 * PDF_CM / 5, 13.3 * PDF_CM)
                 ' -----------------------------------------------------------------------------
                 s = "VA"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339 + 59 * 28.34645669291339 / 5, 13.3 * 28.34645669291339)
+                    1 * PDF_CM + 59 * PDF_CM / 5, 13.3 * PDF_CM)
                 ' ------------------------------------------------------------------------------
                 s = "HA"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339 + 100 * 28.34645669291339 / 5, 13.3 * 28.34645669291339)
+                    1 * PDF_CM + 100 * PDF_CM / 5, 13.3 * PDF_CM)
                 ' ------------------------------------------------------------------------------
 
                 pdfGraphx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2F), _
-                    1 * 28.34645669291339, 13.4 * 28.34645669291339, _
-                    breite - (2.5 * 28.34645669291339), 13.4 * 28.34645669291339)
+                    1 * PDF_CM, 13.4 * PDF_CM, _
+                    breite - (2.5 * PDF_CM), 13.4 * PDF_CM)
                 ' --------------------------
                 ' ****************************************************
 
@@ -385,48 +385,48 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 63.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 63.5 * PDF_CM / 5)
 
                 s = PrintGetLabel("Label85")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 65.5 * PDF_CM / 5)
 
                 s = PrintGetLabel("Label90")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 67.5 * PDF_CM / 5)
 
                 s = PrintGetLabel("Label95")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 69.5 * PDF_CM / 5)
 
                 s = PrintGetLabel("Label100")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 s = PrintGetLabel("Label105")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    1 * 28.34645669291339, _
-                    1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    1 * PDF_CM, _
+                    1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' *********************
 
                 pdfGraphx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2F), _
-                    1 * 28.34645669291339, 1 * 28.34645669291339 + 74 * 28.34645669291339 / 5, _
-                    breite - (2.5 * 28.34645669291339), 1 * 28.34645669291339 + 74 * 28.34645669291339 / 5)
+                    1 * PDF_CM, 1 * PDF_CM + 74 * PDF_CM / 5, _
+                    breite - (2.5 * PDF_CM), 1 * PDF_CM + 74 * PDF_CM / 5)
 
                 ' ---------------------------------------------------------------
                 ' Leere ----------------------------------------------------------------
@@ -438,7 +438,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 63.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 ' leer *************************************************************************
 
                 ' ---------------------------------------------------------------
@@ -449,7 +449,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels *****************************************************
 
                 ' Bodyshell -------------------------------------------------------------
@@ -459,7 +459,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
 
                 ' Bodyshell *************************************************************
 
@@ -470,7 +470,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' Gesamt --------------------------------------------------------------
                 s = PrintGetLabel("Label77") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -478,7 +478,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 ' Rahmen Pritsche -----------------------------------------------------------------
                 s = PrintGetLabel("Label73") & " kg"
@@ -487,7 +487,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
 
                 ' TotalAxleLoadCheck ------------------------------------
                 labeltemp = PrintGetLabelSelf("LabelGG")
@@ -502,7 +502,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' *******************************************
                     s = PrintGetLabel("Label64")
@@ -513,14 +513,14 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(155.90551181102364 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(155.90551181102364 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
                         158.74015748031496, _
-                        1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        1 * PDF_CM + 78 * PDF_CM / 5)
 
                 Else
                     ' Overload case: the same layout, drawn in red, plus the warning picture.
@@ -530,7 +530,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(170.07874015748033 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' The warning picture goes above-left of the total, at 1 + 74.5/5 = 15.9 cm
                     ' down.
@@ -540,7 +540,7 @@ Partial Public Class Achslast
                         ' Label64 is measured. 153.07 pt is 5.4 cm: the picture's left edge sits
                         ' 0.6 cm left of the total's left edge (6.0 cm - sv).
                         zählerX = CType(153.0708661417323 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * 28.34645669291339 + 74.5 * 28.34645669291339 / 5)
+                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label64")
@@ -549,14 +549,14 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(155.90551181102364 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(155.90551181102364 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
                         158.74015748031496, _
-                        1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        1 * PDF_CM + 78 * PDF_CM / 5)
                 End If
 
                 ' The percentage is left-aligned at 175.748 pt (6.2 cm), just right of the Gesamt
@@ -565,7 +565,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
 
 
                 ' Two left-aligned text columns at 6.2 cm and 255.118 pt (9.0 cm), on rows two to
@@ -576,7 +576,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label132")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -584,7 +584,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    CType(255.1181102362205, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' ------------------------------------------------
                 s = PrintGetLabel("Label126")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -592,7 +592,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' ---------------------------------------------------------------------
                 s = PrintGetLabel("Label131")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -600,7 +600,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    CType(255.1181102362205, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' ----------------------------------------------------------
                 s = PrintGetLabel("Label125")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -608,7 +608,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' ----------------------------------------------------
                 s = PrintGetLabel("Label130")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -616,7 +616,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    CType(255.1181102362205, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------
                 s = PrintGetLabel("Label124")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -624,7 +624,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------------
                 s = PrintGetLabel("Label129")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -632,7 +632,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    CType(255.1181102362205, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 ' ------------------------------------------------------------------------------
                 ' TotalAxleLoadCheck
@@ -642,7 +642,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    CType(175.74803149606302, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label128")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -650,7 +650,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    CType(255.1181102362205, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
 
 
                 ' Spalten VA ---------------------------------------------------------------------
@@ -661,7 +661,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 63.5 * 28.34645669291339 / 5)
+                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label83") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -669,7 +669,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label88") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -677,7 +677,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    (391.18110236220474 - sv), 1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    (391.18110236220474 - sv), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' Bodyshell
                 s = PrintGetLabel("Label93") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -685,7 +685,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label98") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -693,7 +693,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label103") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -701,7 +701,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ---------------------------------------------------
                 ' Total ---------------------------------------------------
                 s = "Total:"
@@ -709,7 +709,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                     1 * 28.34645669291339, 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                     1 * PDF_CM, 1 * PDF_CM + 76 * PDF_CM / 5)
                 ' AxleLoadCheck
                 labeltemp = PrintGetLabelSelf("LabelVA")
                 ' The same red-ForeColor overload test as for LabelGG. The VA layout repeats the
@@ -723,7 +723,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label57")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -731,7 +731,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(377.0078740157481 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(377.0078740157481 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label35")
                     Dim t() As String
@@ -742,23 +742,23 @@ Partial Public Class Achslast
                         pdfGraphx.DrawString(s, _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                            379.8425196850394, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            379.8425196850394, 1 * PDF_CM + 78 * PDF_CM / 5)
                     Else
                         t = s.Split(",")
                         pdfGraphx.DrawString(t(0), _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                            379.8425196850394, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            379.8425196850394, 1 * PDF_CM + 78 * PDF_CM / 5)
                         pdfGraphx.DrawString(t(1), _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
                             354.33070866141736, _
-                             1 * 28.34645669291339 + 80 * 28.34645669291339 / 5)
+                             1 * PDF_CM + 80 * PDF_CM / 5)
 
                         ' The warning picture at 340.157 pt (12.0 cm), beside the two-line text.
                         bild = PrintGetPicture("PictureBox3")
                         If Not bild Is Nothing Then
-                            pdfGraphx.DrawImage(bild, 340.15748031496065, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            pdfGraphx.DrawImage(bild, 340.15748031496065, 1 * PDF_CM + 78 * PDF_CM / 5)
                         End If
                     End If
                     ' ******************************************************
@@ -771,14 +771,14 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(391.18110236220474 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
                         ' sv is the width of the bold total here, so this must stay before Label57
                         ' is measured.
                         zählerX = CType(374.1732283464567 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * 28.34645669291339 + 74.5 * 28.34645669291339 / 5)
+                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label57")
@@ -787,7 +787,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(377.0078740157481 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(377.0078740157481 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
 
                     s = PrintGetLabel("Label35")
@@ -796,23 +796,23 @@ Partial Public Class Achslast
                         pdfGraphx.DrawString(s, _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                            379.8425196850394, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            379.8425196850394, 1 * PDF_CM + 78 * PDF_CM / 5)
                     Else
                         t = s.Split(",")
                         pdfGraphx.DrawString(t(0), _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                            379.8425196850394, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            379.8425196850394, 1 * PDF_CM + 78 * PDF_CM / 5)
                         ' Kommastelle
                         pdfGraphx.DrawString(t(1), _
                             New System.Drawing.Font("Microsoft Sans Serif", 9), _
                             New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
                             379.8425196850394, _
-                            1 * 28.34645669291339 + 80 * 28.34645669291339 / 5)
+                            1 * PDF_CM + 80 * PDF_CM / 5)
                         ' Das Bild
                         bild = PrintGetPicture("PictureBox3")
                         If Not bild Is Nothing Then
-                            pdfGraphx.DrawImage(bild, 340.15748031496065, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                            pdfGraphx.DrawImage(bild, 340.15748031496065, 1 * PDF_CM + 78 * PDF_CM / 5)
                         End If
                     End If
 
@@ -825,7 +825,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    396.85039370078744, 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                    396.85039370078744, 1 * PDF_CM + 76 * PDF_CM / 5)
 
                 ' Spalten HA ---------------------------------------------------------------------------------
                 s = PrintGetLabel("Label74") & " kg"
@@ -835,7 +835,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 63.5 * 28.34645669291339 / 5)
+                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label81") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -843,7 +843,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 65.5 * 28.34645669291339 / 5)
+                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label86") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -851,7 +851,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    (626.4566929133858 - sv), 1 * 28.34645669291339 + 67.5 * 28.34645669291339 / 5)
+                    (626.4566929133858 - sv), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' Bodyshell
                 s = PrintGetLabel("Label91") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -859,7 +859,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 69.5 * 28.34645669291339 / 5)
+                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label96") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -867,7 +867,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 71.5 * 28.34645669291339 / 5)
+                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label101") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -875,7 +875,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 73.5 * 28.34645669291339 / 5)
+                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------
                 ' AxleLoadCheck
                 labeltemp = PrintGetLabelSelf("LabelHA")
@@ -890,7 +890,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label58")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -898,13 +898,13 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(612.2834645669292 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(612.2834645669292 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        615.1181102362206, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        615.1181102362206, 1 * PDF_CM + 78 * PDF_CM / 5)
                     ' ******************************************************
                 Else
                     s = labeltemp.Text & " kg"
@@ -913,14 +913,14 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(626.4566929133858 - sv, Double), 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                        CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
                         ' Uses the width of the bold total measured just above. Label58 must be
                         ' measured after this.
                         zählerX = CType(609.4488188976378 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * 28.34645669291339 + 74.5 * 28.34645669291339 / 5)
+                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label58")
@@ -929,13 +929,13 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(612.2834645669292 - sv, Double), 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        CType(612.2834645669292 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        615.1181102362206, 1 * 28.34645669291339 + 78 * 28.34645669291339 / 5)
+                        615.1181102362206, 1 * PDF_CM + 78 * PDF_CM / 5)
                 End If
 
                 ' The HA percentage starts at 632.13 pt (22.3 cm), right of the HA amounts.
@@ -943,7 +943,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    632.1259842519686, 1 * 28.34645669291339 + 76 * 28.34645669291339 / 5)
+                    632.1259842519686, 1 * PDF_CM + 76 * PDF_CM / 5)
 
                 ' ###################################################################################################
                 ' Beschriftungen Zeichnung 
@@ -958,13 +958,13 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                    New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                    New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                   12.9 * 28.34645669291339, 11.2 * 28.34645669291339, FormatTemp)
+                   12.9 * PDF_CM, 11.2 * PDF_CM, FormatTemp)
                 ' HA ---------------------------
                 s = "HA"
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    19.1 * 28.34645669291339, 11.2 * 28.34645669291339, FormatTemp)
+                    19.1 * PDF_CM, 11.2 * PDF_CM, FormatTemp)
                 ' Laenge Fahrzeug ----------------------------------------
                 s = PrintGetLabel("LabelZeichnungLaenge")
                 ' The length and Label61 use the default left alignment, so x is their start, not
@@ -972,37 +972,37 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    18.2 * 28.34645669291339, 9.1 * 28.34645669291339)
+                    18.2 * PDF_CM, 9.1 * PDF_CM)
                 ' Scheibemittelpunkt--------------------
                 s = PrintGetLabel("Label33")
                 pdfGraphx.DrawString(s, _
                          New System.Drawing.Font("Microsoft Sans Serif", 8), _
                          New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                         17.7 * 28.34645669291339, 7.6 * 28.34645669291339, FormatTemp)
+                         17.7 * PDF_CM, 7.6 * PDF_CM, FormatTemp)
                 ' Aufbau -----------------------------------------------------
                 s = PrintGetLabel("Label61")
                 pdfGraphx.DrawString(s, _
                        New System.Drawing.Font("Microsoft Sans Serif", 7), _
                        New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        13.6 * 28.34645669291339, 11.5 * 28.34645669291339)
+                        13.6 * PDF_CM, 11.5 * PDF_CM)
                 ' Schwerpunkt VA ----------------
                 s = PrintGetLabel("LabelZeichnungX1")
                 pdfGraphx.DrawString(s, _
                        New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                        New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                       15.5 * 28.34645669291339, 11.6 * 28.34645669291339, FormatTemp)
+                       15.5 * PDF_CM, 11.6 * PDF_CM, FormatTemp)
                 ' Schwerpunkt HA --------------------------------------
                 s = PrintGetLabel("LabelZeichnungX2")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    18.4 * 28.34645669291339, 11.6 * 28.34645669291339, FormatTemp)
+                    18.4 * PDF_CM, 11.6 * PDF_CM, FormatTemp)
                 ' Radstand VA - HA
                 s = PrintGetLabel("LabelZeichnungWB")
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    16 * 28.34645669291339, 12.1 * 28.34645669291339, FormatTemp)
+                    16 * PDF_CM, 12.1 * PDF_CM, FormatTemp)
                 ' ######################################################################################
 
                 If Not fileDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then

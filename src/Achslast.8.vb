@@ -90,7 +90,7 @@ Partial Public Class Achslast
                 Dim max_height_Export As Integer = page_Export.Height
 
                 'Minus links und rechts 1cm=28.34645669291339
-                max_width_Export -= 28.34645669291339
+                max_width_Export -= PDF_CM
                 'Minus oben und unten 2cm=56.69291338582678
                 max_height_Export -= 56.69291338582678
 
@@ -142,7 +142,7 @@ Partial Public Class Achslast
 
                 ' The company name is printed 1 cm from the left and 1 cm above the page bottom.
                 gfx_Export.DrawString(firmenname, _
-                        New Font("Microsoft Sans Serif", 16, FontStyle.Bold), Brushes.Black, 28.34645669291339, height_Export - 28.34645669291339)
+                        New Font("Microsoft Sans Serif", 16, FontStyle.Bold), Brushes.Black, PDF_CM, height_Export - PDF_CM)
 
                 Dim CustomerHeader As String
 
@@ -275,17 +275,17 @@ Partial Public Class Achslast
                 ' The header lines start 1 cm from the left, the first at 62.36 pt. Each next line
                 ' is 14.17 pt (0.5 cm) lower down to 119.06.
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 11, FontStyle.Bold), Brushes.Black, 28.34645669291339, 62.36220472440945)
+            New Font("Microsoft Sans Serif", 11, FontStyle.Bold), Brushes.Black, PDF_CM, 62.36220472440945)
 
                 CustomerHeader = PrintGetTextBox("TextKunde")
 
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 10), Brushes.Black, 28.34645669291339, 76.53543307086615)
+            New Font("Microsoft Sans Serif", 10), Brushes.Black, PDF_CM, 76.53543307086615)
 
                 CustomerHeader = PrintGetTextBox("TextFzg")
 
                 gfx_Export.DrawString(CustomerHeader, _
-                New Font("Microsoft Sans Serif", 10), Brushes.Black, 28.34645669291339, 90.70866141732284)
+                New Font("Microsoft Sans Serif", 10), Brushes.Black, PDF_CM, 90.70866141732284)
 
                 Dim zul_VA As String
                 Dim zul_HA As String
@@ -316,37 +316,37 @@ Partial Public Class Achslast
 
                 'Zul. Achslast VA: ____ kg | Zul. Achslast HA: ____ kg | Zul. GG: ____ kg
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 104.88188976377954)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 104.88188976377954)
 
                 CustomerHeader = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 10), Brushes.Black, 28.34645669291339, 119.05511811023624)
+            New Font("Microsoft Sans Serif", 10), Brushes.Black, PDF_CM, 119.05511811023624)
 
                 ' A legend for the drawing symbols, starting at 297.64 with 8.5 pt between lines.
                 CustomerHeader = "Z =" + Chr(9) + "Mitte VA bis Aufbaubeginn"
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 297.6377952755906)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 297.6377952755906)
 
                 CustomerHeader = "AL =" + Chr(9) + "Aufbaulänge außen"
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 306.1417322834646)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 306.1417322834646)
 
                 CustomerHeader = "WB =" + Chr(9) + "Radstand"
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 314.6456692913386)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 314.6456692913386)
 
                 CustomerHeader = "X1 =" + Chr(9) + "Schwerpunktsabstand von Mitte VA"
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 323.1496062992126)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 323.1496062992126)
 
                 CustomerHeader = "X2 =" + Chr(9) + "Schwerpunktsabstand von Mitte HA"
                 gfx_Export.DrawString(CustomerHeader, _
-            New Font("Microsoft Sans Serif", 8), Brushes.Black, 28.34645669291339, 331.65354330708664)
+            New Font("Microsoft Sans Serif", 8), Brushes.Black, PDF_CM, 331.65354330708664)
 
                 'Gewichte
                 CustomerHeader = "Gewichte"
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 28.34645669291339, 377.0078740157481)
+        New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, PDF_CM, 377.0078740157481)
 
                 CustomerHeader = "Gesamt"
                 gfx_Export.DrawString(CustomerHeader, _
@@ -362,7 +362,7 @@ Partial Public Class Achslast
                 gfx_Export.DrawString(CustomerHeader, _
         New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 595.2755905511812, 377.0078740157481)
 
-                gfx_Export.DrawLine(New Pen(Color.Black, 0.2), 28.34645669291339, 379.8425196850394, width_Export - 70.86614173228347, 379.8425196850394)
+                gfx_Export.DrawLine(New Pen(Color.Black, 0.2), PDF_CM, 379.8425196850394, width_Export - 70.86614173228347, 379.8425196850394)
 
                 'Static Labels Data
                 CustomerHeader = PrintGetLabel("Label80") 'G
@@ -370,31 +370,31 @@ Partial Public Class Achslast
                 ' next row 11.34 pt (0.4 cm) lower. A thin rule at 447.87 separates the rows from
                 ' the total row at 459.21.
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 388.3464566929134)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 388.3464566929134)
 
                 'Static Labels Data
                 CustomerHeader = PrintGetLabel("Label85") 'Tara VA
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 399.68503937007875)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 399.68503937007875)
 
                 CustomerHeader = PrintGetLabel("Label90") 'Tara HA
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 411.02362204724415)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 411.02362204724415)
 
                 CustomerHeader = PrintGetLabel("Label95") 'Nutz VA
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 422.3622047244095)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 422.3622047244095)
 
                 CustomerHeader = PrintGetLabel("Label100") 'Nutz HA
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 433.70078740157487)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 433.70078740157487)
 
                 CustomerHeader = PrintGetLabel("Label105") 'Sattellast
                 gfx_Export.DrawString(CustomerHeader, _
-        New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 445.0393700787402)
+        New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 445.0393700787402)
 
                 'Linie zwischen Gesamt vor Total
-                gfx_Export.DrawLine(New Pen(Color.Black, 0.2), 28.34645669291339, 447.8740157480315, width_Export - 70.86614173228347, 447.8740157480315)
+                gfx_Export.DrawLine(New Pen(Color.Black, 0.2), PDF_CM, 447.8740157480315, width_Export - 70.86614173228347, 447.8740157480315)
 
                 'Gesamt
                 'Static Labels Data
@@ -647,7 +647,7 @@ Partial Public Class Achslast
                 'Total
                 CustomerHeader = "Total:"
                 gfx_Export.DrawString(CustomerHeader, _
-                New Font("Microsoft Sans Serif", 9), Brushes.Black, 28.34645669291339, 459.2125984251969)
+                New Font("Microsoft Sans Serif", 9), Brushes.Black, PDF_CM, 459.2125984251969)
 
                 '#############################################
                 '###############TOTAL#########################
