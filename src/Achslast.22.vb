@@ -178,7 +178,7 @@ Partial Public Class Achslast
                 Text = ProperyContentsCollection.GetValue("Text", "FirmenName")
                 ' The company name starts 10 mm from the left, between the rule and the footer
                 ' line.
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, PageHeight2 - 28.34645669291339)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, PageHeight2 - PDF_CM)
 
                 Text = ""
 
@@ -276,13 +276,13 @@ Partial Public Class Achslast
                 GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), PageWidth2 - CDbl(StringWidth) - 14.173228346456694, PageHeight2 - 5.669291338582678)
 
                 Text = String.Concat("Achslastberechnung  ", PrintGetLabel("Label1"))
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 62.36220472440945)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
 
                 Text = PrintGetTextBox("TextKunde")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 76.53543307086615)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
                 Text = PrintGetTextBox("TextFzg")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 90.70866141732284)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
 
                 tempString = PrintGetTextBox("TextZulVA")
                 tempString2 = PrintGetTextBox("TextZulHA")
@@ -296,48 +296,48 @@ Partial Public Class Achslast
                 If tempString3 = String.Empty Then tempString3 = "____"
 
                 Text = "Zul. Achslast VA: " + tempString + " kg | Zul. Achslast 1. HA: " + tempString2 + " kg | Zul. Achslast 2. HA: " + tempString5 + " kg | Zul. GG: " + tempString3 + " kg"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 104.88188976377954)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
                 Text = String.Concat("Aufbau: ", PrintGetTextBox("TextAufbauArt"))
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 119.05511811023624)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
 
                 Text = String.Concat("Ladebordwand: ", PrintGetTextBox("TextSELLAVIO"))
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 133.22834645669292)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
 
                 'Proportiuonszahlen ausschreiben
                 Text = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
                 ' Legend rows are 3 mm (8.5 pt) apart, starting at 93 mm. The abbreviations match
                 ' the labels placed on the truck drawing below.
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 263.6220472440945)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
 
                 Text = "AL =" + vbTab + "Aufbaulänge außen"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 272.12598425196853)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
 
                 Text = "Y =" + vbTab + "Breite der Ladebordwand"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 280.62992125984255)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
 
                 Text = "WB1 =" + vbTab + "Radstand von 1. - 2. Achse"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 289.13385826771656)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
 
                 Text = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 297.6377952755906)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
 
                 Text = "WBT =" + vbTab + "Theoretischer Radstand"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 306.1417322834646)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
 
                 Text = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 314.6456692913386)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
 
                 Text = "X2 =" + vbTab + "Schwerpunktsabstand vom theoretischen Radstand"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 323.1496062992126)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
 
                 Text = "A =" + vbTab + "Schwerpunkt der Ladebordwand"
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 331.65354330708664)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 'Beschriftung der Spalten "Gewichte, gesamt, vorne, hinten"
                 Text = "Gewichte"
                 ' Table header at 133 mm. The column captions sit at 10, 46, 128 and 200 mm.
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 377.0078740157481)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
                 Text = "Gesamt"
                 GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
                 Text = "VA"
@@ -346,26 +346,26 @@ Partial Public Class Achslast
                 GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 566.9291338582677, 377.0078740157481)
 
                 'Strichen unter Beschriftung der Spalten
-                GraficObj.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), 28.34645669291339, 379.8425196850394, PageWidth2 - 70.86614173228347, 379.8425196850394)
+                GraficObj.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), PDF_CM, 379.8425196850394, PageWidth2 - 70.86614173228347, 379.8425196850394)
 
                 'Ersten Spalten beschriften"
                 Text = PrintGetLabel("Label80")
                 ' Six rows spaced 4 mm (11.34 pt) apart, at 137 to 157 mm. Every column reuses
                 ' these exact y values, so they must change together.
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 388.3464566929134)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
                 Text = PrintGetLabel("Label85")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 399.68503937007875)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
                 Text = PrintGetLabel("Label90")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 411.02362204724415)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
                 Text = PrintGetLabel("Label95")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 422.3622047244095)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
                 Text = PrintGetLabel("Label100")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 433.70078740157487)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
                 Text = PrintGetLabel("Label105")
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 445.0393700787402)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
                 'Strichen unter Beschriftung 5. Label
-                GraficObj.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), 28.34645669291339, 447.8740157480315, PageWidth2 - 70.86614173228347, 447.8740157480315)
+                GraficObj.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), PDF_CM, 447.8740157480315, PageWidth2 - 70.86614173228347, 447.8740157480315)
 
                 'Gesamt-Spalte
                 'zeile1
@@ -510,7 +510,7 @@ Partial Public Class Achslast
                 'Zeile "Total:"
                 Text = "Total:"
                 ' "Total:" shares the 162 mm row with the bold totals of each column.
-                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 459.2125984251969)
+                GraficObj.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
                 'zeile VA
                 labelx = PrintGetLabelSelf("LabelVA")

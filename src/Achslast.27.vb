@@ -112,7 +112,7 @@ Partial Public Class Achslast
                 TextObenFussHoch = page.Height
 
                 '1 mm sind 2,834645669291339
-                TextObenFussBreit -= 28.34645669291339 '1 cm
+                TextObenFussBreit -= PDF_CM '1 cm
 
                 'KOPFTEXT
                 TextObenFussHoch -= 56.69291338582678
@@ -172,7 +172,7 @@ Partial Public Class Achslast
 
                 ' The company name sits 10 mm above the bottom page edge. That puts it in the
                 ' strip below the horizontal line, which is drawn 18 mm above the bottom edge.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, RandOben - 28.34645669291339)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, RandOben - PDF_CM)
 
                 TextAktuell = ""
 
@@ -287,18 +287,18 @@ Partial Public Class Achslast
                 gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), RandRechts - TextBreite - 14.173228346456694, RandOben - 5.669291338582678)
 
                 TextAktuell = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 62.36220472440945)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 62.36220472440945)
 
                 'Textfeld Kunde
                 TextAktuell = PrintGetTextBox("TextKunde")
                 ' Header lines are 14.17 pt (5 mm) apart, from 62.36 (22 mm) down to 147.40 (52
                 ' mm). The picture starts at y 142 and x 298, so the lower lines run into it only
                 ' when a text is wider than about 270 pt.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 76.53543307086615)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 76.53543307086615)
 
                 'Textfeld Fahrzeug
                 TextAktuell = PrintGetTextBox("TextFzg")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 90.70866141732284)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 90.70866141732284)
 
                 'TextFeld Kurzinfo der einzelnen zul. Achslasten
                 VAText = PrintGetTextBox("TextZulVA")
@@ -325,45 +325,45 @@ Partial Public Class Achslast
                 End If
 
                 TextAktuell = "Zul. Achslast VA: " & VAText & " kg | Zul. Achslast 1. HA: " & HAText & " kg | Zul. Achslast 2. HA: " & HAText2 & " kg | Zul. GG: " & VERSText & " kg"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 104.88188976377954)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 104.88188976377954)
 
                 'Textfeld Aufbau
                 TextAktuell = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 119.05511811023624)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 119.05511811023624)
 
                 'Textfeld Ladebordwand
                 TextAktuell = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 133.22834645669292)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 133.22834645669292)
 
                 'Textfeld Kühlgerät
                 TextAktuell = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 147.40157480314963)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 147.40157480314963)
 
                 'Legende
                 TextAktuell = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend lines are 8.5 pt (3 mm) apart, starting at 272.13. The last one is at
                 ' 340.16, above the table header at 377.01.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 272.12598425196853)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 272.12598425196853)
                 TextAktuell = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 280.62992125984255)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 280.62992125984255)
                 TextAktuell = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 289.13385826771656)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 289.13385826771656)
                 TextAktuell = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 297.6377952755906)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 297.6377952755906)
                 TextAktuell = "WBT =" & vbTab & "Theoretischer Radstand"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 306.1417322834646)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 306.1417322834646)
                 TextAktuell = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 314.6456692913386)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 314.6456692913386)
                 TextAktuell = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 323.1496062992126)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 323.1496062992126)
                 TextAktuell = "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 331.65354330708664)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 331.65354330708664)
                 TextAktuell = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 340.15748031496065)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 340.15748031496065)
 
                 'Tabelle I
                 TextAktuell = "Gewichte"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 377.0078740157481)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 377.0078740157481)
 
                 'Tabelle GESAMT
                 TextAktuell = "Gesamt"
@@ -379,33 +379,33 @@ Partial Public Class Achslast
 
                 'HORIZONTALE LINIE unter dem Tabellenkopf
                 'x1, y1, x2, y2 Koordinaten
-                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), 28.34645669291339, 379.8425196850394, RandRechts - 70.86614173228347, 379.8425196850394)
+                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 379.8425196850394, RandRechts - 70.86614173228347, 379.8425196850394)
 
                 'TABELLENINHALT BEZEICHNUNGEN
                 TextAktuell = PrintGetLabel("Label80")
                 ' The six rows are 11.34 pt (4 mm) apart, from 388.35 to 445.04, and every column
                 ' below reuses these y values. A row added here needs matching entries in the
                 ' Gesamt, VA and HA columns, and the closing rule at 447.87 has to move with it.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 388.3464566929134)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 388.3464566929134)
 
                 TextAktuell = PrintGetLabel("Label85")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 399.68503937007875)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 399.68503937007875)
 
                 TextAktuell = PrintGetLabel("Label90")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 411.02362204724415)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 411.02362204724415)
 
                 TextAktuell = PrintGetLabel("Label95")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 422.3622047244095)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 422.3622047244095)
 
                 TextAktuell = PrintGetLabel("Label100")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 433.70078740157487)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 433.70078740157487)
 
                 TextAktuell = PrintGetLabel("Label105")
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 445.0393700787402)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 445.0393700787402)
 
                 'HORIZONTALE LINIE WO TABELLE ENDET
                 'x1, y1, x2, y2 Koordinaten
-                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), 28.34645669291339, 447.8740157480315, RandRechts - 70.86614173228347, 447.8740157480315)
+                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 447.8740157480315, RandRechts - 70.86614173228347, 447.8740157480315)
 
                 'TABELLENINHALT GESAMT
                 TextAktuell = PrintGetLabel("Label115") & " kg"
@@ -594,7 +594,7 @@ Partial Public Class Achslast
 
                 'GESAMT TEXT IN DER TABELLE
                 TextAktuell = "Total:"
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 28.34645669291339, 459.2125984251969)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 459.2125984251969)
 
                 'TABELLENINHALT VA GESAMT
                 Dim LabelAufAchsVA As Windows.Forms.Label

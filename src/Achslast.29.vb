@@ -83,7 +83,7 @@ Partial Public Class Achslast
                 ' This leaves 5 mm on each side (10 mm in total) and 20 mm vertically (15 mm top,
                 ' 5 mm bottom), matching the frame origin at x 5 mm, y 15 mm. Example: 842 − 28.35
                 ' rounds to 814, and 595 − 56.69 rounds to 538.
-                uWidth -= 28.34645669291339
+                uWidth -= PDF_CM
                 uHeight -= 56.69291338582678
 
                 Dim ZeichnungsRechteck As New Rectangle
@@ -123,7 +123,7 @@ Partial Public Class Achslast
 
                 'Firmen Name ganz unten links
                 FirmenName = PropertyBag.GetValue("Text", "FirmenName")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, Height - 28.34645669291339)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, Height - PDF_CM)
 
                 'Firmenlogo oben rechts
                 FirmenName = ""
@@ -208,19 +208,19 @@ Partial Public Class Achslast
                 'Achslastberechnung wer wann
                 '+++++++++++++++
                 FirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 62.36220472440945)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
 
                 '+++++++++++++++++++++
                 'Kundenname string und und fahrzeug nehmen
                 '+++++++++++++++++++++
                 FirmenName = PrintGetTextBox("TextKunde")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 76.53543307086615)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
                 '+++++++++++++++++++++
                 'Fahrzeug
                 '+++++++++++++++++++++
                 FirmenName = PrintGetTextBox("TextFzg")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 90.70866141732284)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
 
                 Dim vaZul As String = PrintGetTextBox("TextZulVA")
                 Dim haZul As String = PrintGetTextBox("TextZulHA")
@@ -243,20 +243,20 @@ Partial Public Class Achslast
                 End If
 
                 FirmenName = "Zul. Achslast VA: " & vaZul & " kg | Zul. Achslast 1. HA: " & haZul & " kg | Zul. Achslast 2. HA: " & ha1Zul & " kg | Zul. GG: " & ggZul & " kg"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 104.88188976377954)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
                 '+++++++++++++++++++++++++++++++++++++++++++++	
                 '+++++++++++++++
                 'Aufbauart Kran SELLAVIO
                 '+++++++++++++++
                 FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 119.05511811023624)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
 
                 FirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 133.22834645669292)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
 
                 FirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 147.40157480314963)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 147.40157480314963)
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 'Beschriftung der Zeichnung
@@ -265,49 +265,49 @@ Partial Public Class Achslast
                 FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
                 ' The legend lines for the drawing dimensions start at 90 mm and are 3 mm (8.5 pt)
                 ' apart.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 255.1181102362205)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 255.1181102362205)
 
                 'Y = Breite des Krans
                 FirmenName = "Y =" & vbTab & "Breite des Krans"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 263.6220472440945)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
 
                 'Aufbaulänge
                 FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 272.12598425196853)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
 
                 'Radstand VA erste Achse
                 FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 280.62992125984255)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
 
                 'Radstand HA erste Achse
                 FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 289.13385826771656)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
 
                 'Radstand Theoretisch
                 FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 297.6377952755906)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
 
                 'X1
                 FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 306.1417322834646)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
 
                 'X2
                 FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 314.6456692913386)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
 
                 'A1
                 FirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 323.1496062992126)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
 
                 'A2
                 FirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 331.65354330708664)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 ''+++++++++++++++++++++
                 ''Spaltentitel für die LKW Daten
                 ''+++++++++++++++++++++
                 FirmenName = "Gewichte"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 377.0078740157481)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
 
                 'Gesamt spalte erste Spalte
                 FirmenName = "Gesamt"
@@ -324,7 +324,7 @@ Partial Public Class Achslast
                 '++++++++++++++++++++++++++++++
                 'Linie drunter!
                 '++++++++++++++++++++++++++++++
-                graph.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 379.8425196850394, Width - 70.86614173228347, 379.8425196850394)
+                graph.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 379.8425196850394, Width - 70.86614173228347, 379.8425196850394)
 
                 '+++++++++++++++++++++++++++++++++++++++++++++	
                 '+++++++++++++++
@@ -334,41 +334,41 @@ Partial Public Class Achslast
                 ' Table rows are 4 mm (11.34 pt) apart, from 137 mm to 157 mm. The rule at 158 mm
                 ' and the total lines at 162 mm and 166 mm follow them, so adding a row means
                 ' moving those as well.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 388.3464566929134)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
 
                 '++++++++++++
                 'Kran
                 '+++++++++++
                 FirmenName = PrintGetLabel("Label85")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 399.68503937007875)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
 
                 '++++++++++++
                 'SELLAVIO
                 '+++++++++++
                 FirmenName = PrintGetLabel("Label90")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 411.02362204724415)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
 
                 '++++++++++++
                 'Aufbau
                 '+++++++++++
                 FirmenName = PrintGetLabel("Label95")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 422.3622047244095)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
 
                 '++++++++++++++++++++++++++++++++++++
                 'Container oder sonstiges Fahrzeug
                 '++++++++++++++++++++++++++++++++++++
                 'Container
                 FirmenName = PrintGetLabel("Label100")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 433.70078740157487)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
 
                 ' Container Typ
                 FirmenName = PrintGetLabel("Label105")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 445.0393700787402)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
                 '++++++++++++++++++++++++++++++
                 'Linie drunter!
                 '++++++++++++++++++++++++++++++
-                graph.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 447.8740157480315, Width - 70.86614173228347, 447.8740157480315)
+                graph.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 447.8740157480315, Width - 70.86614173228347, 447.8740157480315)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG * Z
@@ -578,7 +578,7 @@ Partial Public Class Achslast
 
                 '++++++Total text
                 FirmenName = "Total:"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 459.2125984251969)
+                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
                 '++++++++++++++++++++++++++++++
                 ' Total VA

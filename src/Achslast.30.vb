@@ -76,7 +76,7 @@ Partial Public Class Achslast
 
                 ' The frame is 28.35 narrower and 56.69 lower than the page. With 842 x 595 that
                 ' gives 814 x 538.
-                printWidth = CInt(printWidth - 28.34645669291339)
+                printWidth = CInt(printWidth - PDF_CM)
                 printheight = CInt(printheight - 56.69291338582678)
 
                 ' Only Width and Height of printRect are used. Its X and Y stay 0 and the frame
@@ -111,7 +111,7 @@ Partial Public Class Achslast
                 End If
 
                 FirmenName = settings.GetValue("Text", New String() {"FirmenName"})
-                vGfx.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), 28.34645669291339, hoehe - 28.34645669291339)
+                vGfx.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), PDF_CM, hoehe - PDF_CM)
                 ' From here on FirmenName is only a scratch string for each text drawn next.
                 FirmenName = ""
                 FirmenName = settings.GetValue("Text", New String() {"FirmenLogo"})
@@ -199,11 +199,11 @@ Partial Public Class Achslast
                 vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), breite - fontBreite - 14.173228346456694, hoehe - 5.669291338582678)
 
                 FirmenName = "Achslastberechnung  " & PrintGetLabel("Label1")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 62.36220472440945)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 62.36220472440945)
                 FirmenName = PrintGetTextBox("TextKunde")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 76.53543307086615)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 76.53543307086615)
                 FirmenName = PrintGetTextBox("TextFzg")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 90.70866141732284)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 90.70866141732284)
                 Dim VA As String
                 Dim HA1 As String
                 Dim HA2 As String
@@ -229,32 +229,32 @@ Partial Public Class Achslast
                 End If
 
                 FirmenName = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast 1. HA: " & HA1 & " kg | Zul. Achslast 2. HA: " & HA2 & " kg | Zul. GG: " & GG & " kg"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 104.88188976377954)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 104.88188976377954)
 
                 'Textbox für Aufbau
                 FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 119.05511811023624)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 119.05511811023624)
 
                 FirmenName = "SV =" & vbTab & "Sattelvormaß"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 289.13385826771656)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 289.13385826771656)
 
                 FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 297.6377952755906)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 297.6377952755906)
 
                 FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 306.1417322834646)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 306.1417322834646)
 
                 FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 314.6456692913386)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 314.6456692913386)
 
                 FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 323.1496062992126)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 323.1496062992126)
 
                 FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 331.65354330708664)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 331.65354330708664)
 
                 FirmenName = "Gewichte"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 377.0078740157481)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 377.0078740157481)
 
                 FirmenName = "Gesamt"
                 vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 130.3937007874016, 377.0078740157481)
@@ -265,26 +265,26 @@ Partial Public Class Achslast
                 FirmenName = "Hinterachsen gesamt"
                 vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 566.9291338582677, 377.0078740157481)
 
-                vGfx.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 379.8425196850394, breite - 70.86614173228347, 379.8425196850394)
+                vGfx.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 379.8425196850394, breite - 70.86614173228347, 379.8425196850394)
 
                 FirmenName = PrintGetLabel("Label80")
                 ' The six weight rows run from y 388.35 to 445.04 in steps of 11.34. The Gesamt,
                 ' VA and rear axle columns reuse exactly these y values. A new row needs an entry
                 ' in every column, and the separator at 447.87 and the totals at 459.21 and 470.55
                 ' have to move down.
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 388.3464566929134)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 388.3464566929134)
                 FirmenName = PrintGetLabel("Label85")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 399.68503937007875)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 399.68503937007875)
                 FirmenName = PrintGetLabel("Label90")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 411.02362204724415)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 411.02362204724415)
                 FirmenName = PrintGetLabel("Label95")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 422.3622047244095)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 422.3622047244095)
                 FirmenName = PrintGetLabel("Label100")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 433.70078740157487)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 433.70078740157487)
                 FirmenName = PrintGetLabel("Label105")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 445.0393700787402)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 445.0393700787402)
 
-                vGfx.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 447.8740157480315, breite - 70.86614173228347, 447.8740157480315)
+                vGfx.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 447.8740157480315, breite - 70.86614173228347, 447.8740157480315)
 
                 FirmenName = PrintGetLabel("Label115") & " kg"
                 laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
@@ -433,7 +433,7 @@ Partial Public Class Achslast
                 vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 445.0393700787402)
 
                 FirmenName = "Total:"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 28.34645669291339, 459.2125984251969)
+                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 459.2125984251969)
 
                 labelInfo = PrintGetLabelSelf("LabelVA")
                 If labelInfo.ForeColor <> Color.Red Then

@@ -76,7 +76,7 @@ Partial Public Class Achslast
                 ' Margins in points, with 1 mm = 72 / 25.4 = 2.8346 pt: 28.35 is 10 mm and 56.69
                 ' is 20 mm. Assigning to the Integers rounds, so 842 - 28.35 gives 814 and 595 -
                 ' 56.69 gives 538.
-                a -= 28.34645669291339
+                a -= PDF_CM
                 b -= 56.69291338582678
 
                 Rechteck.Width = a
@@ -112,7 +112,7 @@ Partial Public Class Achslast
                 End If
 
                 FirmenName = bagfirma.GetValue("Text", "FirmenName")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, hm - 28.34645669291339)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, hm - PDF_CM)
 
                 'Berechtigung Nutzung vom Einstellungen File.
                 FirmenName = ""
@@ -199,13 +199,13 @@ Partial Public Class Achslast
 
                 '------------------------ Überschrift -------------------------
                 FirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 62.36220472440945)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
                 '------------------------ Kundendaten -------------------------
                 FirmenName = PrintGetTextBox("TextKunde")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 76.53543307086615)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
                 FirmenName = PrintGetTextBox("TextFzg")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 90.70866141732284)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
                 '------------------------ Zul Achslast , Aufbauart -------------------------
                 Dim zulVA As String = PrintGetTextBox("TextZulVA")
                 Dim zulHA As String = PrintGetTextBox("TextZulHA")
@@ -224,36 +224,36 @@ Partial Public Class Achslast
                     "Zul. Achslast 2. HA: " & zulHA2 & " kg | " &
                     "Zul. GG: " & zulGG & " kg"
 
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 104.88188976377954)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
                 FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 119.05511811023624)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
                 FirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 28.34645669291339, 133.22834645669292)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
                 '------------------------ Zeichnung -------------------------
                 FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 263.6220472440945)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
                 FirmenName = "Y =" & vbTab & "Breite des Krans"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 272.12598425196853)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
                 FirmenName = "A =" & vbTab & "Schwerpunkt des Krans"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 280.62992125984255)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
                 FirmenName = "SV =" & vbTab & "Sattelvormaß"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 289.13385826771656)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
                 FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 297.6377952755906)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
                 FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 306.1417322834646)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
                 FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 314.6456692913386)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
 
                 FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 323.1496062992126)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
                 FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 28.34645669291339, 331.65354330708664)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 '------------------------ Gewichte -------------------------
                 FirmenName = "Gewichte"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 28.34645669291339, 377.0078740157481)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
                 FirmenName = "Gesamt"
                 gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
                 FirmenName = "VA"
@@ -263,23 +263,23 @@ Partial Public Class Achslast
 
                 ' The rule under the column titles (133 mm from the top) runs from 10 mm to 25 mm
                 ' short of the right edge.
-                gr1.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 379.8425196850394, bm - 70.86614173228347, 379.8425196850394)
+                gr1.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 379.8425196850394, bm - 70.86614173228347, 379.8425196850394)
 
                 '------------------------ Gewichtstafel -------------------------
                 FirmenName = PrintGetLabel("Label80")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 388.3464566929134)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
                 FirmenName = PrintGetLabel("Label85")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 399.68503937007875)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
                 FirmenName = PrintGetLabel("Label90")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 411.02362204724415)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
                 FirmenName = PrintGetLabel("Label95")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 422.3622047244095)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
                 FirmenName = PrintGetLabel("Label100")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 433.70078740157487)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
                 FirmenName = PrintGetLabel("Label105")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 445.0393700787402)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
-                gr1.DrawLine(New Pen(Color.Black, 0.2F), 28.34645669291339, 447.8740157480315, bm - 70.86614173228347, 447.8740157480315)
+                gr1.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 447.8740157480315, bm - 70.86614173228347, 447.8740157480315)
                 'Liste links von Kg 
                 FirmenName = PrintGetLabel("Label115") & " kg"
                 sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
@@ -439,7 +439,7 @@ Partial Public Class Achslast
 
                 'Liste unten von Kg Total
                 FirmenName = "Total:"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 28.34645669291339, 459.2125984251969)
+                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
 
                 '"Vorderachse
