@@ -40,9 +40,9 @@ Partial Public Class Achslast
         Dim img As Image = Nothing
 
         Dim XStringFormat As PdfSharp.Drawing.XStringFormat
-        Dim m_zulaessige_ladung As EinstellungenDialog
+        Dim dlgEinstellungen As EinstellungenDialog
 
-        Dim PB As String
+        Dim Pfad As String
         Dim Settings As cls_PropertyBag(Of String, String)
 
         Dim iBildBreite As Integer
@@ -57,7 +57,7 @@ Partial Public Class Achslast
         Dim iGraphics_X As Integer
         Dim iGraphics_Y As Integer
 
-        Dim iPB_Width As Integer
+        Dim iWarnBild_X As Integer
         Dim ausgang As String
 
         With PDFDialog
@@ -80,18 +80,18 @@ Partial Public Class Achslast
                 ' it does not exist, a default file is created before it is read.
                 Settings = New cls_PropertyBag(Of String, String)
 
-                PB = AppDomain.CurrentDomain.BaseDirectory
-                PB += "settings.dat"
+                Pfad = AppDomain.CurrentDomain.BaseDirectory
+                Pfad += "settings.dat"
 
-                If System.IO.File.Exists(PB) Then
+                If System.IO.File.Exists(Pfad) Then
 
                 Else
-                    m_zulaessige_ladung = New EinstellungenDialog
-                    m_zulaessige_ladung.ErzeugeStandardEinstellungsFile(PB)
+                    dlgEinstellungen = New EinstellungenDialog
+                    dlgEinstellungen.ErzeugeStandardEinstellungsFile(Pfad)
 
                 End If
 
-                Settings.ReadContentsFromFile(PB)
+                Settings.ReadContentsFromFile(Pfad)
                 FirmenName = Settings.GetValue("Text", "FirmenName")
 
                 doc = New PdfDocument
@@ -400,14 +400,14 @@ Partial Public Class Achslast
 
 
                     ' The warning icon sits 0.6 cm left of the red value's left edge (170.08 −
-                    ' 153.07 = 17.01 pt). iPB_Width is Integer, so the position is rounded to a
+                    ' 153.07 = 17.01 pt). iWarnBild_X is Integer, so the position is rounded to a
                     ' whole point.
                     img = PrintGetPicture("PictureBox3")
 
                     If img IsNot Nothing Then
-                        iPB_Width = 153.0708661417323 - s
+                        iWarnBild_X = 153.0708661417323 - s
 
-                        gfx.DrawImage(img, iPB_Width, 450.7086614173229)
+                        gfx.DrawImage(img, iWarnBild_X, 450.7086614173229)
                     End If
 
 
@@ -562,9 +562,9 @@ Partial Public Class Achslast
                     If img IsNot Nothing Then
                         ' Same 0.6 cm icon offset as for the total, here measured from the 13.8 cm
                         ' column edge.
-                        iPB_Width = 374.1732283464567 - s
+                        iWarnBild_X = 374.1732283464567 - s
 
-                        gfx.DrawImage(img, iPB_Width, 450.7086614173229)
+                        gfx.DrawImage(img, iWarnBild_X, 450.7086614173229)
                     End If
 
                     txt = PrintGetLabel("Label57")
@@ -657,9 +657,9 @@ Partial Public Class Achslast
                     img = PrintGetPicture("PictureBox3")
 
                     If img IsNot Nothing Then
-                        iPB_Width = 609.4488188976378 - s
+                        iWarnBild_X = 609.4488188976378 - s
 
-                        gfx.DrawImage(img, iPB_Width, 450.7086614173229)
+                        gfx.DrawImage(img, iWarnBild_X, 450.7086614173229)
                     End If
 
                     txt = PrintGetLabel("Label58")

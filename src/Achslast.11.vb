@@ -19,8 +19,8 @@ Partial Public Class Achslast
     Private Sub PDF2AHeckkran()
         Dim tempImage As Image
         Dim eMessage As String
-        Dim offsetWidth, offsetHeight As Integer
-        Dim offsetRectangle As Rectangle
+        Dim RahmenBreite, RahmenHoehe As Integer
+        Dim Rahmen As Rectangle
         ' From here on, any runtime error jumps to Err_Handle. That includes errors in the dialog,
         ' the settings read, the drawing and Save. Nothing after the failing statement runs, and
         ' the user sees the error description.
@@ -72,27 +72,27 @@ Partial Public Class Achslast
                 Dim PDFSeitenBreite As Integer = CInt(myPage.Width)
                 Dim PDFSeitenHöhe As Integer = CInt(myPage.Height)
 
-                offsetWidth = CInt(myPage.Width)
-                offsetHeight = CInt(myPage.Height)
+                RahmenBreite = CInt(myPage.Width)
+                RahmenHoehe = CInt(myPage.Height)
 
                 ' The frame is the page less 10 mm in width and 20 mm in height. The result is
                 ' stored back into an Integer and rounded. Example: 842 − 28.35 gives 814, and 595
                 ' − 56.69 gives 538.
-                offsetWidth -= 10 * mmInPoint
-                offsetHeight -= 20 * mmInPoint
+                RahmenBreite -= 10 * mmInPoint
+                RahmenHoehe -= 20 * mmInPoint
 
-                ' offsetRectangle is used only to carry the frame size into the DrawRectangle call
+                ' Rahmen is used only to carry the frame size into the DrawRectangle call
                 ' below.
-                offsetRectangle.Width = offsetWidth
-                offsetRectangle.Height = offsetHeight
+                Rahmen.Width = RahmenBreite
+                Rahmen.Height = RahmenHoehe
 
-                Dim Title As String
+                Dim Zeile As String
 
                 ' Get an XGraphics object for drawing
                 Dim gfx As XGraphics = XGraphics.FromPdfPage(myPage)
                 Dim pen As New XPen(XColor.FromArgb(255, 0, 0))
 
-                gfx.DrawRectangle(New System.Drawing.Pen(Color.Black), 5 * mmInPoint, 15 * mmInPoint, offsetRectangle.Width, offsetRectangle.Height)
+                gfx.DrawRectangle(New System.Drawing.Pen(Color.Black), 5 * mmInPoint, 15 * mmInPoint, Rahmen.Width, Rahmen.Height)
 
                 ' Footer separator. The company name, the timestamp and the product name are
                 ' printed below it.
@@ -176,29 +176,29 @@ Partial Public Class Achslast
 
                 ' Footer text: the current date and time, formatted by the current culture,
                 ' followed by the file name without its folder.
-                Title = Now() & "   " & GetFileNameWithoutPath(dialog.FileName)
+                Zeile = Now() & "   " & GetFileNameWithoutPath(dialog.FileName)
 
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 5 * mmInPoint, PDFSeitenHöhe - 2 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 5 * mmInPoint, PDFSeitenHöhe - 2 * mmInPoint)
 
-                Title = "AXLE-LOAD 2.0"
+                Zeile = "AXLE-LOAD 2.0"
 
-                ' Eingabe holds the measured width as a string. The subtraction below converts it
+                ' Breite holds the measured width as a string. The subtraction below converts it
                 ' back to a number, which compiles only with Option Strict off. Both conversions
                 ' use the same culture, so the value round-trips. The product name ends 5 *
                 ' mmInPoint from the right page edge.
-                Dim size As XSize = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 7, FontStyle.Regular))
-                Dim Eingabe As String = CStr(CSng(size.Width))
+                Dim size As XSize = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 7, FontStyle.Regular))
+                Dim Breite As String = CStr(CSng(size.Width))
 
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), PDFSeitenBreite - Eingabe - 5 * mmInPoint, PDFSeitenHöhe - 2 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), PDFSeitenBreite - Breite - 5 * mmInPoint, PDFSeitenHöhe - 2 * mmInPoint)
 
-                Title = "Achslastberechnung  " & PrintGetLabel("Label1")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 22 * mmInPoint)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 22 * mmInPoint)
 
-                Title = PrintGetTextBox("TextKunde")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 27 * mmInPoint)
+                Zeile = PrintGetTextBox("TextKunde")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 27 * mmInPoint)
 
-                Title = PrintGetTextBox("TextFzg")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 32 * mmInPoint)
+                Zeile = PrintGetTextBox("TextFzg")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 32 * mmInPoint)
 
                 Dim zulvG As String
                 zulvG = PrintGetTextBox("TextZulVA")
@@ -210,48 +210,48 @@ Partial Public Class Achslast
                 If zulvG = String.Empty Then zulvG = "____"
                 If zulhG = String.Empty Then zulhG = "____"
                 If zulggG = String.Empty Then zulggG = "____"
-                Title = "Zul. Achslast VA: " & zulvG & " kg | " & "Zul. Achslast HA: " & zulhG & " kg | " & "Zul. GG: " & zulggG & " kg"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 37 * mmInPoint)
+                Zeile = "Zul. Achslast VA: " & zulvG & " kg | " & "Zul. Achslast HA: " & zulhG & " kg | " & "Zul. GG: " & zulggG & " kg"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 37 * mmInPoint)
 
-                Title = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 42 * mmInPoint)
-                Title = "Kran: " & PrintGetTextBox("TextKran")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 47 * mmInPoint)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 42 * mmInPoint)
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 47 * mmInPoint)
 
-                Title = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 99 * mmInPoint)
+                Zeile = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 99 * mmInPoint)
 
-                Title = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 102 * mmInPoint)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 102 * mmInPoint)
 
-                Title = "Y =" & vbTab & "Breite des Krans"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 105 * mmInPoint)
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 105 * mmInPoint)
 
-                Title = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 108 * mmInPoint)
+                Zeile = "WB =" & vbTab & "Radstand"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 108 * mmInPoint)
 
-                Title = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 111 * mmInPoint)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 111 * mmInPoint)
 
-                Title = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 114 * mmInPoint)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 114 * mmInPoint)
 
-                Title = "A =" & vbTab & "Schwerpunkt des Krans"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 117 * mmInPoint)
+                Zeile = "A =" & vbTab & "Schwerpunkt des Krans"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 117 * mmInPoint)
                 '--------------------------------------------------
                 'Gewichte
                 '--------------------------------------------------
 
-                Title = "Gewichte"
+                Zeile = "Gewichte"
                 ' The heading x positions line up with the value columns, which end at 60, 138 and
                 ' 221 * mmInPoint.
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 133 * mmInPoint)
-                Title = "Gesamt"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 46 * mmInPoint, 133 * mmInPoint)
-                Title = "VA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 128 * mmInPoint, 133 * mmInPoint)
-                Title = "HA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 210 * mmInPoint, 133 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 133 * mmInPoint)
+                Zeile = "Gesamt"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 46 * mmInPoint, 133 * mmInPoint)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 128 * mmInPoint, 133 * mmInPoint)
+                Zeile = "HA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 210 * mmInPoint, 133 * mmInPoint)
                 ' This line and the one at 158 frame the six weight rows. The totals at 162 and
                 ' the notes at 166 and 170 sit below them.
                 gfx.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, PDFSeitenBreite - 25 * mmInPoint, 134 * mmInPoint)
@@ -264,68 +264,68 @@ Partial Public Class Achslast
                 ' one Gesamt, one VA and one HA value further down. Adding or moving a row means
                 ' changing the y in all four places.
                 value = PrintGetLabel("Label80")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 137 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 137 * mmInPoint)
 
                 value = PrintGetLabel("Label85")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 141 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 141 * mmInPoint)
 
                 value = PrintGetLabel("Label90")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 145 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 145 * mmInPoint)
 
                 value = PrintGetLabel("Label95")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 149 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 149 * mmInPoint)
 
                 value = PrintGetLabel("Label100")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 153 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 153 * mmInPoint)
 
                 value = PrintGetLabel("Label105")
-                Title = value
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 157 * mmInPoint)
+                Zeile = value
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 157 * mmInPoint)
 
                 gfx.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, PDFSeitenBreite - 25 * mmInPoint, 158 * mmInPoint)
 
                 '--------------------------------------------------
                 ' Beschriftungen Gesamt
                 '--------------------------------------------------
-                Title = PrintGetLabel("Label115") & " kg"
-                Dim Laenge As XSize = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label115") & " kg"
+                Dim Laenge As XSize = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 ' Values are right-aligned: x is the column edge minus the text width, so numbers
                 ' of any length end on the same edge. The edges are 60 for Gesamt, 138 for VA and
                 ' 221 for HA, in mmInPoint units.
                 Dim lhValue = CStr(CSng(Laenge.Width))
 
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 137 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 137 * mmInPoint)
 
-                Title = PrintGetLabel("Label113") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label113") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 141 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 141 * mmInPoint)
 
 
-                Title = PrintGetLabel("Label111") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label111") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 145 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 145 * mmInPoint)
 
-                Title = PrintGetLabel("Label109") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label109") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 149 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 149 * mmInPoint)
 
-                Title = PrintGetLabel("Label77") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label77") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 153 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 153 * mmInPoint)
 
-                Title = PrintGetLabel("Label73") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label73") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 157 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 157 * mmInPoint)
 
 
                 ' GG---------------------------------------------
@@ -336,26 +336,26 @@ Partial Public Class Achslast
                 ' branches print the same texts at the same places, so a change to one must be
                 ' repeated in the other.
                 If label.ForeColor <> Color.Red Then
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 162 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 60 * mmInPoint - lhValue, 162 * mmInPoint)
 
-                    Title = PrintGetLabel("Label64")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    Zeile = PrintGetLabel("Label64")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
                     ' Label64 is right-aligned at 55 and Label65 starts at 56, so the two read as
                     ' one line with a 1 * mmInPoint gap.
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 55 * mmInPoint - lhValue, 166 * mmInPoint)
-                    Title = PrintGetLabel("Label65")
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 56 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 55 * mmInPoint - lhValue, 166 * mmInPoint)
+                    Zeile = PrintGetLabel("Label65")
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 56 * mmInPoint, 166 * mmInPoint)
                 Else
                     ' rot
 
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 60 * mmInPoint - lhValue, 162 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 60 * mmInPoint - lhValue, 162 * mmInPoint)
 
                     tempImage = PrintGetPicture("PictureBox3")
                     If Not tempImage Is Nothing Then
@@ -366,130 +366,130 @@ Partial Public Class Achslast
                         gfx.DrawImage(tempImage, xg, 159 * mmInPoint)
                     End If
 
-                    Title = PrintGetLabel("Label64")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    Zeile = PrintGetLabel("Label64")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 55 * mmInPoint - lhValue, 166 * mmInPoint)
-                    Title = PrintGetLabel("Label65")
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 56 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 55 * mmInPoint - lhValue, 166 * mmInPoint)
+                    Zeile = PrintGetLabel("Label65")
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 56 * mmInPoint, 166 * mmInPoint)
                 End If
 
                 ' The percentage share starts 2 * mmInPoint right of the total's column edge (60 →
                 ' 62). The VA share uses 138 → 140 and the HA share 221 → 223.
-                Title = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 162 * mmInPoint)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 162 * mmInPoint)
 
                 ' Spalte VA
-                Title = PrintGetLabel("Label127")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label127")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 141 * mmInPoint)
-                Title = PrintGetLabel("Label132")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 141 * mmInPoint)
+                Zeile = PrintGetLabel("Label132")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 141 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 141 * mmInPoint)
 
 
-                Title = PrintGetLabel("Label126")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label126")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 145 * mmInPoint)
-                Title = PrintGetLabel("Label131")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 145 * mmInPoint)
+                Zeile = PrintGetLabel("Label131")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 145 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 145 * mmInPoint)
 
-                Title = PrintGetLabel("Label125")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label125")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 149 * mmInPoint)
-                Title = PrintGetLabel("Label130")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 149 * mmInPoint)
+                Zeile = PrintGetLabel("Label130")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 149 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 149 * mmInPoint)
 
-                Title = PrintGetLabel("Label124")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label124")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 153 * mmInPoint)
-                Title = PrintGetLabel("Label129")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 153 * mmInPoint)
+                Zeile = PrintGetLabel("Label129")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 153 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 153 * mmInPoint)
 
-                Title = PrintGetLabel("Label118")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label118")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 157 * mmInPoint)
-                Title = PrintGetLabel("Label128")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 62 * mmInPoint, 157 * mmInPoint)
+                Zeile = PrintGetLabel("Label128")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 157 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 90 * mmInPoint, 157 * mmInPoint)
 
 
                 ' VA Spalte
 
-                Title = PrintGetLabel("Label78") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label78") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 137 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 137 * mmInPoint)
 
-                Title = PrintGetLabel("Label83") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label83") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 141 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 141 * mmInPoint)
 
-                Title = PrintGetLabel("Label88") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label88") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 145 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 145 * mmInPoint)
 
-                Title = PrintGetLabel("Label93") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label93") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 149 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 149 * mmInPoint)
 
-                Title = PrintGetLabel("Label98") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label98") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 153 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 153 * mmInPoint)
 
-                Title = PrintGetLabel("Label103") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label103") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 157 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 157 * mmInPoint)
 
                 ' "Total:" shares the 162 baseline with the three bold totals.
-                Title = "Total:"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 162 * mmInPoint)
+                Zeile = "Total:"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 162 * mmInPoint)
 
                 ' Achslast VA total
                 label = PrintGetLabelSelf("LabelVA")
                 ' Same red/black rule as for LabelGG, here for the front axle total and its
                 ' Label57/Label35 line.
                 If label.ForeColor <> Color.Red Then
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 162 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 138 * mmInPoint - lhValue, 162 * mmInPoint)
 
                     ' LKW Zufahrt total 
-                    Title = PrintGetLabel("Label57")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    Zeile = PrintGetLabel("Label57")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
                     ' Label57 ends at 133 and Label35 starts at 134, so they read as one line.
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 133 * mmInPoint - lhValue, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 133 * mmInPoint - lhValue, 166 * mmInPoint)
                     Dim larray() As String
-                    Title = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' A Label35 text of 20 characters or more must contain a comma. It is split
                     ' there: the first part stays on the 166 line, and the second is printed in
                     ' red on the 170 line with the warning image. Without a comma, larray(1)
                     ' raises an error, which jumps to Err_Handle, and no file is written. Parts
                     ' after a second comma are not printed.
-                    If Title.Length < 20 Then
-                        gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 134 * mmInPoint, 166 * mmInPoint)
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 134 * mmInPoint, 166 * mmInPoint)
                     Else
-                        larray = Title.Split(","c)
+                        larray = Zeile.Split(","c)
                         gfx.DrawString(larray(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 134 * mmInPoint, 166 * mmInPoint)
                         gfx.DrawString(larray(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 125 * mmInPoint, 170 * mmInPoint)
                         tempImage = PrintGetPicture("PictureBox3")
@@ -499,10 +499,10 @@ Partial Public Class Achslast
                     End If
                 Else
                     ' rot
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 138 * mmInPoint - lhValue, 162 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 138 * mmInPoint - lhValue, 162 * mmInPoint)
 
                     tempImage = PrintGetPicture("PictureBox3")
                     If Not tempImage Is Nothing Then
@@ -514,20 +514,20 @@ Partial Public Class Achslast
 
 
                     ' LKW Zufahrt total 
-                    Title = PrintGetLabel("Label57")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    Zeile = PrintGetLabel("Label57")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 133 * mmInPoint - lhValue, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 133 * mmInPoint - lhValue, 166 * mmInPoint)
 
-                    Title = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' Same rule as in the black branch: 20 or more characters need a comma,
                     ' otherwise larray(1) fails and the export ends in Err_Handle.
-                    If Title.Length < 20 Then
-                        gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 134 * mmInPoint, 166 * mmInPoint)
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 134 * mmInPoint, 166 * mmInPoint)
                     Else
                         Dim larray() As String
 
-                        larray = Title.Split(","c)
+                        larray = Zeile.Split(","c)
                         gfx.DrawString(larray(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 134 * mmInPoint, 166 * mmInPoint)
                         gfx.DrawString(larray(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 134 * mmInPoint, 170 * mmInPoint)
 
@@ -540,63 +540,63 @@ Partial Public Class Achslast
                 End If
 
                 'VA Prozentanteile 
-                Title = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 140 * mmInPoint, 162 * mmInPoint)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 140 * mmInPoint, 162 * mmInPoint)
 
                 ' HA Spalte   
-                Title = PrintGetLabel("Label74") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label74") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 137 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 137 * mmInPoint)
 
-                Title = PrintGetLabel("Label81") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label81") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 141 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 141 * mmInPoint)
 
-                Title = PrintGetLabel("Label86") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label86") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 145 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 145 * mmInPoint)
 
-                Title = PrintGetLabel("Label91") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label91") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 149 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 149 * mmInPoint)
 
-                Title = PrintGetLabel("Label96") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label96") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 153 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 153 * mmInPoint)
 
-                Title = PrintGetLabel("Label101") & " kg"
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                Zeile = PrintGetLabel("Label101") & " kg"
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 lhValue = CStr(CSng(Laenge.Width))
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 157 * mmInPoint)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 157 * mmInPoint)
 
                 ' Achslast HA total
                 label = PrintGetLabelSelf("LabelHA")
                 ' Same red/black rule, here for the rear axle total and its Label58/Label53 line.
                 If label.ForeColor <> Color.Red Then
 
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 162 * mmInPoint)
-                    Title = PrintGetLabel("Label58")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 221 * mmInPoint - lhValue, 162 * mmInPoint)
+                    Zeile = PrintGetLabel("Label58")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
                     ' Label58 ends at 216 and Label53 starts at 217, so they read as one line.
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 216 * mmInPoint - lhValue, 166 * mmInPoint)
-                    Title = PrintGetLabel("Label53")
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 217 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 216 * mmInPoint - lhValue, 166 * mmInPoint)
+                    Zeile = PrintGetLabel("Label53")
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 217 * mmInPoint, 166 * mmInPoint)
                 Else
                     ' rot
 
-                    Title = label.Text & " kg"
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    Zeile = label.Text & " kg"
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 221 * mmInPoint - lhValue, 162 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Red), 221 * mmInPoint - lhValue, 162 * mmInPoint)
 
                     tempImage = PrintGetPicture("PictureBox3")
                     If Not tempImage Is Nothing Then
@@ -605,17 +605,17 @@ Partial Public Class Achslast
                         Dim xg As Integer = CInt(215 * mmInPoint - lhValue)
                         gfx.DrawImage(tempImage, xg, 159 * mmInPoint)
                     End If
-                    Title = PrintGetLabel("Label58")
-                    Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    Zeile = PrintGetLabel("Label58")
+                    Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     lhValue = CStr(CSng(Laenge.Width))
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 216 * mmInPoint - lhValue, 166 * mmInPoint)
-                    Title = PrintGetLabel("Label53")
-                    gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 217 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 216 * mmInPoint - lhValue, 166 * mmInPoint)
+                    Zeile = PrintGetLabel("Label53")
+                    gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Red), 217 * mmInPoint, 166 * mmInPoint)
                 End If
 
                 'HA Prozentanteile
-                Title = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 223 * mmInPoint, 162 * mmInPoint)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 223 * mmInPoint, 162 * mmInPoint)
 
                 ' With this format, each text is centred on the given x, so drawing labels stay
                 ' centred whatever their length.
@@ -624,32 +624,32 @@ Partial Public Class Achslast
 
                 ' die Zeichnung beschriften
                 ' Labels
-                Title = "VA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 130 * mmInPoint, 112 * mmInPoint, format)
-                Title = "HA"
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 212 * mmInPoint, 112 * mmInPoint, format)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 130 * mmInPoint, 112 * mmInPoint, format)
+                Zeile = "HA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 212 * mmInPoint, 112 * mmInPoint, format)
 
-                Title = PrintGetLabel("LabelZeichnungZ")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 135 * mmInPoint, 49 * mmInPoint, format)
-                Title = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 187 * mmInPoint, 49 * mmInPoint, format)
-                Title = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 243 * mmInPoint, 49 * mmInPoint, format)
-                Title = PrintGetLabel("LabelZeichnungA")
-                Laenge = gfx.MeasureString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 135 * mmInPoint, 49 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 187 * mmInPoint, 49 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelZeichnungY")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 243 * mmInPoint, 49 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelZeichnungA")
+                Laenge = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 lhValue = CStr(CSng(Laenge.Width))
                 ' LabelZeichnungA is right-aligned, ending at 235 * mmInPoint.
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 235 * mmInPoint - lhValue, 68 * mmInPoint)
-                Title = PrintGetLabel("Label33")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 187 * mmInPoint, 77 * mmInPoint, format)
-                Title = PrintGetLabel("Label61")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 141 * mmInPoint, 94 * mmInPoint)
-                Title = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 159 * mmInPoint, 116 * mmInPoint, format)
-                Title = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 200 * mmInPoint, 116 * mmInPoint, format)
-                Title = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 172 * mmInPoint, 121 * mmInPoint, format)
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 235 * mmInPoint - lhValue, 68 * mmInPoint)
+                Zeile = PrintGetLabel("Label33")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 187 * mmInPoint, 77 * mmInPoint, format)
+                Zeile = PrintGetLabel("Label61")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 141 * mmInPoint, 94 * mmInPoint)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 159 * mmInPoint, 116 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 200 * mmInPoint, 116 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(Color.Black), 172 * mmInPoint, 121 * mmInPoint, format)
 
                 label = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' A red overhang label is printed red, with the warning image placed above the
@@ -664,8 +664,8 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                Title = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(Title, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 231 * mmInPoint, 120 * mmInPoint, format)
+                Zeile = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 231 * mmInPoint, 120 * mmInPoint, format)
 
                 'Save the document...
                 If Not dialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then dialog.FileName += ".pdf" ' wenn manuell eingegeben

@@ -20,13 +20,13 @@ Partial Public Class Achslast
         Dim FirmenName As String = ""
         Dim Wert As String
         Dim i, j As Integer
-        Dim FirmenLogo As Image = Nothing
+        Dim Bild As Image = Nothing
         Dim doc As PdfDocument
         Dim L As cls_PropertyBag(Of String, String)
         Dim gfx As XGraphics
         Dim pPage As PdfPage
         Dim pPen As XPen
-        Dim Dateiname As String
+        Dim Zeile As String
         Dim Inhalt As String
         Dim Rec As Rectangle
         Dim fmt As XStringFormat
@@ -51,19 +51,19 @@ Partial Public Class Achslast
                 ' Create a new document
                 L = New cls_PropertyBag(Of String, String)
                 '---------
-                Dateiname = AppDomain.CurrentDomain.BaseDirectory
+                Zeile = AppDomain.CurrentDomain.BaseDirectory
                 ' settings.dat is looked up next to the executable. If it is missing, a file with
                 ' default values is created first, so ReadContentsFromFile always has a file to
                 ' read.
-                Dateiname = Dateiname & "settings.dat"
+                Zeile = Zeile & "settings.dat"
 
                 'Settings-Datei prüfen
-                If Not File.Exists(Dateiname) Then
+                If Not File.Exists(Zeile) Then
                     'wenn nicht vorhanden, dann eine erzeugen mit Standardwerten
-                    Dim w = New EinstellungenDialog
-                    w.ErzeugeStandardEinstellungsFile(Dateiname)
+                    Dim dlg = New EinstellungenDialog
+                    dlg.ErzeugeStandardEinstellungsFile(Zeile)
                 End If
-                L.ReadContentsFromFile(Dateiname)
+                L.ReadContentsFromFile(Zeile)
                 FirmenName = L.GetValue("Text", "FirmenName")
 
                 doc = New PdfDocument()
@@ -102,8 +102,8 @@ Partial Public Class Achslast
                 gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), 0.5 * CMDot, j - 1.8 * CMDot, i - 0.5 * CMDot, j - 1.8 * CMDot)
 
                 'Druckvorschau mit Bild und Test darüber
-                FirmenLogo = PrintGetPicture("PictureBox2")
-                If FirmenLogo IsNot Nothing Then
+                Bild = PrintGetPicture("PictureBox2")
+                If Bild IsNot Nothing Then
                     Dim g, h As Integer
                     g = 298
                     h = 142
@@ -115,30 +115,30 @@ Partial Public Class Achslast
                     hy = CInt(hy * DotPixel)
                     ' This picture is drawn at fixed page coordinates 298, 142. It does not follow
                     ' CMDot, unlike the other positions.
-                    gfx.DrawImage(FirmenLogo, g, h, wx, hy)
+                    gfx.DrawImage(Bild, g, h, wx, hy)
                 End If
 
                 'Firmenname ausdrucken
                 FirmenName = L.GetValue("Text", "FirmenName")
                 gfx.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 16, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, j - 1 * CMDot)
 
-                ' Dateiname is reused from here on as a holder for any text being drawn, not only
+                ' Zeile is reused from here on as a holder for any text being drawn, not only
                 ' for file names.
-                Dateiname = ""
+                Zeile = ""
                 ' The logo path comes from settings.dat. If the entry is empty or the file does
                 ' not exist, the header simply has no logo and no error is raised.
-                Dateiname = L.GetValue("Text", "FirmenLogo")
+                Zeile = L.GetValue("Text", "FirmenLogo")
 
-                If Dateiname <> String.Empty Then
+                If Zeile <> String.Empty Then
                     'Logo in Header
-                    If File.Exists(Dateiname) Then
+                    If File.Exists(Zeile) Then
                         'Bitmap laden
-                        FirmenLogo = New Bitmap(Dateiname)
-                        If FirmenLogo IsNot Nothing Then
+                        Bild = New Bitmap(Zeile)
+                        If Bild IsNot Nothing Then
                             'Bild in Rectangle zeichnen...
                             Dim w, h, x, y As Integer
-                            w = FirmenLogo.Width
-                            h = FirmenLogo.Height
+                            w = Bild.Width
+                            h = Bild.Height
                             x = w
                             y = h
 
@@ -146,7 +146,7 @@ Partial Public Class Achslast
                                 ' The logo sits in the top right. Its right edge is 0.7 * CMDot
                                 ' from the page edge, which is 0.2 * CMDot inside the frame, and
                                 ' its top is 0.2 * CMDot below the frame's top edge.
-                                gfx.DrawImage(FirmenLogo, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
+                                gfx.DrawImage(Bild, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
                             Else
                                 If w > 5 * CMDot Then
                                     ' w / (w / (5 * CMDot)) comes out at 5 * CMDot, and h is
@@ -170,7 +170,7 @@ Partial Public Class Achslast
                                         h = yy
                                     End If
 
-                                    gfx.DrawImage(FirmenLogo, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
+                                    gfx.DrawImage(Bild, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
                                 ElseIf h > 3 * CMDot Then
                                     ' This branch is reached only when the width is already within
                                     ' 5 * CMDot. The height is scaled to 3 * CMDot, and the width
@@ -187,18 +187,18 @@ Partial Public Class Achslast
                                         h = yy
                                     End If
 
-                                    gfx.DrawImage(FirmenLogo, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
+                                    gfx.DrawImage(Bild, i - w - 0.7 * CMDot, 1.7 * CMDot, w, h)
                                 End If
                             End If
                         End If
-                        FirmenLogo.Dispose()
+                        Bild.Dispose()
                     End If
                 End If
 
                 ' Concatenating DateTime.Now with a string formats it by the current culture. Only
                 ' the file name part of the path is printed, not the folder.
-                Dateiname = System.DateTime.Now & "   " & GetFileNameWithoutPath(.FileName)
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 0.5 * CMDot, j - 0.2 * CMDot)
+                Zeile = System.DateTime.Now & "   " & GetFileNameWithoutPath(.FileName)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 0.5 * CMDot, j - 0.2 * CMDot)
 
                 Inhalt = "AXLE-LOAD 2.0"
                 Dim size = gfx.MeasureString(Inhalt, New System.Drawing.Font("Microsoft Sans Serif", 7))
@@ -211,12 +211,12 @@ Partial Public Class Achslast
                 gfx.DrawString(Inhalt, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), CInt(i) - CDbl(Wert) - 0.5 * CMDot, j - 0.2 * CMDot)
 
                 'Kunde / Fahrzeug
-                Dateiname = "Achslastberechnung  " & PrintGetLabel("Label1")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 11, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 2.2 * CMDot)
-                Dateiname = PrintGetTextBox("TextKunde")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 2.7 * CMDot)
-                Dateiname = PrintGetTextBox("TextFzg")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 3.2 * CMDot)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 11, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 2.2 * CMDot)
+                Zeile = PrintGetTextBox("TextKunde")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 2.7 * CMDot)
+                Zeile = PrintGetTextBox("TextFzg")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 3.2 * CMDot)
 
                 Dim ZVA, ZHA, ZGG As String
                 ZVA = PrintGetTextBox("TextZulVA")
@@ -227,374 +227,374 @@ Partial Public Class Achslast
                 If ZVA = String.Empty Then ZVA = "____"
                 If ZHA = String.Empty Then ZHA = "____"
                 If ZGG = String.Empty Then ZGG = "____"
-                Dateiname = "Zul. Achslast VA: " & ZVA & " kg | Zul. Achslast HA: " & ZHA & " kg | Zul. GG: " & ZGG & " kg"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 3.7 * CMDot)
+                Zeile = "Zul. Achslast VA: " & ZVA & " kg | Zul. Achslast HA: " & ZHA & " kg | Zul. GG: " & ZGG & " kg"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 3.7 * CMDot)
 
                 'Aufbau , Kühlgerät
-                Dateiname = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 4.2 * CMDot)
-                Dateiname = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 4.7 * CMDot)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 4.2 * CMDot)
+                Zeile = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 4.7 * CMDot)
 
                 'Bemassung das Kühlgerätes in seiner Fahrzeuganordnung
-                Dateiname = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.2 * CMDot)
-                Dateiname = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.5 * CMDot)
-                Dateiname = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.8 * CMDot)
-                Dateiname = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.1 * CMDot)
-                Dateiname = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.4 * CMDot)
-                Dateiname = "A =" & vbTab & "Schwerpunkt des Kühlgerätes"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.7 * CMDot)
+                Zeile = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.2 * CMDot)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.5 * CMDot)
+                Zeile = "WB =" & vbTab & "Radstand"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 10.8 * CMDot)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.1 * CMDot)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.4 * CMDot)
+                Zeile = "A =" & vbTab & "Schwerpunkt des Kühlgerätes"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 11.7 * CMDot)
 
-                Dateiname = "Gewichte"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 13.3 * CMDot)
-                Dateiname = "Gesamt"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 4.6 * CMDot, 13.3 * CMDot)
-                Dateiname = "VA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 12.8 * CMDot, 13.3 * CMDot)
-                Dateiname = "HA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21 * CMDot, 13.3 * CMDot)
+                Zeile = "Gewichte"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 13.3 * CMDot)
+                Zeile = "Gesamt"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 4.6 * CMDot, 13.3 * CMDot)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 12.8 * CMDot, 13.3 * CMDot)
+                Zeile = "HA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21 * CMDot, 13.3 * CMDot)
                 ' Each separator line runs from 1 * CMDot to 2.5 * CMDot before the right page
                 ' edge. It is drawn just below the header row and just below the last weight row.
                 gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2!), 1 * CMDot, 13.4 * CMDot, i - 2.5 * CMDot, 13.4 * CMDot)
-                Dateiname = PrintGetLabel("Label80")
+                Zeile = PrintGetLabel("Label80")
                 ' The weight rows are 0.4 * CMDot apart, from 13.7 to 15.7 * CMDot. The Gesamt, VA
                 ' and HA values later in the method use the same y values, so row positions must
                 ' change together.
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 13.7 * CMDot)
-                Dateiname = PrintGetLabel("Label85")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.1 * CMDot)
-                Dateiname = PrintGetLabel("Label90")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.5 * CMDot)
-                Dateiname = PrintGetLabel("Label95")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.9 * CMDot)
-                Dateiname = PrintGetLabel("Label100")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 15.3 * CMDot)
-                Dateiname = PrintGetLabel("Label105")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 15.7 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 13.7 * CMDot)
+                Zeile = PrintGetLabel("Label85")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.1 * CMDot)
+                Zeile = PrintGetLabel("Label90")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.5 * CMDot)
+                Zeile = PrintGetLabel("Label95")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 14.9 * CMDot)
+                Zeile = PrintGetLabel("Label100")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 15.3 * CMDot)
+                Zeile = PrintGetLabel("Label105")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 15.7 * CMDot)
                 gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2!), 1 * CMDot, 15.8 * CMDot, i - 2.5 * CMDot, 15.8 * CMDot)
 
-                Dateiname = PrintGetLabel("Label115") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label115") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
                 ' This makes the number right-aligned. Subtracting the measured width from 6 *
                 ' CMDot makes every value in the Gesamt column end at the same x, whatever its
                 ' length.
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 13.7 * CMDot)
-                Dateiname = PrintGetLabel("Label113") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 13.7 * CMDot)
+                Zeile = PrintGetLabel("Label113") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.1 * CMDot)
-                Dateiname = PrintGetLabel("Label111") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.1 * CMDot)
+                Zeile = PrintGetLabel("Label111") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.5 * CMDot)
-                Dateiname = PrintGetLabel("Label109") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.5 * CMDot)
+                Zeile = PrintGetLabel("Label109") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.9 * CMDot)
-                Dateiname = PrintGetLabel("Label77") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 14.9 * CMDot)
+                Zeile = PrintGetLabel("Label77") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 15.3 * CMDot)
-                Dateiname = PrintGetLabel("Label73") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 15.3 * CMDot)
+                Zeile = PrintGetLabel("Label73") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 15.7 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 15.7 * CMDot)
 
                 ' PrintGetLabelSelf returns the label itself rather than its text, so its
-                ' ForeColor can be read. Label8 is reused for LabelVA, LabelHA and
+                ' ForeColor can be read. lbl is reused for LabelVA, LabelHA and
                 ' LabelZeichnungUeberhang.
-                Dim Label8 As Label = PrintGetLabelSelf("LabelGG")
+                Dim lbl As Label = PrintGetLabelSelf("LabelGG")
                 ' A red ForeColor on the form label is the only signal used to switch the PDF row
                 ' to its highlighted form. That form has red text and the PictureBox3 image in
                 ' front of the value.
-                If Label8.ForeColor <> Color.Red Then
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                If lbl.ForeColor <> Color.Red Then
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    Dateiname = PrintGetLabel("Label64")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Zeile = PrintGetLabel("Label64")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
                     ' Label64 is right-aligned to end at 5.5 * CMDot, and Label65 starts at 5.6 *
                     ' CMDot. Together they read as one line with a gap of 0.1 * CMDot.
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5.5 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label65")
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5.6 * CMDot, 16.6 * CMDot)
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5.5 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label65")
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5.6 * CMDot, 16.6 * CMDot)
                 Else
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 6 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    FirmenLogo = PrintGetPicture("PictureBox3")
-                    If FirmenLogo IsNot Nothing Then
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 6 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Bild = PrintGetPicture("PictureBox3")
+                    If Bild IsNot Nothing Then
                         Dim xx As Integer
                         ' The value ends at 6 * CMDot and starts at 6 * CMDot - Wert. The image is
                         ' placed 0.6 * CMDot further left, so it sits in front of the number
                         ' whatever its width.
                         xx = CInt(5.4 * CMDot - CDbl(Wert))
-                        gfx.DrawImage(FirmenLogo, xx, 15.9 * CMDot)
+                        gfx.DrawImage(Bild, xx, 15.9 * CMDot)
                     End If
-                    Dateiname = PrintGetLabel("Label64")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 5.5 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label65")
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 5.6 * CMDot, 16.6 * CMDot)
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 5.5 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label65")
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 5.6 * CMDot, 16.6 * CMDot)
                 End If
 
                 ' The percentage text starts at 6.2 * CMDot, just right of the Gesamt total that
                 ' ends at 6 * CMDot.
-                Dateiname = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 16.2 * CMDot)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 16.2 * CMDot)
 
-                Dateiname = PrintGetLabel("Label127")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label127")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
                 ' These cells are drawn left-aligned at 6.2 and 9 * CMDot, so the measured width
                 ' is not used for their position.
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.1 * CMDot)
-                Dateiname = PrintGetLabel("Label132")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.1 * CMDot)
+                Zeile = PrintGetLabel("Label132")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.1 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.1 * CMDot)
 
-                Dateiname = PrintGetLabel("Label126")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label126")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.5 * CMDot)
-                Dateiname = PrintGetLabel("Label131")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.5 * CMDot)
+                Zeile = PrintGetLabel("Label131")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.5 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.5 * CMDot)
 
-                Dateiname = PrintGetLabel("Label125")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label125")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.9 * CMDot)
-                Dateiname = PrintGetLabel("Label130")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 14.9 * CMDot)
+                Zeile = PrintGetLabel("Label130")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.9 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 14.9 * CMDot)
 
-                Dateiname = PrintGetLabel("Label124")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label124")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 15.3 * CMDot)
-                Dateiname = PrintGetLabel("Label129")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 15.3 * CMDot)
+                Zeile = PrintGetLabel("Label129")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 15.3 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 15.3 * CMDot)
 
-                Dateiname = PrintGetLabel("Label118")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label118")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 15.7 * CMDot)
-                Dateiname = PrintGetLabel("Label128")
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 6.2 * CMDot, 15.7 * CMDot)
+                Zeile = PrintGetLabel("Label128")
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 15.7 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 9 * CMDot, 15.7 * CMDot)
 
-                Dateiname = PrintGetLabel("Label78") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label78") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
                 ' The VA column has its right edge at 13.8 * CMDot. The matching header "VA"
                 ' starts at 12.8 * CMDot.
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 13.7 * CMDot)
-                Dateiname = PrintGetLabel("Label83") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 13.7 * CMDot)
+                Zeile = PrintGetLabel("Label83") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.1 * CMDot)
-                Dateiname = PrintGetLabel("Label88") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.1 * CMDot)
+                Zeile = PrintGetLabel("Label88") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.5 * CMDot)
-                Dateiname = PrintGetLabel("Label93") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.5 * CMDot)
+                Zeile = PrintGetLabel("Label93") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.9 * CMDot)
-                Dateiname = PrintGetLabel("Label98") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 14.9 * CMDot)
+                Zeile = PrintGetLabel("Label98") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 15.3 * CMDot)
-                Dateiname = PrintGetLabel("Label103") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 15.3 * CMDot)
+                Zeile = PrintGetLabel("Label103") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 15.7 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 15.7 * CMDot)
 
-                Dateiname = "Total:"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 16.2 * CMDot)
-                Label8 = PrintGetLabelSelf("LabelVA")
+                Zeile = "Total:"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 1 * CMDot, 16.2 * CMDot)
+                lbl = PrintGetLabelSelf("LabelVA")
 
-                If Label8.ForeColor <> Color.Red Then
+                If lbl.ForeColor <> Color.Red Then
                     'normale Ausdruck
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    Dateiname = PrintGetLabel("Label57")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.8 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Zeile = PrintGetLabel("Label57")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
                     ' Label57 ends at 13.3 * CMDot and Label35 starts at 13.4 * CMDot. This
                     ' matches the 0.1 * CMDot gap used in the Gesamt column.
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.3 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label35")
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.3 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label35")
                     'hier kann die Laenge des Ueberstandes zum Problem werden, also > 20 Zeichen
-                    If Dateiname.Length < 20 Then
-                        gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.4 * CMDot, 16.6 * CMDot)
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.4 * CMDot, 16.6 * CMDot)
                     Else
                         Dim MyArr() As String
-                        MyArr = Dateiname.Split(",")
+                        MyArr = Zeile.Split(",")
                         gfx.DrawString(MyArr(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.4 * CMDot, 16.6 * CMDot)
                         ' The second part goes on an extra line at 17 * CMDot, below the normal
                         ' second row at 16.6 * CMDot.
                         gfx.DrawString(MyArr(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 12.5 * CMDot, 17 * CMDot)
-                        FirmenLogo = PrintGetPicture("PictureBox3")
-                        If FirmenLogo IsNot Nothing Then
-                            gfx.DrawImage(FirmenLogo, 12 * CMDot, 16.6 * CMDot)
+                        Bild = PrintGetPicture("PictureBox3")
+                        If Bild IsNot Nothing Then
+                            gfx.DrawImage(Bild, 12 * CMDot, 16.6 * CMDot)
                         End If
                     End If
                 Else
                     'Ausdruck hervorheben mit Rot
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.8 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    FirmenLogo = PrintGetPicture("PictureBox3")
-                    If FirmenLogo IsNot Nothing Then
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.8 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Bild = PrintGetPicture("PictureBox3")
+                    If Bild IsNot Nothing Then
                         Dim xx As Integer
                         ' This uses the same placement as the total column. The image is 0.6 *
                         ' CMDot left of where the VA value, ending at 13.8 * CMDot, begins.
                         xx = CInt(13.2 * CMDot - CDbl(Wert))
-                        gfx.DrawImage(FirmenLogo, xx, 15.9 * CMDot)
+                        gfx.DrawImage(Bild, xx, 15.9 * CMDot)
                     End If
-                    Dateiname = PrintGetLabel("Label57")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label57")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.3 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label35")
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.3 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label35")
                     ' This is the same rule as in the black branch above. A text of 20 or more
                     ' characters without a comma ends the export through Fehler1.
-                    If Dateiname.Length < 20 Then
-                        gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.4 * CMDot, 16.6 * CMDot)
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.4 * CMDot, 16.6 * CMDot)
                     Else
                         Dim MyArr() As String
-                        MyArr = Dateiname.Split(",")
+                        MyArr = Zeile.Split(",")
                         gfx.DrawString(MyArr(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.4 * CMDot, 16.6 * CMDot)
                         gfx.DrawString(MyArr(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 13.4 * CMDot, 17 * CMDot)
-                        FirmenLogo = PrintGetPicture("PictureBox3")
-                        If FirmenLogo IsNot Nothing Then
-                            gfx.DrawImage(FirmenLogo, 12 * CMDot, 16.6 * CMDot)
+                        Bild = PrintGetPicture("PictureBox3")
+                        If Bild IsNot Nothing Then
+                            gfx.DrawImage(Bild, 12 * CMDot, 16.6 * CMDot)
                         End If
                     End If
                 End If
 
-                Dateiname = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14 * CMDot, 16.2 * CMDot)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14 * CMDot, 16.2 * CMDot)
 
-                Dateiname = PrintGetLabel("Label74") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label74") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
                 ' The HA column has its right edge at 22.1 * CMDot. The matching header "HA"
                 ' starts at 21 * CMDot.
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 13.7 * CMDot)
-                Dateiname = PrintGetLabel("Label81") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 13.7 * CMDot)
+                Zeile = PrintGetLabel("Label81") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.1 * CMDot)
-                Dateiname = PrintGetLabel("Label86") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.1 * CMDot)
+                Zeile = PrintGetLabel("Label86") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.5 * CMDot)
-                Dateiname = PrintGetLabel("Label91") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.5 * CMDot)
+                Zeile = PrintGetLabel("Label91") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.9 * CMDot)
-                Dateiname = PrintGetLabel("Label96") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 14.9 * CMDot)
+                Zeile = PrintGetLabel("Label96") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 15.3 * CMDot)
-                Dateiname = PrintGetLabel("Label101") & " kg"
-                size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 15.3 * CMDot)
+                Zeile = PrintGetLabel("Label101") & " kg"
+                size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                 Wert = CStr(CSng(size.Width))
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 15.7 * CMDot)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 15.7 * CMDot)
 
-                Label8 = PrintGetLabelSelf("LabelHA")
-                If Label8.ForeColor <> Color.Red Then
+                lbl = PrintGetLabelSelf("LabelHA")
+                If lbl.ForeColor <> Color.Red Then
                     'normaler Ausdruck
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    Dateiname = PrintGetLabel("Label58")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.1 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Zeile = PrintGetLabel("Label58")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.6 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label53") ' "In Fahrerhaus"
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.7 * CMDot, 16.6 * CMDot)
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.6 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label53") ' "In Fahrerhaus"
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.7 * CMDot, 16.6 * CMDot)
                 Else
                     'Ausdruck mit Rot versehen
-                    size = gfx.MeasureString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
+                    size = gfx.MeasureString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Label8.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 22.1 * CMDot - CDbl(Wert), 16.2 * CMDot)
-                    FirmenLogo = PrintGetPicture("PictureBox3")
-                    If FirmenLogo IsNot Nothing Then
+                    gfx.DrawString(lbl.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 22.1 * CMDot - CDbl(Wert), 16.2 * CMDot)
+                    Bild = PrintGetPicture("PictureBox3")
+                    If Bild IsNot Nothing Then
                         Dim xx As Integer
                         ' The image is 0.6 * CMDot left of where the HA value, ending at 22.1 *
                         ' CMDot, begins.
                         xx = CInt(21.5 * CMDot - CDbl(Wert))
-                        gfx.DrawImage(FirmenLogo, xx, 15.9 * CMDot)
+                        gfx.DrawImage(Bild, xx, 15.9 * CMDot)
                     End If
-                    Dateiname = PrintGetLabel("Label58")
-                    size = gfx.MeasureString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    size = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
                     Wert = CStr(CSng(size.Width))
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 21.6 * CMDot - CDbl(Wert), 16.6 * CMDot)
-                    Dateiname = PrintGetLabel("Label53") ' "In Fahrerhaus"
-                    gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 21.7 * CMDot, 16.6 * CMDot)
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 21.6 * CMDot - CDbl(Wert), 16.6 * CMDot)
+                    Zeile = PrintGetLabel("Label53") ' "In Fahrerhaus"
+                    gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 21.7 * CMDot, 16.6 * CMDot)
                 End If
-                Dateiname = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.3 * CMDot, 16.2 * CMDot)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 22.3 * CMDot, 16.2 * CMDot)
 
                 'Bemassung
                 fmt = New XStringFormat
                 ' From here on, strings drawn with fmt are centred on their x value. The calls
                 ' without fmt, such as the A and Label61 texts, start at x instead.
                 fmt.Alignment = XStringAlignment.Center
-                Dateiname = "VA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13 * CMDot, 11.2 * CMDot, fmt)
-                Dateiname = "HA"
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.2 * CMDot, 11.2 * CMDot, fmt)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13 * CMDot, 11.2 * CMDot, fmt)
+                Zeile = "HA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 21.2 * CMDot, 11.2 * CMDot, fmt)
 
-                Dateiname = PrintGetLabel("LabelZeichnungZ")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.5 * CMDot, 4.9 * CMDot, fmt)
-                Dateiname = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 19.4 * CMDot, 4.9 * CMDot, fmt)
-                Dateiname = PrintGetLabel("LabelZeichnungA")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14.1 * CMDot, 7.2 * CMDot)
-                Dateiname = PrintGetLabel("Label33")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 19.4 * CMDot, 8.1 * CMDot, fmt)
-                Dateiname = PrintGetLabel("Label61")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14 * CMDot, 9.6 * CMDot)
-                Dateiname = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 16.3 * CMDot, 11.6 * CMDot, fmt)
-                Dateiname = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 20.3 * CMDot, 11.6 * CMDot, fmt)
-                Dateiname = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 17.3 * CMDot, 12.1 * CMDot, fmt)
-                Label8 = PrintGetLabelSelf("LabelZeichnungUeberhang")
-                If Label8.ForeColor <> Color.Red Then
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 13.5 * CMDot, 4.9 * CMDot, fmt)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 19.4 * CMDot, 4.9 * CMDot, fmt)
+                Zeile = PrintGetLabel("LabelZeichnungA")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14.1 * CMDot, 7.2 * CMDot)
+                Zeile = PrintGetLabel("Label33")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 19.4 * CMDot, 8.1 * CMDot, fmt)
+                Zeile = PrintGetLabel("Label61")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14 * CMDot, 9.6 * CMDot)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 16.3 * CMDot, 11.6 * CMDot, fmt)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 20.3 * CMDot, 11.6 * CMDot, fmt)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 17.3 * CMDot, 12.1 * CMDot, fmt)
+                lbl = PrintGetLabelSelf("LabelZeichnungUeberhang")
+                If lbl.ForeColor <> Color.Red Then
                     ' The overhang value keeps its centred placement in both branches. Only the
                     ' colour and the added image depend on the red state.
-                    gfx.DrawString(Label8.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 23.1 * CMDot, 11.6 * CMDot, fmt)
+                    gfx.DrawString(lbl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 23.1 * CMDot, 11.6 * CMDot, fmt)
                 Else
-                    gfx.DrawString(Label8.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 23.1 * CMDot, 11.6 * CMDot, fmt)
-                    FirmenLogo = PrintGetPicture("PictureBox3")
-                    If FirmenLogo IsNot Nothing Then
-                        gfx.DrawImage(FirmenLogo, 23.1 * CMDot, 11 * CMDot)
+                    gfx.DrawString(lbl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), 23.1 * CMDot, 11.6 * CMDot, fmt)
+                    Bild = PrintGetPicture("PictureBox3")
+                    If Bild IsNot Nothing Then
+                        gfx.DrawImage(Bild, 23.1 * CMDot, 11 * CMDot)
                     End If
                 End If
-                Dateiname = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(Dateiname, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 23.1 * CMDot, 12 * CMDot, fmt)
+                Zeile = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 23.1 * CMDot, 12 * CMDot, fmt)
 
                 ' EndsWith ignores case, so only a name without a ".pdf" ending gets ".pdf"
                 ' appended. The in-use check and the save both use the adjusted name.

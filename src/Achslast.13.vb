@@ -15,7 +15,7 @@ Partial Public Class Achslast
         ' leaves the file saved but not opened.
         On Error GoTo err_PDFCreate
         Dim SFD As New SaveFileDialog
-        Dim htmlString As String = ""
+        Dim Zeile As String = ""
         Dim LenghtString As String
         Dim seitenbreite As Integer
         Dim seitenhoehe As Integer
@@ -32,7 +32,7 @@ Partial Public Class Achslast
         Dim FirmenName As String
         Dim poHoehe As Integer
         Dim poBreite As Integer
-        Dim phBreite As Integer
+        Dim phHoehe As Integer
         Dim pwHoehe As Integer
         Dim pwBreite As Integer
         Dim xFormat As PdfSharp.Drawing.XStringFormat
@@ -150,7 +150,7 @@ Partial Public Class Achslast
                         poBreite = tmpImage.Width
                         poHoehe = tmpImage.Height
                         pwBreite = poBreite
-                        phBreite = poHoehe
+                        phHoehe = poHoehe
                         ' The company logo is fitted into a 50 mm x 30 mm box, i.e. 141.73 x 85.04
                         ' points, and the bitmap's pixel size is used directly as points. Example:
                         ' a 120 x 60 pixel logo passes this test and is drawn at 120 x 60 points.
@@ -164,16 +164,16 @@ Partial Public Class Achslast
                             ' ratio; the Integer variables round the results. Example: 400 x 100
                             ' pixels becomes 142 x 35 points.
                             pwBreite = poBreite / (poBreite / (50 * (72 / 25.4)))
-                            phBreite = poHoehe / (poBreite / (50 * (72 / 25.4)))
+                            phHoehe = poHoehe / (poBreite / (50 * (72 / 25.4)))
                             poBreite = pwBreite
-                            poHoehe = phBreite
+                            poHoehe = phHoehe
 
                             ' If the logo is still higher than 30 mm after the width step, both
                             ' sides are scaled again so the height becomes 30 mm. Example: 400 x
                             ' 400 pixels becomes 142 x 142 after the first step and 85 x 85 here.
-                            If phBreite > (30 * (72 / 25.4)) Then
-                                pwHoehe = phBreite / (phBreite / (30 * (72 / 25.4)))
-                                pwBreite = pwBreite / (phBreite / (30 * (72 / 25.4)))
+                            If phHoehe > (30 * (72 / 25.4)) Then
+                                pwHoehe = phHoehe / (phHoehe / (30 * (72 / 25.4)))
+                                pwBreite = pwBreite / (phHoehe / (30 * (72 / 25.4)))
                                 poBreite = pwBreite
                                 poHoehe = pwHoehe
                             End If
@@ -184,13 +184,13 @@ Partial Public Class Achslast
                             ' its height to 30 mm. Example: 100 x 200 pixels becomes 43 x 85
                             ' points.
                             pwBreite = poBreite / (poHoehe / (30 * (72 / 25.4)))
-                            phBreite = poHoehe / (poHoehe / (30 * (72 / 25.4)))
+                            phHoehe = poHoehe / (poHoehe / (30 * (72 / 25.4)))
                             poBreite = pwBreite
-                            poHoehe = phBreite
+                            poHoehe = phHoehe
 
                             If pwBreite > (50 * (72 / 25.4)) Then
-                                pwHoehe = phBreite / (phBreite / (50 * (72 / 25.4)))
-                                pwBreite = pwBreite / (phBreite / (50 * (72 / 25.4)))
+                                pwHoehe = phHoehe / (phHoehe / (50 * (72 / 25.4)))
+                                pwBreite = pwBreite / (phHoehe / (50 * (72 / 25.4)))
                                 poBreite = pwBreite
                                 poHoehe = pwHoehe
                             End If
@@ -217,15 +217,15 @@ Partial Public Class Achslast
 
                 '===============================================================================================================================================
                 'TextKunde
-                htmlString = "Achslastberechnung  " & PrintGetLabel("Label1")
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
                 ' The header lines sit 5 mm apart from 22 to 47 mm, inside the frame that starts
                 ' at 15 mm.
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(22).Inch * 72)
-                htmlString = PrintGetTextBox("TextKunde")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(27).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(22).Inch * 72)
+                Zeile = PrintGetTextBox("TextKunde")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(27).Inch * 72)
                 'TextFzg
-                htmlString = PrintGetTextBox("TextFzg")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(32).Inch * 72)
+                Zeile = PrintGetTextBox("TextFzg")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(32).Inch * 72)
                 'Zulässige Achslasten
                 Dim tstr1, tstr2, tstr3 As String
                 tstr1 = PrintGetTextBox("TextZulVA")
@@ -237,94 +237,94 @@ Partial Public Class Achslast
                 If tstr2 = String.Empty Then tstr2 = "____"
                 If tstr3 = String.Empty Then tstr3 = "____"
 
-                htmlString = "Zul. Achslast VA: " & tstr1 & " kg | Zul. Achslast HA: " & tstr2 & " kg | Zul. GG: " & tstr3 & " kg"
+                Zeile = "Zul. Achslast VA: " & tstr1 & " kg | Zul. Achslast HA: " & tstr2 & " kg | Zul. GG: " & tstr3 & " kg"
 
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(37).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(37).Inch * 72)
                 '===============================================================================================================================================
                 'Aufbau  
-                htmlString = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(42).Inch * 72)
-                htmlString = "Kran: " & PrintGetTextBox("TextKran")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(47).Inch * 72)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(42).Inch * 72)
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(47).Inch * 72)
 
                 '===============================================================================================================================================
                 'ZEICHNUNG Angaben
-                htmlString = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                Zeile = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
                 ' The legend for the drawing dimensions runs at 3 mm spacing from 99 to 117 mm,
                 ' left of the drawing image.
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(99).Inch * 72)
-                htmlString = "AL =" & vbTab & "Aufbaulänge außen"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(102).Inch * 72)
-                htmlString = "Y =" & vbTab & "Breite des Krans"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(105).Inch * 72)
-                htmlString = "WB =" & vbTab & "Radstand"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(108).Inch * 72)
-                htmlString = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(111).Inch * 72)
-                htmlString = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(114).Inch * 72)
-                htmlString = "A =" & vbTab & "Schwerpunkt des Krans"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(117).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(99).Inch * 72)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(102).Inch * 72)
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(105).Inch * 72)
+                Zeile = "WB =" & vbTab & "Radstand"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(108).Inch * 72)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(111).Inch * 72)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(114).Inch * 72)
+                Zeile = "A =" & vbTab & "Schwerpunkt des Krans"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(117).Inch * 72)
                 '===============================================================================================================================================
                 'Gewichte
-                htmlString = "Gewichte"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
-                htmlString = "Gesamt"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(46).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
-                htmlString = "VA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(128).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
-                htmlString = "HA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(210).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
+                Zeile = "Gewichte"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
+                Zeile = "Gesamt"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(46).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
+                Zeile = "VA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(128).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
+                Zeile = "HA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(210).Inch * 72, XUnit.FromMillimeter(133).Inch * 72)
 
                 ''Linie unter Überschrift Gewichte
 
                 g.DrawLine(New Pen(Color.Black, 0.2), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(134).Inch * 72, seitenbreite - XUnit.FromMillimeter(25).Inch * 72, XUnit.FromMillimeter(134).Inch * 72)
 
 
-                htmlString = PrintGetLabel("Label80")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(137).Inch * 72)
-                htmlString = PrintGetLabel("Label85")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label90")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label95")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label100")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label105")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
+                Zeile = PrintGetLabel("Label80")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(137).Inch * 72)
+                Zeile = PrintGetLabel("Label85")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label90")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label95")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label100")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label105")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
 
                 'Linie unter Ippe
                 g.DrawLine(New Pen(Color.Black, 0.2), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(158).Inch * 72, seitenbreite - XUnit.FromMillimeter(25).Inch * 72, XUnit.FromMillimeter(158).Inch * 72)
                 'Ippe Gesamt
-                htmlString = PrintGetLabel("Label115") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label115") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
                 ' Amounts in the Gesamt column are right-aligned to 60 mm by subtracting their
                 ' measured width. Rows sit 4 mm apart from 137 to 157 mm. The VA and HA amounts
                 ' use the same scheme with right edges at 138 and 221 mm.
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
 
-                htmlString = PrintGetLabel("Label113") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label113") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label111") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label111") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label109") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label109") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label77") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label77") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label73") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label73") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
 
                 'Ippe Gesamt GG
                 tmpLabel = PrintGetLabelSelf("LabelGG")
@@ -336,15 +336,15 @@ Partial Public Class Achslast
                     LenghtString = CSng(s1.Width)
                     g.DrawString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), (XUnit.FromMillimeter(60).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(162).Inch * 72)
                     'gesamt Gew prozent
-                    htmlString = PrintGetLabel("Label64")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
                     ' The percentage is right-aligned to 55 mm and Label65 starts at 56 mm, so the
                     ' two read as one text with a 1 mm gap. The VA and HA totals use 133/134 mm
                     ' and 216/217 mm the same way.
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(55).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label65")
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(56).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(55).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label65")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(56).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
                 Else
                     s1 = g.MeasureString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     LenghtString = CSng(s1.Width)
@@ -360,96 +360,96 @@ Partial Public Class Achslast
                         g.DrawImage(tmpImage, xWert, XUnit.FromMillimeter(159).Inch * 72)
                     End If
                     'gesamt Gew prozent
-                    htmlString = PrintGetLabel("Label64")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(55).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label65")
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(56).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(55).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label65")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(56).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
                 End If
-                htmlString = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
                 ' VA
-                htmlString = PrintGetLabel("Label127")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label127")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label132")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label132")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label126")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label126")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label131")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label131")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label125")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label125")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label130")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label130")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label124")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label124")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label129")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label129")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label118")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label118")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
-                htmlString = PrintGetLabel("Label128")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(62).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
+                Zeile = PrintGetLabel("Label128")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(90).Inch * 72, XUnit.FromMillimeter(157).Inch * 72)
                 'VA 
-                htmlString = PrintGetLabel("Label78") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label78") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
-                htmlString = PrintGetLabel("Label83") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
+                Zeile = PrintGetLabel("Label83") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label88") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label88") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label93") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label93") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label98") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label98") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label103") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label103") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
                 ''''----------------------------------------------------------------------------------------------
                 'total Gew.
-                htmlString = "Total:"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
+                Zeile = "Total:"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(10).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
                 tmpLabel = PrintGetLabelSelf("LabelVA")
                 If tmpLabel.ForeColor <> Color.Red Then
                     s1 = g.MeasureString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     LenghtString = CSng(s1.Width)
                     g.DrawString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), (XUnit.FromMillimeter(138).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(162).Inch * 72)
                     'gesamt Gew prozent
-                    htmlString = PrintGetLabel("Label57")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label57")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(133).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label35")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(133).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label35")
                     'Reifenablastung
                     'die Reifendetails auf zwei zeilen verteilen
                     'einmal den text vor dem ersten KOmma (LenghtString - Redifenhersteller) 
@@ -459,11 +459,11 @@ Partial Public Class Achslast
                     '           1234/56ABCDE
                     'Wenn RDetails sitzen geblieben sind soll in Rot ohne Reifendetails angegezeigt 
                     'werden
-                    If htmlString.Length < 20 Then
-                        g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
+                    If Zeile.Length < 20 Then
+                        g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
                     Else
                         'Werte trennen un in 2 ippen augeben
-                        stmp = htmlString.Split(","c)
+                        stmp = Zeile.Split(","c)
                         g.DrawString(stmp(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
                         g.DrawString(stmp(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), XUnit.FromMillimeter(125).Inch * 72, XUnit.FromMillimeter(170).Inch * 72)
                         tmpImage = PrintGetPicture("PictureBox3")
@@ -483,11 +483,11 @@ Partial Public Class Achslast
                         xWert = (XUnit.FromMillimeter(132).Inch * 72) - CDbl(LenghtString)
                         g.DrawImage(tmpImage, xWert, XUnit.FromMillimeter(159).Inch * 72)
                     End If
-                    htmlString = PrintGetLabel("Label57")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label57")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(133).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label35")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(133).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label35")
                     'Reifenablastung
                     'die Reifendetails auf zwei zeilen verteilen
                     'einmal den text vor dem ersten KOmma (LenghtString - Redifenhersteller) 
@@ -497,11 +497,11 @@ Partial Public Class Achslast
                     '           1234/56ABCDE
                     'Wenn RDetails sitzen geblieben sind soll in Rot ohne Reifendetails angegezeigt 
                     'werden
-                    If htmlString.Length < 20 Then
-                        g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
+                    If Zeile.Length < 20 Then
+                        g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
                     Else
                         'Werte trennen un in 2 ippen augeben
-                        stmp = htmlString.Split(","c)
+                        stmp = Zeile.Split(","c)
                         g.DrawString(stmp(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(166).Inch * 72)
                         g.DrawString(stmp(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), XUnit.FromMillimeter(134).Inch * 72, XUnit.FromMillimeter(170).Inch * 72)
                         tmpImage = PrintGetPicture("PictureBox3")
@@ -511,33 +511,33 @@ Partial Public Class Achslast
 
                     End If
                 End If
-                htmlString = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(140).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), XUnit.FromMillimeter(140).Inch * 72, XUnit.FromMillimeter(162).Inch * 72)
                 'HA
-                htmlString = PrintGetLabel("Label74") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label74") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
-                htmlString = PrintGetLabel("Label81") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(137).Inch * 72)
+                Zeile = PrintGetLabel("Label81") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
-                htmlString = PrintGetLabel("Label86") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(141).Inch * 72)
+                Zeile = PrintGetLabel("Label86") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
-                htmlString = PrintGetLabel("Label91") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(145).Inch * 72)
+                Zeile = PrintGetLabel("Label91") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
-                htmlString = PrintGetLabel("Label96") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(149).Inch * 72)
+                Zeile = PrintGetLabel("Label96") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
-                htmlString = PrintGetLabel("Label101") & " kg"
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(153).Inch * 72)
+                Zeile = PrintGetLabel("Label101") & " kg"
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 LenghtString = CSng(s1.Width)
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(157).Inch * 72)
                 'Gesamt Gew ausgabe
                 tmpLabel = PrintGetLabelSelf("LabelHA")
                 If tmpLabel.ForeColor <> Color.Red Then
@@ -545,12 +545,12 @@ Partial Public Class Achslast
                     LenghtString = CSng(s1.Width)
                     g.DrawString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), (XUnit.FromMillimeter(221).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(162).Inch * 72)
                     'gesamt Gew prozent
-                    htmlString = PrintGetLabel("Label58")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(216).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label53")
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(217).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(216).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label53")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(217).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
                 Else
                     s1 = g.MeasureString(tmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     LenghtString = CSng(s1.Width)
@@ -562,15 +562,15 @@ Partial Public Class Achslast
                         xWert = (XUnit.FromMillimeter(215).Inch * 72) - CDbl(LenghtString)
                         g.DrawImage(tmpImage, xWert, XUnit.FromMillimeter(159).Inch * 72)
                     End If
-                    htmlString = PrintGetLabel("Label58")
-                    s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     LenghtString = CSng(s1.Width)
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(216).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
-                    htmlString = PrintGetLabel("Label53")
-                    g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(217).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(216).Inch * 72) - CDbl(LenghtString), XUnit.FromMillimeter(166).Inch * 72)
+                    Zeile = PrintGetLabel("Label53")
+                    g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), (XUnit.FromMillimeter(217).Inch * 72), XUnit.FromMillimeter(166).Inch * 72)
                 End If
-                htmlString = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(223).Inch * 72), XUnit.FromMillimeter(162).Inch * 72)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (XUnit.FromMillimeter(223).Inch * 72), XUnit.FromMillimeter(162).Inch * 72)
 
 
                 'N/mm²-----------'N/mm²-----------'N/mm²-----------'N/mm²-----------'N/mm²-----------'N/mm²-----------'N/mm²-----------
@@ -581,40 +581,40 @@ Partial Public Class Achslast
                 ' there.
                 xFormat.Alignment = PdfSharp.Drawing.XStringAlignment.Center
                 '-----------------------------------------------------------------------------
-                htmlString = "VA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(130).Inch * 72, XUnit.FromMillimeter(112).Inch * 72, xFormat)
-                htmlString = "HA"
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(212).Inch * 72, XUnit.FromMillimeter(112).Inch * 72, xFormat)
+                Zeile = "VA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(130).Inch * 72, XUnit.FromMillimeter(112).Inch * 72, xFormat)
+                Zeile = "HA"
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(212).Inch * 72, XUnit.FromMillimeter(112).Inch * 72, xFormat)
                 ''ZEICHNUNG HA VA
-                htmlString = PrintGetLabel("LabelZeichnungZ")
-                s1 = g.MeasureString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                s1 = g.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 LenghtString = CSng(s1.Width)
                 ' Z is right-aligned so it ends at 137 mm.
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(137).Inch * 72 - CDbl(LenghtString), XUnit.FromMillimeter(52).Inch * 72)
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(137).Inch * 72 - CDbl(LenghtString), XUnit.FromMillimeter(52).Inch * 72)
 
-                htmlString = PrintGetLabel("LabelZeichnungLaenge")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(199).Inch * 72, XUnit.FromMillimeter(49).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(199).Inch * 72, XUnit.FromMillimeter(49).Inch * 72, xFormat)
 
-                htmlString = PrintGetLabel("LabelZeichnungY")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(146).Inch * 72, XUnit.FromMillimeter(49).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelZeichnungY")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(146).Inch * 72, XUnit.FromMillimeter(49).Inch * 72, xFormat)
 
-                htmlString = PrintGetLabel("LabelZeichnungA")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(156).Inch * 72, XUnit.FromMillimeter(68).Inch * 72)
+                Zeile = PrintGetLabel("LabelZeichnungA")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(156).Inch * 72, XUnit.FromMillimeter(68).Inch * 72)
                 'Ladefläche
-                htmlString = PrintGetLabel("Label33")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(199).Inch * 72, XUnit.FromMillimeter(77).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("Label33")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(199).Inch * 72, XUnit.FromMillimeter(77).Inch * 72, xFormat)
                 'Fahrerhauskippe Zeichnung
-                htmlString = PrintGetLabel("Label61")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), XUnit.FromMillimeter(155).Inch * 72, XUnit.FromMillimeter(94).Inch * 72)
+                Zeile = PrintGetLabel("Label61")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), XUnit.FromMillimeter(155).Inch * 72, XUnit.FromMillimeter(94).Inch * 72)
 
-                htmlString = PrintGetLabel("LabelZeichnungX1")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(165).Inch * 72, XUnit.FromMillimeter(116).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(165).Inch * 72, XUnit.FromMillimeter(116).Inch * 72, xFormat)
 
-                htmlString = PrintGetLabel("LabelZeichnungX2")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(205).Inch * 72, XUnit.FromMillimeter(116).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(205).Inch * 72, XUnit.FromMillimeter(116).Inch * 72, xFormat)
 
-                htmlString = PrintGetLabel("LabelZeichnungWB")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(172).Inch * 72, XUnit.FromMillimeter(121).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), XUnit.FromMillimeter(172).Inch * 72, XUnit.FromMillimeter(121).Inch * 72, xFormat)
 
 
                 ' The overhang value turns red, with a warning triangle, when the form shows it in
@@ -632,8 +632,8 @@ Partial Public Class Achslast
 
                 End If
 
-                htmlString = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                g.DrawString(htmlString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(231).Inch * 72, XUnit.FromMillimeter(120).Inch * 72, xFormat)
+                Zeile = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                g.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), XUnit.FromMillimeter(231).Inch * 72, XUnit.FromMillimeter(120).Inch * 72, xFormat)
 
 
 

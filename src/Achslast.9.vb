@@ -28,7 +28,7 @@ Partial Public Class Achslast
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
                 Dim PropertyBagStandard As New cls_PropertyBag(Of String, String)
-                Dim FirmenName As String = ""
+                Dim Zeile As String = ""
 
                 'Firmenname eintragen
                 Dim FileName As String = System.AppDomain.CurrentDomain.BaseDirectory
@@ -42,7 +42,7 @@ Partial Public Class Achslast
                 PropertyBagStandard.ReadContentsFromFile(FileName)
                 ' The company name from settings is used as the document author and printed at the
                 ' bottom left.
-                FirmenName = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
+                Zeile = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
 
 
                 ' Create a new PDF document
@@ -59,20 +59,20 @@ Partial Public Class Achslast
                 Dim nBreite As Int32 = page.Width.Value
                 Dim nHoehe As Int32 = page.Height.Value
 
-                Dim nImageWidth As Int32 = page.Width.Value
-                Dim nImageHeigth As Int32 = page.Height.Value
+                Dim nRahmenBreite As Int32 = page.Width.Value
+                Dim nRahmenHoehe As Int32 = page.Height.Value
 
                 ' 2.834645669291339 is 72 / 25.4, the number of PDF points in one millimetre, so
                 ' every "n * mmInPoint" in this method is a position or size in
                 ' millimetres; 10 mm becomes about 28.35 points. The result is stored in Int32, so
                 ' it is rounded to whole points.
-                nImageWidth -= 10.0 * mmInPoint 'Skalierung 1mm=2.834645669291339
-                nImageHeigth -= 20.0 * mmInPoint
+                nRahmenBreite -= 10.0 * mmInPoint 'Skalierung 1mm=2.834645669291339
+                nRahmenHoehe -= 20.0 * mmInPoint
 
                 'Rechteck
                 Dim rect As New Rectangle
-                rect.Width = nImageWidth
-                rect.Height = nImageHeigth
+                rect.Width = nRahmenBreite
+                rect.Height = nRahmenHoehe
 
                 ' Create an new XGraphics object
                 Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
@@ -113,17 +113,17 @@ Partial Public Class Achslast
 
 
                 'Firmenname links unten
-                FirmenName = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, nHoehe - 10 * mmInPoint)
+                Zeile = PropertyBagStandard.GetValue("Text", New String() {"FirmenName"})
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, nHoehe - 10 * mmInPoint)
 
                 ' Eigenes Logo aus Firmeneinstellungen lesen
-                FirmenName = ""
-                FirmenName = PropertyBagStandard.GetValue("Text", New String() {"FirmenLogo"})
+                Zeile = ""
+                Zeile = PropertyBagStandard.GetValue("Text", New String() {"FirmenLogo"})
                 ' An empty FirmenLogo setting or a path to a missing file prints no own logo and
                 ' raises no error.
-                If FirmenName <> String.Empty Then
-                    If System.IO.File.Exists(FirmenName) Then
-                        fm = New Drawing.Bitmap(FirmenName)
+                If Zeile <> String.Empty Then
+                    If System.IO.File.Exists(Zeile) Then
+                        fm = New Drawing.Bitmap(Zeile)
                         If Not fm Is Nothing Then
                             nImageOrygWidth = fm.Width
                             nImageOrygHeight = fm.Height
@@ -174,32 +174,32 @@ Partial Public Class Achslast
                     End If
                 End If
                 'Datum links unten
-                FirmenName = Date.Now & "   " & GetFileNameWithoutPath(sPDFFileDialog.FileName)
+                Zeile = Date.Now & "   " & GetFileNameWithoutPath(sPDFFileDialog.FileName)
                 ' Date.Now is formatted with the current culture, followed by the chosen file name
                 ' without its folder.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 5 * mmInPoint, nHoehe - 2 * mmInPoint)
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 5 * mmInPoint, nHoehe - 2 * mmInPoint)
 
                 'Copyright rechts unten
-                FirmenName = "AXLE-LOAD 2.0"
+                Zeile = "AXLE-LOAD 2.0"
                 Dim siz As XSize
-                siz = gfx.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular))
-                Dim noch As String = CSng(siz.Width)
+                siz = gfx.MeasureString(Zeile, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular))
+                Dim Textbreite As String = CSng(siz.Width)
                 ' Right-aligned: the measured text width is subtracted so the text ends 5 mm from
                 ' the right page edge.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), nBreite - noch - 5 * mmInPoint, nHoehe - 2 * mmInPoint)
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), nBreite - Textbreite - 5 * mmInPoint, nHoehe - 2 * mmInPoint)
 
                 'Überschrift links
-                FirmenName = "Achslastberechnung  " & PrintGetLabel("Label1")
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
                 ' The header lines below are spaced 5 mm apart, from 22 mm to 47 mm.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 22 * mmInPoint)
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 22 * mmInPoint)
 
                 'Firma
-                FirmenName = PrintGetTextBox("TextKunde")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 27 * mmInPoint)
+                Zeile = PrintGetTextBox("TextKunde")
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 27 * mmInPoint)
 
                 'Zugmaschine
-                FirmenName = PrintGetTextBox("TextFzg")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 32 * mmInPoint)
+                Zeile = PrintGetTextBox("TextFzg")
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 32 * mmInPoint)
 
                 'Zulässige Achslasten
                 Dim VA, HA, GG As String
@@ -210,62 +210,62 @@ Partial Public Class Achslast
                 If VA = String.Empty Then VA = "____"
                 If HA = String.Empty Then HA = "____"
                 If GG = String.Empty Then GG = "____"
-                FirmenName = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast HA: " & HA & " kg | Zul. GG: " & GG & " kg"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 37 * mmInPoint)
+                Zeile = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast HA: " & HA & " kg | Zul. GG: " & GG & " kg"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 37 * mmInPoint)
 
                 'Aufbau
-                FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 42 * mmInPoint)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 42 * mmInPoint)
 
                 'Labordwand
-                FirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 47 * mmInPoint)
+                Zeile = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 47 * mmInPoint)
 
                 'Z-Erklärung
-                FirmenName = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                Zeile = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend lines are spaced 3 mm apart, from 99 mm to 117 mm.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 99 * mmInPoint)
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 99 * mmInPoint)
 
                 'AL-Erklärung
-                FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 102 * mmInPoint)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 102 * mmInPoint)
 
                 'Y-Erklärung
-                FirmenName = "Y =" & vbTab & "Breite der Ladebordwand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 105 * mmInPoint)
+                Zeile = "Y =" & vbTab & "Breite der Ladebordwand"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 105 * mmInPoint)
 
                 'WB-Erklärung
-                FirmenName = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 108 * mmInPoint)
+                Zeile = "WB =" & vbTab & "Radstand"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 108 * mmInPoint)
 
                 'X1-Erklärung
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 111 * mmInPoint)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 111 * mmInPoint)
                 'X2-Erklärung
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 114 * mmInPoint)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 114 * mmInPoint)
 
                 'A-Erklärung
-                FirmenName = "A =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 117 * mmInPoint)
+                Zeile = "A =" & vbTab & "Schwerpunkt der Ladebordwand"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 117 * mmInPoint)
 
                 'Gewichte-Übersicht
-                FirmenName = "Gewichte"
+                Zeile = "Gewichte"
                 ' Column headings at 46, 128 and 210 mm; the amounts below end at 60, 138 and 221
                 ' mm, so each heading sits to the left of its right-aligned numbers.
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 133 * mmInPoint)
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 10 * mmInPoint, 133 * mmInPoint)
 
                 'Gesamtgewicht
-                FirmenName = "Gesamt"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 46 * mmInPoint, 133 * mmInPoint)
+                Zeile = "Gesamt"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 46 * mmInPoint, 133 * mmInPoint)
 
                 'Gewichte-Übersicht
-                FirmenName = "VA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 128 * mmInPoint, 133 * mmInPoint)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 128 * mmInPoint, 133 * mmInPoint)
 
                 'Gewichte-Übersicht
-                FirmenName = "HA"
-                gfx.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 210 * mmInPoint, 133 * mmInPoint)
+                Zeile = "HA"
+                gfx.DrawString(Zeile, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 210 * mmInPoint, 133 * mmInPoint)
                 'Linie
                 gfx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, nBreite - 25 * mmInPoint, 134 * mmInPoint)
 
