@@ -60,27 +60,27 @@ Partial Public Class Achslast
                 Dim Hoehe As Integer
                 Dim ShpImage As System.Drawing.Image
                 ShpImage = Nothing
-                Dim ImageBreite As Integer, ImageHoehe As Integer
+                Dim RahmenBreite As Integer, RahmenHoehe As Integer
 
                 ' Width and height are read after the orientation is set, so every x and y below
                 ' follows the landscape page, with Breite as the long side.
                 Breite = CInt(page.Width)
                 Hoehe = CInt(page.Height)
-                ImageBreite = CInt(page.Width)
-                ImageHoehe = CInt(page.Height)
+                RahmenBreite = CInt(page.Width)
+                RahmenHoehe = CInt(page.Height)
 
                 ' 2.834645669291339 is 72 / 25.4, the number of PDF points per millimetre, so
                 ' every layout value written as "n * mmInPoint" is n millimetres. Here 10
                 ' mm (28.35 pt) is removed so the frame leaves 5 mm on the left and the right.
-                ImageBreite -= 10 * mmInPoint
+                RahmenBreite -= 10 * mmInPoint
                 ' 20 mm is removed from the height because the frame starts 15 mm from the top and
                 ' must end 5 mm above the bottom edge. The values are rounded back to Integer,
                 ' e.g. 842 - 28.35 gives 814.
-                ImageHoehe -= 20 * mmInPoint
+                RahmenHoehe -= 20 * mmInPoint
 
                 Dim Rect As New Rectangle
-                Rect.Width = ImageBreite
-                Rect.Height = ImageHoehe
+                Rect.Width = RahmenBreite
+                Rect.Height = RahmenHoehe
                 ' Get an XGraphics object for drawing
                 Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
 
@@ -183,12 +183,12 @@ Partial Public Class Achslast
                 Txt = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, 5 * mmInPoint, Hoehe - 2 * mmInPoint)
                 Txt = "AXLE-LOAD 2.0"
-                Dim Dim2 As String
+                Dim Textbreite As String
                 ' The version text is right-aligned by subtracting its measured width from the
                 ' right margin at 5 mm.
                 Dim messure As XSize = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 7))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, Breite - Dim2 - 5 * mmInPoint, Hoehe - 2 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 7), Brushes.Black, Breite - Textbreite - 5 * mmInPoint, Hoehe - 2 * mmInPoint)
 
                 Txt = "Achslastberechnung " & " " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 ' The title row sits 7 mm below the top of the frame. The customer, vehicle,
@@ -302,33 +302,33 @@ Partial Public Class Achslast
                 ' numbers of different length line up on their last digit.
                 Txt = (PrintGetLabel("Label115") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 137 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label113") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 141 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label111") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 145 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label109") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 149 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label77") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 153 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label73") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Dim2, 157 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 60 * mmInPoint - Textbreite, 157 * mmInPoint)
                 Dim LabelGG As Windows.Forms.Label
                 LabelGG = PrintGetLabelSelf("LabelGG")
                 ' Overload is not computed here. It is taken from the form itself: a red ForeColor
@@ -336,37 +336,37 @@ Partial Public Class Achslast
                 ' printing in red and adding the warning picture.
                 If LabelGG.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 60 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 60 * mmInPoint - Textbreite, 162 * mmInPoint)
 
                     Txt = PrintGetLabel("Label64")
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
+                    Textbreite = CSng(messure.Width)
                     ' Label64 is right-aligned to 55 mm and Label65 starts at 56 mm, so the pair
                     ' reads as one line split around a 1 mm gap.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 55 * mmInPoint - Dim2, 166 * mmInPoint)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 55 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label65")
                     gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 56 * mmInPoint, 166 * mmInPoint)
                 Else
                     messure = gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 60 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 60 * mmInPoint - Textbreite, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The warning picture sits 6 mm left of the start of the right-aligned
                         ' total, because the total ends at 60 mm and the picture at 54 mm minus
                         ' the same measured width.
-                        BPosX = CInt(54 * mmInPoint - Dim2)
+                        BPosX = CInt(54 * mmInPoint - Textbreite)
                         ' The warning picture is drawn at its own size, with its top 3 mm above
                         ' the total line at 162 mm.
                         gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = PrintGetLabel("Label64")
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 55 * mmInPoint - Dim2, 166 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 55 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label65")
                     gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 56 * mmInPoint, 166 * mmInPoint)
@@ -383,83 +383,83 @@ Partial Public Class Achslast
                 ' table.
                 Txt = (PrintGetLabel("Label127"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label132"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label126"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label131"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label125"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label130"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label124"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label129"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label118"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 62 * mmInPoint, 157 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label128"))
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 90 * mmInPoint, 157 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label78") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 137 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label83") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 141 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label88") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 145 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label93") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 149 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label98") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 153 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label103") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Dim2, 157 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 138 * mmInPoint - Textbreite, 157 * mmInPoint)
 
                 Txt = ("Total:")
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 10 * mmInPoint, 162 * mmInPoint)
@@ -467,15 +467,15 @@ Partial Public Class Achslast
                 Label_VA = PrintGetLabelSelf("LabelVA")
                 If Label_VA.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 138 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 138 * mmInPoint - Textbreite, 162 * mmInPoint)
 
                     Txt = (PrintGetLabel("Label57"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
+                    Textbreite = CSng(messure.Width)
                     ' This label is right-aligned to 133 mm and Label35 starts at 134 mm, the same
                     ' 1 mm split as in the Gesamt column.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 133 * mmInPoint - Dim2, 166 * mmInPoint)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 133 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label35")
                     ' Text shorter than 20 characters is printed on one line. Longer text is split
@@ -497,20 +497,20 @@ Partial Public Class Achslast
                     End If
                 Else
                     messure = gfx.MeasureString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 138 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(Label_VA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 138 * mmInPoint - Textbreite, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The same 6 mm offset is used as for the total weight, here measured from
                         ' the 138 mm right edge of the VA column.
-                        BPosX = CInt(132 * mmInPoint - Dim2)
+                        BPosX = CInt(132 * mmInPoint - Textbreite)
                         gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = (PrintGetLabel("Label57"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 133 * mmInPoint - Dim2, 166 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 133 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label35")
                     If Txt.Length < 20 Then
@@ -535,65 +535,65 @@ Partial Public Class Achslast
 
                 Txt = (PrintGetLabel("Label74") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 137 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 137 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label81") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 141 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 141 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label86") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 145 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 145 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label91") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 149 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 149 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label96") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 153 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 153 * mmInPoint)
 
                 Txt = (PrintGetLabel("Label101") & " kg")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                Dim2 = CSng(messure.Width)
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Dim2, 157 * mmInPoint)
+                Textbreite = CSng(messure.Width)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 221 * mmInPoint - Textbreite, 157 * mmInPoint)
                 Dim LabelHA As Windows.Forms.Label
                 LabelHA = PrintGetLabelSelf("LabelHA")
                 If LabelHA.ForeColor <> Color.Red Then
                     messure = gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 221 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Black, 221 * mmInPoint - Textbreite, 162 * mmInPoint)
 
                     Txt = (PrintGetLabel("Label58"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
+                    Textbreite = CSng(messure.Width)
                     ' The label is right-aligned to 216 mm and Label53 starts at 217 mm, the same
                     ' 1 mm split as in the other columns.
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 216 * mmInPoint - Dim2, 166 * mmInPoint)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 216 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label53")
                     gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Black, 217 * mmInPoint, 166 * mmInPoint)
                 Else
                     messure = gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 221 * mmInPoint - Dim2, 162 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), Brushes.Red, 221 * mmInPoint - Textbreite, 162 * mmInPoint)
                     ShpImage = PrintGetPicture("PictureBox3")
                     If Not (ShpImage Is Nothing) Then
                         Dim BPosX As Integer
                         ' The same 6 mm offset again, measured from the 221 mm right edge of the
                         ' HA column.
-                        BPosX = CInt(215 * mmInPoint - Dim2)
+                        BPosX = CInt(215 * mmInPoint - Textbreite)
                         gfx.DrawImage(ShpImage, BPosX, 159 * mmInPoint)
                     End If
                     Txt = (PrintGetLabel("Label58"))
                     messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 9))
-                    Dim2 = CSng(messure.Width)
-                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 216 * mmInPoint - Dim2, 166 * mmInPoint)
+                    Textbreite = CSng(messure.Width)
+                    gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 216 * mmInPoint - Textbreite, 166 * mmInPoint)
 
                     Txt = PrintGetLabel("Label53")
                     gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 9), Brushes.Red, 217 * mmInPoint, 166 * mmInPoint)
@@ -626,9 +626,9 @@ Partial Public Class Achslast
 
                 Txt = PrintGetLabel("LabelZeichnungA2")
                 messure = gfx.MeasureString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
-                Dim2 = CSng(messure.Width)
+                Textbreite = CSng(messure.Width)
                 ' A2 ends at 249 mm: its measured width is subtracted from that position.
-                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 249 * mmInPoint - Dim2, 83 * mmInPoint)
+                gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 249 * mmInPoint - Textbreite, 83 * mmInPoint)
 
                 Txt = PrintGetLabel("LabelZeichnungA1")
                 gfx.DrawString(Txt, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), Brushes.Black, 141 * mmInPoint, 72 * mmInPoint)

@@ -17,10 +17,10 @@ Partial Public Class Achslast
         ' exception leaves this method.
         On Error GoTo Fehler
 
-        Dim DateiDialogLadespalten As New SaveFileDialog
-        Dim aFirmenName As String = ""
+        Dim DateiDialog As New SaveFileDialog
+        Dim aText As String = ""
 
-        With DateiDialogLadespalten
+        With DateiDialog
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
                 .InitialDirectory = System.IO.Path.GetDirectoryName(RegisterKarte.SelectedTab.Name)
 
@@ -38,10 +38,10 @@ Partial Public Class Achslast
             ' On Cancel nothing is drawn or saved, and the method returns without a message.
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Dim ImageHeight, ImageWidth As Integer
+                Dim PageHeight, PageWidth As Integer
                 Dim RahmenHeight, RahmenWidth As Integer
                 Dim ZeichenbreiteText As String
-                Dim ImageLengthRect As Rectangle
+                Dim RahmenRect As Rectangle
 
                 Dim m_settings As cls_PropertyBag(Of String, String)
                 m_settings = New cls_PropertyBag(Of String, String)
@@ -62,7 +62,7 @@ Partial Public Class Achslast
 
                 m_settings.ReadContentsFromFile(DefaultSettingsName)
 
-                aFirmenName = m_settings.GetValue("Text", "FirmenName")
+                aText = m_settings.GetValue("Text", "FirmenName")
 
                 ' PDF-Dokument erzeugen
                 Dim document As New PdfDocument()
@@ -80,8 +80,8 @@ Partial Public Class Achslast
                 ' position measured from the bottom or right edge use the landscape page. The
                 ' Integer variables drop fractional points.
                 page.Orientation = PdfSharp.PageOrientation.Landscape
-                ImageWidth = page.Width
-                ImageHeight = page.Height
+                PageWidth = page.Width
+                PageHeight = page.Height
                 RahmenWidth = page.Width
                 RahmenHeight = page.Height
 
@@ -90,16 +90,16 @@ Partial Public Class Achslast
                 ' - 20mm) = height - 5mm.
                 RahmenWidth -= 10 * mmInPoint
                 RahmenHeight -= 20 * mmInPoint
-                ImageLengthRect.Width = RahmenWidth
-                ImageLengthRect.Height = RahmenHeight
+                RahmenRect.Width = RahmenWidth
+                RahmenRect.Height = RahmenHeight
 
                 Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
 
-                Dim bluePen As New XPen(XColor.FromArgb(255, 0, 0))
+                Dim redPen As New XPen(XColor.FromArgb(255, 0, 0))
                 ' Rahmen zeichnen
-                gfx.DrawRectangle(New Pen(Color.Black), 5 * mmInPoint, 15 * mmInPoint, ImageLengthRect.Width, ImageLengthRect.Height)
+                gfx.DrawRectangle(New Pen(Color.Black), 5 * mmInPoint, 15 * mmInPoint, RahmenRect.Width, RahmenRect.Height)
                 ' Linie für Unterschrift unten zeichnen
-                gfx.DrawLine(New Pen(Color.Black), 5 * mmInPoint, ImageHeight - 18 * mmInPoint, ImageWidth - 5 * mmInPoint, ImageHeight - 18 * mmInPoint)
+                gfx.DrawLine(New Pen(Color.Black), 5 * mmInPoint, PageHeight - 18 * mmInPoint, PageWidth - 5 * mmInPoint, PageHeight - 18 * mmInPoint)
 
                 ' Logo Kühlwaggonunterfaltung einzeichnen
                 Dim picR As Image = PrintGetPicture("PictureBox2")
@@ -122,23 +122,23 @@ Partial Public Class Achslast
 
 
                 ' Firmenname einzeichnen
-                aFirmenName = m_settings.GetValue("Text", "FirmenName")
+                aText = m_settings.GetValue("Text", "FirmenName")
                 ' The company name is drawn at height - 10mm, between the signature line and
                 ' the frame's bottom edge.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, ImageHeight - 10 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, PageHeight - 10 * mmInPoint)
 
-                aFirmenName = ""
-                ' aFirmenName now holds the logo path. An empty path or a missing file simply
+                aText = ""
+                ' aText now holds the logo path. An empty path or a missing file simply
                 ' leaves out the logo.
-                aFirmenName = m_settings.GetValue("Text", "FirmenLogo")
-                If aFirmenName <> String.Empty Then
-                    If File.Exists(aFirmenName) Then
+                aText = m_settings.GetValue("Text", "FirmenLogo")
+                If aText <> String.Empty Then
+                    If File.Exists(aText) Then
                         Dim imageLogo As Image
 
 
                         ' A file that exists but is not a readable image makes the Bitmap
                         ' constructor fail. That aborts the entire export through Fehler.
-                        imageLogo = New Bitmap(aFirmenName)
+                        imageLogo = New Bitmap(aText)
                         If Not imageLogo Is Nothing Then
                             Dim aImageWidth As Integer = imageLogo.Width
                             Dim aImageHeight As Integer = imageLogo.Height
@@ -152,7 +152,7 @@ Partial Public Class Achslast
 
                                 ' The logo is right-aligned 7mm from the page edge and starts
                                 ' 17mm from the top, 2mm inside the frame's top edge at 15mm.
-                                gfx.DrawImage(imageLogo, ImageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
+                                gfx.DrawImage(imageLogo, PageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
                             Else
                                 ' Logo einzeichnen ... maximal 5 cm 
                                 If aImageWidth > 5 * 10 * mmInPoint Then
@@ -171,14 +171,14 @@ Partial Public Class Achslast
                                     ' 30mm and shrinks the width by the same factor, so both
                                     ' limits hold.
                                     If aNewH > 3 * 10 * mmInPoint Then
-                                        Dim aNewDoubleWerteW As Integer = aNewW / (aNewH / (3 * 10 * mmInPoint))
-                                        Dim aNewDoubleWerteH As Integer = aNewH / (aNewH / (3 * 10 * mmInPoint))
+                                        Dim aNewW2 As Integer = aNewW / (aNewH / (3 * 10 * mmInPoint))
+                                        Dim aNewH2 As Integer = aNewH / (aNewH / (3 * 10 * mmInPoint))
 
-                                        aImageWidth = aNewDoubleWerteW
-                                        aImageHeight = aNewDoubleWerteH
+                                        aImageWidth = aNewW2
+                                        aImageHeight = aNewH2
                                     End If
 
-                                    gfx.DrawImage(imageLogo, ImageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
+                                    gfx.DrawImage(imageLogo, PageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
                                 ElseIf aImageHeight > 3 * 10 * mmInPoint Then
                                     ' Only the height was too large. The height becomes 30mm
                                     ' and the width shrinks by the same ratio.
@@ -187,14 +187,14 @@ Partial Public Class Achslast
                                     aImageWidth = aNewW
                                     aImageHeight = aNewH
                                     If aNewW > 5 * 10 * mmInPoint Then
-                                        Dim aNewDoubleWerteW As Integer = aNewH / (aNewH / (5 * 10 * mmInPoint))
-                                        Dim aNewDoubleWerteH As Integer = aNewW / (aNewH / (5 * 10 * mmInPoint))
+                                        Dim aNewH2 As Integer = aNewH / (aNewH / (5 * 10 * mmInPoint))
+                                        Dim aNewW2 As Integer = aNewW / (aNewH / (5 * 10 * mmInPoint))
 
-                                        aImageWidth = aNewDoubleWerteH
-                                        aImageHeight = aNewDoubleWerteW
+                                        aImageWidth = aNewW2
+                                        aImageHeight = aNewH2
                                     End If
 
-                                    gfx.DrawImage(imageLogo, ImageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
+                                    gfx.DrawImage(imageLogo, PageWidth - aImageWidth - 7 * mmInPoint, 17 * mmInPoint, aImageWidth, aImageHeight)
                                 End If
                             End If
                         End If
@@ -204,25 +204,25 @@ Partial Public Class Achslast
 
                 ' The footer sits at height - 2mm, below the frame. It shows the current date
                 ' and time in the current culture's format and the chosen file name.
-                aFirmenName = vbNullString & Date.Now & "   " & GetFileNameWithoutPath(DateiDialogLadespalten.FileName)
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 5 * mmInPoint, ImageHeight - 2 * mmInPoint)
-                aFirmenName = "AXLE-LOAD 2.0"
+                aText = vbNullString & Date.Now & "   " & GetFileNameWithoutPath(DateiDialog.FileName)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 5 * mmInPoint, PageHeight - 2 * mmInPoint)
+                aText = "AXLE-LOAD 2.0"
                 ' ZeichenbreiteText is a String. The measured width is therefore stored as
                 ' culture-formatted text and converted back to a number when it is subtracted
                 ' below. The program name ends 5mm before the right page edge.
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 7)).Width)
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 7)).Width)
 
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), ImageWidth - ZeichenbreiteText - 5 * mmInPoint, ImageHeight - 2 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), PageWidth - ZeichenbreiteText - 5 * mmInPoint, PageHeight - 2 * mmInPoint)
 
-                aFirmenName = vbNullString & "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, 22 * mmInPoint)
+                aText = vbNullString & "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, 22 * mmInPoint)
 
 
-                aFirmenName = PrintGetTextBox("TextKunde")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 27 * mmInPoint)
+                aText = PrintGetTextBox("TextKunde")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 27 * mmInPoint)
 
-                aFirmenName = PrintGetTextBox("TextFzg")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 32 * mmInPoint)
+                aText = PrintGetTextBox("TextFzg")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 32 * mmInPoint)
 
                 ' Text für zulässige Achslasten und Gesamtgewicht einzeichnen
 
@@ -242,125 +242,125 @@ Partial Public Class Achslast
                     GGZul = "____"
                 End If
 
-                aFirmenName = "Zul. Achslast VA: " & VAZul & " kg | Zul. Achslast HA: " & HAZul & " kg | Zul. GG: " & GGZul & " kg"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 37 * mmInPoint)
+                aText = "Zul. Achslast VA: " & VAZul & " kg | Zul. Achslast HA: " & HAZul & " kg | Zul. GG: " & GGZul & " kg"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 37 * mmInPoint)
 
 
-                aFirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 42 * mmInPoint)
+                aText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 42 * mmInPoint)
 
-                aFirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 47 * mmInPoint)
+                aText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 47 * mmInPoint)
 
-                aFirmenName = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 52 * mmInPoint)
+                aText = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 * mmInPoint, 52 * mmInPoint)
 
                 '############################## Legende ###########################
 
-                aFirmenName = vbNullString & "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                aText = vbNullString & "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend lines are 3mm apart, from 99mm to 117mm.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 99 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 99 * mmInPoint)
 
-                aFirmenName = vbNullString & "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 102 * mmInPoint)
+                aText = vbNullString & "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 102 * mmInPoint)
 
-                aFirmenName = vbNullString & "WB =" & vbTab & "Radstand"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 105 * mmInPoint)
+                aText = vbNullString & "WB =" & vbTab & "Radstand"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 105 * mmInPoint)
 
-                aFirmenName = vbNullString & "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 108 * mmInPoint)
+                aText = vbNullString & "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 108 * mmInPoint)
 
-                aFirmenName = vbNullString & "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 111 * mmInPoint)
+                aText = vbNullString & "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 111 * mmInPoint)
 
-                aFirmenName = vbNullString & "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 114 * mmInPoint)
+                aText = vbNullString & "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 114 * mmInPoint)
 
-                aFirmenName = vbNullString & "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 117 * mmInPoint)
+                aText = vbNullString & "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 117 * mmInPoint)
 
                 ' #############################################################
 
                 ' ab jetzt Gewichte einzeichnen
-                aFirmenName = "Gewichte"
+                aText = "Gewichte"
                 ' Column headings start at 10mm, 46mm, 128mm and 210mm. The values below them
                 ' end at 60mm, 138mm and 221mm.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, 133 * mmInPoint)
-                aFirmenName = "Gesamt"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 4.6 * 10 * mmInPoint, 133 * mmInPoint)
-                aFirmenName = "VA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 12.8 * 10 * mmInPoint, 133 * mmInPoint)
-                aFirmenName = "HA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 21 * 10 * mmInPoint, 133 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, 133 * mmInPoint)
+                aText = "Gesamt"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 4.6 * 10 * mmInPoint, 133 * mmInPoint)
+                aText = "VA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 12.8 * 10 * mmInPoint, 133 * mmInPoint)
+                aText = "HA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 21 * 10 * mmInPoint, 133 * mmInPoint)
 
                 ' Trennlinien
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, ImageWidth - 25 * mmInPoint, 134 * mmInPoint)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 134 * mmInPoint, PageWidth - 25 * mmInPoint, 134 * mmInPoint)
 
                 ' Leergewicht .... 
-                aFirmenName = PrintGetLabel("Label80")
+                aText = PrintGetLabel("Label80")
                 ' Rows are 4mm apart, from 137mm to 157mm. The names here, the totals, the VA
                 ' and HA values and the spread columns must keep the same y value per row, or
                 ' values end up beside the wrong component.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 137 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 137 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label85")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 141 * mmInPoint)
+                aText = PrintGetLabel("Label85")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 141 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label90")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 145 * mmInPoint)
+                aText = PrintGetLabel("Label90")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 145 * mmInPoint)
 
                 ' BW
-                aFirmenName = PrintGetLabel("Label95")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 149 * mmInPoint)
+                aText = PrintGetLabel("Label95")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 149 * mmInPoint)
 
                 ' ZFM
-                aFirmenName = PrintGetLabel("Label100")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 153 * mmInPoint)
+                aText = PrintGetLabel("Label100")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 153 * mmInPoint)
 
                 'Kuehlgeraet
-                aFirmenName = PrintGetLabel("Label105")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 157 * mmInPoint)
+                aText = PrintGetLabel("Label105")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 157 * mmInPoint)
 
                 ' Trennlinien
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, ImageWidth - 25 * mmInPoint, 158 * mmInPoint)
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, PageWidth - 25 * mmInPoint, 158 * mmInPoint)
 
 
                 ' Gesamtgewichte
-                aFirmenName = PrintGetLabel("Label115") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label115") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' Right-aligned so the numbers end at 60mm: x = 60mm - text width. A
                 ' 40-point-wide value starts 40 points left of that edge. The same pattern is
                 ' used for the VA column at 138mm and the HA column at 221mm.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label113") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label113") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label111") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label111") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label109") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label109") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' BW
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label77") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label77") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' ZFM
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label73") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label73") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'Kuehlgeraet
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
 
 
                 Dim aLabel As Label = PrintGetLabelSelf("LabelGG")
@@ -371,16 +371,16 @@ Partial Public Class Achslast
                     ZeichenbreiteText = CSng(gfx.MeasureString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 6 * 10 * mmInPoint - ZeichenbreiteText, 162 * mmInPoint)
 
-                    aFirmenName = PrintGetLabel("Label64")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label64")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                     ' Label64 ends at 55mm and Label65 starts at 56mm. This leaves a 1mm gap
                     ' so the pair reads as one line split around that point.
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.5 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.5 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
-                    aFirmenName = PrintGetLabel("Label65")
+                    aText = PrintGetLabel("Label65")
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.6 * 10 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.6 * 10 * mmInPoint, 166 * mmInPoint)
                 Else
                     ZeichenbreiteText = CSng(gfx.MeasureString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 6 * 10 * mmInPoint - ZeichenbreiteText, 162 * mmInPoint)
@@ -398,137 +398,137 @@ Partial Public Class Achslast
 
                     End If
 
-                    aFirmenName = PrintGetLabel("Label64")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label64")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.5 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.5 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
-                    aFirmenName = PrintGetLabel("Label65")
+                    aText = PrintGetLabel("Label65")
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.6 * 10 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.6 * 10 * mmInPoint, 166 * mmInPoint)
 
                 End If
 
                 'Prozente
-                aFirmenName = vbNullString & PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                aText = vbNullString & PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
                 ' The percentage starts 2mm after the right edge of the totals at 60mm.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 162 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 162 * mmInPoint)
 
 
                 'Streuung  Zahlen
 
-                aFirmenName = PrintGetLabel("Label127")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label127")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' The spread values start 2mm right of the total column's edge (62mm) and at
                 ' 90mm. They are left-aligned, and the first row at 137mm has no spread entry.
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 141 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 141 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label132")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label132")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 141 * mmInPoint)
-
-
-                aFirmenName = PrintGetLabel("Label126")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 145 * mmInPoint)
-
-                aFirmenName = PrintGetLabel("Label131")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 145 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 141 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label125")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label126")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                ' BW
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 149 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 145 * mmInPoint)
+
+                aText = PrintGetLabel("Label131")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 145 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label130")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label125")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' BW
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 149 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 149 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label124")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label130")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                ' BW
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 149 * mmInPoint)
+
+
+                aText = PrintGetLabel("Label124")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' ZFM
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 153 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 153 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label129")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label129")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' ZFM
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 153 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 153 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label118")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                ' Kuehlgeraet
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 157 * mmInPoint)
-
-
-                aFirmenName = PrintGetLabel("Label128")
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label118")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' Kuehlgeraet
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 157 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 157 * mmInPoint)
+
+
+                aText = PrintGetLabel("Label128")
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                ' Kuehlgeraet
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * 10 * mmInPoint, 157 * mmInPoint)
 
 
                 ' ################## Sep 2012 neu:
 
 
-                aFirmenName = PrintGetLabel("Label78") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label78") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
 
 
-                aFirmenName = PrintGetLabel("Label83") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
-
-                aFirmenName = PrintGetLabel("Label88") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label83") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label93") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
-
-
-                aFirmenName = PrintGetLabel("Label98") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label88") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
 
-
-                aFirmenName = PrintGetLabel("Label103") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label93") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'VA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
+
+
+                aText = PrintGetLabel("Label98") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                'VA
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
+
+
+                aText = PrintGetLabel("Label103") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                'VA
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
 
                 ' The "Total:" label shares the 162mm row with the three bold totals.
-                aFirmenName = "Total:"
+                aText = "Total:"
 
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 162 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 * mmInPoint, 162 * mmInPoint)
 
                 aLabel = PrintGetLabelSelf("LabelVA")
                 If aLabel.ForeColor <> Color.Red Then
@@ -536,22 +536,22 @@ Partial Public Class Achslast
                     gfx.DrawString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 13.8 * 10 * mmInPoint - ZeichenbreiteText, 162 * mmInPoint)
 
 
-                    aFirmenName = PrintGetLabel("Label57")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label57")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                     ' Label57 ends at 133mm and Label35 starts at 134mm, matching the 1mm gap
                     ' used in the total column.
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.3 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.3 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
-                    aFirmenName = PrintGetLabel("Label35")
+                    aText = PrintGetLabel("Label35")
                     ' Label35 texts of 20 characters or more must contain a comma, because
                     ' aTeile(1) is read unconditionally. Without a comma the index access
                     ' raises an error, On Error jumps to Fehler, and the whole export ends
                     ' with the failure message. Anything after a second comma is not printed.
-                    If aFirmenName.Length < 20 Then
-                        gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
+                    If aText.Length < 20 Then
+                        gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
                     Else
-                        Dim aTeile As String() = aFirmenName.Split(","c)
+                        Dim aTeile As String() = aText.Split(","c)
                         gfx.DrawString(aTeile(0), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
                         ' In the non-red branch the second part is always drawn in red at
                         ' 125mm, with the warning image at 120mm on the first line.
@@ -577,18 +577,18 @@ Partial Public Class Achslast
                     End If
 
 
-                    aFirmenName = PrintGetLabel("Label57")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label57")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.3 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.3 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
-                    aFirmenName = PrintGetLabel("Label35")
-                    If aFirmenName.Length < 20 Then
-                        gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
+                    aText = PrintGetLabel("Label35")
+                    If aText.Length < 20 Then
+                        gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
                     Else
                         ' Same comma rule as the non-red branch. Here the second part sits at
                         ' 134mm, aligned under the first part, instead of 125mm.
-                        Dim aTeile As String() = aFirmenName.Split(","c)
+                        Dim aTeile As String() = aText.Split(","c)
                         gfx.DrawString(aTeile(0), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.4 * 10 * mmInPoint, 166 * mmInPoint)
                         gfx.DrawString(aTeile(1), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.4 * 10 * mmInPoint, 170 * mmInPoint)
                         ' picA is reused from the declaration above, so it is reassigned here
@@ -602,45 +602,45 @@ Partial Public Class Achslast
                 End If
 
                 'Prozente
-                aFirmenName = vbNullString & PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 14 * 10 * mmInPoint, 162 * mmInPoint)
+                aText = vbNullString & PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 14 * 10 * mmInPoint, 162 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label74") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
-
-                ' HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
-
-                aFirmenName = PrintGetLabel("Label81") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label74") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 137 * mmInPoint)
 
-
-                aFirmenName = PrintGetLabel("Label86") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label81") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 ' HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 141 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("Label91") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                'HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
+                aText = PrintGetLabel("Label86") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                aFirmenName = PrintGetLabel("Label96") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                ' HA
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 145 * mmInPoint)
 
-                'HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
-
-                aFirmenName = PrintGetLabel("Label101") & " kg"
-                ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                aText = PrintGetLabel("Label91") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                 'HA
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 149 * mmInPoint)
+
+                aText = PrintGetLabel("Label96") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                'HA
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 153 * mmInPoint)
+
+                aText = PrintGetLabel("Label101") & " kg"
+                ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+
+                'HA
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 157 * mmInPoint)
 
                 'Total
                 aLabel = PrintGetLabelSelf("LabelHA")
@@ -649,16 +649,16 @@ Partial Public Class Achslast
                     gfx.DrawString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 162 * mmInPoint)
 
 
-                    aFirmenName = PrintGetLabel("Label58")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label58")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
                     ' Label58 ends at 216mm and Label53 starts at 217mm.
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.6 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.6 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
 
-                    aFirmenName = PrintGetLabel("Label53")
+                    aText = PrintGetLabel("Label53")
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.7 * 10 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.7 * 10 * mmInPoint, 166 * mmInPoint)
                 Else
                     ZeichenbreiteText = CSng(gfx.MeasureString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(aLabel.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 22.1 * 10 * mmInPoint - ZeichenbreiteText, 162 * mmInPoint)
@@ -675,21 +675,21 @@ Partial Public Class Achslast
 
 
 
-                    aFirmenName = PrintGetLabel("Label58")
-                    ZeichenbreiteText = CSng(gfx.MeasureString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
+                    aText = PrintGetLabel("Label58")
+                    ZeichenbreiteText = CSng(gfx.MeasureString(aText, New Drawing.Font("Microsoft Sans Serif", 9)).Width)
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.6 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.6 * 10 * mmInPoint - ZeichenbreiteText, 166 * mmInPoint)
 
 
-                    aFirmenName = PrintGetLabel("Label53")
+                    aText = PrintGetLabel("Label53")
 
-                    gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.7 * 10 * mmInPoint, 166 * mmInPoint)
+                    gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.7 * 10 * mmInPoint, 166 * mmInPoint)
 
                 End If
 
                 'Prozente
-                aFirmenName = vbNullString & PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.3 * 10 * mmInPoint, 162 * mmInPoint)
+                aText = vbNullString & PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.3 * 10 * mmInPoint, 162 * mmInPoint)
 
 
                 ' sf centres the following strings horizontally on their x value. Strings
@@ -698,39 +698,39 @@ Partial Public Class Achslast
                 ' size changes.
                 Dim sf As New XStringFormat
                 sf.Alignment = PdfSharp.Drawing.XStringAlignment.Center
-                aFirmenName = "VA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 13 * 10 * mmInPoint, 112 * mmInPoint, sf)
-                aFirmenName = "HA"
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 21.2 * 10 * mmInPoint, 112 * mmInPoint, sf)
+                aText = "VA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 13 * 10 * mmInPoint, 112 * mmInPoint, sf)
+                aText = "HA"
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 21.2 * 10 * mmInPoint, 112 * mmInPoint, sf)
 
-                aFirmenName = PrintGetLabel("LabelZeichnungZ")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 13.5 * 10 * mmInPoint, 49 * mmInPoint, sf)
-                aFirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 19.4 * 10 * mmInPoint, 49 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelZeichnungZ")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 13.5 * 10 * mmInPoint, 49 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelZeichnungLaenge")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 19.4 * 10 * mmInPoint, 49 * mmInPoint, sf)
 
 
-                aFirmenName = PrintGetLabel("LabelZeichnungA2")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 23.7 * 10 * mmInPoint, 83 * mmInPoint)
+                aText = PrintGetLabel("LabelZeichnungA2")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 23.7 * 10 * mmInPoint, 83 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("LabelZeichnungA1")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 14.1 * 10 * mmInPoint, 72 * mmInPoint)
+                aText = PrintGetLabel("LabelZeichnungA1")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 14.1 * 10 * mmInPoint, 72 * mmInPoint)
 
                 ' Concatenating "" turns a Nothing result into an empty string before drawing.
-                aFirmenName = PrintGetLabel("Label33") & ""
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 19.4 * 10 * mmInPoint, 81 * mmInPoint, sf)
+                aText = PrintGetLabel("Label33") & ""
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 19.4 * 10 * mmInPoint, 81 * mmInPoint, sf)
 
-                aFirmenName = PrintGetLabel("Label61") & ""
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14 * 10 * mmInPoint, 96 * mmInPoint)
+                aText = PrintGetLabel("Label61") & ""
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14 * 10 * mmInPoint, 96 * mmInPoint)
 
-                aFirmenName = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.3 * 10 * mmInPoint, 116 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelZeichnungX1")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.3 * 10 * mmInPoint, 116 * mmInPoint, sf)
 
-                aFirmenName = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 20.3 * 10 * mmInPoint, 116 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelZeichnungX2")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 20.3 * 10 * mmInPoint, 116 * mmInPoint, sf)
 
 
-                aFirmenName = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 17.3 * 10 * mmInPoint, 121 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelZeichnungWB")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 17.3 * 10 * mmInPoint, 121 * mmInPoint, sf)
 
                 aLabel = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' In red, the overhang value gets the warning image placed above it at 110mm.
@@ -747,20 +747,20 @@ Partial Public Class Achslast
 
                     End If
                 End If
-                aFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(aFirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 23.1 * 10 * mmInPoint, 120 * mmInPoint, sf)
+                aText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 23.1 * 10 * mmInPoint, 120 * mmInPoint, sf)
 
                 ' The check ignores case, so a name ending in ".PDF" is kept as chosen.
-                If Not DateiDialogLadespalten.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
-                    DateiDialogLadespalten.FileName = DateiDialogLadespalten.FileName & ".pdf"
+                If Not DateiDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
+                    DateiDialog.FileName = DateiDialog.FileName & ".pdf"
                 End If
 
                 ' test, ob die Datei bereits verwendet wird
-                If File.Exists(DateiDialogLadespalten.FileName) Then
+                If File.Exists(DateiDialog.FileName) Then
                     ' Retry checks the lock again. Cancel ends the export without saving.
-                    While FileInUse(DateiDialogLadespalten.FileName)
+                    While FileInUse(DateiDialog.FileName)
                         Dim Msg As DialogResult = MessageBox.Show("Folgende PDF-Datei bitte schliessen:" & vbCr & _
-                        DateiDialogLadespalten.FileName & _
+                        DateiDialog.FileName & _
                         vbCr & vbCr & _
                         " und anschliessend auf ""Wiederholen"" drücken", _
                         "PDF-Datei noch geöffnet", _
@@ -774,7 +774,7 @@ Partial Public Class Achslast
                 End If
 
                 ' Datei danach speichern
-                document.Save(DateiDialogLadespalten.FileName)
+                document.Save(DateiDialog.FileName)
 
                 ' The question appears only after Save has returned without error.
                 Dim aMsg As DialogResult = MessageBox.Show("Erstellte PDF-Datei anzeigen?", "PDF-Datei anzeigen?", _
@@ -785,7 +785,7 @@ Partial Public Class Achslast
                 If aMsg = System.Windows.Forms.DialogResult.Yes Then
 
                     ' PDF-Datei anzeigen
-                    Process.Start(DateiDialogLadespalten.FileName)
+                    Process.Start(DateiDialog.FileName)
                 End If
 
             End If

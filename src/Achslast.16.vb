@@ -22,10 +22,10 @@ Partial Public Class Achslast
     Private Sub PDF2AFrontUnterfalt()
 
         Dim sfd As New SaveFileDialog
-        Dim strFirmenName As String = ""
+        Dim strText As String = ""
         Dim strBreite As String
         Dim intPageWidth, intPageHeight As Integer
-        Dim intSchwerpunktWidth, intSchwerpunktHeight As Integer
+        Dim intRahmenWidth, intRahmenHeight As Integer
         Dim objPicture As Image = Nothing
         Dim objRect As New Rectangle
 
@@ -52,18 +52,18 @@ Partial Public Class Achslast
                 Dim m_PropertyBag As New cls_PropertyBag(Of String, String)
 
                 ' exe and bin folder
-                Dim EXEFILE = System.AppDomain.CurrentDomain.BaseDirectory
-                EXEFILE += "settings.dat"
+                Dim strSettingsFile = System.AppDomain.CurrentDomain.BaseDirectory
+                strSettingsFile += "settings.dat"
 
                 ' create file when not exists 
-                If File.Exists(EXEFILE) = False Then
+                If File.Exists(strSettingsFile) = False Then
                     Dim dlgEinstellungen As New EinstellungenDialog
-                    dlgEinstellungen.ErzeugeStandardEinstellungsFile(EXEFILE)
+                    dlgEinstellungen.ErzeugeStandardEinstellungsFile(strSettingsFile)
                 End If
 
                 ' read
-                m_PropertyBag.ReadContentsFromFile(EXEFILE)
-                strFirmenName = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenName"})
+                m_PropertyBag.ReadContentsFromFile(strSettingsFile)
+                strText = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenName"})
 
                 ' Create a new PDF document
                 Dim document As New PdfDocument
@@ -83,15 +83,15 @@ Partial Public Class Achslast
                 intPageWidth = page.Width
                 intPageHeight = page.Height
 
-                intSchwerpunktWidth = page.Width
-                intSchwerpunktHeight = page.Height
+                intRahmenWidth = page.Width
+                intRahmenHeight = page.Height
 
                 ' The frame is 10 mm narrower and 20 mm shorter than the page. Example: 1191 -
                 ' 28.35 = 1162.65, stored as 1163.
-                intSchwerpunktWidth -= mmInPoint * 10
-                intSchwerpunktHeight -= mmInPoint * 20
-                objRect.Width = intSchwerpunktWidth
-                objRect.Height = intSchwerpunktHeight
+                intRahmenWidth -= mmInPoint * 10
+                intRahmenHeight -= mmInPoint * 20
+                objRect.Width = intRahmenWidth
+                objRect.Height = intRahmenHeight
 
                 ' Get an XGraphics object for drawing
                 Dim gfx As XGraphics = XGraphics.FromPdfPage(page)
@@ -121,20 +121,20 @@ Partial Public Class Achslast
                 End If
 
                 ' Firmenname
-                strFirmenName = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenName"})
+                strText = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenName"})
                 ' The company name sits 10 mm above the bottom edge, below the 18 mm rule.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, intPageHeight - (mmInPoint * 10))
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, intPageHeight - (mmInPoint * 10))
 
                 'Firmenlogo
-                strFirmenName = ""
-                ' strFirmenName now holds the logo path. An empty value or a missing file means no
+                strText = ""
+                ' strText now holds the logo path. An empty value or a missing file means no
                 ' file logo is drawn.
-                strFirmenName = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenLogo"})
-                If strFirmenName <> String.Empty Then
+                strText = m_PropertyBag.GetValue(Of String)("Text", New [String]() {"FirmenLogo"})
+                If strText <> String.Empty Then
 
-                    If File.Exists(strFirmenName) Then
+                    If File.Exists(strText) Then
 
-                        objPicture = New Bitmap(strFirmenName)
+                        objPicture = New Bitmap(strText)
 
                         If objPicture Is Nothing = False Then
                             ' The pixel sizes are used directly as point sizes. The target box is
@@ -194,24 +194,24 @@ Partial Public Class Achslast
                 End If
 
                 ' Footer in PDF
-                strFirmenName = Date.Now & "   " & GetFileNameWithoutPath(sfd.FileName)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 5, intPageHeight - (mmInPoint * 2))
+                strText = Date.Now & "   " & GetFileNameWithoutPath(sfd.FileName)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 5, intPageHeight - (mmInPoint * 2))
 
-                strFirmenName = "AXLE-LOAD 2.0"
+                strText = "AXLE-LOAD 2.0"
                 ' The measured width right-aligns the program name so that it ends 5 mm before the
                 ' right page edge.
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), intPageWidth - CDbl(strBreite) - (mmInPoint * 5), intPageHeight - (mmInPoint * 2))
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), intPageWidth - CDbl(strBreite) - (mmInPoint * 5), intPageHeight - (mmInPoint * 2))
 
                 ' Titel
-                strFirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                strText = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 ' The header block uses 5 mm rows from 22 mm down to 52 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 22)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 22)
 
-                strFirmenName = PrintGetTextBox("TextKunde")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 27)
-                strFirmenName = PrintGetTextBox("TextFzg")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 32)
+                strText = PrintGetTextBox("TextKunde")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 27)
+                strText = PrintGetTextBox("TextFzg")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 32)
 
                 Dim strVA As String = PrintGetTextBox("TextZulVA")
                 Dim strHA As String = PrintGetTextBox("TextZulHA")
@@ -221,85 +221,85 @@ Partial Public Class Achslast
                 If strVA = String.Empty Then strVA = "____"
                 If strHA = String.Empty Then strHA = "____"
                 If strGG = String.Empty Then strGG = "____"
-                strFirmenName = "Zul. Achslast VA: " & strVA & " kg" & " | " & "Zul. Achslast HA: " & strHA & " kg" & " | " & "Zul. GG: " & strGG & " kg"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 37)
+                strText = "Zul. Achslast VA: " & strVA & " kg" & " | " & "Zul. Achslast HA: " & strHA & " kg" & " | " & "Zul. GG: " & strGG & " kg"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 37)
 
                 ' Aufbau
-                strFirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 42)
+                strText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 42)
                 ' Kran
-                strFirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 47)
-                strFirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 52)
+                strText = "Kran: " & PrintGetTextBox("TextKran")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 47)
+                strText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 52)
 
                 ' Erklärung
-                strFirmenName = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                strText = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend of the drawing abbreviations, 3 mm apart from 96 mm to 117 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 96)
-                strFirmenName = "Y =" & vbTab & "Breite des Krans"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 99)
-                strFirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 102)
-                strFirmenName = "WB =" & vbTab & "Radstand"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 105)
-                strFirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 108)
-                strFirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 111)
-                strFirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 114)
-                strFirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 117)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 96)
+                strText = "Y =" & vbTab & "Breite des Krans"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 99)
+                strText = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 102)
+                strText = "WB =" & vbTab & "Radstand"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 105)
+                strText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 108)
+                strText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 111)
+                strText = "A1 =" & vbTab & "Schwerpunkt des Krans"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 114)
+                strText = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 117)
 
                 ' The weights table has its column headings at 133 mm and rules at 134 mm and 158
                 ' mm. Its rows are 4 mm apart from 137 mm to 157 mm, and the totals row sits at
                 ' 162 mm.
-                strFirmenName = "Gewichte"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 133)
-                strFirmenName = "Gesamt"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 46, mmInPoint * 133)
-                strFirmenName = "VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 128, mmInPoint * 133)
-                strFirmenName = "HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 210, mmInPoint * 133)
+                strText = "Gewichte"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 133)
+                strText = "Gesamt"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 46, mmInPoint * 133)
+                strText = "VA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 128, mmInPoint * 133)
+                strText = "HA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 210, mmInPoint * 133)
                 gfx.DrawLine(New Pen(Color.Black, 0.2F), mmInPoint * 10, mmInPoint * 134, intPageWidth - (mmInPoint * 25), mmInPoint * 134)   ' Horizontal
 
-                strFirmenName = PrintGetLabel("Label80")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 137)
-                strFirmenName = PrintGetLabel("Label85")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label90")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label95")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label100")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label105")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 157)
+                strText = PrintGetLabel("Label80")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 137)
+                strText = PrintGetLabel("Label85")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 141)
+                strText = PrintGetLabel("Label90")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 145)
+                strText = PrintGetLabel("Label95")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 149)
+                strText = PrintGetLabel("Label100")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 153)
+                strText = PrintGetLabel("Label105")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 157)
                 gfx.DrawLine(New Pen(Color.Black, 0.2F), mmInPoint * 10, mmInPoint * 158, intPageWidth - (mmInPoint * 25), mmInPoint * 158)   ' Horizontal
 
-                strFirmenName = PrintGetLabel("Label115") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                strText = PrintGetLabel("Label115") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                 ' Values in the Gesamt column are right-aligned on 60 mm by subtracting the
                 ' measured text width from the x position. The VA column aligns on 138 mm and the
                 ' HA column on 221 mm.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 137)
-                strFirmenName = PrintGetLabel("Label113") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label111") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label109") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label77") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label73") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 157)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 137)
+                strText = PrintGetLabel("Label113") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 141)
+                strText = PrintGetLabel("Label111") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 145)
+                strText = PrintGetLabel("Label109") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 149)
+                strText = PrintGetLabel("Label77") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 153)
+                strText = PrintGetLabel("Label73") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 157)
 
                 ' The overload state comes from the on-screen label, and only a ForeColor equal to
                 ' Color.Red takes the red branch. System.Drawing.Color equality also compares the
@@ -311,13 +311,13 @@ Partial Public Class Achslast
                     strBreite = CStr(gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 162)
 
-                    strFirmenName = PrintGetLabel("Label64")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    strText = PrintGetLabel("Label64")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label64 ends at 55 mm and Label65 starts at 56 mm, leaving a 1 mm gap
                     ' between the pair.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
-                    strFirmenName = PrintGetLabel("Label65")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 56, mmInPoint * 166)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
+                    strText = PrintGetLabel("Label65")
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 56, mmInPoint * 166)
                 Else
                     strBreite = CStr(gfx.MeasureString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(LabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 60 - CDbl(strBreite), mmInPoint * 162)
@@ -334,89 +334,89 @@ Partial Public Class Achslast
                         gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
-                    strFirmenName = PrintGetLabel("Label64")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
-                    strFirmenName = PrintGetLabel("Label65")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 56, mmInPoint * 166)
+                    strText = PrintGetLabel("Label64")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 55 - CDbl(strBreite), mmInPoint * 166)
+                    strText = PrintGetLabel("Label65")
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 56, mmInPoint * 166)
                 End If
-                strFirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 162)
+                strText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 162)
 
                 ' Two left-aligned columns start at 62 mm and 90 mm, on the same 4 mm rows as the
                 ' weights.
-                strFirmenName = PrintGetLabel("Label127")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label132")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label126")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label131")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label125")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label130")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label124")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label129")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label118")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 157)
-                strFirmenName = PrintGetLabel("Label128")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 157)
+                strText = PrintGetLabel("Label127")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 141)
+                strText = PrintGetLabel("Label132")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 141)
+                strText = PrintGetLabel("Label126")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 145)
+                strText = PrintGetLabel("Label131")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 145)
+                strText = PrintGetLabel("Label125")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 149)
+                strText = PrintGetLabel("Label130")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 149)
+                strText = PrintGetLabel("Label124")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 153)
+                strText = PrintGetLabel("Label129")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 153)
+                strText = PrintGetLabel("Label118")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 62, mmInPoint * 157)
+                strText = PrintGetLabel("Label128")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 90, mmInPoint * 157)
 
-                strFirmenName = PrintGetLabel("Label78") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 137)
-                strFirmenName = PrintGetLabel("Label83") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label88") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label93") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label98") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label103") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 157)
+                strText = PrintGetLabel("Label78") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 137)
+                strText = PrintGetLabel("Label83") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 141)
+                strText = PrintGetLabel("Label88") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 145)
+                strText = PrintGetLabel("Label93") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 149)
+                strText = PrintGetLabel("Label98") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 153)
+                strText = PrintGetLabel("Label103") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 157)
 
-                strFirmenName = "Total:"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 162)
+                strText = "Total:"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 10, mmInPoint * 162)
                 Dim LabelVA As Label = PrintGetLabelSelf("LabelVA")
                 If LabelVA.ForeColor <> Color.Red Then
                     strBreite = CStr(gfx.MeasureString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(LabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 138 - CDbl(strBreite), mmInPoint * 162)
 
-                    strFirmenName = PrintGetLabel("Label57")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    strText = PrintGetLabel("Label57")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label57 ends at 133 mm and Label35 starts at 134 mm.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
 
                     ' Texts of 20 or more characters are split at the comma. The first part stays
                     ' on the 166 mm row, the second is drawn red 4 mm lower, and the warning image
                     ' goes at 120 mm. A long text without a comma has no second element, so
                     ' splitAry(1) raises and the error handler ends the run without saving.
-                    strFirmenName = PrintGetLabel("Label35")
-                    If strFirmenName.Length < 20 Then
-                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
+                    strText = PrintGetLabel("Label35")
+                    If strText.Length < 20 Then
+                        gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
                     Else
                         Dim splitAry(-1) As String
-                        splitAry = strFirmenName.Split(","c)
+                        splitAry = strText.Split(","c)
                         gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
                         gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 125, mmInPoint * 170)
 
@@ -438,18 +438,18 @@ Partial Public Class Achslast
                         gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
-                    strFirmenName = PrintGetLabel("Label57")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
+                    strText = PrintGetLabel("Label57")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 133 - CDbl(strBreite), mmInPoint * 166)
 
                     ' Same split rule as in the non-red branch, but here the second part starts at
                     ' 134 mm.
-                    strFirmenName = PrintGetLabel("Label35")
-                    If strFirmenName.Length < 20 Then
-                        gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 134, mmInPoint * 166)
+                    strText = PrintGetLabel("Label35")
+                    If strText.Length < 20 Then
+                        gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 134, mmInPoint * 166)
                     Else
                         Dim splitAry(-1) As String
-                        splitAry = strFirmenName.Split(","c)
+                        splitAry = strText.Split(","c)
                         gfx.DrawString(splitAry(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 134, mmInPoint * 166)
                         gfx.DrawString(splitAry(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 134, mmInPoint * 170)
 
@@ -461,27 +461,27 @@ Partial Public Class Achslast
                 End If
 
 
-                strFirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 140, mmInPoint * 162)
+                strText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 140, mmInPoint * 162)
 
-                strFirmenName = PrintGetLabel("Label74") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 137)
-                strFirmenName = PrintGetLabel("Label81") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 141)
-                strFirmenName = PrintGetLabel("Label86") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 145)
-                strFirmenName = PrintGetLabel("Label91") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 149)
-                strFirmenName = PrintGetLabel("Label96") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 153)
-                strFirmenName = PrintGetLabel("Label101") & " kg"
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 157)
+                strText = PrintGetLabel("Label74") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 137)
+                strText = PrintGetLabel("Label81") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 141)
+                strText = PrintGetLabel("Label86") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 145)
+                strText = PrintGetLabel("Label91") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 149)
+                strText = PrintGetLabel("Label96") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 153)
+                strText = PrintGetLabel("Label101") & " kg"
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 157)
 
                 'LabelHA
                 Dim LabelHA As Label = PrintGetLabelSelf("LabelHA")
@@ -489,12 +489,12 @@ Partial Public Class Achslast
                     strBreite = CStr(gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 162)
 
-                    strFirmenName = PrintGetLabel("Label58")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    strText = PrintGetLabel("Label58")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
                     ' Label58 ends at 216.2 mm and Label53 starts at 216.95 mm.
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
-                    strFirmenName = PrintGetLabel("Label53")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.95, mmInPoint * 166)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
+                    strText = PrintGetLabel("Label53")
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 216.95, mmInPoint * 166)
                 Else
                     strBreite = CStr(gfx.MeasureString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width)
                     gfx.DrawString(LabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), mmInPoint * 221 - CDbl(strBreite), mmInPoint * 162)
@@ -507,49 +507,49 @@ Partial Public Class Achslast
                         gfx.DrawImage(objPicture, intluecke, mmInPoint * 159)
                     End If
 
-                    strFirmenName = PrintGetLabel("Label58")
-                    strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
-                    strFirmenName = PrintGetLabel("Label53")
-                    gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.95, mmInPoint * 166)
+                    strText = PrintGetLabel("Label58")
+                    strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width)
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.2 - CDbl(strBreite), mmInPoint * 166)
+                    strText = PrintGetLabel("Label53")
+                    gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), mmInPoint * 216.95, mmInPoint * 166)
                 End If
-                strFirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 223, mmInPoint * 162)
+                strText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 223, mmInPoint * 162)
 
                 ' Format for the drawing labels: the x value given with it is the horizontal
                 ' centre of the text.
                 Dim fmt As New XStringFormat
                 fmt.Alignment = XStringAlignment.Center
 
-                strFirmenName = "VA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 130, mmInPoint * 112, fmt)
-                strFirmenName = "HA"
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 212, mmInPoint * 112, fmt)
-                strFirmenName = PrintGetLabel("LabelZeichnungZ")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
+                strText = "VA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 130, mmInPoint * 112, fmt)
+                strText = "HA"
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 212, mmInPoint * 112, fmt)
+                strText = PrintGetLabel("LabelZeichnungZ")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
                 ' Z is right-aligned on 137 mm and A2 on 247 mm. The other drawing labels are
                 ' centred on or start at their x.
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 137 - CDbl(strBreite), mmInPoint * 52)
-                strFirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 49, fmt)
-                strFirmenName = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 146, mmInPoint * 49, fmt)
-                strFirmenName = PrintGetLabel("LabelZeichnungA2")
-                strBreite = CStr(gfx.MeasureString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 247 - CDbl(strBreite), mmInPoint * 84)
-                strFirmenName = PrintGetLabel("LabelZeichnungA1")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 156, mmInPoint * 68)
-                strFirmenName = PrintGetLabel("Label33")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 77, fmt)
-                strFirmenName = PrintGetLabel("Label61")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 155.1, mmInPoint * 94)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 137 - CDbl(strBreite), mmInPoint * 52)
+                strText = PrintGetLabel("LabelZeichnungLaenge")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 49, fmt)
+                strText = PrintGetLabel("LabelZeichnungY")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 146, mmInPoint * 49, fmt)
+                strText = PrintGetLabel("LabelZeichnungA2")
+                strBreite = CStr(gfx.MeasureString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width)
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 247 - CDbl(strBreite), mmInPoint * 84)
+                strText = PrintGetLabel("LabelZeichnungA1")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 156, mmInPoint * 68)
+                strText = PrintGetLabel("Label33")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 199, mmInPoint * 77, fmt)
+                strText = PrintGetLabel("Label61")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 155.1, mmInPoint * 94)
 
-                strFirmenName = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 165, mmInPoint * 116, fmt)
-                strFirmenName = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 205, mmInPoint * 116, fmt)
-                strFirmenName = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 172, mmInPoint * 121, fmt)
+                strText = PrintGetLabel("LabelZeichnungX1")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 165, mmInPoint * 116, fmt)
+                strText = PrintGetLabel("LabelZeichnungX2")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 205, mmInPoint * 116, fmt)
+                strText = PrintGetLabel("LabelZeichnungWB")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), mmInPoint * 172, mmInPoint * 121, fmt)
                 Dim LabelZeichnungUeberhang As Label = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' When the overhang is shown red, the warning image goes at 231 mm, 110 mm, above
                 ' the value centred at 116 mm.
@@ -563,8 +563,8 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                strFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(strFirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 231, mmInPoint * 120, fmt)
+                strText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                gfx.DrawString(strText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), mmInPoint * 231, mmInPoint * 120, fmt)
 
                 ' EndsWith ignores case here, so a name ending in ".PDF" gets no second
                 ' extension.

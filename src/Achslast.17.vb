@@ -23,8 +23,8 @@ Partial Public Class Achslast
         On Error GoTo ErrorHandler
 
         Dim Datei As System.Windows.Forms.SaveFileDialog = New System.Windows.Forms.SaveFileDialog()
-        Dim FirmenName As String = ""
-        Dim sText As String
+        Dim Zeile As String = ""
+        Dim Textbreite As String
 
         Dim bildwidth As Integer
         Dim bildheight As Integer
@@ -33,7 +33,7 @@ Partial Public Class Achslast
 
         Dim bild As System.Drawing.Image = Nothing
 
-        Dim rec_morevehicles1 As Rectangle
+        Dim rec_Rahmen As Rectangle
         Dim widthclient As Integer
         Dim heightclient As Integer
 
@@ -86,7 +86,7 @@ Partial Public Class Achslast
 
                 ' Section "Text" of the settings holds both the company name and, under
                 ' FirmenLogo, the path of the company logo image.
-                FirmenName = cpb.GetValue("Text", "FirmenName")
+                Zeile = cpb.GetValue("Text", "FirmenName")
 
                 'Lege neues PDF-Dokument an
                 PDFDokument = New PdfDocument()
@@ -119,8 +119,8 @@ Partial Public Class Achslast
 
                 ' The frame is drawn from (5 mm, 15 mm), so reducing the size by 1 cm and 2 cm
                 ' leaves a 5 mm margin on the right and at the bottom as well.
-                rec_morevehicles1.Width = widthclient
-                rec_morevehicles1.Height = heightclient
+                rec_Rahmen.Width = widthclient
+                rec_Rahmen.Height = heightclient
 
                 'Neue Seite und Unterlage zum zeichnen holen 
                 gfx = XGraphics.FromPdfPage(pdfseite)
@@ -130,7 +130,7 @@ Partial Public Class Achslast
                 '---- Setze Rahmen ----
 
                 gfx.DrawRectangle(New Pen(Color.Black),
-                                  14.173228346456694, 42.51968503937008, rec_morevehicles1.Width, rec_morevehicles1.Height)
+                                  14.173228346456694, 42.51968503937008, rec_Rahmen.Width, rec_Rahmen.Height)
                 ' Separator 18 mm above the page bottom. Below it, the company name sits at 10 mm
                 ' and the date line at 2 mm from the bottom.
                 gfx.DrawLine(New Pen(Color.Black), 14.173228346456694, pageheight - 51.0236220472441,
@@ -158,25 +158,25 @@ Partial Public Class Achslast
                 End If
 
                 'Firmenname schreiben------------------
-                FirmenName = cpb.GetValue("Text", "FirmenName")
+                Zeile = cpb.GetValue("Text", "FirmenName")
                 ' Company name in 16 pt bold, 10 mm from the left, with its baseline 10 mm above
                 ' the page bottom.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                (pageheight - PDF_CM))
                 '---------------------------------------
                 'Firmenlogo check 
-                FirmenName = ""
-                FirmenName = cpb.GetValue("Text", "FirmenLogo")
+                Zeile = ""
+                Zeile = cpb.GetValue("Text", "FirmenLogo")
 
-                ' FirmenName is reused as a general text buffer; here it holds the logo path. An
+                ' Zeile is reused as a general text buffer; here it holds the logo path. An
                 ' empty setting, or a path that does not exist, skips the company logo.
-                If FirmenName <> String.Empty Then
+                If Zeile <> String.Empty Then
 
-                    If File.Exists(FirmenName) = True Then
+                    If File.Exists(Zeile) = True Then
                         '--------Firmenlogo 
-                        bild = New System.Drawing.Bitmap(FirmenName)
+                        bild = New System.Drawing.Bitmap(Zeile)
 
                         If Not bild Is Nothing Then
 
@@ -260,64 +260,64 @@ Partial Public Class Achslast
                 End If
                 '-------------------------------------------------------
                 'Datum Drucken
-                FirmenName = ""
+                Zeile = ""
                 ' Date.Now is formatted with the current culture, so the footer date follows the
                 ' Windows regional settings. The file name is taken as returned by the dialog,
                 ' before any ".pdf" is appended further down.
-                FirmenName = Date.Now & "   " & Me.GetFileNameWithoutPath(Datei.FileName)
+                Zeile = Date.Now & "   " & Me.GetFileNameWithoutPath(Datei.FileName)
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 7, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14.173228346456694,
                                (pageheight - 5.669291338582678))
 
                 'Text rechtsbündig
-                FirmenName = ""
-                FirmenName = "AXLE-LOAD 2.0"
+                Zeile = ""
+                Zeile = "AXLE-LOAD 2.0"
 
-                Dim sgrafix As XSize = gfx.MeasureString(FirmenName,
+                Dim textsize As XSize = gfx.MeasureString(Zeile,
                                                          New System.Drawing.Font("Microsoft Sans Serif", 7,
                                                                                  System.Drawing.FontStyle.Regular))
-                ' sText is a String, so the measured width is stored as text here and converted
-                ' back to a number in the arithmetic below; every later use of sText works the
+                ' Textbreite is a String, so the measured width is stored as text here and converted
+                ' back to a number in the arithmetic below; every later use of Textbreite works the
                 ' same way. The version text ends 5 mm from the right page edge at pageWidth -
                 ' width - 14.17.
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 7, System.Drawing.FontStyle.Regular),
-                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), pageWidth - sText - 14.173228346456694,
+                               New System.Drawing.SolidBrush(System.Drawing.Color.Black), pageWidth - Textbreite - 14.173228346456694,
                                (pageheight - 5.669291338582678))
 
                 'Header drucken----------------------
-                FirmenName = ""
-                FirmenName = "Achslastberechnung  " & Me.PrintGetLabel("Label43") & " " &
+                Zeile = ""
+                Zeile = "Achslastberechnung  " & Me.PrintGetLabel("Label43") & " " &
                              Me.PrintGetLabel("Label1")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                62.36220472440945)
 
                 'Kundenname
-                FirmenName = ""
-                FirmenName = Me.PrintGetTextBox("TextKunde")
+                Zeile = ""
+                Zeile = Me.PrintGetTextBox("TextKunde")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                76.53543307086615)
 
                 'Kennzeichen / Fahrzeug
-                FirmenName = ""
+                Zeile = ""
 
-                FirmenName = Me.PrintGetTextBox("TextFzg")
+                Zeile = Me.PrintGetTextBox("TextFzg")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                90.70866141732284)
@@ -339,41 +339,41 @@ Partial Public Class Achslast
                     zgesamttxt = "____"
                 End If
 
-                FirmenName = ""
+                Zeile = ""
 
                 ' The three permissible loads share one 8 pt line; long values push the rest of
                 ' the line to the right, because nothing is measured or wrapped.
-                FirmenName = "Zul. Achslast VA: " & zvatxt & " kg | Zul. Achslast HA: " & zhatxt & " kg | Zul. GG: " &
+                Zeile = "Zul. Achslast VA: " & zvatxt & " kg | Zul. Achslast HA: " & zhatxt & " kg | Zul. GG: " &
                              zgesamttxt & " kg"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                104.88188976377954)
 
                 'Aufbau
-                FirmenName = ""
-                FirmenName = "Aufbau: " & Me.PrintGetTextBox("TextAufbauArt")
+                Zeile = ""
+                Zeile = "Aufbau: " & Me.PrintGetTextBox("TextAufbauArt")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                119.05511811023624)
 
                 'Kran
-                FirmenName = ""
-                FirmenName = "Kran: " & Me.PrintGetTextBox("TextKran")
+                Zeile = ""
+                Zeile = "Kran: " & Me.PrintGetTextBox("TextKran")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                133.22834645669292)
                 'SELLAVIO
-                FirmenName = ""
-                FirmenName = "Ladebordwand: " & Me.PrintGetTextBox("TextSELLAVIO")
+                Zeile = ""
+                Zeile = "Ladebordwand: " & Me.PrintGetTextBox("TextSELLAVIO")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 10, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                147.40157480314963)
@@ -386,78 +386,78 @@ Partial Public Class Achslast
                 '-----------------------------------------------------------------
 
                 'Z
-                FirmenName = ""
+                Zeile = ""
                 ' Legend rows start at 93 mm (263.62 points) and step 3 mm (8.504 points); keep
                 ' this spacing when adding or removing a row.
-                FirmenName = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                Zeile = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                263.6220472440945)
 
                 'Y1
-                FirmenName = ""
-                FirmenName = "Y1 =" & vbTab & "Breite des Krans"
+                Zeile = ""
+                Zeile = "Y1 =" & vbTab & "Breite des Krans"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                272.12598425196853)
 
                 'Aufbaulänge
-                FirmenName = ""
-                FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
+                Zeile = ""
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                280.62992125984255)
                 'Y2
-                FirmenName = ""
-                FirmenName = "Y2 =" & vbTab & "Breite der Ladebordwand"
+                Zeile = ""
+                Zeile = "Y2 =" & vbTab & "Breite der Ladebordwand"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                289.13385826771656)
                 'Radstand
-                FirmenName = ""
-                FirmenName = "WB =" & vbTab & "Radstand"
+                Zeile = ""
+                Zeile = "WB =" & vbTab & "Radstand"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                297.6377952755906)
                 'Abstand Schwerpunkt Krans zu VA
-                FirmenName = ""
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                Zeile = ""
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                306.1417322834646)
                 'Abstand Schwerpunkt Kran zu HA
-                FirmenName = ""
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                Zeile = ""
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                314.6456692913386)
                 'Schwerpunkt Kran
-                FirmenName = ""
-                FirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
+                Zeile = ""
+                Zeile = "A1 =" & vbTab & "Schwerpunkt des Krans"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                323.1496062992126)
                 'Schwerpunkt SELLAVIO
-                FirmenName = ""
-                FirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                Zeile = ""
+                Zeile = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                331.65354330708664)
@@ -469,42 +469,42 @@ Partial Public Class Achslast
 
 
                 'Gewichte
-                FirmenName = ""
+                Zeile = ""
                 ' Table header 133 mm from the top. The six detail rows step 4 mm (11.339 points)
                 ' from 137 mm to 157 mm, the totals follow at 162 mm, and extra lines at 166 mm
                 ' and 170 mm. The thin lines at 134 mm and 158 mm run from 10 mm to 25 mm short of
                 ' the right page edge.
-                FirmenName = "Gewichte"
+                Zeile = "Gewichte"
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                377.0078740157481)
 
                 'Gesamt
-                FirmenName = ""
-                FirmenName = "Gesamt"
+                Zeile = ""
+                Zeile = "Gesamt"
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 130.3937007874016,
                                377.0078740157481)
                 'Gesamt VA
-                FirmenName = ""
-                FirmenName = "VA"
+                Zeile = ""
+                Zeile = "VA"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 362.8346456692914,
                                377.0078740157481)
 
                 'Gesamt HA
-                FirmenName = ""
-                FirmenName = "HA"
+                Zeile = ""
+                Zeile = "HA"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 595.2755905511812,
                                377.0078740157481)
@@ -513,57 +513,57 @@ Partial Public Class Achslast
                              379.8425196850394, pageWidth - 70.86614173228347, 379.8425196850394)
 
                 'Leer
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label80")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label80")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                388.3464566929134)
 
                 'Kran
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label85")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label85")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                399.68503937007875)
                 'Fahrzeug
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label90")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label90")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                411.02362204724415)
                 'Fahrer
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label95")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label95")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                422.3622047244095)
                 'Fahrer +
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label100")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label100")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                433.70078740157487)
                 'Aufbau
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label105")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label105")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM,
                                445.0393700787402)
@@ -576,93 +576,93 @@ Partial Public Class Achslast
                 'LEER
                 'VA
 
-                FirmenName = ""
+                Zeile = ""
                 ' Values in this column end at 60 mm: x = 170.08 - measured width. Example: a text
                 ' 40 points wide starts at 130.08. The other value columns end at 138 mm (391.18
                 ' points) and 221.09 mm (626.72 points).
-                FirmenName = Me.PrintGetLabel("Label115") & " kg"
+                Zeile = Me.PrintGetLabel("Label115") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 388.3464566929134) 'Mitte
+                               (60 * mmInPoint) - Textbreite, 388.3464566929134) 'Mitte
 
                 'Kran VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label113") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label113") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 399.68503937007875)
+                               (60 * mmInPoint) - Textbreite, 399.68503937007875)
 
                 'Fahrzeug VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label111") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label111") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 411.02362204724415)
+                               (60 * mmInPoint) - Textbreite, 411.02362204724415)
 
                 'Fahrer VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label109") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label109") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 422.3622047244095)
+                               (60 * mmInPoint) - Textbreite, 422.3622047244095)
 
                 'Fahrer + VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label77") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label77") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 433.70078740157487)
+                               (60 * mmInPoint) - Textbreite, 433.70078740157487)
                 'Aufbau VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label73") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label73") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (60 * mmInPoint) - sText, 445.0393700787402)
+                               (60 * mmInPoint) - Textbreite, 445.0393700787402)
 
                 'GG VA
-                FirmenName = ""
+                Zeile = ""
 
                 Dim lbl_gg As Label = Me.PrintGetLabelSelf("LabelGG")
 
@@ -672,33 +672,33 @@ Partial Public Class Achslast
                 ' Color.Red itself counts. A label set to FromArgb(255, 0, 0) is treated as normal
                 ' and printed black.
                 If lbl_gg.ForeColor <> Color.Red Then
-                    FirmenName = lbl_gg.Text & " kg"
+                    Zeile = lbl_gg.Text & " kg"
 
                     ' Measured in Bold because the total is drawn in Bold; measuring another
                     ' weight would move the right edge away from 60 mm.
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
                     gfx.DrawString(lbl_gg.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (60 * mmInPoint) - sText, 459.2125984251969)
+                                   (60 * mmInPoint) - Textbreite, 459.2125984251969)
                     'Zusätzlich den erweiterungstext
-                    FirmenName = Me.PrintGetLabel("Label64")
+                    Zeile = Me.PrintGetLabel("Label64")
 
                     ' Label64 is right-aligned to end at 54 mm, and Label65 starts at 56 mm on the
                     ' same row, leaving a 2 mm gap between them.
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (54 * mmInPoint) - sText, 470.55118110236225)
+                                   (54 * mmInPoint) - Textbreite, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label65"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
@@ -707,42 +707,42 @@ Partial Public Class Achslast
 
                 Else
 
-                    FirmenName = lbl_gg.Text & " kg"
+                    Zeile = lbl_gg.Text & " kg"
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
                     gfx.DrawString(lbl_gg.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (60 * mmInPoint) - sText, 459.2125984251969)
+                                   (60 * mmInPoint) - Textbreite, 459.2125984251969)
 
                     ' Without an image in PictureBox3, only the red text marks the overload.
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
                         ' The warning image sits left of the red total. Its x is 54 mm minus the
-                        ' width of the bold total still held in sText, and its y is 477.17 - 27.01
+                        ' width of the bold total still held in Textbreite, and its y is 477.17 - 27.01
                         ' = 450.16 points. lxo is Integer, so x is rounded.
-                        Dim lxo As Integer = (54 * mmInPoint) - sText
+                        Dim lxo As Integer = (54 * mmInPoint) - Textbreite
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
                     End If
 
                     'Zusätzlich den erweiterungstext
-                    FirmenName = Me.PrintGetLabel("Label64")
+                    Zeile = Me.PrintGetLabel("Label64")
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (54 * mmInPoint) - sText, 470.55118110236225)
+                                   (54 * mmInPoint) - Textbreite, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label65"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
@@ -752,203 +752,203 @@ Partial Public Class Achslast
                 End If
 
                 'GG PRoz VA
-                FirmenName = Me.PrintGetLabel("Label119") & "% " & Me.PrintGetLabel("Label117")
+                Zeile = Me.PrintGetLabel("Label119") & "% " & Me.PrintGetLabel("Label117")
 
 
                 ' Percentage text starts 2 mm right of the 60 mm column edge, on the totals row.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 62 * mmInPoint,
                                459.2125984251969)
                 '----------------------------
                 'HA
                 'Leer
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label127")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label127")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
                 ' In this column, Label127 to Label118 end at 62 mm, while their partner labels
                 ' start at 90 mm on the same row.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * mmInPoint) - sText, 399.68503937007875)
+                               (62 * mmInPoint) - Textbreite, 399.68503937007875)
                 'Leer
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label132")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label132")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                90 * mmInPoint, 399.68503937007875)
                 'Kran HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label126")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label126")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * mmInPoint) - sText, 411.02362204724415)
+                               (62 * mmInPoint) - Textbreite, 411.02362204724415)
                 'Kran VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label131")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label131")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                90 * mmInPoint, 411.02362204724415)
 
                 'Fahrzeug HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label125")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label125")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * mmInPoint) - sText, 422.3622047244095)
+                               (62 * mmInPoint) - Textbreite, 422.3622047244095)
                 'Fahrzeug VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label130")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label130")
 
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                90 * mmInPoint, 422.3622047244095)
                 'Fahrer HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label124")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label124")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * mmInPoint) - sText, 433.70078740157487)
+                               (62 * mmInPoint) - Textbreite, 433.70078740157487)
                 'Fahrer VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label129")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label129")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                90 * mmInPoint, 433.70078740157487)
                 'Aufbau HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label118")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label118")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (62 * mmInPoint) - sText, 445.0393700787402)
+                               (62 * mmInPoint) - Textbreite, 445.0393700787402)
                 'Aufbau VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label128")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label128")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                90 * mmInPoint, 445.0393700787402)
                 'GG VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label78") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label78") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 388.3464566929134)
+                               (138 * mmInPoint) - Textbreite, 388.3464566929134)
                 'Kran Hinterachse
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label83") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label83") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 399.68503937007875)
+                               (138 * mmInPoint) - Textbreite, 399.68503937007875)
                 'Fahrzeug VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label88") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label88") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 411.02362204724415)
+                               (138 * mmInPoint) - Textbreite, 411.02362204724415)
                 'Fahrer VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label93") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label93") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 422.3622047244095)
+                               (138 * mmInPoint) - Textbreite, 422.3622047244095)
                 'Fahrer HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label98") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label98") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 433.70078740157487)
+                               (138 * mmInPoint) - Textbreite, 433.70078740157487)
                 'Aufbau VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label103") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label103") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (138 * mmInPoint) - sText, 445.0393700787402)
+                               (138 * mmInPoint) - Textbreite, 445.0393700787402)
                 'Gesamt
                 gfx.DrawString("Total:",
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
@@ -959,39 +959,39 @@ Partial Public Class Achslast
 
                 If lbl_va.ForeColor <> Color.Red Then
 
-                    FirmenName = lbl_va.Text & " kg"
+                    Zeile = lbl_va.Text & " kg"
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (138 * mmInPoint) - sText, 459.2125984251969)
+                                   (138 * mmInPoint) - Textbreite, 459.2125984251969)
                     'Divisionszelle
-                    FirmenName = Me.PrintGetLabel("Label57")
+                    Zeile = Me.PrintGetLabel("Label57")
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (133 * 2.834645669291341) - sText, 470.55118110236225)
+                                   (133 * 2.834645669291341) - Textbreite, 470.55118110236225)
 
-                    FirmenName = Me.PrintGetLabel("Label35")
+                    Zeile = Me.PrintGetLabel("Label35")
 
                     ' A Label35 text of 20 or more characters is split at commas. The first part
                     ' goes on the extra line under the total, the second part goes in red 4 mm
                     ' lower, and anything after a second comma is not printed. A long text with no
                     ' comma makes str(1) fail, which jumps to ErrorHandler before anything is
                     ' saved.
-                    If FirmenName.Length < 20 Then
-                        gfx.DrawString(FirmenName,
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile,
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                System.Drawing.FontStyle.Regular),
                                        New System.Drawing.SolidBrush(System.Drawing.Color.Black), 134 * mmInPoint,
@@ -1000,7 +1000,7 @@ Partial Public Class Achslast
 
                         Dim str() As String
 
-                        str = FirmenName.Split(",")
+                        str = Zeile.Split(",")
 
                         gfx.DrawString(str(0),
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
@@ -1026,24 +1026,24 @@ Partial Public Class Achslast
                     End If
                 Else
 
-                    FirmenName = lbl_va.Text & " kg"
+                    Zeile = lbl_va.Text & " kg"
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (138 * mmInPoint) - sText, 459.2125984251969)
+                                   (138 * mmInPoint) - Textbreite, 459.2125984251969)
 
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
                         ' Same placement rule as for the gross weight, with the reference edge at
                         ' 132 mm (374.17 points) minus the width of the bold total.
-                        Dim lxo As Integer = (132 * mmInPoint) - sText
+                        Dim lxo As Integer = (132 * mmInPoint) - Textbreite
 
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
@@ -1051,24 +1051,24 @@ Partial Public Class Achslast
 
 
                     'Divisionszelle
-                    FirmenName = Me.PrintGetLabel("Label57")
+                    Zeile = Me.PrintGetLabel("Label57")
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (133 * 2.834645669291341) - sText, 470.55118110236225)
+                                   (133 * 2.834645669291341) - Textbreite, 470.55118110236225)
 
-                    FirmenName = Me.PrintGetLabel("Label35")
+                    Zeile = Me.PrintGetLabel("Label35")
 
                     ' Same split rule as for the normal case: 20 or more characters need at least
                     ' one comma, or the error handler is reached and no PDF is written.
-                    If FirmenName.Length < 20 Then
-                        gfx.DrawString(FirmenName,
+                    If Zeile.Length < 20 Then
+                        gfx.DrawString(Zeile,
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                System.Drawing.FontStyle.Regular),
                                        New System.Drawing.SolidBrush(System.Drawing.Color.Red),
@@ -1077,7 +1077,7 @@ Partial Public Class Achslast
 
                         Dim str() As String
 
-                        str = FirmenName.Split(",")
+                        str = Zeile.Split(",")
 
                         gfx.DrawString(str(0),
                                        New System.Drawing.Font("Microsoft Sans Serif", 9,
@@ -1103,166 +1103,166 @@ Partial Public Class Achslast
 
 
                 'VA Prozentzelle
-                FirmenName = Me.PrintGetLabel("LabelProzVA") & "% " & Me.PrintGetLabel("Label69")
+                Zeile = Me.PrintGetLabel("LabelProzVA") & "% " & Me.PrintGetLabel("Label69")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 139.9606299212599 * mmInPoint,
                                459.2125984251969)
                 'Aufbau GG
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label74") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label74") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 388.3464566929134)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 388.3464566929134)
                 '------------------------
                 'Aufbau VA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label81") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label81") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 399.68503937007875)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 399.68503937007875)
 
                 'Aufbau Mitte
 
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label86") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label86") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 411.02362204724415)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 411.02362204724415)
 
                 'Fahrer VA + Aufbau + GG
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label91") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label91") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 422.3622047244095)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 422.3622047244095)
 
                 'Fahrer HA + Aufbau 
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label96") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label96") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 433.70078740157487)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 433.70078740157487)
 
                 'Fahrer + HA
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label101") & " kg"
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label101") & " kg"
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                     System.Drawing.FontStyle.Regular))
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (221.0934796381334 * mmInPoint) - sText, 445.0393700787402)
+                               (221.0934796381334 * mmInPoint) - Textbreite, 445.0393700787402)
                 'HA
                 Dim lbl_ha As Label = Me.PrintGetLabelSelf("LabelHA")
 
                 ' Same colour rule as for the gross weight: only Color.Red on the form label
                 ' prints the rear axle total in red with the warning image.
                 If lbl_ha.ForeColor <> Color.Red Then
-                    FirmenName = lbl_ha.Text & " kg"
+                    Zeile = lbl_ha.Text & " kg"
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
                     gfx.DrawString(lbl_ha.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (221.0934796381334 * mmInPoint) - sText, 459.2125984251969)
+                                   (221.0934796381334 * mmInPoint) - Textbreite, 459.2125984251969)
 
                     ' Label58 ends at 216.39 mm and Label53 starts at 217.08 mm, so the two parts
                     ' meet with about 0.7 mm between them.
-                    FirmenName = Me.PrintGetLabel("Label58")
+                    Zeile = Me.PrintGetLabel("Label58")
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                                   (216.39371983595116 * mmInPoint) - sText, 470.55118110236225)
+                                   (216.39371983595116 * mmInPoint) - Textbreite, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label53"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Black), 217.08439703537655 * mmInPoint, 470.55118110236225)
                 Else
-                    FirmenName = lbl_ha.Text & " kg"
+                    Zeile = lbl_ha.Text & " kg"
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Bold))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
                     gfx.DrawString(lbl_ha.Text & " kg",
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (221.0934796381334 * mmInPoint) - sText, 459.2125984251969)
+                                   (221.0934796381334 * mmInPoint) - Textbreite, 459.2125984251969)
 
                     bild = Me.PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
 
                         ' Same placement rule, with the reference edge at 215 mm (609.45 points)
                         ' minus the width of the bold total.
-                        Dim lxo As Integer = (215 * mmInPoint) - sText
+                        Dim lxo As Integer = (215 * mmInPoint) - Textbreite
 
                         gfx.DrawImage(bild, lxo, 477.16535433070874 - 27.0078740157477)
 
                     End If
 
-                    FirmenName = Me.PrintGetLabel("Label58")
+                    Zeile = Me.PrintGetLabel("Label58")
 
-                    sgrafix = gfx.MeasureString(FirmenName,
+                    textsize = gfx.MeasureString(Zeile,
                                                 New System.Drawing.Font("Microsoft Sans Serif", 9,
                                                                         System.Drawing.FontStyle.Regular))
-                    sText = sgrafix.Width
+                    Textbreite = textsize.Width
 
-                    gfx.DrawString(FirmenName,
+                    gfx.DrawString(Zeile,
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                    New System.Drawing.SolidBrush(System.Drawing.Color.Red),
-                                   (216.39371983595116 * mmInPoint) - sText, 470.55118110236225)
+                                   (216.39371983595116 * mmInPoint) - Textbreite, 470.55118110236225)
 
                     gfx.DrawString(Me.PrintGetLabel("Label53"),
                                    New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
@@ -1270,9 +1270,9 @@ Partial Public Class Achslast
 
                 End If
                 'prozent HA
-                FirmenName = Me.PrintGetLabel("LabelProzHA") & "% " & Me.PrintGetLabel("Label68")
+                Zeile = Me.PrintGetLabel("LabelProzHA") & "% " & Me.PrintGetLabel("Label68")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                (222.99606299212599 * mmInPoint), 459.2125984251969)
@@ -1284,19 +1284,19 @@ Partial Public Class Achslast
                 ' format stay left-aligned at x.
                 format.Alignment = XStringAlignment.Center
 
-                FirmenName = ""
-                FirmenName = "VA"
+                Zeile = ""
+                Zeile = "VA"
 
                 ' VA and HA markers are centred at 130.08 mm and 212.04 mm, 112 mm from the top.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 130.0757874015748 * mmInPoint,
                                112 * mmInPoint, format)
 
-                FirmenName = ""
-                FirmenName = "HA"
+                Zeile = ""
+                Zeile = "HA"
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
                                212.03937007874015 * mmInPoint, 112 * mmInPoint, format)
@@ -1304,118 +1304,118 @@ Partial Public Class Achslast
                 'Variablenwerte einfügen
 
                 'hole Text Z
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungZ")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungZ")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 8,
                                                                     System.Drawing.FontStyle.Bold))
                 ' The Z value is right-aligned to end at 137 mm, 52 mm from the top.
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (137 * mmInPoint) - sText, 147.40157480314963)
+                               (137 * mmInPoint) - Textbreite, 147.40157480314963)
 
                 'Text der Varialbe Null (ehemals bei x2 Null setzen)
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungLaenge")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungLaenge")
 
                 ' Dimension values sit 49 mm from the top and are centred on their x.
                 ' LabelZeichnungLaenge is at 199 mm, Y1 at 146.03 mm and Y2 at 252 mm.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * mmInPoint,
                                49 * mmInPoint, format)
 
                 'hole Y1 Text gesamt länge
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungY1")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungY1")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 146.03346456692915 * mmInPoint,
                                49 * mmInPoint, format)
 
                 'hole Y2 Text Aufbau
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungY2")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungY2")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 252 * mmInPoint, 49 * mmInPoint, format)
 
 
                 'hole A2 Text wert
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungA2")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungA2")
 
-                sgrafix = gfx.MeasureString(FirmenName,
+                textsize = gfx.MeasureString(Zeile,
                                             New System.Drawing.Font("Microsoft Sans Serif", 8,
                                                                     System.Drawing.FontStyle.Bold))
                 ' The A2 value is right-aligned to end at 247 mm, 84 mm from the top; A1 starts at
                 ' 156 mm, 68 mm from the top.
-                sText = sgrafix.Width
+                Textbreite = textsize.Width
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black),
-                               (247 * mmInPoint) - sText, 84 * mmInPoint)
+                               (247 * mmInPoint) - Textbreite, 84 * mmInPoint)
 
                 'hole A1 Text Wert
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungA1")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungA1")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 156 * mmInPoint, 68 * mmInPoint)
 
 
                 'hole X1 Text Hinweis
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label33")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label33")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 199 * mmInPoint,
                                77 * mmInPoint, format)
 
 
                 'Text für Zeichnung B1 holen-----------------------------------------------
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("Label61")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("Label61")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 7, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 155 * mmInPoint,
                                94 * mmInPoint)
 
                 'hole X1 Text Wert
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungX1")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungX1")
 
                 ' X1 and X2 are centred at 165 mm and 205 mm, 116 mm from the top; WB is centred
                 ' at 172 mm, 5 mm lower.
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 165 * mmInPoint,
                                116 * mmInPoint, format)
 
                 'hole X2 Text Wert
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungX2")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungX2")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 205 * mmInPoint,
                                116 * mmInPoint, format)
 
                 'hole WB Text Wert
-                FirmenName = ""
-                FirmenName = Me.PrintGetLabel("LabelZeichnungWB")
+                Zeile = ""
+                Zeile = Me.PrintGetLabel("LabelZeichnungWB")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 172 * mmInPoint,
                                121 * mmInPoint, format)
@@ -1451,9 +1451,9 @@ Partial Public Class Achslast
 
                 ' The overhang percentage is centred under the overhang value, 4 mm lower, and is
                 ' always black.
-                FirmenName = Me.PrintGetLabel("LabelProzUeberhang") & " % " & Me.PrintGetLabel("Label63")
+                Zeile = Me.PrintGetLabel("LabelProzUeberhang") & " % " & Me.PrintGetLabel("Label63")
 
-                gfx.DrawString(FirmenName,
+                gfx.DrawString(Zeile,
                                New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Regular),
                                New System.Drawing.SolidBrush(System.Drawing.Color.Black), 233 * mmInPoint,
                                120 * mmInPoint, format)

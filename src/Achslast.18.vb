@@ -18,9 +18,9 @@ Partial Public Class Achslast
         Dim s As String
         Dim einstellungen As cls_PropertyBag(Of String, String)
         Dim einstellungsfile As String
-        Dim rechteFrame As Rectangle
+        Dim rahmenRechteck As Rectangle
         Dim firmenname As String = ""
-        Dim sv As String
+        Dim textBreite As String
         Dim strSize As PdfSharp.Drawing.XSize
         Dim breite As Integer
         ' Page measures are whole points (1/72 inch). Assigning a Double here rounds it to the
@@ -34,12 +34,12 @@ Partial Public Class Achslast
         Dim neueHoehe As Integer
         Dim labeltemp As Label
         Dim bild As Image = Nothing
-        Dim zählerX As Integer
-        Dim zählerY As Integer
+        Dim bildX As Integer
+        Dim bildY As Integer
         Dim fileDialog As New SaveFileDialog
         Dim FormatTemp As PdfSharp.Drawing.XStringFormat
-        Dim sizeU As Integer
-        Dim sizeV As Integer
+        Dim logoBreite As Integer
+        Dim logoHoehe As Integer
         Dim FormEinstellungenDialog As EinstellungenDialog
 
         With fileDialog
@@ -100,8 +100,8 @@ Partial Public Class Achslast
 
                 ' Only Width and Height of this Rectangle are used. The frame origin is passed
                 ' separately when drawing.
-                rechteFrame.Width = rahmenbreite
-                rechteFrame.Height = rahmenhoehe
+                rahmenRechteck.Width = rahmenbreite
+                rahmenRechteck.Height = rahmenhoehe
 
                 ' Drawing order matters from here on: later output paints over earlier output at
                 ' the same place.
@@ -113,8 +113,8 @@ Partial Public Class Achslast
                 pdfGraphx.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black), _
                                         0.5 * PDF_CM, _
                                         1.5 * PDF_CM, _
-                                        rechteFrame.Width, _
-                                        rechteFrame.Height)
+                                        rahmenRechteck.Width, _
+                                        rahmenRechteck.Height)
 
                 ' Unterste Zeile - Begrenzung zeichnen (horizontale Linien)
                 pdfGraphx.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black), _
@@ -128,10 +128,10 @@ Partial Public Class Achslast
                 ' The vehicle drawing is placed at a fixed spot so the dimension labels drawn near
                 ' the end line up with it.
                 If Not bild Is Nothing Then
-                    ' 298 pt is about 10.5 cm. For zählerY, 141.9 is rounded to 142 pt, about 5.0
+                    ' 298 pt is about 10.5 cm. For bildY, 141.9 is rounded to 142 pt, about 5.0
                     ' cm.
-                    zählerX = 208 + 90
-                    zählerY = 80.9 + 61
+                    bildX = 208 + 90
+                    bildY = 80.9 + 61
                     bildBreite = 146
                     bildHoehe = 77
 
@@ -141,7 +141,7 @@ Partial Public Class Achslast
                     bildBreite = CType(bildBreite * PDF_CM / 10, Integer)
                     bildHoehe = CType(bildHoehe * PDF_CM / 10, Integer)
                     ' Drawn before any text, so the labels over the drawing stay visible.
-                    pdfGraphx.DrawImage(bild, zählerX, zählerY, bildBreite, bildHoehe)
+                    pdfGraphx.DrawImage(bild, bildX, bildY, bildBreite, bildHoehe)
                 End If
                 ' Logo ***********************************************************************
 
@@ -171,68 +171,68 @@ Partial Public Class Achslast
                         bild = New Bitmap(firmenname)
                         If Not bild Is Nothing Then
 
-                            sizeU = bild.Width
-                            sizeV = bild.Height
+                            logoBreite = bild.Width
+                            logoHoehe = bild.Height
 
-                            neueBreite = sizeU
-                            neueHoehe = sizeV
+                            neueBreite = logoBreite
+                            neueHoehe = logoHoehe
 
                             ' A logo that already fits is drawn at its pixel size without scaling.
-                            If sizeU <= 5 * PDF_CM And sizeV <= 3 * PDF_CM Then ' A/5
+                            If logoBreite <= 5 * PDF_CM And logoHoehe <= 3 * PDF_CM Then ' A/5
                                 pdfGraphx.DrawImage(bild, _
-                                    breite - sizeU - 0.7 * PDF_CM, _
+                                    breite - logoBreite - 0.7 * PDF_CM, _
                                     1.7 * PDF_CM, _
-                                    sizeU, _
-                                    sizeV)
+                                    logoBreite, _
+                                    logoHoehe)
                             Else
                                 ' Too wide: scale uniformly so the width becomes 5 cm. For 600 x
                                 ' 300 px, the factor is 600 / 141.73 = 4.233, giving 142 x 71 pt,
                                 ' which fits the 85 pt height.
-                                If sizeU > 5 * PDF_CM Then
+                                If logoBreite > 5 * PDF_CM Then
                                     ' The result is rounded into an Integer, so the scaled width
                                     ' is 142 pt, a fraction over the 141.73 pt bound.
-                                    neueBreite = sizeU / (sizeU / (5 * PDF_CM))
-                                    neueHoehe = sizeV / (sizeU / (5 * PDF_CM))
-                                    sizeU = neueBreite
-                                    sizeV = neueHoehe
+                                    neueBreite = logoBreite / (logoBreite / (5 * PDF_CM))
+                                    neueHoehe = logoHoehe / (logoBreite / (5 * PDF_CM))
+                                    logoBreite = neueBreite
+                                    logoHoehe = neueHoehe
                                     ' Still too tall after width scaling: scale again so the
                                     ' height becomes 3 cm. For 400 x 400 px, 142 x 142 becomes 85
                                     ' x 85 pt.
                                     If neueHoehe > 3 * PDF_CM Then
                                         ' rahmenhoehe and rahmenbreite are reused as scratch
-                                        ' values. The frame was already drawn from rechteFrame, so
+                                        ' values. The frame was already drawn from rahmenRechteck, so
                                         ' its size is not affected.
                                         rahmenhoehe = neueHoehe / (neueHoehe / (3 * PDF_CM))
                                         rahmenbreite = neueBreite / (neueHoehe / (3 * PDF_CM))
-                                        sizeU = rahmenbreite
-                                        sizeV = rahmenhoehe
+                                        logoBreite = rahmenbreite
+                                        logoHoehe = rahmenhoehe
                                     End If
                                     pdfGraphx.DrawImage(bild, _
-                                        breite - sizeU - 0.7 * PDF_CM, _
+                                        breite - logoBreite - 0.7 * PDF_CM, _
                                         1.7 * PDF_CM, _
-                                    sizeU, _
-                                    sizeV)
+                                    logoBreite, _
+                                    logoHoehe)
                                 Else
                                     ' Width fits but height does not: scale uniformly so the
                                     ' height becomes 3 cm. For 100 x 200 px, the factor is 200 /
                                     ' 85.04 = 2.35, giving 43 x 85 pt.
-                                    If sizeV > 3 * PDF_CM Then
-                                        neueBreite = sizeU / (sizeV / (3 * PDF_CM))
-                                        neueHoehe = sizeV / (sizeV / (3 * PDF_CM))
-                                        sizeU = neueBreite
-                                        sizeV = neueHoehe
+                                    If logoHoehe > 3 * PDF_CM Then
+                                        neueBreite = logoBreite / (logoHoehe / (3 * PDF_CM))
+                                        neueHoehe = logoHoehe / (logoHoehe / (3 * PDF_CM))
+                                        logoBreite = neueBreite
+                                        logoHoehe = neueHoehe
 
                                         If neueBreite > 5 * PDF_CM Then
                                             rahmenhoehe = neueHoehe / (neueHoehe / (5 * PDF_CM))
                                             rahmenbreite = neueBreite / (neueHoehe / (5 * PDF_CM))
-                                            sizeU = rahmenbreite
-                                            sizeV = rahmenhoehe
+                                            logoBreite = rahmenbreite
+                                            logoHoehe = rahmenhoehe
                                         End If
                                         pdfGraphx.DrawImage(bild, _
-                                        breite - sizeU - 0.7 * PDF_CM, _
+                                        breite - logoBreite - 0.7 * PDF_CM, _
                                         1.7 * PDF_CM, _
-                                        sizeU, _
-                                        sizeV)
+                                        logoBreite, _
+                                        logoHoehe)
                                     End If
                                 End If
                             End If
@@ -256,11 +256,11 @@ Partial Public Class Achslast
                 ' Measured so the text can be right-aligned: its right edge ends 0.5 cm from the
                 ' page edge, level with the frame.
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 7))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 7), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    breite - sv - 0.5 * PDF_CM, hoehe - 0.2 * PDF_CM)
+                    breite - textBreite - 0.5 * PDF_CM, hoehe - 0.2 * PDF_CM)
                 ' Letzte Zeile im PDF *********************************************************************
 
 
@@ -432,62 +432,62 @@ Partial Public Class Achslast
                 ' Leere ----------------------------------------------------------------
                 s = PrintGetLabel("Label115") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 ' Amounts are right-aligned by subtracting the measured width. 170.0787 pt is 6.0
                 ' cm, the right edge of the Gesamt column.
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 ' leer *************************************************************************
 
                 ' ---------------------------------------------------------------
                 ' Wheels  --------------------------------------------------------------
                 s = PrintGetLabel("Label113") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels *****************************************************
 
                 ' Bodyshell -------------------------------------------------------------
                 s = PrintGetLabel("Label111") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
 
                 ' Bodyshell *************************************************************
 
                 ' Aufliegend ------------------------------------------------------------
                 s = PrintGetLabel("Label109") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' Gesamt --------------------------------------------------------------
                 s = PrintGetLabel("Label77") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 ' Rahmen Pritsche -----------------------------------------------------------------
                 s = PrintGetLabel("Label73") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
 
                 ' TotalAxleLoadCheck ------------------------------------
                 labeltemp = PrintGetLabelSelf("LabelGG")
@@ -498,22 +498,22 @@ Partial Public Class Achslast
                     ' Total row at 1 + 76/5 = 16.2 cm, below the rule at 15.8 cm.
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' *******************************************
                     s = PrintGetLabel("Label64")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     ' 155.906 pt is 5.5 cm. Label64 ends there and Label65 starts at 158.74 pt
                     ' (5.6 cm), so the two parts form one line with a 0.1 cm gap, at 16.6 cm.
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(155.90551181102364 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(155.90551181102364 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
@@ -526,30 +526,30 @@ Partial Public Class Achslast
                     ' Overload case: the same layout, drawn in red, plus the warning picture.
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(170.07874015748033 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' The warning picture goes above-left of the total, at 1 + 74.5/5 = 15.9 cm
                     ' down.
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
-                        ' sv still holds the width of the bold total here. It must be used before
+                        ' textBreite still holds the width of the bold total here. It must be used before
                         ' Label64 is measured. 153.07 pt is 5.4 cm: the picture's left edge sits
-                        ' 0.6 cm left of the total's left edge (6.0 cm - sv).
-                        zählerX = CType(153.0708661417323 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
+                        ' 0.6 cm left of the total's left edge (6.0 cm - textBreite).
+                        bildX = CType(153.0708661417323 - textBreite, Integer)
+                        pdfGraphx.DrawImage(bild, bildX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label64")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(155.90551181102364 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(155.90551181102364 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
@@ -572,7 +572,7 @@ Partial Public Class Achslast
                 ' six of the table.
                 s = PrintGetLabel("Label127")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -580,7 +580,7 @@ Partial Public Class Achslast
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label132")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -588,7 +588,7 @@ Partial Public Class Achslast
                 ' ------------------------------------------------
                 s = PrintGetLabel("Label126")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -596,7 +596,7 @@ Partial Public Class Achslast
                 ' ---------------------------------------------------------------------
                 s = PrintGetLabel("Label131")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -604,7 +604,7 @@ Partial Public Class Achslast
                 ' ----------------------------------------------------------
                 s = PrintGetLabel("Label125")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -612,7 +612,7 @@ Partial Public Class Achslast
                 ' ----------------------------------------------------
                 s = PrintGetLabel("Label130")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -620,7 +620,7 @@ Partial Public Class Achslast
                 ' ------------------------------------------------------------
                 s = PrintGetLabel("Label124")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -628,7 +628,7 @@ Partial Public Class Achslast
                 ' ------------------------------------------------------------------
                 s = PrintGetLabel("Label129")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -638,7 +638,7 @@ Partial Public Class Achslast
                 ' TotalAxleLoadCheck
                 s = PrintGetLabel("Label118")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -646,7 +646,7 @@ Partial Public Class Achslast
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label128")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
@@ -657,51 +657,51 @@ Partial Public Class Achslast
                 s = PrintGetLabel("Label78") & " kg"
                 ' VA amounts are right-aligned to 391.18 pt (13.8 cm).
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label83") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label88") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    (391.18110236220474 - sv), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    (391.18110236220474 - textBreite), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' Bodyshell
                 s = PrintGetLabel("Label93") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label98") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label103") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ---------------------------------------------------
                 ' Total ---------------------------------------------------
                 s = "Total:"
@@ -714,24 +714,24 @@ Partial Public Class Achslast
                 labeltemp = PrintGetLabelSelf("LabelVA")
                 ' The same red-ForeColor overload test as for LabelGG. The VA layout repeats the
                 ' Gesamt one shifted: the note ends at 377.0 pt (13.3 cm), the text starts at
-                ' 379.84 pt (13.4 cm), and the warning picture is at 13.2 cm - sv.
+                ' 379.84 pt (13.4 cm), and the warning picture is at 13.2 cm - textBreite.
                 If labeltemp.ForeColor <> Color.Red Then
                     ' ------------------------------------------------------------
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label57")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(377.0078740157481 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(377.0078740157481 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label35")
                     Dim t() As String
@@ -767,27 +767,27 @@ Partial Public Class Achslast
                     ' it (374.17 pt = 13.2 cm).
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(391.18110236220474 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
-                        ' sv is the width of the bold total here, so this must stay before Label57
+                        ' textBreite is the width of the bold total here, so this must stay before Label57
                         ' is measured.
-                        zählerX = CType(374.1732283464567 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
+                        bildX = CType(374.1732283464567 - textBreite, Integer)
+                        pdfGraphx.DrawImage(bild, bildX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label57")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(377.0078740157481 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(377.0078740157481 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
 
                     s = PrintGetLabel("Label35")
@@ -831,74 +831,74 @@ Partial Public Class Achslast
                 s = PrintGetLabel("Label74") & " kg"
                 ' HA amounts are right-aligned to 626.457 pt (22.1 cm).
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label81") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label86") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    (626.4566929133858 - sv), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    (626.4566929133858 - textBreite), 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' Bodyshell
                 s = PrintGetLabel("Label91") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label96") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label101") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                sv = CSng(strSize.Width)
+                textBreite = CSng(strSize.Width)
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------
                 ' AxleLoadCheck
                 labeltemp = PrintGetLabelSelf("LabelHA")
                 ' The same overload test for HA. The note ends at 612.28 pt (21.6 cm), the text
                 ' starts at 615.12 pt (21.7 cm), and the warning picture is at 609.45 pt (21.5 cm)
-                ' - sv.
+                ' - textBreite.
                 If labeltemp.ForeColor <> Color.Red Then
                     ' ------------------------------------------------------------
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label58")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(612.2834645669292 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(612.2834645669292 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _
@@ -909,27 +909,27 @@ Partial Public Class Achslast
                 Else
                     s = labeltemp.Text & " kg"
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(626.4566929133858 - sv, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
                         ' Uses the width of the bold total measured just above. Label58 must be
                         ' measured after this.
-                        zählerX = CType(609.4488188976378 - sv, Integer)
-                        pdfGraphx.DrawImage(bild, zählerX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
+                        bildX = CType(609.4488188976378 - textBreite, Integer)
+                        pdfGraphx.DrawImage(bild, bildX, 1 * PDF_CM + 74.5 * PDF_CM / 5)
                     End If
 
                     s = PrintGetLabel("Label58")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    sv = CSng(strSize.Width)
+                    textBreite = CSng(strSize.Width)
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(612.2834645669292 - sv, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        CType(612.2834645669292 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _

@@ -18,8 +18,8 @@ Partial Public Class Achslast
         ' Process.Start, still shows the failure message although the file exists.
         On Error GoTo ES
         Dim SaveFileDialog1 As New SaveFileDialog
-        Dim strFirmenName As String = ""
-        Dim strMessage As String
+        Dim strText As String = ""
+        Dim strBreite As String
         Dim Breite As Integer
         Dim Hoehe As Integer
         Dim StandardBreite As Integer
@@ -35,7 +35,7 @@ Partial Public Class Achslast
         Dim strZulHA As String
         Dim strZulVA As String
         Dim FormatZeile As XStringFormat
-        Dim CM As Integer
+        Dim BildX As Integer
         Dim Einstellung As EinstellungenDialog
         With SaveFileDialog1
             ' The selected tab's Name (the calculation's file path) gives both the start folder
@@ -62,7 +62,7 @@ Partial Public Class Achslast
                     Einstellung.ErzeugeStandardEinstellungsFile(Datei)
                 End If
                 Pb.ReadContentsFromFile(Datei)
-                strFirmenName = Pb.GetValue("Text", "FirmenName")
+                strText = Pb.GetValue("Text", "FirmenName")
 
                 Pdf = New PdfDocument()
                 Pdf.Info.Title = "AXLE-LOAD 2.0"
@@ -108,29 +108,29 @@ Partial Public Class Achslast
                     ' to Integer. The dimension labels near the end sit at fixed millimetre
                     ' positions over this area, so moving or resizing the image means moving them
                     ' too.
-                    CM = 298
+                    BildX = 298
                     Dim Br As Integer = 152
                     Dim Hoe As Integer = 77
-                    Dim s As Integer
+                    Dim BildY As Integer
                     Br = Br * (72 / 25.4)
                     Hoe = Hoe * (72 / 25.4)
-                    s = 142
-                    xgr.DrawImage(img, CM, s, Br, Hoe)
+                    BildY = 142
+                    xgr.DrawImage(img, BildX, BildY, Br, Hoe)
                 End If
-                ' strFirmenName is a scratch string reused for every text below; only here does it
+                ' strText is a scratch string reused for every text below; only here does it
                 ' hold the company name.
-                strFirmenName = Pb.GetValue("Text", "FirmenName")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, StandardHoehe - (10 / 25.4 * 72))
-                strFirmenName = ""
+                strText = Pb.GetValue("Text", "FirmenName")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, StandardHoehe - (10 / 25.4 * 72))
+                strText = ""
 
-                strFirmenName = Pb.GetValue("Text", "FirmenLogo")
+                strText = Pb.GetValue("Text", "FirmenLogo")
                 ' An empty FirmenLogo setting, or a path that does not exist, skips the logo
                 ' without notice.
-                If strFirmenName <> String.Empty Then
-                    If System.IO.File.Exists(strFirmenName) = True Then
+                If strText <> String.Empty Then
+                    If System.IO.File.Exists(strText) = True Then
                         ' A file that is not a readable image makes the Bitmap constructor throw,
                         ' which jumps to ES and abandons the whole report.
-                        img = New System.Drawing.Bitmap(strFirmenName)
+                        img = New System.Drawing.Bitmap(strText)
                         If img Is Nothing = False Then
                             Dim BildbreiteOrgina As Integer = img.Width
                             Dim BildhoeheOrgina As Integer = img.Height
@@ -188,24 +188,24 @@ Partial Public Class Achslast
                 ' The footer sits in the 5 mm strip below the frame. It uses the file name exactly
                 ' as the dialog returned it, before the .pdf check further down, and Now is
                 ' formatted with the current culture.
-                strFirmenName = Now & "   " & GetFileNameWithoutPath(.FileName)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5 / 25.4 * 72, StandardHoehe - (2 / 25.4 * 72))
+                strText = Now & "   " & GetFileNameWithoutPath(.FileName)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 5 / 25.4 * 72, StandardHoehe - (2 / 25.4 * 72))
 
-                strFirmenName = "AXLE-LOAD 2.0"
+                strText = "AXLE-LOAD 2.0"
                 ' Right-aligned: the measured width is subtracted from the right margin.
-                ' strMessage holds that width as text and is converted back to a number where it
+                ' strBreite holds that width as text and is converted back to a number where it
                 ' is subtracted.
-                Dim GroesseFormatString As XSize = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), StandardBreite - CDbl(strMessage) - (5 / 25.4 * 72), StandardHoehe - (2 / 25.4 * 72))
+                Dim GroesseFormatString As XSize = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), StandardBreite - CDbl(strBreite) - (5 / 25.4 * 72), StandardHoehe - (2 / 25.4 * 72))
 
                 ' Überschrift Achslastberechnung
-                strFirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (22 / 25.4 * 72))
-                strFirmenName = PrintGetTextBox("TextKunde")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (27 / 25.4 * 72))
-                strFirmenName = PrintGetTextBox("TextFzg")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (32 / 25.4 * 72))
+                strText = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (22 / 25.4 * 72))
+                strText = PrintGetTextBox("TextKunde")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (27 / 25.4 * 72))
+                strText = PrintGetTextBox("TextFzg")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (32 / 25.4 * 72))
 
                 strZulVA = PrintGetTextBox("TextZulVA")
                 strZulHA = PrintGetTextBox("TextZulHA")
@@ -222,86 +222,86 @@ Partial Public Class Achslast
                 If strZulGG = String.Empty Then
                     strZulGG = "____"
                 End If
-                strFirmenName = "Zul. Achslast VA: " & strZulVA & " kg" & " | Zul. Achslast HA: " & strZulHA & " kg" & " | Zul. GG: " & strZulGG & " kg"
+                strText = "Zul. Achslast VA: " & strZulVA & " kg" & " | Zul. Achslast HA: " & strZulHA & " kg" & " | Zul. GG: " & strZulGG & " kg"
 
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (37 / 25.4 * 72))
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (37 / 25.4 * 72))
 
-                strFirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (42 / 25.4 * 72))
-                strFirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (47 / 25.4 * 72))
+                strText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (42 / 25.4 * 72))
+                strText = "Kran: " & PrintGetTextBox("TextKran")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (47 / 25.4 * 72))
 
-                strFirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (99 / 25.4 * 72))
-                strFirmenName = "Y =" & vbTab & "Breite des Krans"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (102 / 25.4 * 72))
-                strFirmenName = "A =" & vbTab & "Schwerpunkt des Krans"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (105 / 25.4 * 72))
-                strFirmenName = "SV =" & vbTab & "Sattelvormaß"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (108 / 25.4 * 72))
-                strFirmenName = "WB =" & vbTab & "Radstand"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (111 / 25.4 * 72))
-                strFirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (114 / 25.4 * 72))
-                strFirmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (117 / 25.4 * 72))
+                strText = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (99 / 25.4 * 72))
+                strText = "Y =" & vbTab & "Breite des Krans"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (102 / 25.4 * 72))
+                strText = "A =" & vbTab & "Schwerpunkt des Krans"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (105 / 25.4 * 72))
+                strText = "SV =" & vbTab & "Sattelvormaß"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (108 / 25.4 * 72))
+                strText = "WB =" & vbTab & "Radstand"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (111 / 25.4 * 72))
+                strText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (114 / 25.4 * 72))
+                strText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (117 / 25.4 * 72))
 
-                strFirmenName = "Gewichte"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (133 / 25.4 * 72))
-                strFirmenName = "Gesamt"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 46 / 25.4 * 72, (133 / 25.4 * 72))
-                strFirmenName = "VA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 128 / 25.4 * 72, (133 / 25.4 * 72))
-                strFirmenName = "HA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 210 / 25.4 * 72, (133 / 25.4 * 72))
+                strText = "Gewichte"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (133 / 25.4 * 72))
+                strText = "Gesamt"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 46 / 25.4 * 72, (133 / 25.4 * 72))
+                strText = "VA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 128 / 25.4 * 72, (133 / 25.4 * 72))
+                strText = "HA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 210 / 25.4 * 72, (133 / 25.4 * 72))
                 ' The table rules end 25 mm before the right page edge, 20 mm inside the frame.
                 xgr.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 / 25.4 * 72, (134 / 25.4 * 72), (StandardBreite - (25 / 25.4 * 72)), (134 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("Label80")
+                strText = PrintGetLabel("Label80")
                 ' DrawString's default format puts y on the text baseline. Row baselines are 4 mm
                 ' apart, from 137 to 157 mm, between the rules at 134 and 158 mm. The amount
                 ' columns below use the same rows and must stay in step with these.
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (137 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label85")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label90")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label95")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label100")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label105")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (157 / 25.4 * 72))
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (137 / 25.4 * 72))
+                strText = PrintGetLabel("Label85")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label90")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label95")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label100")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label105")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (157 / 25.4 * 72))
                 xgr.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), 10 / 25.4 * 72, (158 / 25.4 * 72), (StandardBreite - (25 / 25.4 * 72)), (158 / 25.4 * 72))
 
 
-                strFirmenName = PrintGetLabel("Label115") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
+                strText = PrintGetLabel("Label115") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
                 ' Amounts in the Gesamt column are right-aligned to 60 mm: x is 170.08 pt minus
                 ' the measured width, so a 30 pt wide text starts at 140.08 pt. The VA and HA
                 ' columns below do the same at 138 and 221 mm.
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (137 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label113") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label111") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label109") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label77") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label73") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (157 / 25.4 * 72))
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (137 / 25.4 * 72))
+                strText = PrintGetLabel("Label113") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label111") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label109") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label77") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label73") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (157 / 25.4 * 72))
 
                 Dim LGG As Label
                 LGG = PrintGetLabelSelf("LabelGG")
@@ -313,130 +313,130 @@ Partial Public Class Achslast
                     ' Measured with the same bold font it is drawn with, so the right edge lands
                     ' on 60 mm.
                     GroesseFormatString = xgr.MeasureString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label64")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
+                    strText = PrintGetLabel("Label64")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
                     ' Label64 is right-aligned to 55 mm and Label65 starts at 56 mm, so the two
                     ' read as one line with a 1 mm gap. The VA and HA totals use the same pairing
                     ' at 133/134 and 216/217 mm.
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (55 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label65")
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (56 / 25.4 * 72), (166 / 25.4 * 72))
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (55 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label65")
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (56 / 25.4 * 72), (166 / 25.4 * 72))
                 Else
                     GroesseFormatString = xgr.MeasureString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
+                    strBreite = CSng(GroesseFormatString.Width)
                     ' When overloaded, the amount is drawn in red. If PictureBox3 holds an image,
                     ' that image is placed at its own size 6 mm left of the amount's start and 3
                     ' mm above its baseline.
-                    xgr.DrawString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (60 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
+                    xgr.DrawString(LGG.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (60 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
                     img = PrintGetPicture("PictureBox3")
                     If img Is Nothing = False Then
                         ' The Integer rounds the image position to whole points.
-                        Dim linksneu As Integer = (54 / 25.4 * 72) - CDbl(strMessage)
+                        Dim linksneu As Integer = (54 / 25.4 * 72) - CDbl(strBreite)
                         xgr.DrawImage(img, linksneu, (159 / 25.4 * 72))
                     End If
-                    strFirmenName = PrintGetLabel("Label64")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (55 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label65")
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (56 / 25.4 * 72), (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label64")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (55 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label65")
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (56 / 25.4 * 72), (166 / 25.4 * 72))
                 End If
-                strFirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (162 / 25.4 * 72))
+                strText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (162 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("Label127")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label132")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label126")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label131")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label125")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label130")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label124")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label129")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label118")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (157 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label128")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (157 / 25.4 * 72))
+                strText = PrintGetLabel("Label127")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label132")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label126")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label131")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label125")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label130")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label124")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label129")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label118")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 25.4 * 72), (157 / 25.4 * 72))
+                strText = PrintGetLabel("Label128")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 25.4 * 72), (157 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("Label78") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (137 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label83") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label88") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label93") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label98") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label103") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (157 / 25.4 * 72))
+                strText = PrintGetLabel("Label78") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (137 / 25.4 * 72))
+                strText = PrintGetLabel("Label83") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label88") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label93") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label98") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label103") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (157 / 25.4 * 72))
 
-                strFirmenName = "Total:"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (162 / 25.4 * 72))
+                strText = "Total:"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 10 / 25.4 * 72, (162 / 25.4 * 72))
 
                 Dim LVA As Label
                 LVA = PrintGetLabelSelf("LabelVA")
                 If LVA.ForeColor <> System.Drawing.Color.Red Then
                     GroesseFormatString = xgr.MeasureString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label57")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (133 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label35")
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
+                    strText = PrintGetLabel("Label57")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (133 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label35")
                     ' Texts of 20 or more characters are split at commas. The first piece stays on
                     ' the 166 mm line, and the second goes 4 mm lower in red next to the warning
                     ' image. Such a text must contain a comma, because str(1) is read
                     ' unconditionally; without one the index error jumps to ES and no PDF is
                     ' saved. Pieces after a second comma are not printed.
-                    If strFirmenName.Length < 20 Then
-                        xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 25.4 * 72), (166 / 25.4 * 72))
+                    If strText.Length < 20 Then
+                        xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 25.4 * 72), (166 / 25.4 * 72))
                     Else
                         Dim str() As String
-                        str = strFirmenName.Split(CType(",", Char))
+                        str = strText.Split(CType(",", Char))
                         xgr.DrawString(str(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 25.4 * 72), (166 / 25.4 * 72))
                         xgr.DrawString(str(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (125 / 25.4 * 72), (170 / 25.4 * 72))
                         img = PrintGetPicture("PictureBox3")
@@ -446,25 +446,25 @@ Partial Public Class Achslast
                     End If
                 Else
                     GroesseFormatString = xgr.MeasureString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (138 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(LVA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (138 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
                     img = PrintGetPicture("PictureBox3")
                     If img Is Nothing = False Then
                         ' Same image placement as for the Gesamt total: 6 mm left of the start of
                         ' the VA amount.
-                        Dim linksneu As Integer = (132 / 25.4 * 72) - CDbl(strMessage)
+                        Dim linksneu As Integer = (132 / 25.4 * 72) - CDbl(strBreite)
                         xgr.DrawImage(img, linksneu, (159 / 25.4 * 72))
                     End If
-                    strFirmenName = PrintGetLabel("Label57")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (133 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label35")
-                    If strFirmenName.Length < 20 Then
-                        xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 25.4 * 72), (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label57")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (133 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label35")
+                    If strText.Length < 20 Then
+                        xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 25.4 * 72), (166 / 25.4 * 72))
                     Else
                         Dim str() As String
-                        str = strFirmenName.Split(CType(",", Char))
+                        str = strText.Split(CType(",", Char))
                         xgr.DrawString(str(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 25.4 * 72), (166 / 25.4 * 72))
                         xgr.DrawString(str(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 25.4 * 72), (170 / 25.4 * 72))
                         img = PrintGetPicture("PictureBox3")
@@ -473,98 +473,98 @@ Partial Public Class Achslast
                         End If
                     End If
                 End If
-                strFirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (140 / 25.4 * 72), (162 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label74") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (137 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label81") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (141 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label86") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (145 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label91") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (149 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label96") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (153 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label101") & " kg"
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                strMessage = CSng(GroesseFormatString.Width)
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (157 / 25.4 * 72))
+                strText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (140 / 25.4 * 72), (162 / 25.4 * 72))
+                strText = PrintGetLabel("Label74") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (137 / 25.4 * 72))
+                strText = PrintGetLabel("Label81") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (141 / 25.4 * 72))
+                strText = PrintGetLabel("Label86") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (145 / 25.4 * 72))
+                strText = PrintGetLabel("Label91") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (149 / 25.4 * 72))
+                strText = PrintGetLabel("Label96") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (153 / 25.4 * 72))
+                strText = PrintGetLabel("Label101") & " kg"
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                strBreite = CSng(GroesseFormatString.Width)
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (157 / 25.4 * 72))
 
                 Dim LHA As Label
                 LHA = PrintGetLabelSelf("LabelHA")
                 If LHA.ForeColor <> System.Drawing.Color.Red Then
                     GroesseFormatString = xgr.MeasureString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label58")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (216 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label53")
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (217 / 25.4 * 72), (166 / 25.4 * 72))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
+                    strText = PrintGetLabel("Label58")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (216 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label53")
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (217 / 25.4 * 72), (166 / 25.4 * 72))
                 Else
                     GroesseFormatString = xgr.MeasureString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (221 / 25.4 * 72) - strMessage, (162 / 25.4 * 72))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(LHA.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (221 / 25.4 * 72) - strBreite, (162 / 25.4 * 72))
                     img = PrintGetPicture("PictureBox3")
                     If img Is Nothing = False Then
-                        Dim linksneu As Integer = (215 / 25.4 * 72) - CDbl(strMessage)
+                        Dim linksneu As Integer = (215 / 25.4 * 72) - CDbl(strBreite)
                         xgr.DrawImage(img, linksneu, (159 / 25.4 * 72))
                     End If
-                    strFirmenName = PrintGetLabel("Label58")
-                    GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-                    strMessage = CSng(GroesseFormatString.Width)
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (216 / 25.4 * 72) - strMessage, (166 / 25.4 * 72))
-                    strFirmenName = PrintGetLabel("Label53")
-                    xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (217 / 25.4 * 72), (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label58")
+                    GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
+                    strBreite = CSng(GroesseFormatString.Width)
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (216 / 25.4 * 72) - strBreite, (166 / 25.4 * 72))
+                    strText = PrintGetLabel("Label53")
+                    xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (217 / 25.4 * 72), (166 / 25.4 * 72))
                 End If
 
-                strFirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (223 / 25.4 * 72), (162 / 25.4 * 72))
+                strText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (223 / 25.4 * 72), (162 / 25.4 * 72))
 
                 ' With this centred format, x is the centre of the text, not its left edge. Only
                 ' the drawings that pass FormatZeile use it.
                 FormatZeile = New XStringFormat
                 FormatZeile.Alignment = XStringAlignment.Center
-                strFirmenName = "VA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (130 / 25.4 * 72), (112 / 25.4 * 72), FormatZeile)
-                strFirmenName = "HA"
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (200 / 25.4 * 72), (112 / 25.4 * 72), FormatZeile)
+                strText = "VA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (130 / 25.4 * 72), (112 / 25.4 * 72), FormatZeile)
+                strText = "HA"
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (200 / 25.4 * 72), (112 / 25.4 * 72), FormatZeile)
 
-                strFirmenName = PrintGetLabel("LabelZeichnungZ")
-                GroesseFormatString = xgr.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
-                strMessage = CSng(GroesseFormatString.Width)
+                strText = PrintGetLabel("LabelZeichnungZ")
+                GroesseFormatString = xgr.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
+                strBreite = CSng(GroesseFormatString.Width)
                 ' Right-aligned so the Z value ends at 137 mm.
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (137 / 25.4 * 72) - CDbl(strMessage), (52 / 25.4 * 72))
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (137 / 25.4 * 72) - CDbl(strBreite), (52 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (191 / 25.4 * 72), (91 / 25.4 * 72))
+                strText = PrintGetLabel("LabelZeichnungLaenge")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (191 / 25.4 * 72), (91 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("LabelZeichnungY")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (146 / 25.4 * 72), (49 / 25.4 * 72), FormatZeile)
-                strFirmenName = PrintGetLabel("LabelZeichnungA")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (156 / 25.4 * 72), (68 / 25.4 * 72))
-                strFirmenName = PrintGetLabel("Label33")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (186 / 25.4 * 72), (77 / 25.4 * 72), FormatZeile)
-                strFirmenName = PrintGetLabel("Label61")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72), (115 / 25.4 * 72))
+                strText = PrintGetLabel("LabelZeichnungY")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (146 / 25.4 * 72), (49 / 25.4 * 72), FormatZeile)
+                strText = PrintGetLabel("LabelZeichnungA")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (156 / 25.4 * 72), (68 / 25.4 * 72))
+                strText = PrintGetLabel("Label33")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (186 / 25.4 * 72), (77 / 25.4 * 72), FormatZeile)
+                strText = PrintGetLabel("Label61")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 25.4 * 72), (115 / 25.4 * 72))
 
-                strFirmenName = PrintGetLabel("LabelZeichnungX1")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (160 / 25.4 * 72), (116 / 25.4 * 72), FormatZeile)
-                strFirmenName = PrintGetLabel("LabelZeichnungX2")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (193 / 25.4 * 72), (116 / 25.4 * 72), FormatZeile)
-                strFirmenName = PrintGetLabel("LabelZeichnungWB")
-                xgr.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (167 / 25.4 * 72), (121 / 25.4 * 72), FormatZeile)
+                strText = PrintGetLabel("LabelZeichnungX1")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (160 / 25.4 * 72), (116 / 25.4 * 72), FormatZeile)
+                strText = PrintGetLabel("LabelZeichnungX2")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (193 / 25.4 * 72), (116 / 25.4 * 72), FormatZeile)
+                strText = PrintGetLabel("LabelZeichnungWB")
+                xgr.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (167 / 25.4 * 72), (121 / 25.4 * 72), FormatZeile)
 
                 ' Save the document...
                 If SaveFileDialog1.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
