@@ -33,7 +33,7 @@ Partial Public Class Achslast
 
 
         Dim TextFirma As String = ""
-        Dim TextDatum As String
+        Dim TextBreite As String
         Dim Breite As Integer
         Dim Hoehe As Integer
         Dim Seitenbreite As Integer
@@ -45,12 +45,12 @@ Partial Public Class Achslast
         Dim PdfNewPage As PdfPage
         Dim PdfPenRed As XPen
 
-        Dim TmpZulVASingle As String
-        Dim TmpZulHA1Single As String
-        Dim TmpZulHA2Single As String
-        Dim TmpZulGGSingle As String
+        Dim TmpZulVA As String
+        Dim TmpZulHA1 As String
+        Dim TmpZulHA2 As String
+        Dim TmpZulGG As String
         Dim TmpText As String
-        Dim Metrix As XSize
+        Dim TextGroesse As XSize
         Dim TmpString As String
         Dim Rect As New Rectangle
 
@@ -138,14 +138,14 @@ Partial Public Class Achslast
             If Not img Is Nothing Then
                 Dim TmpX As Integer = 298
                 Dim TmpY As Integer = 142
-                Dim TmpHeight As Integer = 146
-                Dim TmpWidth As Integer = 77
+                Dim TmpWidth As Integer = 146
+                Dim TmpHeight As Integer = 77
                 ' 2.834645669291339 equals 72 / 25.4. The Integer assignment rounds the results,
                 ' so 146 becomes 414 and 77 becomes 218.
-                TmpHeight = TmpHeight * mmInPoint
                 TmpWidth = TmpWidth * mmInPoint
+                TmpHeight = TmpHeight * mmInPoint
 
-                gfx.DrawImage(img, TmpX, TmpY, TmpHeight, TmpWidth)
+                gfx.DrawImage(img, TmpX, TmpY, TmpWidth, TmpHeight)
             End If
 
             'Firmenname schreiben
@@ -244,9 +244,9 @@ Partial Public Class Achslast
             TmpString = "AXLE-LOAD 2.0"
             ' The width is measured so the text can end 0.5 cm from the right edge. The same
             ' measure-then-subtract pattern right-aligns every value column below.
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 7))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), Seitenbreite - TextDatum - ConvertCMToInch(0.5), Seitenhoehe - ConvertCMToInch(0.2))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 7))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), Seitenbreite - TextBreite - ConvertCMToInch(0.5), Seitenhoehe - ConvertCMToInch(0.2))
 
             TmpString = "Achslastberechnung  " + PrintGetLabel("Label1")
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(1), ConvertCMToInch(2.2))
@@ -257,27 +257,27 @@ Partial Public Class Achslast
             TmpString = PrintGetTextBox("TextFzg")
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), ConvertCMToInch(1), ConvertCMToInch(3.2))
 
-            TmpZulVASingle = PrintGetTextBox("TextZulVA")
-            TmpZulHA1Single = PrintGetTextBox("TextZulHA")
-            TmpZulHA2Single = PrintGetTextBox("TextZulHA2")
-            TmpZulGGSingle = PrintGetTextBox("TextZulGG")
+            TmpZulVA = PrintGetTextBox("TextZulVA")
+            TmpZulHA1 = PrintGetTextBox("TextZulHA")
+            TmpZulHA2 = PrintGetTextBox("TextZulHA2")
+            TmpZulGG = PrintGetTextBox("TextZulGG")
             ' Empty permitted-load fields are printed as "____" so the line still reads as a blank
             ' to fill in, rather than "kg" with no number.
-            If TmpZulVASingle = String.Empty Then
-                TmpZulVASingle = "____"
+            If TmpZulVA = String.Empty Then
+                TmpZulVA = "____"
             End If
-            If TmpZulHA1Single = String.Empty Then
-                TmpZulHA1Single = "____"
+            If TmpZulHA1 = String.Empty Then
+                TmpZulHA1 = "____"
             End If
-            If TmpZulHA2Single = String.Empty Then
-                TmpZulHA2Single = "____"
+            If TmpZulHA2 = String.Empty Then
+                TmpZulHA2 = "____"
             End If
-            If TmpZulGGSingle = String.Empty Then
-                TmpZulGGSingle = "____"
+            If TmpZulGG = String.Empty Then
+                TmpZulGG = "____"
             End If
 
             ' All four permitted loads share one line in 8 pt so they fit across the page.
-            TmpString = "Zul. Achslast VA: " + TmpZulVASingle + " kg | Zul. Achslast 1. HA: " + TmpZulHA1Single + " kg | Zul. Achslast 2. HA: " + TmpZulHA2Single + " kg | Zul. GG: " + TmpZulGGSingle + " kg"
+            TmpString = "Zul. Achslast VA: " + TmpZulVA + " kg | Zul. Achslast 1. HA: " + TmpZulHA1 + " kg | Zul. Achslast 2. HA: " + TmpZulHA2 + " kg | Zul. GG: " + TmpZulGG + " kg"
 
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), ConvertCMToInch(1), ConvertCMToInch(3.7))
 
@@ -350,71 +350,71 @@ Partial Public Class Achslast
             ' Column "Gesamt" is right-aligned so each value ends at 6 cm. The measured width
             ' includes the appended " kg".
             TmpString = PrintGetLabel("Label115") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(13.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(13.7))
 
             TmpString = PrintGetLabel("Label113") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(14.1))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(14.1))
 
             TmpString = PrintGetLabel("Label111") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(14.5))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(14.5))
 
             TmpString = PrintGetLabel("Label109") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(14.9))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(14.9))
 
             TmpString = PrintGetLabel("Label77") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(15.3))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(15.3))
 
             TmpString = PrintGetLabel("Label73") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(15.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(15.7))
 
             ' Overload is not recalculated here. The on-screen label counts as exceeded exactly
             ' when its ForeColor is Red, and the PDF mirrors that state.
             TmpText = PrintGetLabelSelf("LabelGG").Text
 
             TmpString = TmpText + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+            TextBreite = CSng(TextGroesse.Width)
 
             If PrintGetLabelSelf("LabelGG").ForeColor <> Color.Red Then
                 ' Not red: the total, its remark label and the text after it are drawn in black.
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(16.2))
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(16.2))
                 TmpString = PrintGetLabel("Label64")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(5.5) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(5.5) - TextBreite, ConvertCMToInch(16.6))
                 TmpString = PrintGetLabel("Label65")
                 gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(5.6), ConvertCMToInch(16.6))
             Else
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                TextDatum = CSng(Metrix.Width)
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                TextBreite = CSng(TextGroesse.Width)
 
                 ' Red: the total and its remark are drawn in red, and the warning picture is
                 ' placed in front of the value.
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(6) - TextDatum, ConvertCMToInch(16.2))
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(6) - TextBreite, ConvertCMToInch(16.2))
                 img = PrintGetPicture("PictureBox3")
                 If Not img Is Nothing Then
-                    Dim xxx As Integer
+                    Dim BildX As Integer
                     ' The picture starts 0.6 cm to the left of where the value text begins (6 cm
                     ' minus 5.4 cm). It sits at 15.9 cm, slightly above the total row at 16.2 cm.
-                    xxx = ConvertCMToInch(5.4) - TextDatum
-                    gfx.DrawImage(img, xxx, ConvertCMToInch(15.9))
+                    BildX = ConvertCMToInch(5.4) - TextBreite
+                    gfx.DrawImage(img, BildX, ConvertCMToInch(15.9))
                 End If
                 TmpString = PrintGetLabel("Label64")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(5.5) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(5.5) - TextBreite, ConvertCMToInch(16.6))
                 TmpString = PrintGetLabel("Label65")
 
                 gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(5.6), ConvertCMToInch(16.6))
@@ -426,89 +426,89 @@ Partial Public Class Achslast
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(16.2))
 
             TmpString = PrintGetLabel("Label127")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
 
             ' These label pairs are left-aligned at 6.2 cm and 9 cm on the same rows as the
             ' weights. The measured widths are not used for positioning.
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(14.1))
 
             TmpString = PrintGetLabel("Label132")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(9), ConvertCMToInch(14.1))
 
             TmpString = PrintGetLabel("Label126")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(14.5))
 
             TmpString = PrintGetLabel("Label131")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(9), ConvertCMToInch(14.5))
 
             TmpString = PrintGetLabel("Label125")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(14.9))
 
             TmpString = PrintGetLabel("Label130")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(9), ConvertCMToInch(14.9))
 
             TmpString = PrintGetLabel("Label124")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(15.3))
 
             TmpString = PrintGetLabel("Label129")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(9), ConvertCMToInch(15.3))
 
             TmpString = PrintGetLabel("Label118")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(6.2), ConvertCMToInch(15.7))
 
             TmpString = PrintGetLabel("Label128")
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(9), ConvertCMToInch(15.7))
 
             ' Column "VA" is right-aligned so each value ends at 13.8 cm, under the header at 12.8
             ' cm.
             TmpString = PrintGetLabel("Label78") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(13.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(13.7))
 
             TmpString = PrintGetLabel("Label83") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(14.1))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(14.1))
 
             TmpString = PrintGetLabel("Label88") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(14.5))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(14.5))
 
             TmpString = PrintGetLabel("Label93") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(14.9))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(14.9))
 
             TmpString = PrintGetLabel("Label98") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(15.3))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(15.3))
 
             TmpString = PrintGetLabel("Label103") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(15.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(15.7))
 
             TmpString = "Total:"
             gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(1), ConvertCMToInch(16.2))
@@ -521,14 +521,14 @@ Partial Public Class Achslast
 
             ' Front axle total, using the same red-ForeColor rule as the overall total.
             If PrintGetLabelSelf("LabelVA").ForeColor <> Color.Red Then
-                Metrix = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(16.2))
+                TextGroesse = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(16.2))
 
                 TmpString = PrintGetLabel("Label57")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.3) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.3) - TextBreite, ConvertCMToInch(16.6))
 
                 TmpString = PrintGetLabel("Label35")
 
@@ -561,20 +561,20 @@ Partial Public Class Achslast
 
                 End If
             Else
-                Metrix = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(13.8) - TextDatum, ConvertCMToInch(16.2))
+                TextGroesse = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(13.8) - TextBreite, ConvertCMToInch(16.2))
                 img = PrintGetPicture("PictureBox3")
                 If Not img Is Nothing Then
-                    Dim xxx As Integer
+                    Dim BildX As Integer
                     ' The warning picture starts 0.6 cm to the left of the red front axle value.
-                    xxx = ConvertCMToInch(13.2) - TextDatum
-                    gfx.DrawImage(img, xxx, ConvertCMToInch(15.9))
+                    BildX = ConvertCMToInch(13.2) - TextBreite
+                    gfx.DrawImage(img, BildX, ConvertCMToInch(15.9))
                 End If
                 TmpString = PrintGetLabel("Label57")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(13.3) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(13.3) - TextBreite, ConvertCMToInch(16.6))
 
                 TmpString = PrintGetLabel("Label35")
 
@@ -607,34 +607,34 @@ Partial Public Class Achslast
 
             ' Column "Hinterachsen gesamt" is right-aligned so each value ends at 22.1 cm.
             TmpString = PrintGetLabel("Label74") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(13.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(13.7))
 
             TmpString = PrintGetLabel("Label81") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(14.1))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(14.1))
 
             TmpString = PrintGetLabel("Label86") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(14.5))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(14.5))
 
             TmpString = PrintGetLabel("Label91") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(14.9))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(14.9))
 
             TmpString = PrintGetLabel("Label96") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(15.3))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(15.3))
 
             TmpString = PrintGetLabel("Label101") + " kg"
-            Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-            TextDatum = CSng(Metrix.Width)
-            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(15.7))
+            TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+            TextBreite = CSng(TextGroesse.Width)
+            gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(15.7))
 
             'Bemerkung HA
             TmpString = PrintGetLabelSelf("LabelHA").Text
@@ -643,32 +643,32 @@ Partial Public Class Achslast
             ' Rear axle group total, using the same red-ForeColor rule. Here the remark is always
             ' drawn on one line.
             If PrintGetLabelSelf("LabelHA").ForeColor <> Color.Red Then
-                Metrix = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(16.2))
+                TextGroesse = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(16.2))
 
                 TmpString = PrintGetLabel("Label58")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(21.6) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(21.6) - TextBreite, ConvertCMToInch(16.6))
 
                 TmpString = PrintGetLabel("Label53")
                 gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(21.7), ConvertCMToInch(16.6))
             Else
-                Metrix = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(22.1) - TextDatum, ConvertCMToInch(16.2))
+                TextGroesse = gfx.MeasureString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), ConvertCMToInch(22.1) - TextBreite, ConvertCMToInch(16.2))
                 img = PrintGetPicture("PictureBox3")
                 If Not img Is Nothing Then
-                    Dim xxx As Integer
+                    Dim BildX As Integer
                     ' The warning picture starts 0.6 cm to the left of the red rear axle value.
-                    xxx = ConvertCMToInch(21.5) - TextDatum
-                    gfx.DrawImage(img, xxx, ConvertCMToInch(15.9))
+                    BildX = ConvertCMToInch(21.5) - TextBreite
+                    gfx.DrawImage(img, BildX, ConvertCMToInch(15.9))
                 End If
                 TmpString = PrintGetLabel("Label58")
-                Metrix = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
-                TextDatum = CSng(Metrix.Width)
-                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(21.6) - TextDatum, ConvertCMToInch(16.6))
+                TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TextGroesse.Width)
+                gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(21.6) - TextBreite, ConvertCMToInch(16.6))
 
                 TmpString = PrintGetLabel("Label53")
                 gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(21.7), ConvertCMToInch(16.6))

@@ -49,11 +49,11 @@ Partial Public Class Achslast
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
                 '####################################################################################################################
 
-                Dim PDFFirmenname As String = ""
-                Dim dfleft1 As Integer
-                Dim dftop1 As Integer
-                Dim dfRight1 As Integer
-                Dim dfBottom1 As Integer
+                Dim PDFText As String = ""
+                Dim BildLinks As Integer
+                Dim BildOben As Integer
+                Dim BildBreite As Integer
+                Dim BildHoehe As Integer
                 Dim PDFImage As Image = Nothing
 
                 '############################################### NEU PDF ########################################################################
@@ -79,7 +79,7 @@ Partial Public Class Achslast
 
                 propKonfig.ReadContentsFromFile(settingsFile)
                 ' The company name is both printed in the footer and stored as the PDF author.
-                PDFFirmenname = propKonfig.GetValue("Text", "FirmenName")
+                PDFText = propKonfig.GetValue("Text", "FirmenName")
                 pdfdauthor = propKonfig.GetValue("Text", "FirmenName")
                 PDFDocument.Info.Author = pdfdauthor
                 PDFDocument.Info.Subject = "Achslastberechnung"
@@ -94,7 +94,7 @@ Partial Public Class Achslast
                 Dim PageY As Integer '459
                 Dim AreaX As Integer '575
                 Dim AreaY As Integer '370
-                Dim IPrintable As New Rectangle
+                Dim PrintableArea As New Rectangle
 
                 PageX = PDFPage.Width
                 PageY = PDFPage.Height
@@ -107,8 +107,8 @@ Partial Public Class Achslast
                 AreaX = AreaX - (10 / 0.3527777777777778)
                 AreaY = AreaY - (20 / 0.3527777777777778)
 
-                IPrintable.Width = AreaX
-                IPrintable.Height = AreaY
+                PrintableArea.Width = AreaX
+                PrintableArea.Height = AreaY
 
                 '0.3527777777777778 mm = 1 Punkt
 
@@ -122,7 +122,7 @@ Partial Public Class Achslast
                 ' The frame starts 5 mm from the left and 15 mm from the top. Its width is the
                 ' page minus 10 mm, leaving 5 mm on the right. Its height is the page minus 20 mm,
                 ' leaving 5 mm at the bottom.
-                PDFGrafik.DrawRectangle(New System.Drawing.Pen(Color.Black), (5 / 0.3527777777777778), (15 / 0.3527777777777778), IPrintable.Width, IPrintable.Height)
+                PDFGrafik.DrawRectangle(New System.Drawing.Pen(Color.Black), (5 / 0.3527777777777778), (15 / 0.3527777777777778), PrintableArea.Width, PrintableArea.Height)
 
                 'Trennlinien zwischen den Bereichen ziehen
                 'die erste Linie runterziehen
@@ -141,43 +141,43 @@ Partial Public Class Achslast
                 If Not PDFImage Is Nothing Then
 
                     'links oben zeichnen
-                    dfleft1 = 298
-                    dftop1 = 142
-                    dfRight1 = 146
-                    dfBottom1 = 77
+                    BildLinks = 298
+                    BildOben = 142
+                    BildBreite = 146
+                    BildHoehe = 77
 
                     ' Only the size is converted here, using 2.834645669291339 points per
                     ' millimetre, the inverse of 0.35278. After Integer rounding, 146 mm becomes
                     ' 414 pt and 77 mm becomes 218 pt. The position 298/142 is already in points,
                     ' about 105 mm / 50 mm.
-                    dfRight1 = dfRight1 * mmInPoint
-                    dfBottom1 = dfBottom1 * mmInPoint
+                    BildBreite = BildBreite * mmInPoint
+                    BildHoehe = BildHoehe * mmInPoint
 
-                    PDFGrafik.DrawImage(PDFImage, dfleft1, dftop1, dfRight1, dfBottom1)
+                    PDFGrafik.DrawImage(PDFImage, BildLinks, BildOben, BildBreite, BildHoehe)
 
                 End If
 
                 '########################################################################################################
 
                 '############################################ Firmenname linksoben zeichnen ##############################
-                PDFFirmenname = propKonfig.GetValue("Text", "FirmenName")
+                PDFText = propKonfig.GetValue("Text", "FirmenName")
                 ' The company name sits 10 mm from the left and 10 mm above the bottom page edge,
                 ' between the rule at 18 mm and the frame bottom at 5 mm.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), PageY - (10 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), PageY - (10 / 0.3527777777777778))
                 '########################################################################################################
 
                 '########################################################### FIRMENLOGO  ################################
-                PDFFirmenname = ""
-                PDFFirmenname = propKonfig.GetValue("Text", "FirmenLogo")
+                PDFText = ""
+                PDFText = propKonfig.GetValue("Text", "FirmenLogo")
 
-                If PDFFirmenname <> String.Empty Then
+                If PDFText <> String.Empty Then
                     ' The logo path comes from the settings value Text/FirmenLogo. An empty value
                     ' or a missing file leaves the logo out. A file that exists but cannot be
                     ' loaded as an image raises an error, and the report is abandoned through
                     ' PDFError.
-                    If System.IO.File.Exists(PDFFirmenname) = True Then
+                    If System.IO.File.Exists(PDFText) = True Then
 
-                        PDFImage = New Bitmap(PDFFirmenname)
+                        PDFImage = New Bitmap(PDFText)
 
                         If Not PDFImage Is Nothing Then
 
@@ -257,34 +257,34 @@ Partial Public Class Achslast
                 '####################################################################################################################
 
                 '############################################### DATUM und author unten Links zeichnen #####################
-                PDFFirmenname = DateTime.Now + "   " + GetFileNameWithoutPath(FileDialog.FileName)
+                PDFText = DateTime.Now + "   " + GetFileNameWithoutPath(FileDialog.FileName)
                 ' This line is written below the frame, 2 mm above the page edge. The date and
                 ' time are converted to text with the current culture's format.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (5 / 0.3527777777777778), PageY - (2 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (5 / 0.3527777777777778), PageY - (2 / 0.3527777777777778))
                 '########################################################################################################
 
                 '############################################### Versionsnummer unten rechts zeichnen #####################
-                PDFFirmenname = "AXLE-LOAD 2.0"
-                Dim ize As XSize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 7, FontStyle.Regular))
+                PDFText = "AXLE-LOAD 2.0"
+                Dim ize As XSize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular))
                 ' strw holds the width of the most recently measured string. Every right-aligned
                 ' DrawString therefore depends on the MeasureString placed directly before it.
                 ' Here the version text ends 5 mm from the right page edge.
                 Dim strw As String = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PageX - strw - (5 / 0.3527777777777778), PageY - (2 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PageX - strw - (5 / 0.3527777777777778), PageY - (2 / 0.3527777777777778))
                 '########################################################################################################
                 '###########################################Punkt 1 #####################################################################
                 '######################################################## Achslastberechnung - Text   ##################################
-                PDFFirmenname = "Achslastberechnung  " + PrintGetLabel("Label17") + " " + PrintGetLabel("Label1")
+                PDFText = "Achslastberechnung  " + PrintGetLabel("Label17") + " " + PrintGetLabel("Label1")
                 ' The header rows start at 22 mm and step 5 mm down to 47 mm.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (22 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (22 / 0.3527777777777778))
                 '###################################################################################################################
-                PDFFirmenname = PrintGetTextBox("TextKunde")
+                PDFText = PrintGetTextBox("TextKunde")
 
 
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (27 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (27 / 0.3527777777777778))
                 '######################################################  FAHRZEUGTEXT ###############################################
-                PDFFirmenname = PrintGetTextBox("TextFzg")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (32 / 0.3527777777777778))
+                PDFText = PrintGetTextBox("TextFzg")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (32 / 0.3527777777777778))
                 '####################################################################################################################
 
                 '##################################################### ZULÄSSIGE LASTEN ##############################################
@@ -305,111 +305,111 @@ Partial Public Class Achslast
                 If ZulHA2 = String.Empty Then ZulHA2 = "____"
                 If ZulGG = String.Empty Then ZulGG = "____"
 
-                PDFFirmenname = "Zul. Achslast VA: " + ZulVA + " kg | Zul. Achslast 1. HA: " + ZulHA + " kg | Zul. Achslast 2. HA: " + ZulHA2 + " kg | Zul. GG: " + ZulGG + " kg"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (37 / 0.3527777777777778))
+                PDFText = "Zul. Achslast VA: " + ZulVA + " kg | Zul. Achslast 1. HA: " + ZulHA + " kg | Zul. Achslast 2. HA: " + ZulHA2 + " kg | Zul. GG: " + ZulGG + " kg"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (37 / 0.3527777777777778))
 
                 '######################################### AUFBAU UND LADEBORDWAND ANGABE ############################################
-                PDFFirmenname = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (42 / 0.3527777777777778))
+                PDFText = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (42 / 0.3527777777777778))
 
-                PDFFirmenname = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (47 / 0.3527777777777778))
+                PDFText = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (47 / 0.3527777777777778))
                 '################################### GRUNDDATEN - LADEBORDWAND ###############################################
-                PDFFirmenname = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
+                PDFText = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
                 ' The legend rows run from 96 to 117 mm at 3 mm spacing. Inserting a row means
                 ' moving every row after it.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (96 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (96 / 0.3527777777777778))
 
-                PDFFirmenname = "AL =" + vbTab + "Aufbaulänge außen"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (99 / 0.3527777777777778))
+                PDFText = "AL =" + vbTab + "Aufbaulänge außen"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (99 / 0.3527777777777778))
 
-                PDFFirmenname = "WB1 =" + vbTab + "Radstand von 1. - 2. Achse"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (102 / 0.3527777777777778))
+                PDFText = "WB1 =" + vbTab + "Radstand von 1. - 2. Achse"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (102 / 0.3527777777777778))
 
-                PDFFirmenname = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (105 / 0.3527777777777778))
+                PDFText = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (105 / 0.3527777777777778))
 
-                PDFFirmenname = "WBT =" + vbTab + "Theoretischer Radstand"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (108 / 0.3527777777777778))
+                PDFText = "WBT =" + vbTab + "Theoretischer Radstand"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (108 / 0.3527777777777778))
 
-                PDFFirmenname = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (111 / 0.3527777777777778))
+                PDFText = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (111 / 0.3527777777777778))
 
-                PDFFirmenname = "X2 =" + vbTab + "Schwerpunktsabstand vom theoretischen Radstand"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (114 / 0.3527777777777778))
+                PDFText = "X2 =" + vbTab + "Schwerpunktsabstand vom theoretischen Radstand"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (114 / 0.3527777777777778))
 
-                PDFFirmenname = "A =" + vbTab + "Schwerpunkt der Ladebordwand"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (117 / 0.3527777777777778))
+                PDFText = "A =" + vbTab + "Schwerpunkt der Ladebordwand"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (117 / 0.3527777777777778))
 
                 '#################################### GEWICHTE A,B,C,D,E,F,H,J #############################################
-                PDFFirmenname = "Gewichte"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (133 / 0.3527777777777778))
+                PDFText = "Gewichte"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (133 / 0.3527777777777778))
 
-                PDFFirmenname = "Gesamt"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (46 / 0.3527777777777778), (133 / 0.3527777777777778))
+                PDFText = "Gesamt"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (46 / 0.3527777777777778), (133 / 0.3527777777777778))
 
-                PDFFirmenname = "VA"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (128 / 0.3527777777777778), (133 / 0.3527777777777778))
+                PDFText = "VA"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (128 / 0.3527777777777778), (133 / 0.3527777777777778))
 
-                PDFFirmenname = "Hinterachsen gesamt"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (200 / 0.3527777777777778), (133 / 0.3527777777777778))
+                PDFText = "Hinterachsen gesamt"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (200 / 0.3527777777777778), (133 / 0.3527777777777778))
 
                 'Trennlinien
                 PDFGrafik.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), (10 / 0.3527777777777778), (134 / 0.3527777777777778), PageX - (25 / 0.3527777777777778), (134 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label80")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (137 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label80")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (137 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label85")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (141 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label85")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label90")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (145 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label90")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (145 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label95")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (149 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label95")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label100")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (153 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label100")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label105")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (157 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label105")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (157 / 0.3527777777777778))
                 'Trennlinien
                 PDFGrafik.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), (10 / 0.3527777777777778), (158 / 0.3527777777777778), PageX - (25 / 0.3527777777777778), (158 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label115") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label115") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
                 ' This column is right-aligned at 60 mm, so each x is 60 mm minus the measured
                 ' text width. Rows step 4 mm from 137 to 157 mm, matching the row labels at 10 mm.
                 ' The VA column ends at 138 mm and the rear-axle column at 221 mm, using the same
                 ' pattern.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label113") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label113") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label111") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label111") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label109") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label109") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label77") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label77") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label73") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label73") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
 
                 Dim LabelGG As Label
 
@@ -428,13 +428,13 @@ Partial Public Class Achslast
                     strw = CSng(ize.Width())
                     PDFGrafik.DrawString(LabelGG.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (60 / 0.3527777777777778) - strw, (162 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label64")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label64")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (55 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (55 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label65")
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (56 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    PDFText = PrintGetLabel("Label65")
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (56 / 0.3527777777777778), (166 / 0.3527777777777778))
                 Else
                     ize = PDFGrafik.MeasureString(LabelGG.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     strw = CSng(ize.Width())
@@ -449,109 +449,109 @@ Partial Public Class Achslast
                         ' Without a size argument the image is drawn at its own size.
                         PDFGrafik.DrawImage(PDFImage, xpicPos, (159 / 0.3527777777777778))
                     End If
-                    PDFFirmenname = PrintGetLabel("Label64")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label64")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (55 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (55 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label65")
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (56 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    PDFText = PrintGetLabel("Label65")
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (56 / 0.3527777777777778), (166 / 0.3527777777777778))
 
                 End If
 
                 ' The percentage for the total is printed at 62 mm, just right of the total, which
                 ' ends at 60 mm.
-                PDFFirmenname = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (162 / 0.3527777777777778))
+                PDFText = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (162 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label127")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label127")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
                 ' The percentage columns are left-aligned at 62 mm and 90 mm, on the same 4 mm row
                 ' grid as the weights.
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (141 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label132")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label132")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (141 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label126")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label126")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (145 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (145 / 0.3527777777777778))
 
 
-                PDFFirmenname = PrintGetLabel("Label131")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label131")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (145 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (145 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label125")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label125")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (149 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label130")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label130")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (149 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label124")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label124")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (153 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label129")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label129")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (153 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label118")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label118")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (157 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (62 / 0.3527777777777778), (157 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label128")
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label128")
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (157 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (90 / 0.3527777777777778), (157 / 0.3527777777777778))
 
                 '##################################################################################################################
-                PDFFirmenname = PrintGetLabel("Label78") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label78") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label83") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label83") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label88") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label88") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label93") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label93") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label98") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label98") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label103") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label103") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
 
 
                 '#################################### Total VA HA GG  ##############################################################
-                PDFFirmenname = "Total:"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (162 / 0.3527777777777778))
+                PDFText = "Total:"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (10 / 0.3527777777777778), (162 / 0.3527777777777778))
 
                 Dim LabelVA As Label
                 LabelVA = PrintGetLabelSelf("LabelVA")
@@ -563,21 +563,21 @@ Partial Public Class Achslast
                     strw = CSng(ize.Width())
                     PDFGrafik.DrawString(LabelVA.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138 / 0.3527777777777778) - strw, (162 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label57")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label57")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (133 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (133 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label35")
+                    PDFText = PrintGetLabel("Label35")
                     ' A text of 20 or more characters is expected to hold two parts separated by a
                     ' comma. The first part is printed on the status line, the second 4 mm lower
                     ' in red, with the warning image. Such a text without a comma has no element
                     ' 1, which raises an error and abandons the report.
-                    If PDFFirmenname.Length < 20 Then
-                        PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    If PDFText.Length < 20 Then
+                        PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
                     Else
                         Dim tmpArrayDE() As String
-                        tmpArrayDE = PDFFirmenname.Split(",")
+                        tmpArrayDE = PDFText.Split(",")
                         PDFGrafik.DrawString(tmpArrayDE(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
                         PDFGrafik.DrawString(tmpArrayDE(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (125 / 0.3527777777777778), (170 / 0.3527777777777778))
                         PDFImage = PrintGetPicture("PictureBox3")
@@ -597,17 +597,17 @@ Partial Public Class Achslast
                         PDFGrafik.DrawImage(PDFImage, xpicPos, (159 / 0.3527777777777778))
                     End If
 
-                    PDFFirmenname = PrintGetLabel("Label57")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label57")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (133 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (133 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label35")
-                    If PDFFirmenname.Length < 20 Then
-                        PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    PDFText = PrintGetLabel("Label35")
+                    If PDFText.Length < 20 Then
+                        PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
                     Else
                         Dim tmpArrayDE() As String
-                        tmpArrayDE = PDFFirmenname.Split(",")
+                        tmpArrayDE = PDFText.Split(",")
                         PDFGrafik.DrawString(tmpArrayDE(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (134 / 0.3527777777777778), (166 / 0.3527777777777778))
                         PDFGrafik.DrawString(tmpArrayDE(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (134 / 0.3527777777777778), (170 / 0.3527777777777778))
                         PDFImage = PrintGetPicture("PictureBox3")
@@ -619,38 +619,38 @@ Partial Public Class Achslast
                 End If
                 ' The front-axle percentage starts at 140 mm, 2 mm right of the VA value, which
                 ' ends at 138 mm.
-                PDFFirmenname = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (140 / 0.3527777777777778), (162 / 0.3527777777777778))
+                PDFText = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (140 / 0.3527777777777778), (162 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label74") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label74") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (137 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label81") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label81") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (141 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label86") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label86") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (145 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label91") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label91") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (149 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label96") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label96") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (153 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("Label101") + " kg"
-                ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                PDFText = PrintGetLabel("Label101") + " kg"
+                ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                 strw = CSng(ize.Width())
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (157 / 0.3527777777777778))
 
                 Dim LabelHA As Label
                 LabelHA = PrintGetLabelSelf("LabelHA")
@@ -662,13 +662,13 @@ Partial Public Class Achslast
                     strw = CSng(ize.Width())
                     PDFGrafik.DrawString(LabelHA.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (221 / 0.3527777777777778) - strw, (162 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label58")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label58")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (216 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (216 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label53")
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (217 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    PDFText = PrintGetLabel("Label53")
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (217 / 0.3527777777777778), (166 / 0.3527777777777778))
                 Else
                     ize = PDFGrafik.MeasureString(LabelHA.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     strw = CSng(ize.Width())
@@ -681,19 +681,19 @@ Partial Public Class Achslast
                         PDFGrafik.DrawImage(PDFImage, xpicPos, (159 / 0.3527777777777778))
                     End If
 
-                    PDFFirmenname = PrintGetLabel("Label58")
-                    ize = PDFGrafik.MeasureString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+                    PDFText = PrintGetLabel("Label58")
+                    ize = PDFGrafik.MeasureString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
                     strw = CSng(ize.Width())
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (216 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (216 / 0.3527777777777778) - strw, (166 / 0.3527777777777778))
 
-                    PDFFirmenname = PrintGetLabel("Label53")
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (217 / 0.3527777777777778), (166 / 0.3527777777777778))
+                    PDFText = PrintGetLabel("Label53")
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (217 / 0.3527777777777778), (166 / 0.3527777777777778))
 
                 End If
                 ' The rear-axle percentage starts at 223 mm, 2 mm right of the rear-axle value,
                 ' which ends at 221 mm.
-                PDFFirmenname = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (223 / 0.3527777777777778), (162 / 0.3527777777777778))
+                PDFText = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (223 / 0.3527777777777778), (162 / 0.3527777777777778))
 
 
                 '#############################################  FAHRZEUG ZEICHNUNG - Beschriftung  #######
@@ -703,65 +703,65 @@ Partial Public Class Achslast
                 ' With centre alignment, the x value is the middle of the text. Labels drawn
                 ' without Format1 start at their x value.
                 Format1.Alignment = XStringAlignment.Center
-                PDFFirmenname = "VA"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (128 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
+                PDFText = "VA"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (128 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
 
-                PDFFirmenname = "HA1"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (188 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
+                PDFText = "HA1"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (188 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
 
-                PDFFirmenname = "HA2"
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (209 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
+                PDFText = "HA2"
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (209 / 0.3527777777777778), (114.4 / 0.3527777777777778), Format1)
 
-                PDFFirmenname = PrintGetLabel("LabelZeichnungZ")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (132.5 / 0.3527777777777778), (50 / 0.3527777777777778), Format1)
+                PDFText = PrintGetLabel("LabelZeichnungZ")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (132.5 / 0.3527777777777778), (50 / 0.3527777777777778), Format1)
 
-                PDFFirmenname = PrintGetLabel("LabelZeichnungLaenge")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (189 / 0.3527777777777778), (50 / 0.3527777777777778), Format1)
-
-
-                PDFFirmenname = PrintGetLabel("LabelZeichnungA")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (231 / 0.3527777777777778), (87.2 / 0.3527777777777778))
-
-                PDFFirmenname = PrintGetLabel("Label33")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (190 / 0.3527777777777778), (77 / 0.3527777777777778), Format1)
+                PDFText = PrintGetLabel("LabelZeichnungLaenge")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (189 / 0.3527777777777778), (50 / 0.3527777777777778), Format1)
 
 
-                PDFFirmenname = PrintGetLabel("Label61")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138.5 / 0.3527777777777778), (97.4 / 0.3527777777777778))
+                PDFText = PrintGetLabel("LabelZeichnungA")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (231 / 0.3527777777777778), (87.2 / 0.3527777777777778))
 
-                PDFFirmenname = PrintGetLabel("LabelZeichnungX1")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (160 / 0.3527777777777778), (87.5 / 0.3527777777777778), Format1)
-
-                PDFFirmenname = PrintGetLabel("LabelZeichnungX2")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (192 / 0.3527777777777778), (90 / 0.3527777777777778))
-
-                PDFFirmenname = PrintGetLabel("LabelZeichnungWB")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (161 / 0.3527777777777778), (118.4 / 0.3527777777777778), Format1)
-
-                PDFFirmenname = PrintGetLabel("LabelZeichnungWB2")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (198.6 / 0.3527777777777778), (118.4 / 0.3527777777777778), Format1)
+                PDFText = PrintGetLabel("Label33")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (190 / 0.3527777777777778), (77 / 0.3527777777777778), Format1)
 
 
-                PDFFirmenname = PrintGetLabel("LabelZeichnungWBT")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (165 / 0.3527777777777778), (122.4 / 0.3527777777777778), Format1)
+                PDFText = PrintGetLabel("Label61")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (138.5 / 0.3527777777777778), (97.4 / 0.3527777777777778))
+
+                PDFText = PrintGetLabel("LabelZeichnungX1")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (160 / 0.3527777777777778), (87.5 / 0.3527777777777778), Format1)
+
+                PDFText = PrintGetLabel("LabelZeichnungX2")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (192 / 0.3527777777777778), (90 / 0.3527777777777778))
+
+                PDFText = PrintGetLabel("LabelZeichnungWB")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (161 / 0.3527777777777778), (118.4 / 0.3527777777777778), Format1)
+
+                PDFText = PrintGetLabel("LabelZeichnungWB2")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (198.6 / 0.3527777777777778), (118.4 / 0.3527777777777778), Format1)
+
+
+                PDFText = PrintGetLabel("LabelZeichnungWBT")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (165 / 0.3527777777777778), (122.4 / 0.3527777777777778), Format1)
                 Dim LabelZeichnungUeberhang As Label
                 LabelZeichnungUeberhang = PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' Same red rule for the overhang. Here the warning image is placed 6 mm above the
                 ' value instead of beside it.
                 If LabelZeichnungUeberhang.ForeColor <> System.Drawing.Color.Red Then
-                    PDFFirmenname = LabelZeichnungUeberhang.Text
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (225 / 0.3527777777777778), (119 / 0.3527777777777778), Format1)
+                    PDFText = LabelZeichnungUeberhang.Text
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (225 / 0.3527777777777778), (119 / 0.3527777777777778), Format1)
                 Else
-                    PDFFirmenname = LabelZeichnungUeberhang.Text
-                    PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (225 / 0.3527777777777778), (119 / 0.3527777777777778), Format1)
+                    PDFText = LabelZeichnungUeberhang.Text
+                    PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Red), (225 / 0.3527777777777778), (119 / 0.3527777777777778), Format1)
                     PDFImage = PrintGetPicture("PictureBox3")
                     If Not PDFImage Is Nothing Then
                         PDFGrafik.DrawImage(PDFImage, (225 / 0.3527777777777778), (113 / 0.3527777777777778))
                     End If
                 End If
 
-                PDFFirmenname = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
-                PDFGrafik.DrawString(PDFFirmenname, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (225 / 0.3527777777777778), (122.4 / 0.3527777777777778), Format1)
+                PDFText = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
+                PDFGrafik.DrawString(PDFText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New System.Drawing.SolidBrush(System.Drawing.Color.Black), (225 / 0.3527777777777778), (122.4 / 0.3527777777777778), Format1)
 
                 '##########################  SPEICHERN  ################################################
                 If FileDialog.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then

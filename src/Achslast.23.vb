@@ -19,18 +19,18 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PDF3AHeckkran()
         Dim r As Rectangle
-        ' Any runtime error below jumps to Label1 and ends the export with its description.
+        ' Any runtime error below jumps to Fehler and ends the export with its description.
         ' This covers reading settings, loading the logo, splitting Label35 and saving. The
         ' document built so far is dropped unsaved.
-        On Error GoTo Label1
+        On Error GoTo Fehler
 
         Dim s As Label
         Dim PDFDateiName As New System.Windows.Forms.SaveFileDialog
-        Dim Firma As String = ""
+        Dim Zeile As String = ""
         Dim sWidth As String
         Dim PosX, PosY As Integer
-        Dim bildbreite As Integer
-        Dim bildHöhe As Integer
+        Dim seitenbreite As Integer
+        Dim seitenHöhe As Integer
         Dim bild As System.Drawing.Image = Nothing
         Dim logo As System.Drawing.Image = Nothing
         Dim m_doc As PdfDocument
@@ -78,7 +78,7 @@ Partial Public Class Achslast
                     Einstellungen.ErzeugeStandardEinstellungsFile(Einstellungsfile)
                 End If
                 m_settings.ReadContentsFromFile(Einstellungsfile)
-                Firma = m_settings.GetValue("Text", "FirmenName")
+                Zeile = m_settings.GetValue("Text", "FirmenName")
                 ' Create a new PDF document
                 m_doc = New PdfDocument
                 m_doc.Info.Title = "AXLE-LOAD 2.0"
@@ -91,8 +91,8 @@ Partial Public Class Achslast
                 p.Orientation = PdfSharp.PageOrientation.Landscape
                 ' These are read after Size and Orientation are set, so they hold the landscape
                 ' extent, about 842 x 595 pt. The Integer variables round them to whole points.
-                bildbreite = p.Width
-                bildHöhe = p.Height
+                seitenbreite = p.Width
+                seitenHöhe = p.Height
 
                 Breite = p.Width
                 Höhe = p.Height
@@ -114,7 +114,7 @@ Partial Public Class Achslast
                 gfx.DrawRectangle(New Pen(Color.Black), 5 / 25.4 * 72, 15 / 25.4 * 72, r.Width, r.Height)
                 ' This footer separator lies 18 mm above the page bottom, 13 mm above the frame's
                 ' bottom edge. The company name is drawn in that strip.
-                gfx.DrawLine(New Pen(Color.Black), 5 / 25.4 * 72, bildHöhe - (18 / 25.4 * 72), bildbreite - (5 / 25.4 * 72), bildHöhe - (18 / 25.4 * 72))
+                gfx.DrawLine(New Pen(Color.Black), 5 / 25.4 * 72, seitenHöhe - (18 / 25.4 * 72), seitenbreite - (5 / 25.4 * 72), seitenHöhe - (18 / 25.4 * 72))
                 bild = PrintGetPicture("PictureBox2")
                 If bild IsNot Nothing Then
                     ' PosX and PosY are in points (298 pt ≈ 105.1 mm, 142 pt ≈ 50.1 mm). The size,
@@ -129,22 +129,22 @@ Partial Public Class Achslast
                     gfx.DrawImage(bild, PosX, PosY, PicBreite, PicHöhe)
                 End If
                 'Name der Firma
-                Firma = m_settings.GetValue("Text", "FirmenName")
+                Zeile = m_settings.GetValue("Text", "FirmenName")
                 ' The baseline is 10 mm above the page bottom, between the separator line and the
                 ' frame's bottom edge at 5 mm.
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 10 / 25.4 * 72, bildHöhe - (10 / 25.4 * 72))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 10 / 25.4 * 72, seitenHöhe - (10 / 25.4 * 72))
 
                 'Hier wird das Firmenlogo
-                Firma = ""
+                Zeile = ""
                 ' The logo path comes from settings; an empty value draws no logo.
-                Firma = m_settings.GetValue("Text", "FirmenLogo")
-                If Firma <> String.Empty Then
+                Zeile = m_settings.GetValue("Text", "FirmenLogo")
+                If Zeile <> String.Empty Then
                     ' A configured logo path that does not exist is skipped silently, and no logo
                     ' is drawn.
-                    If System.IO.File.Exists(Firma) Then
+                    If System.IO.File.Exists(Zeile) Then
                         ' A file that is not a readable image raises here and ends the export at
-                        ' Label1.
-                        bild = New Bitmap(Firma)
+                        ' Fehler.
+                        bild = New Bitmap(Zeile)
                         logo = bild
                         If bild IsNot Nothing Then
                             vorherbildbreite = bild.Width
@@ -160,7 +160,7 @@ Partial Public Class Achslast
                                 ' The logo is right-aligned 7 mm from the page edge and 17 mm from
                                 ' the top. That puts it 2 mm inside the frame drawn at 5 mm and 15
                                 ' mm.
-                                gfx.DrawImage(bild, (bildbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
+                                gfx.DrawImage(bild, (seitenbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
                             Else
                                 ' The logo is scaled to 50 mm wide with its aspect ratio kept,
                                 ' then, if still too tall, to 30 mm high. Example: 400 x 200 px
@@ -178,7 +178,7 @@ Partial Public Class Achslast
                                         vorherbildbreite = TmpBildBreite2
                                         vorherbildHöhe = TmpBildHöhe2
                                     End If
-                                    gfx.DrawImage(bild, (bildbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
+                                    gfx.DrawImage(bild, (seitenbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
                                 Else
                                     ' The width already fits, so only the height is scaled to 30
                                     ' mm with the aspect ratio kept. Example: 120 x 170 px gives
@@ -194,7 +194,7 @@ Partial Public Class Achslast
                                             vorherbildbreite = TmpBildBreite2
                                             vorherbildHöhe = TmpBildHöhe2
                                         End If
-                                        gfx.DrawImage(bild, (bildbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
+                                        gfx.DrawImage(bild, (seitenbreite - vorherbildbreite) - (7 / 25.4 * 72), 17 / 25.4 * 72, vorherbildbreite, vorherbildHöhe)
                                     End If
                                 End If
                             End If
@@ -202,29 +202,29 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                ' From here on, Firma is scratch text for every line drawn and no longer holds the
+                ' From here on, Zeile is scratch text for every line drawn and no longer holds the
                 ' company name.
-                Firma = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
+                Zeile = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
                 ' This prints 2 mm above the page bottom, outside the frame. The date format
                 ' follows the current culture.
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 5 / 25.4 * 72, bildHöhe - (2 / 25.4 * 72))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 5 / 25.4 * 72, seitenHöhe - (2 / 25.4 * 72))
 
 
-                Firma = "AXLE-LOAD 2.0"
-                Dim textsize As XSize = gfx.MeasureString(Firma, New Font("Microsoft Sans Serif", 7))
+                Zeile = "AXLE-LOAD 2.0"
+                Dim textsize As XSize = gfx.MeasureString(Zeile, New Font("Microsoft Sans Serif", 7))
                 sWidth = CSng(textsize.Width)
                 ' The text is right-aligned: x = page width - measured text width - 5 mm, so it
                 ' ends at the frame's right edge.
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), bildbreite - sWidth - (5 / 25.4 * 72), bildHöhe - (2 / 25.4 * 72))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), seitenbreite - sWidth - (5 / 25.4 * 72), seitenHöhe - (2 / 25.4 * 72))
 
-                Firma = "Achslastberechnung  " & PrintGetLabel("Label1")
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 10 / 25.4 * 72, (22 / 25.4 * 72))
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 10 / 25.4 * 72, (22 / 25.4 * 72))
 
-                Firma = PrintGetTextBox("TextKunde")
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (27 / 25.4 * 72))
+                Zeile = PrintGetTextBox("TextKunde")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (27 / 25.4 * 72))
 
-                Firma = PrintGetTextBox("TextFzg")
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (32 / 25.4 * 72))
+                Zeile = PrintGetTextBox("TextFzg")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (32 / 25.4 * 72))
 
                 v1 = PrintGetTextBox("TextZulVA")
                 hA1 = PrintGetTextBox("TextZulHA")
@@ -237,35 +237,35 @@ Partial Public Class Achslast
                 If hA2 = String.Empty Then hA2 = "____"
                 If GG = String.Empty Then GG = "____"
 
-                Firma = "Zul. Achslast VA: " & v1 & " kg | Zul. Achslast 1. HA: " & hA1 & " kg | Zul. Achslast 2. HA: " & hA2 & " kg | Zul. GG: " & GG & " kg"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (37 / 25.4 * 72))
+                Zeile = "Zul. Achslast VA: " & v1 & " kg | Zul. Achslast 1. HA: " & hA1 & " kg | Zul. Achslast 2. HA: " & hA2 & " kg | Zul. GG: " & GG & " kg"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (37 / 25.4 * 72))
 
-                Firma = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (42 / 25.4 * 72))
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (42 / 25.4 * 72))
 
-                Firma = "Kran: " & PrintGetTextBox("TextKran")
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
 
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (47 / 25.4 * 72))
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 10 / 25.4 * 72, (47 / 25.4 * 72))
 
                 'legende
-                Firma = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (93 / 25.4 * 72))
-                Firma = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (96 / 25.4 * 72))
-                Firma = "Y =" & vbTab & "Breite des Krans"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (99 / 25.4 * 72))
-                Firma = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (102 / 25.4 * 72))
-                Firma = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (105 / 25.4 * 72))
-                Firma = "WBT =" & vbTab & "Theoretischer Radstand"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (108 / 25.4 * 72))
-                Firma = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (111 / 25.4 * 72))
-                Firma = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (114 / 25.4 * 72))
-                Firma = "A =" & vbTab & "Schwerpunkt des Krans"
-                gfx.DrawString(Firma, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (117 / 25.4 * 72))
+                Zeile = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (93 / 25.4 * 72))
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (96 / 25.4 * 72))
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (99 / 25.4 * 72))
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (102 / 25.4 * 72))
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (105 / 25.4 * 72))
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (108 / 25.4 * 72))
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (111 / 25.4 * 72))
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (114 / 25.4 * 72))
+                Zeile = "A =" & vbTab & "Schwerpunkt des Krans"
+                gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 / 25.4 * 72, (117 / 25.4 * 72))
 
                 text = "Gewichte"
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 10 / 25.4 * 72, (133 / 25.4 * 72))
@@ -277,7 +277,7 @@ Partial Public Class Achslast
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), (200 / 25.4 * 72), (133 / 25.4 * 72))
                 ' The header rule runs from 10 mm to 25 mm before the right page edge. The rule
                 ' under the rows at 158 mm uses the same span.
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 / 25.4 * 72, (134 / 25.4 * 72), bildbreite - (25 / 25.4 * 72), (134 / 25.4 * 72))
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 / 25.4 * 72, (134 / 25.4 * 72), seitenbreite - (25 / 25.4 * 72), (134 / 25.4 * 72))
 
                 ' Table rows are 4 mm apart, from 137 to 157 mm. Every column must use these same
                 ' y values. The total row follows at 162 mm and its status line at 166 mm.
@@ -293,7 +293,7 @@ Partial Public Class Achslast
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 / 25.4 * 72, (153 / 25.4 * 72))
                 text = PrintGetLabel("Label105")
                 gfx.DrawString(text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 10 / 25.4 * 72, (157 / 25.4 * 72))
-                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 / 25.4 * 72, (158 / 25.4 * 72), bildbreite - (25 / 25.4 * 72), (158 / 25.4 * 72))
+                gfx.DrawLine(New Pen(Color.Black, 0.2), 10 / 25.4 * 72, (158 / 25.4 * 72), seitenbreite - (25 / 25.4 * 72), (158 / 25.4 * 72))
 
                 'gewichte total insgesamt bei n
                 text = PrintGetLabel("Label115") & " kg"
@@ -450,7 +450,7 @@ Partial Public Class Achslast
                     Else
                         ' This branch is reached only for texts of 20 or more characters, and such
                         ' a text must contain a comma. Without one, NeueZeile(1) raises and the
-                        ' whole export goes to Label1. Anything after a second comma is not
+                        ' whole export goes to Fehler. Anything after a second comma is not
                         ' printed.
                         Dim NeueZeile As String() = text.Split(CChar(","))
                         gfx.DrawString(NeueZeile(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), (134 / 25.4 * 72), (166 / 25.4 * 72))
@@ -633,10 +633,10 @@ Partial Public Class Achslast
                 End If
             End If
         End With
-        ' Without this, a successful run would fall through into the error message at Label1.
+        ' Without this, a successful run would fall through into the error message at Fehler.
         Exit Sub
 
-Label1:
+Fehler:
         If logo IsNot Nothing Then logo.Dispose()
         MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, _
         "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Stop)

@@ -26,13 +26,13 @@ Partial Public Class Achslast
   ' Any runtime error from here on, including an error in one of the Print helpers, jumps to
   ' Exception1. Drawing stops there, and if Save has not been reached, no file is written.
   On Error GoTo Exception1
-  Dim a1 As String
+  Dim textBreite As String
   Dim Groesse As Rectangle
-  Dim PrintDialog1 As New SaveFileDialog
-  ' FirmenName is reused as a scratch string for almost every piece of text on the page, not just
+  Dim pdfDialog As New SaveFileDialog
+  ' Zeile is reused as a scratch string for almost every piece of text on the page, not just
   ' the company name.
-  Dim FirmenName As String = ""
-  Dim saveFileDialog1 As SaveFileDialog = PrintDialog1
+  Dim Zeile As String = ""
+  Dim saveFileDialog1 As SaveFileDialog = pdfDialog
   With saveFileDialog1
    ' The folder of the selected tab's Name (the calculation's file path) serves as the initial
    ' folder. C:\ is used only when that name is empty.
@@ -74,7 +74,7 @@ Partial Public Class Achslast
   End If
   myBag.ReadContentsFromFile(appData)
 
-  FirmenName = myBag.GetValue("Text", New String() {"FirmenName"})
+  Zeile = myBag.GetValue("Text", New String() {"FirmenName"})
 
   'PDF Document anlegen
   mPDF = New PdfDocument
@@ -137,19 +137,19 @@ Partial Public Class Achslast
    End If
   End If
 
-  FirmenName = myBag.GetValue("Text", New String() {"FirmenName"})
+  Zeile = myBag.GetValue("Text", New String() {"FirmenName"})
 
   ' The company name's baseline is 1 cm above the bottom edge, below the 1.8 cm line.
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), heightErg - CentimeterToPixel(1.0))   'Firmennamen einfügen
-  FirmenName = ""
-  FirmenName = myBag.GetValue("Text", New String() {"FirmenLogo"})
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), heightErg - CentimeterToPixel(1.0))   'Firmennamen einfügen
+  Zeile = ""
+  Zeile = myBag.GetValue("Text", New String() {"FirmenLogo"})
 
   ' The logo comes from the path stored under FirmenLogo. It is drawn only when the setting is not
   ' empty and the file exists. Its right edge is 0.7 cm from the page edge and its top is at 1.7
   ' cm.
-  If FirmenName <> String.Empty Then      'Firmenlogo einsetzen
-   If System.IO.File.Exists(FirmenName) Then
-    LogoBild = New System.Drawing.Bitmap(FirmenName)
+  If Zeile <> String.Empty Then      'Firmenlogo einsetzen
+   If System.IO.File.Exists(Zeile) Then
+    LogoBild = New System.Drawing.Bitmap(Zeile)
     If LogoBild IsNot Nothing Then
      breiteXGraph = LogoBild.Width
      breiteLogo = breiteXGraph
@@ -171,11 +171,11 @@ Partial Public Class Achslast
       ' If the logo is still taller than 3 cm after width scaling, the height is set to 3 cm and
       ' the width is scaled by the same factor.
       If hoeheLogo > CentimeterToPixel(3.0) Then
-       Dim ww, hh As Integer
-       ww = CInt((hoeheLogo / (hoeheLogo / CentimeterToPixel(3.0))))
-       hh = CInt((breiteLogo / (hoeheLogo / CentimeterToPixel(3.0))))
-       breiteXGraph = hh
-       hoeheXGraph = ww
+       Dim hh, ww As Integer
+       hh = CInt((hoeheLogo / (hoeheLogo / CentimeterToPixel(3.0))))
+       ww = CInt((breiteLogo / (hoeheLogo / CentimeterToPixel(3.0))))
+       breiteXGraph = ww
+       hoeheXGraph = hh
       End If
 
       GraphicZusammenfassungSeite1.DrawImage(LogoBild, CInt(widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
@@ -188,11 +188,11 @@ Partial Public Class Achslast
       breiteXGraph = breiteLogo
       hoeheXGraph = hoeheLogo
       If breiteLogo > CentimeterToPixel(5.0) Then
-       Dim ww, hh As Integer
-       ww = CInt((hoeheLogo / (hoeheLogo / CentimeterToPixel(5.0))))
-       hh = CInt((breiteLogo / (hoeheLogo / CentimeterToPixel(5.0))))
-       breiteXGraph = hh
-       hoeheXGraph = ww
+       Dim hh, ww As Integer
+       hh = CInt((hoeheLogo / (hoeheLogo / CentimeterToPixel(5.0))))
+       ww = CInt((breiteLogo / (hoeheLogo / CentimeterToPixel(5.0))))
+       breiteXGraph = ww
+       hoeheXGraph = hh
       End If
       GraphicZusammenfassungSeite1.DrawImage(LogoBild, CInt(widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
      End If
@@ -200,26 +200,26 @@ Partial Public Class Achslast
    End If
   End If
 
-  FirmenName = Date.Now() + "   " + GetFileNameWithoutPath(saveFileDialog1.FileName)
+  Zeile = Date.Now() + "   " + GetFileNameWithoutPath(saveFileDialog1.FileName)
   ' The timestamp and file name form the footer. Its baseline is 0.2 cm above the bottom edge.
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(0.5), heightErg - (CentimeterToPixel(0.2)))    'immer am unteren Rand der Seite
-  FirmenName = "AXLE-LOAD 2.0"
-  Dim sizeF As XSize = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7))
-  ' a1 holds the measured width as a string. CStr and CDbl both use the current culture, so the
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(0.5), heightErg - (CentimeterToPixel(0.2)))    'immer am unteren Rand der Seite
+  Zeile = "AXLE-LOAD 2.0"
+  Dim sizeF As XSize = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7))
+  ' textBreite holds the measured width as a string. CStr and CDbl both use the current culture, so the
   ' round trip returns the same Single value.
-  a1 = CStr(CSng(sizeF.Width))
+  textBreite = CStr(CSng(sizeF.Width))
   ' The text is right-aligned 0.5 cm from the page's right edge by subtracting its measured width.
   ' For example, a 2 cm wide text starts 2.5 cm from the right edge.
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), widthErg - CDbl(a1) - CentimeterToPixel(0.5), heightErg - (CentimeterToPixel(0.2)))
-  FirmenName = "Achslastberechnung  " + PrintGetLabel("Label1")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(2.2))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), widthErg - CDbl(textBreite) - CentimeterToPixel(0.5), heightErg - (CentimeterToPixel(0.2)))
+  Zeile = "Achslastberechnung  " + PrintGetLabel("Label1")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(2.2))
 
   'Textbox Kunde/Fahrzeug einsetzen
-  FirmenName = PrintGetTextBox("TextKunde")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(2.7))
+  Zeile = PrintGetTextBox("TextKunde")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(2.7))
 
-  FirmenName = PrintGetTextBox("TextFzg")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(3.2))
+  Zeile = PrintGetTextBox("TextFzg")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(3.2))
 
   Dim TextBoxVA, TextBoxHA1, TextBoxHA2, TextBoxGG As String
   TextBoxVA = PrintGetTextBox("TextZulVA")
@@ -241,226 +241,226 @@ Partial Public Class Achslast
    TextBoxGG = "____"
   End If
 
-  FirmenName = "Zul. Achslast VA: " + TextBoxVA + " kg | Zul. Achslast 1. HA: " + TextBoxHA1 + " kg | Zul. Achslast 2. HA: " + TextBoxHA2 + " kg | Zul. GG: " + TextBoxGG + " kg"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(3.7))
+  Zeile = "Zul. Achslast VA: " + TextBoxVA + " kg | Zul. Achslast 1. HA: " + TextBoxHA1 + " kg | Zul. Achslast 2. HA: " + TextBoxHA2 + " kg | Zul. GG: " + TextBoxGG + " kg"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(3.7))
 
   Dim Aufbauart As String = PrintGetTextBox("TextAufbauArt")
-  FirmenName = "Aufbau: " + Aufbauart
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.2))
+  Zeile = "Aufbau: " + Aufbauart
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.2))
 
   Dim KuehlgeraetName As String = PrintGetTextBox("TextKuehlGeraet")
-  FirmenName = "Kühlgerät: " + KuehlgeraetName
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.7))
+  Zeile = "Kühlgerät: " + KuehlgeraetName
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.7))
 
-  FirmenName = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(9.6))
-  FirmenName = "AL =" + vbTab + "Aufbaulänge außen"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(9.9))
+  Zeile = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(9.6))
+  Zeile = "AL =" + vbTab + "Aufbaulänge außen"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(9.9))
 
-  FirmenName = "WB1 =" + vbTab
-  FirmenName = FirmenName + "Radstand von 1. - 2. Achse"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.2))
-  FirmenName = "WB2 =" + vbTab
-  FirmenName = FirmenName + "Radstand von 2. - 3. Achse"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.5))
-  FirmenName = "WBT =" + vbTab
-  FirmenName = FirmenName + "Theoretischer Radstand"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.8))
+  Zeile = "WB1 =" + vbTab
+  Zeile = Zeile + "Radstand von 1. - 2. Achse"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.2))
+  Zeile = "WB2 =" + vbTab
+  Zeile = Zeile + "Radstand von 2. - 3. Achse"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.5))
+  Zeile = "WBT =" + vbTab
+  Zeile = Zeile + "Theoretischer Radstand"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(10.8))
 
-  FirmenName = "X1 =" + vbTab
-  FirmenName = FirmenName + "Schwerpunktsabstand von Mitte VA"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.1))
+  Zeile = "X1 =" + vbTab
+  Zeile = Zeile + "Schwerpunktsabstand von Mitte VA"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.1))
 
-  FirmenName = "X2 =" + vbTab
-  FirmenName = FirmenName + "Schwerpunktsabstand vom theoretischen Radstand"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.4))
+  Zeile = "X2 =" + vbTab
+  Zeile = Zeile + "Schwerpunktsabstand vom theoretischen Radstand"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.4))
 
-  FirmenName = "A =" + vbTab
-  FirmenName = FirmenName + "Schwerpunkt des Kühlgerätes"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.7))
+  Zeile = "A =" + vbTab
+  Zeile = Zeile + "Schwerpunkt des Kühlgerätes"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(11.7))
 
   '3A
-  FirmenName = "Gewichte"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(13.3))
+  Zeile = "Gewichte"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(13.3))
 
-  FirmenName = "Gesamt"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(4.6), CentimeterToPixel(13.3))
+  Zeile = "Gesamt"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(4.6), CentimeterToPixel(13.3))
 
-  FirmenName = "VA"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(12.8), CentimeterToPixel(13.3))
+  Zeile = "VA"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(12.8), CentimeterToPixel(13.3))
 
-  FirmenName = "Hinterachsen gesamt"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(20.0), CentimeterToPixel(13.3))
+  Zeile = "Hinterachsen gesamt"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(20.0), CentimeterToPixel(13.3))
 
   ' Both table rules end 2.5 cm from the page's right edge.
   GraphicZusammenfassungSeite1.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), CentimeterToPixel(1.0), CentimeterToPixel(13.4), widthErg - CentimeterToPixel(2.5), CentimeterToPixel(13.4))
 
-  FirmenName = PrintGetLabel("Label80")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(13.7))
-  FirmenName = PrintGetLabel("Label85")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.1))
-  FirmenName = PrintGetLabel("Label90")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.5))
-  FirmenName = PrintGetLabel("Label95")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.9))
-  FirmenName = PrintGetLabel("Label100")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label80")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(13.7))
+  Zeile = PrintGetLabel("Label85")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.1))
+  Zeile = PrintGetLabel("Label90")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label95")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label100")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(15.3))
 
-  FirmenName = PrintGetLabel("Label105")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(15.7))
+  Zeile = PrintGetLabel("Label105")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(15.7))
 
   GraphicZusammenfassungSeite1.DrawLine(New System.Drawing.Pen(System.Drawing.Color.Black, 0.2), CentimeterToPixel(1.0), CentimeterToPixel(15.8), widthErg - CentimeterToPixel(2.5), CentimeterToPixel(15.8))
-  FirmenName = PrintGetLabel("Label115") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
+  Zeile = PrintGetLabel("Label115") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
 
   ' This is the right-aligned number column ending at 6.0 cm. The VA column ends at 13.8 cm and
   ' the rear axle column at 22.1 cm. Text that follows a number starts 0.2 cm to the right of its
   ' column end.
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(13.7))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(13.7))
 
-  FirmenName = PrintGetLabel("Label113") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(14.1))
+  Zeile = PrintGetLabel("Label113") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(14.1))
 
-  FirmenName = PrintGetLabel("Label111") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label111") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(14.5))
 
-  FirmenName = PrintGetLabel("Label109") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label109") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(14.9))
 
-  FirmenName = PrintGetLabel("Label77") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(15.3))
-  FirmenName = PrintGetLabel("Label73") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(15.7))
+  Zeile = PrintGetLabel("Label77") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label73") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(15.7))
 
-  Dim hostl As System.Windows.Forms.Label = PrintGetLabelSelf("LabelGG")
+  Dim lbl As System.Windows.Forms.Label = PrintGetLabelSelf("LabelGG")
 
   ' Overload is decided only by the on-screen label's ForeColor being exactly Color.Red.
   ' System.Drawing Color equality also compares the known-color name, so a label coloured with
   ' FromArgb(255, 0, 0) counts as not red and is printed black with no warning icon.
-  If hostl.ForeColor <> System.Drawing.Color.Red Then    'Rot
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(16.2))
-   FirmenName = PrintGetLabel("Label64")
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(5.5) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label65")
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(5.6), CentimeterToPixel(16.6))
+  If lbl.ForeColor <> System.Drawing.Color.Red Then    'Rot
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(16.2))
+   Zeile = PrintGetLabel("Label64")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(5.5) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label65")
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(5.6), CentimeterToPixel(16.6))
   Else
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(6.0) - CDbl(a1), CentimeterToPixel(16.2))
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(6.0) - CDbl(textBreite), CentimeterToPixel(16.2))
 
    ' The warning icon sits 0.6 cm left of where the right-aligned total starts. For example, a
    ' total 1.5 cm wide ending at 6.0 cm starts at 4.5 cm, so the icon is drawn at 3.9 cm. Its top
    ' is 0.3 cm above the text baseline at 16.2 cm.
    Dim bild As System.Drawing.Image = PrintGetPicture("PictureBox3")
    If bild IsNot Nothing Then
-    Dim f As Integer = CInt(CentimeterToPixel(5.4) - CDbl(a1))    '   Bildspalte
+    Dim f As Integer = CInt(CentimeterToPixel(5.4) - CDbl(textBreite))    '   Bildspalte
     GraphicZusammenfassungSeite1.DrawImage(bild, f, CentimeterToPixel(15.9))
    End If
 
-   FirmenName = PrintGetLabel("Label64")
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(5.5) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label65")
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(5.6), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label64")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(5.5) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label65")
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(5.6), CentimeterToPixel(16.6))
   End If
 
   ' The percentage and its text follow the total, 0.2 cm after the 6.0 cm column end.
-  FirmenName = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(16.2))
+  Zeile = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(16.2))
 
   '2. Zeile VA
-  FirmenName = PrintGetLabel("Label127")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.1))    'Serie
-  FirmenName = PrintGetLabel("Label132")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.1))
+  Zeile = PrintGetLabel("Label127")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.1))    'Serie
+  Zeile = PrintGetLabel("Label132")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.1))
   'HA1
-  FirmenName = PrintGetLabel("Label126")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label126")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.5))
   'serie
-  FirmenName = PrintGetLabel("Label131")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label131")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.5))
   'HA2
-  FirmenName = PrintGetLabel("Label125")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label125")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(14.9))
   'serie
-  FirmenName = PrintGetLabel("Label130")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label130")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(14.9))
 
   'GG
-  FirmenName = PrintGetLabel("Label124")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label124")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(15.3))
   'serie
-  FirmenName = PrintGetLabel("Label129")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(15.3))
-  FirmenName = PrintGetLabel("Label118")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(15.7))
+  Zeile = PrintGetLabel("Label129")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label118")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(6.2), CentimeterToPixel(15.7))
   'serie
-  FirmenName = PrintGetLabel("Label128")
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(15.7))
-  FirmenName = PrintGetLabel("Label78") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(13.7))
+  Zeile = PrintGetLabel("Label128")
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(9.0), CentimeterToPixel(15.7))
+  Zeile = PrintGetLabel("Label78") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(13.7))
 
-  FirmenName = PrintGetLabel("Label83") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(14.1))
-  FirmenName = PrintGetLabel("Label88") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(14.5))
-  FirmenName = PrintGetLabel("Label93") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(14.9))
-  FirmenName = PrintGetLabel("Label98") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(15.3))
-  FirmenName = PrintGetLabel("Label103") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(15.7))
+  Zeile = PrintGetLabel("Label83") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(14.1))
+  Zeile = PrintGetLabel("Label88") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label93") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label98") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label103") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(15.7))
   'Total Waage links
-  FirmenName = "Total:"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(16.2))
+  Zeile = "Total:"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(16.2))
 
   Dim label As System.Windows.Forms.Label = PrintGetLabelSelf("LabelVA")
 
@@ -468,24 +468,24 @@ Partial Public Class Achslast
   ' and a warning icon.
   If label.ForeColor <> System.Drawing.Color.Red Then    'Rot
    sizeF = GraphicZusammenfassungSeite1.MeasureString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(16.2))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(16.2))
 
-   FirmenName = PrintGetLabel("Label57")
+   Zeile = PrintGetLabel("Label57")
 
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.3) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label35")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.3) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label35")
    Dim tempStringArray() As String
    ' A Label35 text of 20 or more characters is split at commas. Part one goes on the 16.6 cm line
    ' and part two goes on the 17.0 cm line with a warning icon. Without a comma, index 1 does not
    ' exist and the error handler runs, so no file is written. Text after a second comma is
    ' dropped.
-   If FirmenName.Length < 20 Then
-    GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
+   If Zeile.Length < 20 Then
+    GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
    Else
-    tempStringArray = FirmenName.Split(CChar(","))
+    tempStringArray = Zeile.Split(CChar(","))
     GraphicZusammenfassungSeite1.DrawString(tempStringArray(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
     GraphicZusammenfassungSeite1.DrawString(tempStringArray(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(12.5), CentimeterToPixel(17.0))
     Dim bild As System.Drawing.Image = PrintGetPicture("PictureBox3")
@@ -496,29 +496,29 @@ Partial Public Class Achslast
 
   Else
    sizeF = GraphicZusammenfassungSeite1.MeasureString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.8) - CDbl(a1), CentimeterToPixel(16.2))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(label.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.8) - CDbl(textBreite), CentimeterToPixel(16.2))
 
    Dim bild As System.Drawing.Image = PrintGetPicture("PictureBox3")
    If bild IsNot Nothing Then
     ' This positions the icon the same way as for the total weight, 0.6 cm before the VA figure
     ' that ends at 13.8 cm.
-    Dim f As Integer = CInt(CentimeterToPixel(13.2) - CDbl(a1))     '   Bildspalte
+    Dim f As Integer = CInt(CentimeterToPixel(13.2) - CDbl(textBreite))     '   Bildspalte
     GraphicZusammenfassungSeite1.DrawImage(bild, CInt(f), CentimeterToPixel(15.9))
    End If
 
-   FirmenName = PrintGetLabel("Label57")
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.3) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label35")
+   Zeile = PrintGetLabel("Label57")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.3) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label35")
    Dim tempStringArray() As String
    ' This applies the same 20-character rule as the non-red branch above, including the jump to
    ' the error handler when the long text has no comma.
-   If FirmenName.Length < 20 Then
-    GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
+   If Zeile.Length < 20 Then
+    GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
    Else
-    tempStringArray = FirmenName.Split(CChar(","))
+    tempStringArray = Zeile.Split(CChar(","))
     GraphicZusammenfassungSeite1.DrawString(tempStringArray(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.4), CentimeterToPixel(16.6))
     GraphicZusammenfassungSeite1.DrawString(tempStringArray(1), New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(13.4), CentimeterToPixel(17.0))
     bild = PrintGetPicture("PictureBox3")
@@ -531,130 +531,130 @@ Partial Public Class Achslast
 
 
   ' The VA percentage follows its total, 0.2 cm after the 13.8 cm column end.
-  FirmenName = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(14.0), CentimeterToPixel(16.2))
+  Zeile = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(14.0), CentimeterToPixel(16.2))
   'Serie
-  FirmenName = PrintGetLabel("Label74") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(13.7))
+  Zeile = PrintGetLabel("Label74") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(13.7))
 
-  FirmenName = PrintGetLabel("Label81") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(14.1))
-  FirmenName = PrintGetLabel("Label86") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(14.5))
-  FirmenName = PrintGetLabel("Label91") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(14.9))
-  FirmenName = PrintGetLabel("Label96") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(15.3))
-  FirmenName = PrintGetLabel("Label101") + " kg"
-  sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-  a1 = CStr(CSng(sizeF.Width))
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(15.7))
-  hostl = PrintGetLabelSelf("LabelHA")
+  Zeile = PrintGetLabel("Label81") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(14.1))
+  Zeile = PrintGetLabel("Label86") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(14.5))
+  Zeile = PrintGetLabel("Label91") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(14.9))
+  Zeile = PrintGetLabel("Label96") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(15.3))
+  Zeile = PrintGetLabel("Label101") + " kg"
+  sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+  textBreite = CStr(CSng(sizeF.Width))
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(15.7))
+  lbl = PrintGetLabelSelf("LabelHA")
 
-  If hostl.ForeColor <> System.Drawing.Color.Red Then    'Rot
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(16.2))
-   FirmenName = PrintGetLabel("Label58")
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(21.6) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label53")
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(21.7), CentimeterToPixel(16.6))
+  If lbl.ForeColor <> System.Drawing.Color.Red Then    'Rot
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(16.2))
+   Zeile = PrintGetLabel("Label58")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(21.6) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label53")
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(21.7), CentimeterToPixel(16.6))
   Else
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(22.1) - CDbl(a1), CentimeterToPixel(16.2))
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(22.1) - CDbl(textBreite), CentimeterToPixel(16.2))
    Dim bild As System.Drawing.Image = PrintGetPicture("PictureBox3")
    If bild IsNot Nothing Then
     ' This positions the icon the same way again, 0.6 cm before the rear axle figure that ends at
     ' 22.1 cm.
-    Dim f As Integer = CInt(CentimeterToPixel(21.5) - CDbl(a1))     '   Bildspalte
+    Dim f As Integer = CInt(CentimeterToPixel(21.5) - CDbl(textBreite))     '   Bildspalte
     GraphicZusammenfassungSeite1.DrawImage(bild, CInt(f), CentimeterToPixel(15.9))
    End If
 
-   FirmenName = PrintGetLabel("Label58")
-   sizeF = GraphicZusammenfassungSeite1.MeasureString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
-   a1 = CStr(CSng(sizeF.Width))
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(21.6) - CDbl(a1), CentimeterToPixel(16.6))
-   FirmenName = PrintGetLabel("Label53")
-   GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(21.7), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label58")
+   sizeF = GraphicZusammenfassungSeite1.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9))
+   textBreite = CStr(CSng(sizeF.Width))
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(21.6) - CDbl(textBreite), CentimeterToPixel(16.6))
+   Zeile = PrintGetLabel("Label53")
+   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(21.7), CentimeterToPixel(16.6))
   End If
 
   ' The rear axle percentage follows its total, 0.2 cm after the 22.1 cm column end.
-  FirmenName = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.3), CentimeterToPixel(16.2))
+  Zeile = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.3), CentimeterToPixel(16.2))
 
   '**********Zeichnung einfügen
   pdfFormatierung = New XStringFormat
   pdfFormatierung.Alignment = XStringAlignment.Center
-  FirmenName = "VA"
+  Zeile = "VA"
   ' From here on, strings drawn with pdfFormatierung are centred on x, and y marks the top of the
   ' text. Strings drawn without a format are left-aligned on a baseline at y. Keep this in mind
   ' when moving labels between the two forms.
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(12.8), CentimeterToPixel(11.44), pdfFormatierung)
-  FirmenName = "HA1"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(18.8), CentimeterToPixel(11.44), pdfFormatierung)
-  FirmenName = "HA2"
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(20.9), CentimeterToPixel(11.44), pdfFormatierung)
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(12.8), CentimeterToPixel(11.44), pdfFormatierung)
+  Zeile = "HA1"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(18.8), CentimeterToPixel(11.44), pdfFormatierung)
+  Zeile = "HA2"
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(20.9), CentimeterToPixel(11.44), pdfFormatierung)
 
-  FirmenName = PrintGetLabel("LabelZeichnungZ")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.25), CentimeterToPixel(5.0), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungZ")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.25), CentimeterToPixel(5.0), pdfFormatierung)
   'Aufbaulänge
-  FirmenName = PrintGetLabel("LabelZeichnungLaenge")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(18.9), CentimeterToPixel(5.0), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungLaenge")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(18.9), CentimeterToPixel(5.0), pdfFormatierung)
   'GewichtA
-  FirmenName = PrintGetLabel("LabelZeichnungA")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.9), CentimeterToPixel(6.75))
-  FirmenName = PrintGetLabel("Label33")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.0), CentimeterToPixel(7.7), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungA")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.9), CentimeterToPixel(6.75))
+  Zeile = PrintGetLabel("Label33")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.0), CentimeterToPixel(7.7), pdfFormatierung)
   'Abstand Schwerpunkt bis Aufbaurand
-  FirmenName = PrintGetLabel("Label61")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.85), CentimeterToPixel(9.74))
+  Zeile = PrintGetLabel("Label61")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(13.85), CentimeterToPixel(9.74))
 
   'X1
-  FirmenName = PrintGetLabel("LabelZeichnungX1")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.0), CentimeterToPixel(8.75), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungX1")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.0), CentimeterToPixel(8.75), pdfFormatierung)
   'X2
-  FirmenName = PrintGetLabel("LabelZeichnungX2")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.2), CentimeterToPixel(9.0))
+  Zeile = PrintGetLabel("LabelZeichnungX2")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.2), CentimeterToPixel(9.0))
   'WB1
-  FirmenName = PrintGetLabel("LabelZeichnungWB")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.1), CentimeterToPixel(11.84), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungWB")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.1), CentimeterToPixel(11.84), pdfFormatierung)
   'WB2
-  FirmenName = PrintGetLabel("LabelZeichnungWB2")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.86), CentimeterToPixel(11.84), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungWB2")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(19.86), CentimeterToPixel(11.84), pdfFormatierung)
   'WBT
-  FirmenName = PrintGetLabel("LabelZeichnungWBT")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.5), CentimeterToPixel(12.24), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelZeichnungWBT")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(16.5), CentimeterToPixel(12.24), pdfFormatierung)
 
   'Überhang
-  hostl = PrintGetLabelSelf("LabelZeichnungUeberhang")
+  lbl = PrintGetLabelSelf("LabelZeichnungUeberhang")
   ' A red overhang label is printed red with the warning icon placed above it. Otherwise it is
   ' printed black with no icon.
-  If hostl.ForeColor <> System.Drawing.Color.Red Then
+  If lbl.ForeColor <> System.Drawing.Color.Red Then
    '      Überhang nicht überschritten 
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.5), CentimeterToPixel(11.9), pdfFormatierung)
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.5), CentimeterToPixel(11.9), pdfFormatierung)
   Else
-   GraphicZusammenfassungSeite1.DrawString(hostl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(22.5), CentimeterToPixel(11.9), pdfFormatierung)
+   GraphicZusammenfassungSeite1.DrawString(lbl.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(System.Drawing.Color.Red), CentimeterToPixel(22.5), CentimeterToPixel(11.9), pdfFormatierung)
    Dim bild As System.Drawing.Image = PrintGetPicture("PictureBox3")
    If bild IsNot Nothing Then
     GraphicZusammenfassungSeite1.DrawImage(bild, CentimeterToPixel(22.5), CentimeterToPixel(11.3))
    End If
   End If
   'Überhang % von Radstand
-  FirmenName = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
-  GraphicZusammenfassungSeite1.DrawString(FirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.5), CentimeterToPixel(12.24), pdfFormatierung)
+  Zeile = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
+  GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(22.5), CentimeterToPixel(12.24), pdfFormatierung)
 
   'erste Seite Die Zusammenfassung
   'Alle Zeichnungslabels sind jetzt beschrieben
@@ -689,7 +689,7 @@ Partial Public Class Achslast
 ' The cancelled dialogs and a successful save end here. Exit Sub keeps them from running into
 ' the error handler.
 Ende:
-  PrintDialog1 = Nothing
+  pdfDialog = Nothing
   Exit Sub
 ' This is reached only through On Error. The message gives the error description.
 Exception1:

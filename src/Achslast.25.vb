@@ -15,24 +15,24 @@ Partial Public Class Achslast
     ''' </summary>
     Private Sub PDF3AFrontkran()
 
-        ' Any runtime error in this method jumps to err_Renamed and ends the export. An error
+        ' Any runtime error in this method jumps to Fehler and ends the export. An error
         ' before pdfDoc.Save leaves no file. An error in Process.Start comes after the save, so
         ' the file exists even though the failure message is shown.
-        On Error GoTo err_Renamed
+        On Error GoTo Fehler
         Dim SaveFileDialog1 As SaveFileDialog = New SaveFileDialog
-        Dim Firmenname As String = ""
-        ' zeitwidth is a String, so every measured width is converted to text and back when it is
+        Dim Zeile As String = ""
+        ' textwidth is a String, so every measured width is converted to text and back when it is
         ' subtracted. Both conversions use the current culture, so the number survives, but the
         ' code relies on implicit conversion being allowed.
-        Dim zeitwidth As String
-        Dim imgFirmenLogo As Image = Nothing
+        Dim textwidth As String
+        Dim img As Image = Nothing
         Dim width As Integer, width2 As Integer, widthFirmenLogo As Integer
         Dim height As Integer, height2 As Integer, heightFirmenlogo As Integer
         Dim pdfDoc As PdfDocument
         Dim BagEinstellungen As cls_PropertyBag(Of String, String)
         Dim gfx As XGraphics
         Dim pdfsite As PdfPage
-        Dim grauPen As XPen
+        Dim rotPen As XPen
         Dim DateinameMitPfad As String
         Dim LabelZul_VA As String, LabelZul_HA As String, LabelZul_HA2 As String, LabelZulGG As String
         Dim xStringFormat As XStringFormat
@@ -77,7 +77,7 @@ Partial Public Class Achslast
                 End If
                 BagEinstellungen.ReadContentsFromFile(DateinameMitPfad)
                 'Firmennamen auslesen
-                Firmenname = BagEinstellungen.GetValue("Text", "FirmenName")
+                Zeile = BagEinstellungen.GetValue("Text", "FirmenName")
 
 
                 'PDF-Datei mit der Achslastberechnung erstellen
@@ -139,15 +139,15 @@ Partial Public Class Achslast
                 ' Size and Orientation must be set before the graphics object is created, because
                 ' it takes the page dimensions at that moment.
                 gfx = XGraphics.FromPdfPage(pdfsite)
-                grauPen = New XPen(XColor.FromArgb(255, 0, 0))
+                rotPen = New XPen(XColor.FromArgb(255, 0, 0))
                 'Rahmen zeichnen
                 gfx.DrawRectangle(Pens.Black, 1 * 28.3464567, 1.5 * 28.3464567, rechteck.Width, rechteck.Height)
                 'Unterlinie
                 gfx.DrawLine(Pens.Black, 1 * 28.3464567, height2 - 1.8 * 28.3464567, width2 - 1 * 28.3464567, height2 - 1.8 * 28.3464567)
 
                 'Achslastberechnung Logo 
-                imgFirmenLogo = PrintGetPicture("PictureBox2")
-                If Not imgFirmenLogo Is Nothing Then
+                img = PrintGetPicture("PictureBox2")
+                If Not img Is Nothing Then
                     X_Offset = (11.73 + 286) - 12.73 - ((imgWidth * 2.54) / 2.54)
                     Y_Offset = (7.26 + 134) - 12.73 - ((imgHeight * 2.54) / 2.54)
                     imgWidth = 146
@@ -156,25 +156,25 @@ Partial Public Class Achslast
                     ' as 414, and 77 becomes 218.27, stored as 218.
                     imgWidth = imgWidth * 2.834645669 '1 cm
                     imgHeight = imgHeight * 2.834645669 '1 cm
-                    gfx.DrawImage(imgFirmenLogo, X_Offset, Y_Offset, imgWidth, imgHeight)
+                    gfx.DrawImage(img, X_Offset, Y_Offset, imgWidth, imgHeight)
                 End If
 
 
-                ' Firmenname is reused from here on as a scratch string for every text; each block
+                ' Zeile is reused from here on as a scratch string for every text; each block
                 ' overwrites it before drawing.
-                Firmenname = BagEinstellungen.GetValue("Text", "FirmenName")
+                Zeile = BagEinstellungen.GetValue("Text", "FirmenName")
                 '1. Zeile 
                 'pdf text
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, height2 - 1 * 28.3464567)
-                Firmenname = ""
-                Firmenname = BagEinstellungen.GetValue("Text", "FirmenLogo")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, height2 - 1 * 28.3464567)
+                Zeile = ""
+                Zeile = BagEinstellungen.GetValue("Text", "FirmenLogo")
                 ' An empty setting or a missing file skips the company logo without any message.
-                If Firmenname <> String.Empty AndAlso File.Exists(Firmenname) Then
-                    imgFirmenLogo = New Bitmap(Firmenname)
+                If Zeile <> String.Empty AndAlso File.Exists(Zeile) Then
+                    img = New Bitmap(Zeile)
                     'FirmenLogo
-                    If Not imgFirmenLogo Is Nothing Then
-                        widthFirmenLogo = imgFirmenLogo.Width
-                        heightFirmenlogo = imgFirmenLogo.Height
+                    If Not img Is Nothing Then
+                        widthFirmenLogo = img.Width
+                        heightFirmenlogo = img.Height
                         wdt = widthFirmenLogo
                         hgt2 = heightFirmenlogo
                         ' The logo must fit a box of 5 x 3 cm (141.73 x 85.04 points). Pixel
@@ -182,7 +182,7 @@ Partial Public Class Achslast
                         ' is drawn at one point per pixel, right-aligned 0.7 cm inside width and
                         ' 1.7 cm from the top.
                         If widthFirmenLogo <= (5 * 28.3464567) And heightFirmenlogo <= (3 * 28.3464567) Then
-                            gfx.DrawImage(imgFirmenLogo, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
+                            gfx.DrawImage(img, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
                         Else
                             If widthFirmenLogo > (5 * 28.3464567) Then
                                 ' Scales to 5 cm wide and keeps the aspect ratio. Example: 300 x
@@ -201,7 +201,7 @@ Partial Public Class Achslast
                                     widthFirmenLogo = wdtNeu
                                     heightFirmenlogo = hgtNeu
                                 End If
-                                gfx.DrawImage(imgFirmenLogo, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
+                                gfx.DrawImage(img, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
                             Else
                                 ' In this branch the width is already 5 cm or less and only the
                                 ' height is too large. Example: 100 x 170 pixels with a factor of
@@ -217,35 +217,35 @@ Partial Public Class Achslast
                                         widthFirmenLogo = wdtNeu
                                         heightFirmenlogo = hgtNeu
                                     End If
-                                    gfx.DrawImage(imgFirmenLogo, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
+                                    gfx.DrawImage(img, width - widthFirmenLogo - 0.7 * 28.3464567, 1.7 * 28.3464567, widthFirmenLogo, heightFirmenlogo)
                                 End If
                             End If
                         End If
                     End If
-                    imgFirmenLogo.Dispose()
+                    img.Dispose()
                 End If
 
                 'Datum und DateiName
-                Firmenname = Now() & "   " & GetFileNameWithoutPath(SaveFileDialog1.FileName)
+                Zeile = Now() & "   " & GetFileNameWithoutPath(SaveFileDialog1.FileName)
 
 
                 'Datum aktuell einzeichnen
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, height2 - 0.2 * 28.3464567)
-                Firmenname = "AXLE-LOAD 2.0"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, height2 - 0.2 * 28.3464567)
+                Zeile = "AXLE-LOAD 2.0"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width
                 ' Right-aligned so the text ends 1 cm before width2; the measured width is
                 ' subtracted from that edge.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, width2 - zeitwidth - 1 * 28.3464567, height2 - 0.2 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, width2 - textwidth - 1 * 28.3464567, height2 - 0.2 * 28.3464567)
 
                 'Ueberschrift und Lkw-Kennzeichen
-                Firmenname = "Achslastberechnung  " & PrintGetLabel("Label1")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, 2.2 * 28.3464567)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, 2.2 * 28.3464567)
 
-                Firmenname = PrintGetTextBox("TextKunde")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 2.7 * 28.3464567)
+                Zeile = PrintGetTextBox("TextKunde")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 2.7 * 28.3464567)
 
-                Firmenname = PrintGetTextBox("TextFzg")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 3.2 * 28.3464567)
+                Zeile = PrintGetTextBox("TextFzg")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 3.2 * 28.3464567)
 
                 'Zul. Achslasten
                 LabelZul_VA = PrintGetTextBox("TextZulVA")
@@ -257,48 +257,48 @@ Partial Public Class Achslast
                 If LabelZul_HA = String.Empty Then LabelZul_HA = "____"
                 If LabelZul_HA2 = String.Empty Then LabelZul_HA2 = "____"
                 If LabelZulGG = String.Empty Then LabelZulGG = "____"
-                Firmenname = "Zul. Achslast VA: " & LabelZul_VA & " kg | " & "Zul. Achslast 1. HA: " & LabelZul_HA & " kg | " & "Zul. Achslast 2. HA: " & LabelZul_HA2 & " kg | " & "Zul. GG: " & LabelZulGG & " kg"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 3.7 * 28.3464567)
+                Zeile = "Zul. Achslast VA: " & LabelZul_VA & " kg | " & "Zul. Achslast 1. HA: " & LabelZul_HA & " kg | " & "Zul. Achslast 2. HA: " & LabelZul_HA2 & " kg | " & "Zul. GG: " & LabelZulGG & " kg"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 3.7 * 28.3464567)
 
                 'Aufbauart
-                Firmenname = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 4.2 * 28.3464567)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 4.2 * 28.3464567)
 
                 'Kran eintragen
-                Firmenname = "Kran: " & PrintGetTextBox("TextKran")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 4.7 * 28.3464567)
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 4.7 * 28.3464567)
 
                 'Z = Mitte VA bis Kranbeginn 
-                Firmenname = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.3 * 28.3464567)
-                Firmenname = "AL =" & vbTab & "Aufbaulänge außen"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.6 * 28.3464567)
-                Firmenname = "Y =" & vbTab & "Breite des Krans"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.9 * 28.3464567)
-                Firmenname = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.2 * 28.3464567)
-                Firmenname = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.5 * 28.3464567)
-                Firmenname = "WBT =" & vbTab & "Theoretischer Radstand"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.8 * 28.3464567)
-                Firmenname = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.1 * 28.3464567)
-                Firmenname = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.4 * 28.3464567)
-                Firmenname = "A =" & vbTab & "Schwerpunkt des Krans"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.7 * 28.3464567)
+                Zeile = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.3 * 28.3464567)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.6 * 28.3464567)
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 9.9 * 28.3464567)
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.2 * 28.3464567)
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.5 * 28.3464567)
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 10.8 * 28.3464567)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.1 * 28.3464567)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.4 * 28.3464567)
+                Zeile = "A =" & vbTab & "Schwerpunkt des Krans"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 11.7 * 28.3464567)
 
 
-                Firmenname = "Gewichte"
+                Zeile = "Gewichte"
                 ' The column headings start at 1, 4.6, 12.8 and 20 cm. The value columns below are
                 ' right-aligned to 6, 13.8 and 22.1 cm, just to the right of their headings.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, 13.3 * 28.3464567)
-                Firmenname = "Gesamt"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 4.6 * 28.3464567, 13.3 * 28.3464567)
-                Firmenname = "VA"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 12.8 * 28.3464567, 13.3 * 28.3464567)
-                Firmenname = "Hinterachsen gesamt"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 20 * 28.3464567, 13.3 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 1 * 28.3464567, 13.3 * 28.3464567)
+                Zeile = "Gesamt"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 4.6 * 28.3464567, 13.3 * 28.3464567)
+                Zeile = "VA"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 12.8 * 28.3464567, 13.3 * 28.3464567)
+                Zeile = "Hinterachsen gesamt"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 20 * 28.3464567, 13.3 * 28.3464567)
 
                 'Linie ueber Tonne
                 gfx.DrawLine(New Pen(Color.Black, 0.2), 1 * 28.3464567, 13.4 * 28.3464567, width2 - 2.5 * 28.3464567, 13.4 * 28.3464567)
@@ -306,63 +306,63 @@ Partial Public Class Achslast
 
                 '1. Tonne
                 'Gesamt-Tonne - oben
-                Firmenname = PrintGetLabel("Label80")
+                Zeile = PrintGetLabel("Label80")
                 ' The row labels are 0.4 cm apart, from 13.7 to 15.7 cm. Each value column repeats
                 ' the same y positions, so a new row needs the same y in all three columns.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 13.7 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 13.7 * 28.3464567)
                 '2. Tonne
                 'Gesamt-Tonne - unten
-                Firmenname = PrintGetLabel("Label85")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.1 * 28.3464567)
+                Zeile = PrintGetLabel("Label85")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.1 * 28.3464567)
 
                 '3. Tonne
                 'VA 
-                Firmenname = PrintGetLabel("Label90")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label90")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.5 * 28.3464567)
 
                 '4. Tonne
                 'HA1
-                Firmenname = PrintGetLabel("Label95")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label95")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 14.9 * 28.3464567)
 
                 '5. Tonne
                 'HA2
-                Firmenname = PrintGetLabel("Label100")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label100")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 15.3 * 28.3464567)
 
                 'GG
-                Firmenname = PrintGetLabel("Label105")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label105")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 15.7 * 28.3464567)
 
                 'Linie unten 
                 gfx.DrawLine(New Pen(Color.Black, 0.2), 1 * 28.3464567, 15.8 * 28.3464567, width2 - 2.5 * 28.3464567, 15.8 * 28.3464567)
 
                 'Gewicht die Tonne - Oben
-                Firmenname = PrintGetLabel("Label115") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                Zeile = PrintGetLabel("Label115") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
                 ' Right-aligns to 6 cm: x = 170.08 minus the text width. A text 40 points wide
                 ' starts at 130.08.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 13.7 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 13.7 * 28.3464567)
                 'Gewicht die Tonne - unten
-                Firmenname = PrintGetLabel("Label113") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 14.1 * 28.3464567)
+                Zeile = PrintGetLabel("Label113") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 14.1 * 28.3464567)
                 'VA
-                Firmenname = PrintGetLabel("Label111") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label111") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 14.5 * 28.3464567)
                 'HA1
-                Firmenname = PrintGetLabel("Label109") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label109") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 14.9 * 28.3464567)
                 'HA2
-                Firmenname = PrintGetLabel("Label77") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label77") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 15.3 * 28.3464567)
                 'GG
-                Firmenname = PrintGetLabel("Label73") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label73") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6 * 28.3464567 - textwidth, 15.7 * 28.3464567)
 
                 'GG gesamt Ampel und Text
                 With PrintGetLabelSelf("LabelGG")
@@ -372,184 +372,184 @@ Partial Public Class Achslast
                     ' Overload state is taken from the screen label, not recomputed here.
                     If Not .ForeColor = Color.Red Then
                         'schwarz
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
                         ' The bold total sits at 16.2 cm, below the bottom line at 15.8 cm, in the
                         ' same right-aligned column.
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 6 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 6 * 28.3464567 - textwidth, 16.2 * 28.3464567)
                         'Text
-                        Firmenname = PrintGetLabel("Label64")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        Zeile = PrintGetLabel("Label64")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
                         ' Label64 ends at 5.5 cm and Label65 starts at 5.6 cm, leaving a 0.1 cm
                         ' gap between the two parts.
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 5.5 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label65")
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 5.6 * 28.3464567, 16.6 * 28.3464567)
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 5.5 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label65")
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 5.6 * 28.3464567, 16.6 * 28.3464567)
                     Else
                         'Laenge ermitteln
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
                         'rot
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 6 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
-                        imgFirmenLogo = PrintGetPicture("PictureBox3")
-                        If Not imgFirmenLogo Is Nothing Then
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 6 * 28.3464567 - textwidth, 16.2 * 28.3464567)
+                        img = PrintGetPicture("PictureBox3")
+                        If Not img Is Nothing Then
                             ' The warning picture is placed 0.6 cm left of the start of the
                             ' right-aligned total. Example: text 40 points wide starts at 130.08,
                             ' so the picture is at 153.07 - 40 = 113.07. DrawImage without a size
                             ' uses the picture's own size.
-                            X_Offset = (5.4 * 28.3464567) - zeitwidth
-                            gfx.DrawImage(imgFirmenLogo, X_Offset, 15.9 * 28.3464567)
+                            X_Offset = (5.4 * 28.3464567) - textwidth
+                            gfx.DrawImage(img, X_Offset, 15.9 * 28.3464567)
                         End If
                         'Text
-                        Firmenname = PrintGetLabel("Label64")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 5.5 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label65")
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 5.6 * 28.3464567, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label64")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 5.5 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label65")
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 5.6 * 28.3464567, 16.6 * 28.3464567)
                     End If
                 End With
 
                 'GG gesamt Prozente und Prozentsatz
-                Firmenname = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
                 ' Starts at 6.2 cm, just right of the total that ends at 6 cm.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 16.2 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 16.2 * 28.3464567)
 
                 '1. Linie Hinterachsen
                 'Hinterachse gesamt 
-                Firmenname = PrintGetLabel("Label127")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                Zeile = PrintGetLabel("Label127")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
                 ' The rear axle detail rows start one row lower (14.1 cm). Text is at 6.2 cm and
                 ' the weight is left-aligned at 9 cm.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.1 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.1 * 28.3464567)
                 'Hinterachse 1 
                 'Gewicht
-                Firmenname = PrintGetLabel("Label132")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.1 * 28.3464567)
+                Zeile = PrintGetLabel("Label132")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.1 * 28.3464567)
                 'Text
-                Firmenname = PrintGetLabel("Label126")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label126")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.5 * 28.3464567)
                 'Gewicht
-                Firmenname = PrintGetLabel("Label131")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label131")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.5 * 28.3464567)
 
 
                 'Hinterachse 2 
                 'Text
-                Firmenname = PrintGetLabel("Label125")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label125")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 14.9 * 28.3464567)
                 'Gewicht
-                Firmenname = PrintGetLabel("Label130")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label130")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 14.9 * 28.3464567)
 
                 'Hinterachse 3 
                 'Text
-                Firmenname = PrintGetLabel("Label124")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label124")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 15.3 * 28.3464567)
                 'Gewicht
-                Firmenname = PrintGetLabel("Label129")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label129")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 15.3 * 28.3464567)
 
                 'Hinterachse 4 
                 'Text
-                Firmenname = PrintGetLabel("Label118")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label118")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 6.2 * 28.3464567, 15.7 * 28.3464567)
                 'Gewicht
-                Firmenname = PrintGetLabel("Label128")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label128")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 9 * 28.3464567, 15.7 * 28.3464567)
 
                 'Hinterachse gesamt
                 'Total: 
-                Firmenname = PrintGetLabel("Label78") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 13.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label78") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 13.7 * 28.3464567)
                 'Total VA
-                Firmenname = PrintGetLabel("Label83") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 14.1 * 28.3464567)
+                Zeile = PrintGetLabel("Label83") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 14.1 * 28.3464567)
                 'Total HA1 
-                Firmenname = PrintGetLabel("Label88") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label88") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 14.5 * 28.3464567)
                 'Total HA2 
-                Firmenname = PrintGetLabel("Label93") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label93") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 14.9 * 28.3464567)
                 'Total HA3 
-                Firmenname = PrintGetLabel("Label98") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label98") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 15.3 * 28.3464567)
                 'Total HA4 
-                Firmenname = PrintGetLabel("Label103") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label103") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 15.7 * 28.3464567)
 
 
                 'VA gesamt
                 'Total: 
-                Firmenname = "Total:"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 16.2 * 28.3464567)
+                Zeile = "Total:"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 1 * 28.3464567, 16.2 * 28.3464567)
 
                 'Gewicht VA gesamt - Anpassung ob Prozent unten angefuegt werden 
                 With PrintGetLabelSelf("LabelVA")
                     If Not .ForeColor = Color.Red Then
                         'schwarz
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 13.8 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 13.8 * 28.3464567 - textwidth, 16.2 * 28.3464567)
                         'Text
-                        Firmenname = PrintGetLabel("Label57")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.3 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label35")
+                        Zeile = PrintGetLabel("Label57")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.3 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label35")
                         ' At 20 or more characters the text is split on commas and only the first
                         ' two parts are printed. A text of that length with no comma gives a
                         ' one-element array, so index 1 raises an error and the handler ends the
                         ' export without saving.
-                        If Firmenname.Length < 20 Then
-                            gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
+                        If Zeile.Length < 20 Then
+                            gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
                         Else
-                            Dim FirmennameArray As String() = Firmenname.Split(",")
-                            gfx.DrawString(FirmennameArray(0), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
-                            gfx.DrawString(FirmennameArray(1), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 12.5 * 28.3464567, 17 * 28.3464567)
-                            imgFirmenLogo = PrintGetPicture("PictureBox3")
-                            If Not imgFirmenLogo Is Nothing Then
-                                gfx.DrawImage(imgFirmenLogo, 12 * 28.3464567, 16.6 * 28.3464567)
+                            Dim Teile As String() = Zeile.Split(",")
+                            gfx.DrawString(Teile(0), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
+                            gfx.DrawString(Teile(1), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 12.5 * 28.3464567, 17 * 28.3464567)
+                            img = PrintGetPicture("PictureBox3")
+                            If Not img Is Nothing Then
+                                gfx.DrawImage(img, 12 * 28.3464567, 16.6 * 28.3464567)
                             End If
                         End If
                     Else
                         'Laenge ermitteln
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
                         'rot
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 13.8 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
-                        imgFirmenLogo = PrintGetPicture("PictureBox3")
-                        If Not imgFirmenLogo Is Nothing Then
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 13.8 * 28.3464567 - textwidth, 16.2 * 28.3464567)
+                        img = PrintGetPicture("PictureBox3")
+                        If Not img Is Nothing Then
                             ' The warning picture is 0.6 cm left of the start of the VA total,
                             ' which ends at 13.8 cm.
-                            X_Offset = (13.2 * 28.3464567) - zeitwidth
-                            gfx.DrawImage(imgFirmenLogo, X_Offset, 15.9 * 28.3464567)
+                            X_Offset = (13.2 * 28.3464567) - textwidth
+                            gfx.DrawImage(img, X_Offset, 15.9 * 28.3464567)
                         End If
                         'Text
-                        Firmenname = PrintGetLabel("Label57")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.3 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label35")
+                        Zeile = PrintGetLabel("Label57")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.3 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label35")
                         ' Same rule as the black branch: a text of 20 or more characters needs at
                         ' least one comma, or index 1 fails and nothing is saved.
-                        If Firmenname.Length < 20 Then
-                            gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.4 * 28.3464567, 16.6 * 28.3464567)
+                        If Zeile.Length < 20 Then
+                            gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.4 * 28.3464567, 16.6 * 28.3464567)
                         Else
-                            Dim FirmennameArray As String() = Firmenname.Split(",")
-                            gfx.DrawString(FirmennameArray(0), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
-                            gfx.DrawString(FirmennameArray(1), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.4 * 28.3464567, 17 * 28.3464567)
-                            imgFirmenLogo = PrintGetPicture("PictureBox3")
-                            If Not imgFirmenLogo Is Nothing Then
-                                gfx.DrawImage(imgFirmenLogo, 12 * 28.3464567, 16.6 * 28.3464567)
+                            Dim Teile As String() = Zeile.Split(",")
+                            gfx.DrawString(Teile(0), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.4 * 28.3464567, 16.6 * 28.3464567)
+                            gfx.DrawString(Teile(1), New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 13.4 * 28.3464567, 17 * 28.3464567)
+                            img = PrintGetPicture("PictureBox3")
+                            If Not img Is Nothing Then
+                                gfx.DrawImage(img, 12 * 28.3464567, 16.6 * 28.3464567)
                             End If
                         End If
                     End If
@@ -557,74 +557,74 @@ Partial Public Class Achslast
 
 
                 'VA gesamt Prozente und Prozentsatz
-                Firmenname = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
                 ' Starts at 13.8 cm, where the right-aligned VA total ends.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567, 16.2 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 13.8 * 28.3464567, 16.2 * 28.3464567)
 
                 'HA gesamt
                 'Total: 
-                Firmenname = PrintGetLabel("Label74") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 13.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label74") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 13.7 * 28.3464567)
                 'Total VA
-                Firmenname = PrintGetLabel("Label81") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 14.1 * 28.3464567)
+                Zeile = PrintGetLabel("Label81") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 14.1 * 28.3464567)
                 'Total HA1 
-                Firmenname = PrintGetLabel("Label86") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 14.5 * 28.3464567)
+                Zeile = PrintGetLabel("Label86") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 14.5 * 28.3464567)
                 'Total HA2 
-                Firmenname = PrintGetLabel("Label91") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 14.9 * 28.3464567)
+                Zeile = PrintGetLabel("Label91") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 14.9 * 28.3464567)
                 'Total HA3 
-                Firmenname = PrintGetLabel("Label96") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 15.3 * 28.3464567)
+                Zeile = PrintGetLabel("Label96") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 15.3 * 28.3464567)
                 'Total HA4 
-                Firmenname = PrintGetLabel("Label101") & " kg"
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 15.7 * 28.3464567)
+                Zeile = PrintGetLabel("Label101") & " kg"
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 15.7 * 28.3464567)
 
                 'HA gesamt
                 'Gewicht HA gesamt - Anpassung ob Prozent unten angefuegt werden 
                 With PrintGetLabelSelf("LabelHA")
                     If Not .ForeColor = Color.Red Then
                         'schwarz
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 22.1 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Black, 22.1 * 28.3464567 - textwidth, 16.2 * 28.3464567)
                         'Text
-                        Firmenname = PrintGetLabel("Label58")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 21.6 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label53")
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 21.7 * 28.3464567, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label58")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 21.6 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label53")
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 21.7 * 28.3464567, 16.6 * 28.3464567)
                     Else
                         'Laenge ermitteln
-                        zeitwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                        textwidth = gfx.MeasureString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
                         'rot
-                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 22.1 * 28.3464567 - zeitwidth, 16.2 * 28.3464567)
-                        imgFirmenLogo = PrintGetPicture("PictureBox3")
-                        If Not imgFirmenLogo Is Nothing Then
+                        gfx.DrawString(.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), XBrushes.Red, 22.1 * 28.3464567 - textwidth, 16.2 * 28.3464567)
+                        img = PrintGetPicture("PictureBox3")
+                        If Not img Is Nothing Then
                             ' The warning picture is 0.6 cm left of the start of the HA total,
                             ' which ends at 22.1 cm.
-                            X_Offset = (21.5 * 28.3464567) - zeitwidth
-                            gfx.DrawImage(imgFirmenLogo, X_Offset, 15.9 * 28.3464567)
+                            X_Offset = (21.5 * 28.3464567) - textwidth
+                            gfx.DrawImage(img, X_Offset, 15.9 * 28.3464567)
                         End If
                         'Text
-                        Firmenname = PrintGetLabel("Label58")
-                        zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 21.6 * 28.3464567 - zeitwidth, 16.6 * 28.3464567)
-                        Firmenname = PrintGetLabel("Label53")
-                        gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 21.7 * 28.3464567, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label58")
+                        textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 21.6 * 28.3464567 - textwidth, 16.6 * 28.3464567)
+                        Zeile = PrintGetLabel("Label53")
+                        gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Red, 21.7 * 28.3464567, 16.6 * 28.3464567)
                     End If
                 End With
 
                 'HA gesamt Prozente und Prozentsatz
-                Firmenname = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
                 ' Starts at 22.3 cm, just right of the HA total that ends at 22.1 cm.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.3 * 28.3464567, 16.2 * 28.3464567)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Regular), XBrushes.Black, 22.3 * 28.3464567, 16.2 * 28.3464567)
 
 
                 'Zeichnung
@@ -634,50 +634,50 @@ Partial Public Class Achslast
                 ' it starts. Only the calls that pass xStringFormat use it.
                 xStringFormat.Alignment = XStringAlignment.Far
 
-                Firmenname = "VA"
+                Zeile = "VA"
                 ' The axle marks share y 11.44 cm and are placed under the drawing at 12.8, 18.8
                 ' and 20.9 cm.
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 12.8 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
-                Firmenname = "HA1"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 18.8 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
-                Firmenname = "HA2"
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 20.9 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 12.8 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
+                Zeile = "HA1"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 18.8 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
+                Zeile = "HA2"
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 20.9 * 28.3464567, 11.44 * 28.3464567, xStringFormat)
 
                 'Z
-                Firmenname = PrintGetLabel("LabelZeichnungZ")
-                zeitwidth = gfx.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 13.4 * 28.3464567 - zeitwidth, 5.25 * 28.3464567)
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                textwidth = gfx.MeasureString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold)).Width
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 13.4 * 28.3464567 - textwidth, 5.25 * 28.3464567)
                 'AL----------------------------------
-                Firmenname = PrintGetLabel("LabelZeichnungLaenge")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.2 * 28.3464567, 5 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.2 * 28.3464567, 5 * 28.3464567, xStringFormat)
                 'Y-----------------------------------
-                Firmenname = PrintGetLabel("LabelZeichnungY")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 14.32 * 28.3464567, 5 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungY")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 14.32 * 28.3464567, 5 * 28.3464567, xStringFormat)
                 'A
-                Firmenname = PrintGetLabel("LabelZeichnungA")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 15.4 * 28.3464567, 6.95 * 28.3464567)
+                Zeile = PrintGetLabel("LabelZeichnungA")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 15.4 * 28.3464567, 6.95 * 28.3464567)
                 'WB
-                Firmenname = PrintGetLabel("Label33")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 19.2 * 28.3464567, 7.7 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("Label33")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 19.2 * 28.3464567, 7.7 * 28.3464567, xStringFormat)
 
                 '2.B
-                Firmenname = PrintGetLabel("Label61")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, 15.25 * 28.3464567, 9.55 * 28.3464567)
+                Zeile = PrintGetLabel("Label61")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 7, FontStyle.Regular), XBrushes.Black, 15.25 * 28.3464567, 9.55 * 28.3464567)
 
                 'X1
-                Firmenname = PrintGetLabel("LabelZeichnungX1")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.4 * 28.3464567, 8.75 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.4 * 28.3464567, 8.75 * 28.3464567, xStringFormat)
                 'X2
-                Firmenname = PrintGetLabel("LabelZeichnungX2")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.35 * 28.3464567, 9 * 28.3464567)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.35 * 28.3464567, 9 * 28.3464567)
 
                 'WBT
-                Firmenname = PrintGetLabel("LabelZeichnungWB")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.1 * 28.3464567, 11.84 * 28.3464567, xStringFormat)
-                Firmenname = PrintGetLabel("LabelZeichnungWB2")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.86 * 28.3464567, 11.84 * 28.3464567, xStringFormat)
-                Firmenname = PrintGetLabel("LabelZeichnungWBT")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.5 * 28.3464567, 12.24 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.1 * 28.3464567, 11.84 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungWB2")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 19.86 * 28.3464567, 11.84 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungWBT")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 16.5 * 28.3464567, 12.24 * 28.3464567, xStringFormat)
 
                 'Ueberhang
                 With PrintGetLabelSelf("LabelZeichnungUeberhang")
@@ -687,16 +687,16 @@ Partial Public Class Achslast
                         gfx.DrawString(.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Black, 22.5 * 28.3464567, 11.9 * 28.3464567, xStringFormat)
                     Else
                         gfx.DrawString(.Text, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), XBrushes.Red, 22.5 * 28.3464567, 11.9 * 28.3464567, xStringFormat)
-                        imgFirmenLogo = PrintGetPicture("PictureBox3")
-                        If Not imgFirmenLogo Is Nothing Then
-                            gfx.DrawImage(imgFirmenLogo, 22.5 * 28.3464567, 11.3 * 28.3464567)
+                        img = PrintGetPicture("PictureBox3")
+                        If Not img Is Nothing Then
+                            gfx.DrawImage(img, 22.5 * 28.3464567, 11.3 * 28.3464567)
                         End If
                     End If
                 End With
                 'Prozent
                 'ProzentUeberhang
-                Firmenname = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                gfx.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 22.5 * 28.3464567, 12.24 * 28.3464567, xStringFormat)
+                Zeile = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                gfx.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Regular), XBrushes.Black, 22.5 * 28.3464567, 12.24 * 28.3464567, xStringFormat)
 
 
                 ' EndsWith ignores case, so a name ending in ".PDF" keeps its extension, for
@@ -732,7 +732,7 @@ Partial Public Class Achslast
 
         SaveFileDialog1 = Nothing
         Exit Sub
-err_Renamed:
+Fehler:
         ' The message carries the error description; every failure in the method lands here.
         MessageBox.Show("Create PDF operation failed..." & vbCr & vbCr & Err.Description, "AXLE-LOAD 2.0 - Create PDF operation failed", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
