@@ -25,17 +25,17 @@ Partial Public Class Achslast
         Dim RechteckZeichnung As Rectangle
         Dim TextAktuell As String = ""
         Dim TextBreite As String
-        Dim RandRechts As Integer
-        Dim TextObenFussBreit As Integer
-        Dim TextObenFussHoch As Integer
-        Dim RandOben As Integer
+        Dim SeitenBreite As Integer
+        Dim RahmenBreite As Integer
+        Dim RahmenHoehe As Integer
+        Dim SeitenHoehe As Integer
         Dim PictureNew As Image = Nothing
         Dim PdfDoc As PdfSharp.Pdf.PdfDocument
         Dim cls As Achslastberechnung.cls_PropertyBag(Of String, String)
         Dim gfx As PdfSharp.Drawing.XGraphics
         Dim page As PdfSharp.Pdf.PdfPage
         Dim Rot As PdfSharp.Drawing.XPen
-        Dim VERSText As String
+        Dim GGText As String
         Dim HAText2 As String
         Dim HAText As String
         Dim VAText As String
@@ -43,8 +43,8 @@ Partial Public Class Achslast
         Dim MaxWidth As Double
         Dim MaxHeight As Double
         Dim OptionDialog As EinstellungenDialog
-        Dim CurrentX As Integer
-        Dim CurrentY As Integer
+        Dim CurrentWidth As Integer
+        Dim CurrentHeight As Integer
         Dim NewWidth As Integer
         Dim NewHeight As Integer
         Dim NewWidth2 As Integer
@@ -69,19 +69,19 @@ Partial Public Class Achslast
                 cls = New Achslastberechnung.cls_PropertyBag(Of String, String)
 
                 'Einstellungsdatei pruefen
-                Dim FileInfo As String = System.AppDomain.CurrentDomain.BaseDirectory
-                FileInfo = FileInfo + "settings.dat"
+                Dim SettingsDatei As String = System.AppDomain.CurrentDomain.BaseDirectory
+                SettingsDatei = SettingsDatei + "settings.dat"
 
                 'Datei gefunden?
-                If System.IO.File.Exists(FileInfo) = False Then
+                If System.IO.File.Exists(SettingsDatei) = False Then
                     ' When settings.dat is missing from the program folder, a default file is
                     ' written first so the read below has a file to load. An existing file is not
                     ' replaced here.
                     OptionDialog = New EinstellungenDialog
-                    OptionDialog.ErzeugeStandardEinstellungsFile(FileInfo)
+                    OptionDialog.ErzeugeStandardEinstellungsFile(SettingsDatei)
                 End If
 
-                cls.ReadContentsFromFile(FileInfo)
+                cls.ReadContentsFromFile(SettingsDatei)
 
                 TextAktuell = cls.GetValue("Text", "FirmenName")
 
@@ -105,17 +105,17 @@ Partial Public Class Achslast
                 ' describe the landscape page, about 842 × 595 pt, rounded by the Integer
                 ' variables. All positions below are in points from the top-left corner, with y
                 ' growing downwards and 2.8346 pt per mm.
-                RandRechts = page.Width
-                RandOben = page.Height
+                SeitenBreite = page.Width
+                SeitenHoehe = page.Height
                 'Text wird oben rechts angedruckt
-                TextObenFussBreit = page.Width
-                TextObenFussHoch = page.Height
+                RahmenBreite = page.Width
+                RahmenHoehe = page.Height
 
                 '1 mm sind 2,834645669291339
-                TextObenFussBreit -= PDF_CM '1 cm
+                RahmenBreite -= PDF_CM '1 cm
 
                 'KOPFTEXT
-                TextObenFussHoch -= 56.69291338582678
+                RahmenHoehe -= 56.69291338582678
 
                 'GFX
                 gfx = PdfSharp.Drawing.XGraphics.FromPdfPage(page)
@@ -123,17 +123,17 @@ Partial Public Class Achslast
                 Rot = New PdfSharp.Drawing.XPen(PdfSharp.Drawing.XColor.FromArgb(255, 0, 0))
 
                 'Rahmen
-                RechteckZeichnung.Width = TextObenFussBreit
+                RechteckZeichnung.Width = RahmenBreite
                 ' The frame is the page less 10 mm in width and 20 mm in height, about 814 × 538
                 ' pt. It is placed at (14.17, 42.52), i.e. 5 mm from the left and 15 mm from the
                 ' top, which leaves roughly 5 mm on the right and at the bottom.
-                RechteckZeichnung.Height = TextObenFussHoch
+                RechteckZeichnung.Height = RahmenHoehe
 
                 gfx.DrawRectangle(New Pen(System.Drawing.Color.Black), 14.173228346456694, 42.51968503937008, RechteckZeichnung.Width, RechteckZeichnung.Height)
 
                 'HORIZONTALE LINIE bis zum Bildrand
                 'x1, y1, x2, y2 Koordinaten
-                gfx.DrawLine(New Pen(System.Drawing.Color.Black), 14.173228346456694, RandOben - 51.0236220472441, RandRechts - 14.173228346456694, RandOben - 51.0236220472441)
+                gfx.DrawLine(New Pen(System.Drawing.Color.Black), 14.173228346456694, SeitenHoehe - 51.0236220472441, SeitenBreite - 14.173228346456694, SeitenHoehe - 51.0236220472441)
 
                 '
                 ' PICTURE
@@ -143,27 +143,27 @@ Partial Public Class Achslast
 
                 If PictureNew Is Nothing = False Then
 
-                    Dim NewPosThisX As Integer
-                    Dim NewPosThisY As Integer
-                    Dim NewDrawX As Integer
-                    Dim NewDrawY As Integer
+                    Dim BildX As Integer
+                    Dim BildY As Integer
+                    Dim BildBreite As Integer
+                    Dim BildHoehe As Integer
 
-                    NewPosThisX = 298
-                    NewPosThisY = 142
+                    BildX = 298
+                    BildY = 142
 
                     'zugewiesene Maße in mm
-                    NewDrawX = 146
-                    NewDrawY = 77
+                    BildBreite = 146
+                    BildHoehe = 77
 
                     'Konvertierung der Bildgrösse von mm in Points
-                    NewDrawX = NewDrawX * mmInPoint
-                    NewDrawY = NewDrawY * mmInPoint
+                    BildBreite = BildBreite * mmInPoint
+                    BildHoehe = BildHoehe * mmInPoint
 
                     ' The picture box image is stretched to 146 × 77 mm at x 298, y 142 pt. The
                     ' products 413.86 and 218.27 are rounded by the Integer variables to 414 × 218
                     ' pt. The dimension labels further down have coordinates inside or on the edge
                     ' of this area, and they are drawn later so they appear on top of the picture.
-                    gfx.DrawImage(PictureNew, NewPosThisX, NewPosThisY, NewDrawX, NewDrawY)
+                    gfx.DrawImage(PictureNew, BildX, BildY, BildBreite, BildHoehe)
 
                 End If
 
@@ -172,7 +172,7 @@ Partial Public Class Achslast
 
                 ' The company name sits 10 mm above the bottom page edge. That puts it in the
                 ' strip below the horizontal line, which is drawn 18 mm above the bottom edge.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, RandOben - PDF_CM)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, SeitenHoehe - PDF_CM)
 
                 TextAktuell = ""
 
@@ -197,31 +197,31 @@ Partial Public Class Achslast
                             ' is drawn at one point per pixel. For example, 120 × 60 px becomes
                             ' about 42 × 21 mm. The explicit size passed to DrawImage decides the
                             ' result, not the resolution stored in the image.
-                            CurrentX = PictureNew.Width
-                            CurrentY = PictureNew.Height
+                            CurrentWidth = PictureNew.Width
+                            CurrentHeight = PictureNew.Height
 
                             'Neue Grössen zuweisen
-                            NewWidth = CurrentX
-                            NewHeight = CurrentY
+                            NewWidth = CurrentWidth
+                            NewHeight = CurrentHeight
 
                             ' The limit is 141.73 × 85.04 pt, which is 50 × 30 mm. The logo's
                             ' right edge sits 7 mm from the right page edge and its top 17 mm from
                             ' the top, 2 mm inside the frame. The Integer variables round each
                             ' scaled size to whole points, so 141.73 becomes 142.
-                            If CurrentX <= MaxWidth And CurrentY <= MaxHeight Then
+                            If CurrentWidth <= MaxWidth And CurrentHeight <= MaxHeight Then
 
                                 'Zeichnen des Bildes
-                                gfx.DrawImage(PictureNew, RandRechts - CurrentX - 19.84251968503937, 48.18897637795276, CurrentX, CurrentY)
+                                gfx.DrawImage(PictureNew, SeitenBreite - CurrentWidth - 19.84251968503937, 48.18897637795276, CurrentWidth, CurrentHeight)
 
-                            ElseIf CurrentX > MaxWidth Then
+                            ElseIf CurrentWidth > MaxWidth Then
 
                                 'WIDTH zu groß
-                                NewWidth = CurrentX / (CurrentX / MaxWidth)
-                                NewHeight = CurrentY / (CurrentX / MaxWidth)
+                                NewWidth = CurrentWidth / (CurrentWidth / MaxWidth)
+                                NewHeight = CurrentHeight / (CurrentWidth / MaxWidth)
 
                                 'neue Werte zuweisen für Abprüfung Height
-                                CurrentX = NewWidth
-                                CurrentY = NewHeight
+                                CurrentWidth = NewWidth
+                                CurrentHeight = NewHeight
 
                                 ' Example for the width branch: 400 × 300 px gives a factor of
                                 ' 2.822, so 142 × 106 after rounding. 106 is still over 85.04, so
@@ -230,36 +230,36 @@ Partial Public Class Achslast
                                     NewHeight2 = NewHeight / (NewHeight / MaxHeight)
                                     NewWidth2 = NewWidth / (NewHeight / MaxHeight)
 
-                                    CurrentX = NewWidth2
-                                    CurrentY = NewHeight2
+                                    CurrentWidth = NewWidth2
+                                    CurrentHeight = NewHeight2
 
                                 End If
 
                                 'Zeichnen des Bildes
-                                gfx.DrawImage(PictureNew, RandRechts - CurrentX - 19.84251968503937, 48.18897637795276, CurrentX, CurrentY)
+                                gfx.DrawImage(PictureNew, SeitenBreite - CurrentWidth - 19.84251968503937, 48.18897637795276, CurrentWidth, CurrentHeight)
 
-                            ElseIf CurrentY > MaxHeight Then
+                            ElseIf CurrentHeight > MaxHeight Then
                                 'HEIGHT zu groß
-                                NewWidth = CurrentX / (CurrentY / MaxHeight)
+                                NewWidth = CurrentWidth / (CurrentHeight / MaxHeight)
                                 ' Example for the height branch: 100 × 200 px gives a factor of
                                 ' 2.352, so 42.52 × 85.04, rounded to 43 × 85.
-                                NewHeight = CurrentY / (CurrentY / MaxHeight)
+                                NewHeight = CurrentHeight / (CurrentHeight / MaxHeight)
 
                                 'neue Werte zuweisen für Abprüfung Width
-                                CurrentX = NewWidth
-                                CurrentY = NewHeight
+                                CurrentWidth = NewWidth
+                                CurrentHeight = NewHeight
 
                                 If NewWidth > MaxWidth Then
 
                                     NewHeight2 = NewHeight / (NewHeight / MaxWidth)
                                     NewWidth2 = NewWidth / (NewHeight / MaxWidth)
 
-                                    CurrentX = NewWidth2
-                                    CurrentY = NewHeight2
+                                    CurrentWidth = NewWidth2
+                                    CurrentHeight = NewHeight2
                                 End If
 
                                 'Zeichnen des Bildes
-                                gfx.DrawImage(PictureNew, RandRechts - CurrentX - 19.84251968503937, 48.18897637795276, CurrentX, CurrentY)
+                                gfx.DrawImage(PictureNew, SeitenBreite - CurrentWidth - 19.84251968503937, 48.18897637795276, CurrentWidth, CurrentHeight)
 
                             End If
 
@@ -278,13 +278,13 @@ Partial Public Class Achslast
                 ' The footer sits 2 mm above the bottom page edge, below the frame. The product
                 ' name drawn next is measured and placed so that it ends 5 mm from the right page
                 ' edge, mirroring the 5 mm left margin here.
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14.173228346456694, RandOben - 5.669291338582678)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), 14.173228346456694, SeitenHoehe - 5.669291338582678)
 
                 TextAktuell = "AXLE-LOAD 2.0"
                 Dim size As PdfSharp.Drawing.XSize = gfx.MeasureString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7))
                 TextBreite = CSng(size.Width)
 
-                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), RandRechts - TextBreite - 14.173228346456694, RandOben - 5.669291338582678)
+                gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), SeitenBreite - TextBreite - 14.173228346456694, SeitenHoehe - 5.669291338582678)
 
                 TextAktuell = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 62.36220472440945)
@@ -304,7 +304,7 @@ Partial Public Class Achslast
                 VAText = PrintGetTextBox("TextZulVA")
                 HAText = PrintGetTextBox("TextZulHA")
                 HAText2 = PrintGetTextBox("TextZulHA2")
-                VERSText = PrintGetTextBox("TextZulGG")
+                GGText = PrintGetTextBox("TextZulGG")
 
                 ' An empty permitted load prints as "____", so the summary line keeps every label
                 ' followed by a blank rather than an empty gap before "kg".
@@ -320,11 +320,11 @@ Partial Public Class Achslast
                     HAText2 = "____"
                 End If
 
-                If VERSText = String.Empty Then
-                    VERSText = "____"
+                If GGText = String.Empty Then
+                    GGText = "____"
                 End If
 
-                TextAktuell = "Zul. Achslast VA: " & VAText & " kg | Zul. Achslast 1. HA: " & HAText & " kg | Zul. Achslast 2. HA: " & HAText2 & " kg | Zul. GG: " & VERSText & " kg"
+                TextAktuell = "Zul. Achslast VA: " & VAText & " kg | Zul. Achslast 1. HA: " & HAText & " kg | Zul. Achslast 2. HA: " & HAText2 & " kg | Zul. GG: " & GGText & " kg"
                 gfx.DrawString(TextAktuell, New System.Drawing.Font("Microsoft Sans Serif", 8), New System.Drawing.SolidBrush(System.Drawing.Color.Black), PDF_CM, 104.88188976377954)
 
                 'Textfeld Aufbau
@@ -379,7 +379,7 @@ Partial Public Class Achslast
 
                 'HORIZONTALE LINIE unter dem Tabellenkopf
                 'x1, y1, x2, y2 Koordinaten
-                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 379.8425196850394, RandRechts - 70.86614173228347, 379.8425196850394)
+                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 379.8425196850394, SeitenBreite - 70.86614173228347, 379.8425196850394)
 
                 'TABELLENINHALT BEZEICHNUNGEN
                 TextAktuell = PrintGetLabel("Label80")
@@ -405,7 +405,7 @@ Partial Public Class Achslast
 
                 'HORIZONTALE LINIE WO TABELLE ENDET
                 'x1, y1, x2, y2 Koordinaten
-                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 447.8740157480315, RandRechts - 70.86614173228347, 447.8740157480315)
+                gfx.DrawLine(New Pen(System.Drawing.Color.Black, 0.2), PDF_CM, 447.8740157480315, SeitenBreite - 70.86614173228347, 447.8740157480315)
 
                 'TABELLENINHALT GESAMT
                 TextAktuell = PrintGetLabel("Label115") & " kg"

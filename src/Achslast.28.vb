@@ -37,12 +37,12 @@ Partial Public Class Achslast
             ' On Cancel, nothing is read, drawn or saved.
             If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Dim FirmenName As String = ""
-                Dim HoleProjektNummer As String
+                Dim Zeile As String = ""
+                Dim TextBreite As String
 
                 'Get Firmenname
-                Dim isettingfile As New cls_PropertyBag(Of String, String)
-                Dim inettoeinsetting As EinstellungenDialog
+                Dim Einstellungen As New cls_PropertyBag(Of String, String)
+                Dim dlgEinstellungen As EinstellungenDialog
                 Dim f As String = AppDomain.CurrentDomain.BaseDirectory
                 f &= "settings.dat"
                 ' On the first run, the default settings file is written first, so
@@ -50,17 +50,17 @@ Partial Public Class Achslast
                 ' BaseDirectory ends with a path separator, so plain concatenation gives a path in
                 ' the application folder.
                 If Not IO.File.Exists(f) Then
-                    inettoeinsetting = New EinstellungenDialog
-                    inettoeinsetting.ErzeugeStandardEinstellungsFile(f)
+                    dlgEinstellungen = New EinstellungenDialog
+                    dlgEinstellungen.ErzeugeStandardEinstellungsFile(f)
                 End If
-                isettingfile.ReadContentsFromFile(f)
-                FirmenName = isettingfile.GetValue("Text", "FirmenName")
+                Einstellungen.ReadContentsFromFile(f)
+                Zeile = Einstellungen.GetValue("Text", "FirmenName")
 
                 'Create a New PDF Document
                 Dim newPDF As New PdfSharp.Pdf.PdfDocument()
                 ' Document metadata. Author repeats the company name from the settings.
                 newPDF.Info.Title = "AXLE-LOAD 2.0"
-                newPDF.Info.Author = isettingfile.GetValue("Text", "FirmenName")
+                newPDF.Info.Author = Einstellungen.GetValue("Text", "FirmenName")
                 newPDF.Info.Subject = "Achslastberechnung"
                 newPDF.Info.Keywords = "AXLE-LOAD 2.0, www.vendor.example , Achslastberechnung, axle load calculation"
 
@@ -83,15 +83,15 @@ Partial Public Class Achslast
                 TheDocWidth = TheDocWidth - PDF_CM * 1
                 TheDocHeight = TheDocHeight - PDF_CM * 2
 
-                Dim PicRec As New Rectangle
-                PicRec.Width = TheDocWidth
-                PicRec.Height = TheDocHeight
+                Dim RahmenRec As New Rectangle
+                RahmenRec.Width = TheDocWidth
+                RahmenRec.Height = TheDocHeight
 
                 'Add Graphic Page Side
                 Dim graphicSide As XGraphics = XGraphics.FromPdfPage(NewPDFPageSide)
 
                 Dim PenSide As New XPen(XColor.FromArgb(255, 0, 0))
-                graphicSide.DrawRectangle(New Pen(Color.Black), PDF_CM * 0.5, PDF_CM * 1.5, PicRec.Width, PicRec.Height)
+                graphicSide.DrawRectangle(New Pen(Color.Black), PDF_CM * 0.5, PDF_CM * 1.5, RahmenRec.Width, RahmenRec.Height)
 
 
                 'Draw Line In Picture
@@ -116,19 +116,19 @@ Partial Public Class Achslast
                 End If
 
                 'Draw Firmenname in Document
-                FirmenName = isettingfile.GetValue("Text", "FirmenName")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, DocHeight - PDF_CM * 1)
+                Zeile = Einstellungen.GetValue("Text", "FirmenName")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, DocHeight - PDF_CM * 1)
 
                 'Draw FirmenLogo in Document
-                FirmenName = ""
-                FirmenName = isettingfile.GetValue("Text", "FirmenLogo")
+                Zeile = ""
+                Zeile = Einstellungen.GetValue("Text", "FirmenLogo")
                 ' An empty FirmenLogo setting means no logo. A path that is set but does not exist
                 ' is skipped without notice.
-                If FirmenName <> String.Empty Then
-                    If IO.File.Exists(FirmenName) Then
+                If Zeile <> String.Empty Then
+                    If IO.File.Exists(Zeile) Then
                         ' A file that exists but cannot be read as an image raises here and ends
                         ' in the error handler.
-                        PDF_Logo = New Bitmap(FirmenName)
+                        PDF_Logo = New Bitmap(Zeile)
                         If PDF_Logo IsNot Nothing Then
                             Dim XPic As Integer, YPic As Integer
 
@@ -196,35 +196,35 @@ Partial Public Class Achslast
                 End If
 
                 'Draw Datum To Document
-                FirmenName = DateTime.Now & "   " & GetFileNameWithoutPath(SaveFileDialog.FileName)
+                Zeile = DateTime.Now & "   " & GetFileNameWithoutPath(SaveFileDialog.FileName)
                 ' Date and file name go below the frame, 0.2 PDF_CM above the page edge. The name
                 ' is the one chosen in the dialog, before any ".pdf" is appended further down.
                 ' DateTime.Now is formatted with the current culture.
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), PDF_CM * 0.5, DocHeight - PDF_CM * 1 / 5)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), PDF_CM * 0.5, DocHeight - PDF_CM * 1 / 5)
 
                 'Draw Software Name To Document
-                FirmenName = "AXLE-LOAD 2.0"
+                Zeile = "AXLE-LOAD 2.0"
 
                 Dim TmpStringSize As XSize
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 7))
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 7))
                 ' The measured width is kept in a String. CSng to String and CDbl back both use
                 ' the current culture, so the round trip keeps the value at Single precision.
-                HoleProjektNummer = CSng(TmpStringSize.Width)
+                TextBreite = CSng(TmpStringSize.Width)
 
                 ' Right-aligns the software name so it ends 0.5 PDF_CM from the right page edge.
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), DocWidth - CDbl(HoleProjektNummer) - PDF_CM * 0.5, DocHeight - PDF_CM * 1 / 5)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), DocWidth - CDbl(TextBreite) - PDF_CM * 0.5, DocHeight - PDF_CM * 1 / 5)
 
                 'Draw Projektname And Projektnummer To Document
-                FirmenName = "Achslastberechnung  " & CType(PrintGetLabel("Label43"), String) & " " & CType(PrintGetLabel("Label1"), String)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 2.2)
+                Zeile = "Achslastberechnung  " & CType(PrintGetLabel("Label43"), String) & " " & CType(PrintGetLabel("Label1"), String)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 2.2)
 
                 'Print Projektkunde to Document
-                FirmenName = Me.PrintGetTextBox("TextKunde")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 2.7)
+                Zeile = Me.PrintGetTextBox("TextKunde")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 2.7)
 
                 'Print Fahrzeug name to document
-                FirmenName = Me.PrintGetTextBox("TextFzg")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 3.2)
+                Zeile = Me.PrintGetTextBox("TextFzg")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 3.2)
 
                 'Print Zul. Achslast to document
                 Dim TmpTextZulV As String
@@ -249,116 +249,116 @@ Partial Public Class Achslast
                 If TmpTextZulGG = String.Empty Then
                     TmpTextZulGG = "____"
                 End If
-                FirmenName = "Zul. Achslast VA: " & TmpTextZulV & " kg | Zul. Achslast 1. HA: " & TmpTextZulH & " kg | Zul. Achslast 2. HA: " & TmpTextZulH2 & " kg | Zul. GG: " & TmpTextZulGG & " kg"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 3.7)
+                Zeile = "Zul. Achslast VA: " & TmpTextZulV & " kg | Zul. Achslast 1. HA: " & TmpTextZulH & " kg | Zul. Achslast 2. HA: " & TmpTextZulH2 & " kg | Zul. GG: " & TmpTextZulGG & " kg"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 3.7)
 
 
                 'Print Aufbau Art to document
-                FirmenName = "Aufbau: " & Me.PrintGetTextBox("TextAufbauArt")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 4.2)
+                Zeile = "Aufbau: " & Me.PrintGetTextBox("TextAufbauArt")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 4.2)
 
                 'Print Kran to document
-                FirmenName = "Kran: " & Me.PrintGetTextBox("TextKran")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 4.7)
+                Zeile = "Kran: " & Me.PrintGetTextBox("TextKran")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 4.7)
 
                 'Print Ladebordwand to document
-                FirmenName = "Ladebordwand: " & Me.PrintGetTextBox("TextSELLAVIO")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 5.2)
+                Zeile = "Ladebordwand: " & Me.PrintGetTextBox("TextSELLAVIO")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 5.2)
 
 
                 'Print Gewichtdaten to document
-                FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 8.7)
+                Zeile = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 8.7)
 
-                FirmenName = "Y1 =" & vbTab & "Breite des Krans"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9)
+                Zeile = "Y1 =" & vbTab & "Breite des Krans"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9)
 
-                FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.3)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.3)
 
-                FirmenName = "Y2 =" & vbTab & "Breite der Ladebordwand"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.6)
+                Zeile = "Y2 =" & vbTab & "Breite der Ladebordwand"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.6)
 
-                FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.9)
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 9.9)
 
-                FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.2)
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.2)
 
-                FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.5)
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.5)
 
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.8)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 10.8)
 
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.1)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.1)
 
-                FirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.4)
+                Zeile = "A1 =" & vbTab & "Schwerpunkt des Krans"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.4)
 
-                FirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.7)
+                Zeile = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 11.7)
 
 
                 ' Column headers of the weight table. The values below are right-aligned to 6,
                 ' 13.8 and 22.1 PDF_CM, so each header starts left of its column's right edge.
-                FirmenName = "Gewichte"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 13.3)
-                FirmenName = "Gesamt"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 4.6, PDF_CM * 13.3)
-                FirmenName = "VA"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 12.8, PDF_CM * 13.3)
-                FirmenName = "Hinterachsen gesamt"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 20, PDF_CM * 13.3)
+                Zeile = "Gewichte"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 13.3)
+                Zeile = "Gesamt"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 4.6, PDF_CM * 13.3)
+                Zeile = "VA"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 12.8, PDF_CM * 13.3)
+                Zeile = "Hinterachsen gesamt"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 20, PDF_CM * 13.3)
                 ' Rule under the headers, ending 2.5 PDF_CM before the right page edge. The rule
                 ' further down at 15.8 PDF_CM separates the rows from the totals.
                 graphicSide.DrawLine(New Pen(Color.Black, 0.2), PDF_CM * 1, PDF_CM * 13.4, DocWidth - PDF_CM * 2.5, PDF_CM * 13.4)
 
 
                 Dim TmpLabel As Label
-                FirmenName = Me.PrintGetLabel("Label80")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 13.7)
-                FirmenName = Me.PrintGetLabel("Label85")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label90")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label95")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label100")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label105")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label80")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 13.7)
+                Zeile = Me.PrintGetLabel("Label85")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label90")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label95")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label100")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label105")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 15.7)
                 graphicSide.DrawLine(New Pen(Color.Black, 0.2), PDF_CM * 1, PDF_CM * 15.8, DocWidth - PDF_CM * 2.5, PDF_CM * 15.8)
 
 
                 ' Total column: each value is measured in the same font it is drawn with, then
                 ' placed so it ends at 6 PDF_CM. Rows are 0.4 PDF_CM apart, from 13.7 to 15.7,
                 ' matching the row names drawn at 1 PDF_CM.
-                FirmenName = Me.PrintGetLabel("Label115") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 13.7)
-                FirmenName = Me.PrintGetLabel("Label113") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label111") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label109") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label77") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label73") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label115") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 13.7)
+                Zeile = Me.PrintGetLabel("Label113") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label111") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label109") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label77") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label73") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.7)
 
                 ' A red ForeColor on the form label marks an overload. The PDF copies that state:
                 ' the total and the two status labels are drawn in red and the PictureBox3 warning
@@ -366,147 +366,147 @@ Partial Public Class Achslast
                 TmpLabel = Me.PrintGetLabelSelf("LabelGG")
                 If TmpLabel.ForeColor <> Drawing.Color.Red Then
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
-                    FirmenName = Me.PrintGetLabel("Label64")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
+                    Zeile = Me.PrintGetLabel("Label64")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
                     ' Label64 ends at 5.5 PDF_CM and Label65 starts at 5.6 PDF_CM, so the pair
                     ' reads as one line with a small gap.
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.5 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
-                    FirmenName = Me.PrintGetLabel("Label65")
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.6 * PDF_CM, PDF_CM * 16.6)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.5 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label65")
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5.6 * PDF_CM, PDF_CM * 16.6)
                 Else
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 6 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
                     Dim PicUB As Image
                     PicUB = Me.PrintGetPicture("PictureBox3")
                     If PicUB IsNot Nothing Then
                         Dim FillXUB As Integer
-                        ' HoleProjektNummer still holds the width of the red total drawn just
+                        ' TextBreite still holds the width of the red total drawn just
                         ' above. The icon must be placed before this variable is reused for
                         ' Label64, or it lines up with the wrong text. The icon starts 0.6 PDF_CM
                         ' left of the total's left edge and is drawn at its own size from 15.9
                         ' PDF_CM down.
-                        FillXUB = 5.4 * PDF_CM - CDbl(HoleProjektNummer)
+                        FillXUB = 5.4 * PDF_CM - CDbl(TextBreite)
                         graphicSide.DrawImage(PicUB, FillXUB, PDF_CM * 15.9)
                     End If
 
-                    FirmenName = Me.PrintGetLabel("Label64")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.5 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
-                    FirmenName = Me.PrintGetLabel("Label65")
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.6 * PDF_CM, PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label64")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.5 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label65")
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 5.6 * PDF_CM, PDF_CM * 16.6)
 
 
 
                 End If
                 ' Drawn after the branch and always in black, whatever the overload state. It
                 ' starts at 6.2 PDF_CM, just right of the total.
-                FirmenName = Me.PrintGetLabel("Label119") & "% " & Me.PrintGetLabel("Label117")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 16.2)
+                Zeile = Me.PrintGetLabel("Label119") & "% " & Me.PrintGetLabel("Label117")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 16.2)
 
 
                 ' Two further columns at 6.2 and 9 PDF_CM share the rows of the weight table. They
                 ' are left-aligned, so the measured widths are not used for placement.
-                FirmenName = Me.PrintGetLabel("Label127")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label132")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label126")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label131")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label125")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label130")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label124")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label129")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label118")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 15.7)
-                FirmenName = Me.PrintGetLabel("Label128")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label127")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label132")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label126")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label131")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label125")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label130")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label124")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label129")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label118")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 6.2, PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label128")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 9 * PDF_CM, PDF_CM * 15.7)
 
                 ' Front-axle column: values end at 13.8 PDF_CM, on the same rows as the total
                 ' column.
-                FirmenName = Me.PrintGetLabel("Label78") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 13.7)
-                FirmenName = Me.PrintGetLabel("Label83") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label88") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label93") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label98") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label103") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label78") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 13.7)
+                Zeile = Me.PrintGetLabel("Label83") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label88") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label93") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label98") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label103") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.7)
 
 
-                FirmenName = "Total:"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 16.2)
+                Zeile = "Total:"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 16.2)
                 TmpLabel = Me.PrintGetLabelSelf("LabelVA")
                 ' Front-axle total. Same colour rule as the overall total; here the status labels
                 ' end at 13.3 and start at 13.4 PDF_CM.
                 If TmpLabel.ForeColor <> Drawing.Color.Red Then
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
-                    FirmenName = Me.PrintGetLabel("Label57")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.3 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label57")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 13.3 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
 
-                    FirmenName = Me.PrintGetLabel("Label35")
+                    Zeile = Me.PrintGetLabel("Label35")
                     ' A Label35 text of 20 or more characters is split at its commas. The part
                     ' before the first comma stays on the status line; the part after it goes red
                     ' on the line below, with the warning picture beside it. Any further
                     ' comma-separated parts are not printed. Without a comma, TextStrings(1)
                     ' raises and the error handler ends the export without saving.
-                    If FirmenName.Length() < 20 Then
-                        graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 13.4, PDF_CM * 16.6)
+                    If Zeile.Length() < 20 Then
+                        graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 13.4, PDF_CM * 16.6)
                     Else
-                        Dim TextStrings() As String = FirmenName.Split(","c)
+                        Dim TextStrings() As String = Zeile.Split(","c)
                         graphicSide.DrawString(TextStrings(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 13.4, PDF_CM * 16.6)
                         graphicSide.DrawString(TextStrings(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), PDF_CM * 12.5, PDF_CM * 17)
 
@@ -519,8 +519,8 @@ Partial Public Class Achslast
                     End If
                 Else
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 13.8 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 13.8 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
                     Dim PicUB As Image
                     PicUB = Me.PrintGetPicture("PictureBox3")
@@ -529,20 +529,20 @@ Partial Public Class Achslast
                         ' Same order rule as in the overall column: the width used here is that of
                         ' the red front-axle total, so the icon sits 0.6 PDF_CM left of that text.
                         ' Measuring Label57 first would move the icon.
-                        FillXUB = 13.2 * PDF_CM - CDbl(HoleProjektNummer)
+                        FillXUB = 13.2 * PDF_CM - CDbl(TextBreite)
                         graphicSide.DrawImage(PicUB, FillXUB, PDF_CM * 15.9)
                     End If
 
-                    FirmenName = Me.PrintGetLabel("Label57")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.3 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label57")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 13.3 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
 
-                    FirmenName = Me.PrintGetLabel("Label35")
-                    If FirmenName.Length() < 20 Then
-                        graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), PDF_CM * 13.4, PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label35")
+                    If Zeile.Length() < 20 Then
+                        graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), PDF_CM * 13.4, PDF_CM * 16.6)
                     Else
-                        Dim TextStrings() As String = FirmenName.Split(","c)
+                        Dim TextStrings() As String = Zeile.Split(","c)
                         graphicSide.DrawString(TextStrings(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 13.4, PDF_CM * 16.6)
                         graphicSide.DrawString(TextStrings(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), PDF_CM * 13.4, PDF_CM * 17)
 
@@ -556,54 +556,54 @@ Partial Public Class Achslast
 
 
                 End If
-                FirmenName = Me.PrintGetLabel("LabelProzVA") & "% " & Me.PrintGetLabel("Label69")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 14.0, PDF_CM * 16.2)
+                Zeile = Me.PrintGetLabel("LabelProzVA") & "% " & Me.PrintGetLabel("Label69")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM * 14.0, PDF_CM * 16.2)
 
 
                 ' Rear-axle column: values end at 22.1 PDF_CM.
-                FirmenName = Me.PrintGetLabel("Label74") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 13.7)
-                FirmenName = Me.PrintGetLabel("Label81") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.1)
-                FirmenName = Me.PrintGetLabel("Label86") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.5)
-                FirmenName = Me.PrintGetLabel("Label91") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 14.9)
-                FirmenName = Me.PrintGetLabel("Label96") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.3)
-                FirmenName = Me.PrintGetLabel("Label101") & " kg"
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 15.7)
+                Zeile = Me.PrintGetLabel("Label74") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 13.7)
+                Zeile = Me.PrintGetLabel("Label81") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.1)
+                Zeile = Me.PrintGetLabel("Label86") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.5)
+                Zeile = Me.PrintGetLabel("Label91") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 14.9)
+                Zeile = Me.PrintGetLabel("Label96") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.3)
+                Zeile = Me.PrintGetLabel("Label101") & " kg"
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 15.7)
 
                 ' Rear-axle total. Same colour rule; the status labels end at 21.6 and start at
                 ' 21.7 PDF_CM.
                 TmpLabel = Me.PrintGetLabelSelf("LabelHA")
                 If TmpLabel.ForeColor <> Drawing.Color.Red Then
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
-                    FirmenName = Me.PrintGetLabel("Label58")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
-                    FirmenName = Me.PrintGetLabel("Label53")
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.7 * PDF_CM, PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label58")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.6 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label53")
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 21.7 * PDF_CM, PDF_CM * 16.6)
                 Else
                     TmpStringSize = graphicSide.MeasureString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 22.1 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.2)
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(TmpLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 22.1 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.2)
 
                     Dim PicUB As Image
                     PicUB = Me.PrintGetPicture("PictureBox3")
@@ -612,19 +612,19 @@ Partial Public Class Achslast
                         ' Same order rule for the rear-axle column: the icon uses the width of the
                         ' red rear total, measured on the line above, and starts 0.6 PDF_CM left
                         ' of it.
-                        FillXUB = 21.5 * PDF_CM - CDbl(HoleProjektNummer)
+                        FillXUB = 21.5 * PDF_CM - CDbl(TextBreite)
                         graphicSide.DrawImage(PicUB, FillXUB, PDF_CM * 15.9)
                     End If
 
-                    FirmenName = Me.PrintGetLabel("Label58")
-                    TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
-                    HoleProjektNummer = CSng(TmpStringSize.Width)
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.6 * PDF_CM - CDbl(HoleProjektNummer), PDF_CM * 16.6)
-                    FirmenName = Me.PrintGetLabel("Label53")
-                    graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.7 * PDF_CM, PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label58")
+                    TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
+                    TextBreite = CSng(TmpStringSize.Width)
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.6 * PDF_CM - CDbl(TextBreite), PDF_CM * 16.6)
+                    Zeile = Me.PrintGetLabel("Label53")
+                    graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 21.7 * PDF_CM, PDF_CM * 16.6)
                 End If
-                FirmenName = Me.PrintGetLabel("LabelProzHA") & "% " & Me.PrintGetLabel("Label68")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.3 * PDF_CM, PDF_CM * 16.2)
+                Zeile = Me.PrintGetLabel("LabelProzHA") & "% " & Me.PrintGetLabel("Label68")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.3 * PDF_CM, PDF_CM * 16.2)
 
                 'Print Zeichnung Daten
                 Dim TmpZF As New XStringFormat
@@ -633,53 +633,53 @@ Partial Public Class Achslast
                     ' not its left edge. Draws without TmpZF use the left edge.
                     .Alignment = XStringAlignment.Center
                 End With
-                FirmenName = "VA"
+                Zeile = "VA"
                 ' The drawing labels from here on sit at fixed page positions laid out against the
                 ' PictureBox2 picture placed above at 298/142 points, 146 x 77 mm. Moving or
                 ' resizing that picture means moving these labels as well.
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 12.8, PDF_CM * 11.44, TmpZF)
-                FirmenName = "HA1"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 18.8, PDF_CM * 11.44, TmpZF)
-                FirmenName = "HA2"
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 20.9, PDF_CM * 11.44, TmpZF)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 12.8, PDF_CM * 11.44, TmpZF)
+                Zeile = "HA1"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 18.8, PDF_CM * 11.44, TmpZF)
+                Zeile = "HA2"
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 20.9, PDF_CM * 11.44, TmpZF)
 
-                FirmenName = Me.PrintGetLabel("LabelZeichnungZ")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
+                Zeile = Me.PrintGetLabel("LabelZeichnungZ")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                TextBreite = CSng(TmpStringSize.Width)
                 ' Z is right-aligned to end at 13.4 PDF_CM. A2 further down likewise ends at 24.1
                 ' PDF_CM.
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 13.4 - CDbl(HoleProjektNummer), PDF_CM * 5.25)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungLaenge")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 19.2, PDF_CM * 5, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungY1")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 14.35, PDF_CM * 5, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungA1")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 15.4, PDF_CM * 6.95)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungY2")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.5, PDF_CM * 5, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungA2")
-                TmpStringSize = graphicSide.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
-                HoleProjektNummer = CSng(TmpStringSize.Width)
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.1 - CDbl(HoleProjektNummer), PDF_CM * 8.65)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 13.4 - CDbl(TextBreite), PDF_CM * 5.25)
+                Zeile = Me.PrintGetLabel("LabelZeichnungLaenge")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 19.2, PDF_CM * 5, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungY1")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 14.35, PDF_CM * 5, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungA1")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 15.4, PDF_CM * 6.95)
+                Zeile = Me.PrintGetLabel("LabelZeichnungY2")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.5, PDF_CM * 5, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungA2")
+                TmpStringSize = graphicSide.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                TextBreite = CSng(TmpStringSize.Width)
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 24.1 - CDbl(TextBreite), PDF_CM * 8.65)
 
                 'Draw Zeichnung Daten from Weite
-                FirmenName = Me.PrintGetLabel("Label33")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 19.2, PDF_CM * 7.7, TmpZF)
-                FirmenName = Me.PrintGetLabel("Label61")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 15.25 * PDF_CM, PDF_CM * 9.55)
+                Zeile = Me.PrintGetLabel("Label33")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM * 19.2, PDF_CM * 7.7, TmpZF)
+                Zeile = Me.PrintGetLabel("Label61")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 15.25 * PDF_CM, PDF_CM * 9.55)
 
-                FirmenName = Me.PrintGetLabel("LabelZeichnungX1")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 16.4, PDF_CM * 8.75, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungX2")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 19.35, PDF_CM * 9)
+                Zeile = Me.PrintGetLabel("LabelZeichnungX1")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 16.4, PDF_CM * 8.75, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungX2")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 19.35, PDF_CM * 9)
 
 
-                FirmenName = Me.PrintGetLabel("LabelZeichnungWB")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.1 * PDF_CM, PDF_CM * 11.84, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungWB2")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 19.87 * PDF_CM, PDF_CM * 11.84, TmpZF)
-                FirmenName = Me.PrintGetLabel("LabelZeichnungWBT")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.5 * PDF_CM, PDF_CM * 12.24, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungWB")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.1 * PDF_CM, PDF_CM * 11.84, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungWB2")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 19.87 * PDF_CM, PDF_CM * 11.84, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelZeichnungWBT")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 16.5 * PDF_CM, PDF_CM * 12.24, TmpZF)
                 TmpLabel = Me.PrintGetLabelSelf("LabelZeichnungUeberhang")
                 ' An overhang label shown red on the form is drawn red here, with the warning
                 ' picture above it at 11.3 PDF_CM.
@@ -696,8 +696,8 @@ Partial Public Class Achslast
                 End If
                 ' The overhang percentage is centred under the overhang value and is always drawn
                 ' in black.
-                FirmenName = Me.PrintGetLabel("LabelProzUeberhang") & " % " & Me.PrintGetLabel("Label63")
-                graphicSide.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 22.5 * PDF_CM, PDF_CM * 12.24, TmpZF)
+                Zeile = Me.PrintGetLabel("LabelProzUeberhang") & " % " & Me.PrintGetLabel("Label63")
+                graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 22.5 * PDF_CM, PDF_CM * 12.24, TmpZF)
 
                 'End of Side Page
                 'Save Pdf to disc

@@ -20,7 +20,7 @@ Partial Public Class Achslast
         On Error GoTo ERR_Handler
 
         Dim fileDlg As New SaveFileDialog()
-        Dim FirmenName As String = ""
+        Dim Zeile As String = ""
 
         With fileDlg
             If RegisterKarte.SelectedTab.Name <> String.Empty Then
@@ -41,20 +41,20 @@ Partial Public Class Achslast
                 ' Settings are read from settings.dat beside the executable. A missing file is
                 ' first created with default values, so ReadContentsFromFile below finds a file to
                 ' read.
-                Dim ApplicationFile As String = AppDomain.CurrentDomain.BaseDirectory
-                ApplicationFile += "settings.dat"
+                Dim SettingsFile As String = AppDomain.CurrentDomain.BaseDirectory
+                SettingsFile += "settings.dat"
 
                 'Wenn die File noch nicht existiert neue erzeugen
-                If Not File.Exists(ApplicationFile) Then
+                If Not File.Exists(SettingsFile) Then
                     Dim settingsform As New EinstellungenDialog
-                    settingsform.ErzeugeStandardEinstellungsFile(ApplicationFile)
+                    settingsform.ErzeugeStandardEinstellungsFile(SettingsFile)
                 End If
 
                 'Lesen
-                PropertyBag.ReadContentsFromFile(ApplicationFile)
+                PropertyBag.ReadContentsFromFile(SettingsFile)
 
                 ' FirmenName aus Settings lesen.
-                FirmenName = PropertyBag.GetValue("Text", "FirmenName")
+                Zeile = PropertyBag.GetValue("Text", "FirmenName")
 
                 Dim document As PdfDocument = New PdfDocument
 
@@ -122,19 +122,19 @@ Partial Public Class Achslast
                 End If
 
                 'Firmen Name ganz unten links
-                FirmenName = PropertyBag.GetValue("Text", "FirmenName")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, Height - PDF_CM)
+                Zeile = PropertyBag.GetValue("Text", "FirmenName")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, Height - PDF_CM)
 
                 'Firmenlogo oben rechts
-                FirmenName = ""
-                FirmenName = PropertyBag.GetValue("Text", "FirmenLogo")
+                Zeile = ""
+                Zeile = PropertyBag.GetValue("Text", "FirmenLogo")
 
                 ' The logo path comes from the settings. An empty value or a missing file skips
                 ' the logo without an error. The bitmap's pixel dimensions are used directly as
                 ' point sizes.
-                If FirmenName <> String.Empty AndAlso File.Exists(FirmenName) Then
+                If Zeile <> String.Empty AndAlso File.Exists(Zeile) Then
 
-                    img = New Bitmap(FirmenName)
+                    img = New Bitmap(Zeile)
                     'Wenn vorhanden
                     If (Not img Is Nothing) Then
 
@@ -183,48 +183,48 @@ Partial Public Class Achslast
 
                     End If 'If (Not img Is Nothing)
                     img.Dispose()
-                End If   'If FirmenName <> String.Empty AndAlso File.Exists(FirmenName)
+                End If   'If Zeile <> String.Empty AndAlso File.Exists(Zeile)
 
                 'Datum ganz unten links mit PDF File Name
-                FirmenName = DateTime.Now & "   " & GetFileNameWithoutPath(fileDlg.FileName)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14.173228346456694, Height - 5.669291338582678)
+                Zeile = DateTime.Now & "   " & GetFileNameWithoutPath(fileDlg.FileName)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14.173228346456694, Height - 5.669291338582678)
 
                 '+++++++++++++
                 'Achslast 
                 '+++++++++++++
-                FirmenName = "AXLE-LOAD 2.0"
+                Zeile = "AXLE-LOAD 2.0"
                 Dim sF As String
 
-                Dim fs As XSize = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 7))
+                Dim fs As XSize = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 7))
                 ' This right-aligns the program name 5 mm from the right edge: x = page width −
                 ' text width − 5 mm.
                 sF = CSng(fs.Width)
 
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), Width - sF - 14.173228346456694, Height - 5.669291338582678)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), Width - sF - 14.173228346456694, Height - 5.669291338582678)
 
 
                 '+++++++++++++++++++++++++++++++++++++++++++++	
                 '+++++++++++++++
                 'Achslastberechnung wer wann
                 '+++++++++++++++
-                FirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
 
                 '+++++++++++++++++++++
                 'Kundenname string und und fahrzeug nehmen
                 '+++++++++++++++++++++
-                FirmenName = PrintGetTextBox("TextKunde")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
+                Zeile = PrintGetTextBox("TextKunde")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
                 '+++++++++++++++++++++
                 'Fahrzeug
                 '+++++++++++++++++++++
-                FirmenName = PrintGetTextBox("TextFzg")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
+                Zeile = PrintGetTextBox("TextFzg")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
 
                 Dim vaZul As String = PrintGetTextBox("TextZulVA")
                 Dim haZul As String = PrintGetTextBox("TextZulHA")
-                Dim ha1Zul As String = PrintGetTextBox("TextZulHA2")
+                Dim ha2Zul As String = PrintGetTextBox("TextZulHA2")
                 Dim ggZul As String = PrintGetTextBox("TextZulGG")
 
                 ' An empty permitted load prints as "____" instead of leaving a gap before "kg" in
@@ -235,91 +235,91 @@ Partial Public Class Achslast
                 If haZul = String.Empty Then
                     haZul = "____"
                 End If
-                If ha1Zul = String.Empty Then
-                    ha1Zul = "____"
+                If ha2Zul = String.Empty Then
+                    ha2Zul = "____"
                 End If
                 If ggZul = String.Empty Then
                     ggZul = "____"
                 End If
 
-                FirmenName = "Zul. Achslast VA: " & vaZul & " kg | Zul. Achslast 1. HA: " & haZul & " kg | Zul. Achslast 2. HA: " & ha1Zul & " kg | Zul. GG: " & ggZul & " kg"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
+                Zeile = "Zul. Achslast VA: " & vaZul & " kg | Zul. Achslast 1. HA: " & haZul & " kg | Zul. Achslast 2. HA: " & ha2Zul & " kg | Zul. GG: " & ggZul & " kg"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
                 '+++++++++++++++++++++++++++++++++++++++++++++	
                 '+++++++++++++++
                 'Aufbauart Kran SELLAVIO
                 '+++++++++++++++
-                FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
 
-                FirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
 
-                FirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 147.40157480314963)
+                Zeile = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 147.40157480314963)
 
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 'Beschriftung der Zeichnung
                 '++++++++++++++++++++++++++++++++++++++++++++++++++++++
                 'Z = Mitte VA bis krankbeginn
-                FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                Zeile = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
                 ' The legend lines for the drawing dimensions start at 90 mm and are 3 mm (8.5 pt)
                 ' apart.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 255.1181102362205)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 255.1181102362205)
 
                 'Y = Breite des Krans
-                FirmenName = "Y =" & vbTab & "Breite des Krans"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
 
                 'Aufbaulänge
-                FirmenName = "AL =" & vbTab & "Aufbaulänge außen"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
+                Zeile = "AL =" & vbTab & "Aufbaulänge außen"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
 
                 'Radstand VA erste Achse
-                FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
 
                 'Radstand HA erste Achse
-                FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
 
                 'Radstand Theoretisch
-                FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
 
                 'X1
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
 
                 'X2
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
 
                 'A1
-                FirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
+                Zeile = "A1 =" & vbTab & "Schwerpunkt des Krans"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
 
                 'A2
-                FirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
+                Zeile = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 ''+++++++++++++++++++++
                 ''Spaltentitel für die LKW Daten
                 ''+++++++++++++++++++++
-                FirmenName = "Gewichte"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
+                Zeile = "Gewichte"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
 
                 'Gesamt spalte erste Spalte
-                FirmenName = "Gesamt"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
+                Zeile = "Gesamt"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
 
                 'VA spalte
-                FirmenName = "VA"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 377.0078740157481)
+                Zeile = "VA"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 377.0078740157481)
 
                 'HA gesamt
-                FirmenName = "Hinterachsen gesamt"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 566.9291338582677, 377.0078740157481)
+                Zeile = "Hinterachsen gesamt"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 566.9291338582677, 377.0078740157481)
 
                 '++++++++++++++++++++++++++++++
                 'Linie drunter!
@@ -330,40 +330,40 @@ Partial Public Class Achslast
                 '+++++++++++++++
                 'Zugfahrzeug
                 '++++++++++++++++++++++++++++++	
-                FirmenName = PrintGetLabel("Label80")
+                Zeile = PrintGetLabel("Label80")
                 ' Table rows are 4 mm (11.34 pt) apart, from 137 mm to 157 mm. The rule at 158 mm
                 ' and the total lines at 162 mm and 166 mm follow them, so adding a row means
                 ' moving those as well.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
 
                 '++++++++++++
                 'Kran
                 '+++++++++++
-                FirmenName = PrintGetLabel("Label85")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
+                Zeile = PrintGetLabel("Label85")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
 
                 '++++++++++++
                 'SELLAVIO
                 '+++++++++++
-                FirmenName = PrintGetLabel("Label90")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
+                Zeile = PrintGetLabel("Label90")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
 
                 '++++++++++++
                 'Aufbau
                 '+++++++++++
-                FirmenName = PrintGetLabel("Label95")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
+                Zeile = PrintGetLabel("Label95")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
 
                 '++++++++++++++++++++++++++++++++++++
                 'Container oder sonstiges Fahrzeug
                 '++++++++++++++++++++++++++++++++++++
                 'Container
-                FirmenName = PrintGetLabel("Label100")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
+                Zeile = PrintGetLabel("Label100")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
 
                 ' Container Typ
-                FirmenName = PrintGetLabel("Label105")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
+                Zeile = PrintGetLabel("Label105")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
                 '++++++++++++++++++++++++++++++
                 'Linie drunter!
@@ -373,53 +373,53 @@ Partial Public Class Achslast
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG * Z
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label115") & " kg"
+                Zeile = PrintGetLabel("Label115") & " kg"
                 ' "Gesamt" values are right-aligned at 60 mm (170.08 pt) by subtracting the
                 ' measured text width. Measuring and drawing must use the same font, or the right
                 ' edge drifts.
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 388.3464566929134)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 388.3464566929134)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG *Y
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label113") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label113") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 399.68503937007875)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 399.68503937007875)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG AL
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label111") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label111") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 411.02362204724415)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 411.02362204724415)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG WB1
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label109") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label109") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 422.3622047244095)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 422.3622047244095)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben GG [VA 1 + VA1]
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label77") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label77") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 433.70078740157487)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 433.70078740157487)
 
                 '^++++++++++++++++++++++++++++++++++++
                 ' Gewids.angaben Container GG
                 '^++++++++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label73") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label73") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 445.0393700787402)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - sF, 445.0393700787402)
 
                 'zul GG Text
                 Dim myLabelgg As Label
@@ -435,15 +435,15 @@ Partial Public Class Achslast
 
                     graph.DrawString(myLabelgg.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 170.07874015748033 - sF, 459.2125984251969)
 
-                    FirmenName = PrintGetLabel("Label64")
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
                     ' Label64 is right-aligned at 55 mm and Label65 starts 1 mm to its right, so
                     ' the two read as one line under the total.
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 155.90551181102364 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 155.90551181102364 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label65")
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 158.74015748031496, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 158.74015748031496, 470.55118110236225)
 
                 Else
                     fs = graph.MeasureString(myLabelgg.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
@@ -460,125 +460,125 @@ Partial Public Class Achslast
                         graph.DrawImage(pic, CInt(153.0708661417323 - sF), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label64")
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 155.90551181102364 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 155.90551181102364 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label65")
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 158.74015748031496, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 158.74015748031496, 470.55118110236225)
                 End If	'If farb <> Color.Red Then
 
                 ' The percentage text starts at 62 mm, 2 mm right of the right-aligned total.
-                FirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 459.2125984251969)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 459.2125984251969)
 
                 '++++++++++++++++++++
                 ' Gewichtsangaben von der VA
                 '++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label127")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label127")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
                 ' The front-axle detail values are left-aligned in two columns at 62 mm and 90 mm.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 399.68503937007875)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label132")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label132")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
 
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 399.68503937007875)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 399.68503937007875)
 
                 '++++++++++++++++++++
                 'Gewichtsangeben von der VA1
                 '++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label126")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label126")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
 
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 411.02362204724415)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label131")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label131")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 411.02362204724415)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 411.02362204724415)
 
                 '++++++++++++++++++++
                 'Gewichtsangeben von der VA2
                 '++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label125")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label125")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 422.3622047244095)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label130")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label130")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 422.3622047244095)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 422.3622047244095)
 
                 '++++++++++++++++++++
                 ' Gewichtsangeben von der VA3
                 '++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label124")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label124")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 433.70078740157487)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label129")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label129")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 433.70078740157487)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label118")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label118")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 445.0393700787402)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 445.0393700787402)
 
-                FirmenName = PrintGetLabel("Label128")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label128")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 445.0393700787402)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 445.0393700787402)
 
                 'Label78.kg
-                FirmenName = PrintGetLabel("Label78") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label78") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
                 ' VA column values are right-aligned at 138 mm (391.18 pt), using the same
                 ' measure-then-subtract rule.
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 388.3464566929134)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 388.3464566929134)
 
                 'Label83.kg
-                FirmenName = PrintGetLabel("Label83") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label83") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 399.68503937007875)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 399.68503937007875)
 
                 'Label88.kg
-                FirmenName = PrintGetLabel("Label88") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label88") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 411.02362204724415)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 411.02362204724415)
 
                 'Label93.kg
-                FirmenName = PrintGetLabel("Label93") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label93") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 422.3622047244095)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 422.3622047244095)
 
                 'Label98.kg
-                FirmenName = PrintGetLabel("Label98") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label98") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 433.70078740157487)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 433.70078740157487)
 
                 'Label103.kg
-                FirmenName = PrintGetLabel("Label103") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label103") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 445.0393700787402)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - sF, 445.0393700787402)
 
                 '++++++Total text
-                FirmenName = "Total:"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
+                Zeile = "Total:"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
                 '++++++++++++++++++++++++++++++
                 ' Total VA
@@ -594,22 +594,22 @@ Partial Public Class Achslast
 
                     graph.DrawString(myLabelva.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 391.18110236220474 - sF, 459.2125984251969)
 
-                    FirmenName = PrintGetLabel("Label57")
+                    Zeile = PrintGetLabel("Label57")
 
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
 
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 377.0078740157481 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 377.0078740157481 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' A text of 20 or more characters is split at its commas, and only the first
                     ' two parts are printed. Such a text must contain a comma, otherwise
                     ' Strings(1) is out of range and ERR_Handler ends the export before anything
                     ' is saved.
-                    If FirmenName.Length < 20 Then
-                        graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
+                    If Zeile.Length < 20 Then
+                        graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                     Else
-                        Dim Strings() As String = FirmenName.Split(","c)
+                        Dim Strings() As String = Zeile.Split(","c)
                         graph.DrawString(Strings(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                         graph.DrawString(Strings(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 354.33070866141736, 481.8897637795276)
                         Dim pic As Image = PrintGetPicture("PictureBox3")
@@ -630,21 +630,21 @@ Partial Public Class Achslast
                         graph.DrawImage(pic, CInt(374.1732283464567 - sF), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label57")
+                    Zeile = PrintGetLabel("Label57")
 
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
 
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 377.0078740157481 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 377.0078740157481 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' In the overload branch a short text is printed red. A long text keeps the
                     ' same comma rule: the first part is black and the second is red one row (4
                     ' mm) lower.
-                    If FirmenName.Length < 20 Then
-                        graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 470.55118110236225)
+                    If Zeile.Length < 20 Then
+                        graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 470.55118110236225)
                     Else
-                        Dim Strings() As String = FirmenName.Split(","c)
+                        Dim Strings() As String = Zeile.Split(","c)
                         graph.DrawString(Strings(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                         graph.DrawString(Strings(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 481.8897637795276)
                         'Bild das Warndreieck
@@ -658,76 +658,76 @@ Partial Public Class Achslast
                 '++++++++++++++++++++++++++++++
                 ' Total VA %
                 '++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 396.85039370078744, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 396.85039370078744, 459.2125984251969)
 
                 '++++++++++++++++++++++++++++++
                 ' Total HA gesamt kg
                 '++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("Label74") & " kg"
+                Zeile = PrintGetLabel("Label74") & " kg"
                 ' Rear-axle column values are right-aligned at 221 mm (626.46 pt).
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
 
                 'Label74.kg
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 388.3464566929134)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 388.3464566929134)
 
                 'Label81.kg
-                FirmenName = PrintGetLabel("Label81") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label81") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 399.68503937007875)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 399.68503937007875)
 
                 'Label86.kg
-                FirmenName = PrintGetLabel("Label86") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label86") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 411.02362204724415)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 411.02362204724415)
 
                 'Label91.kg
-                FirmenName = PrintGetLabel("Label91") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label91") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 422.3622047244095)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 422.3622047244095)
 
                 'Label96.kg
-                FirmenName = PrintGetLabel("Label96") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label96") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 433.70078740157487)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 433.70078740157487)
 
                 'Label101.kg
-                FirmenName = PrintGetLabel("Label101") & " kg"
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label101") & " kg"
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 sF = CSng(fs.Width)
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 445.0393700787402)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - sF, 445.0393700787402)
 
                 '++++++++++++++++++++++++++++++
                 ' Total HA
                 '++++++++++++++++++++++++++++++
-                Dim myLabela As Label
-                myLabela = PrintGetLabelSelf("LabelHA")
-                Dim farb_ha As Color = myLabela.ForeColor
+                Dim myLabelha As Label
+                myLabelha = PrintGetLabelSelf("LabelHA")
+                Dim farb_ha As Color = myLabelha.ForeColor
 
                 ' This uses the same colour rule: only Color.Red on LabelHA turns the rear-axle
                 ' total red and adds the warning triangle.
                 If farb_ha <> Color.Red Then
-                    fs = graph.MeasureString(myLabela.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    fs = graph.MeasureString(myLabelha.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     sF = CSng(fs.Width)
 
-                    graph.DrawString(myLabela.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 626.4566929133858 - sF, 459.2125984251969)
+                    graph.DrawString(myLabelha.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 626.4566929133858 - sF, 459.2125984251969)
 
-                    FirmenName = PrintGetLabel("Label58")
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 612.2834645669292 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 612.2834645669292 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label53")
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 615.1181102362206, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 615.1181102362206, 470.55118110236225)
                 Else
-                    fs = graph.MeasureString(myLabela.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+                    fs = graph.MeasureString(myLabelha.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     sF = CSng(fs.Width)
-                    graph.DrawString(myLabela.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 626.4566929133858 - sF, 459.2125984251969)
+                    graph.DrawString(myLabelha.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 626.4566929133858 - sF, 459.2125984251969)
 
                     'Bild das Warndreieck
                     Dim pic As Image = PrintGetPicture("PictureBox3")
@@ -737,77 +737,77 @@ Partial Public Class Achslast
                         graph.DrawImage(pic, CInt(609.4488188976378 - sF), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label58")
-                    fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     sF = CSng(fs.Width)
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 612.2834645669292 - sF, 470.55118110236225)
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 612.2834645669292 - sF, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label53")
-                    graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 615.1181102362206, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 615.1181102362206, 470.55118110236225)
                 End If	'If farb_ha <> Color.Red Then
 
                 '++++++++++++++++++++++++++++++
                 ' HA %
                 '++++++++++++++++++++++++++++++
-                FirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 632.1259842519686, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 632.1259842519686, 459.2125984251969)
 
                 ' With Center alignment, the x passed to DrawString is the centre of the text, not
                 ' its left edge.
                 Dim format As New XStringFormat()
                 format.Alignment = XStringAlignment.Center
 
-                FirmenName = "VA"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 324.2834645669292, format)
+                Zeile = "VA"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 324.2834645669292, format)
 
-                FirmenName = "HA1"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 532.9133858267717, 324.2834645669292, format)
+                Zeile = "HA1"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 532.9133858267717, 324.2834645669292, format)
 
-                FirmenName = "HA2"
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 592.4409448818898, 324.2834645669292, format)
+                Zeile = "HA2"
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 592.4409448818898, 324.2834645669292, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungZ")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 sF = CSng(fs.Width)
 
                 'LabelZeichnungZ
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 379.8425196850394 - sF, 148.8188976377953)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 379.8425196850394 - sF, 148.8188976377953)
 
-                FirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 544.2519685039371, 141.73228346456693, format)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 544.2519685039371, 141.73228346456693, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungY")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 406.77165354330714, 141.73228346456693, format)
+                Zeile = PrintGetLabel("LabelZeichnungY")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 406.77165354330714, 141.73228346456693, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungA1")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 436.5354330708662, 197.00787401574806)
+                Zeile = PrintGetLabel("LabelZeichnungA1")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 436.5354330708662, 197.00787401574806)
 
-                FirmenName = PrintGetLabel("LabelZeichnungA2")
-                fs = graph.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                Zeile = PrintGetLabel("LabelZeichnungA2")
+                fs = graph.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 sF = CSng(fs.Width)
 
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 683.1496062992127 - sF, 246.6141732283465)
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 683.1496062992127 - sF, 246.6141732283465)
 
-                FirmenName = PrintGetLabel("Label33")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 544.2519685039371, 218.2677165354331, format)
+                Zeile = PrintGetLabel("Label33")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 544.2519685039371, 218.2677165354331, format)
 
-                FirmenName = PrintGetLabel("Label61")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 432.2834645669292, 270.4251968503937)
+                Zeile = PrintGetLabel("Label61")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 432.2834645669292, 270.4251968503937)
 
-                FirmenName = PrintGetLabel("LabelZeichnungX1")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 464.88188976377955, 248.03149606299215, format)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 464.88188976377955, 248.03149606299215, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungX2")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 548.5039370078741, 255.1181102362205)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 548.5039370078741, 255.1181102362205)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWB")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 456.37795275590554, 335.6220472440945, format)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 456.37795275590554, 335.6220472440945, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWB2")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 562.9606299212599, 335.6220472440945, format)
+                Zeile = PrintGetLabel("LabelZeichnungWB2")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 562.9606299212599, 335.6220472440945, format)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWBT")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 467.71653543307093, 346.9606299212599, format)
+                Zeile = PrintGetLabel("LabelZeichnungWBT")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 467.71653543307093, 346.9606299212599, format)
 
                 Dim myLabel As Label
                 myLabel = PrintGetLabelSelf("LabelZeichnungUeberhang")
@@ -828,8 +828,8 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                FirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-                graph.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 637.7952755905512, 346.9606299212599, format)
+                Zeile = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+                graph.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 637.7952755905512, 346.9606299212599, format)
 
                 'Der pdf File endung hinzufügen
                 If Not fileDlg.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then

@@ -24,7 +24,7 @@ Partial Public Class Achslast
         ' vDoc.Save leaves no file.
         On Error GoTo Fehler
         Dim saver As New SaveFileDialog
-        Dim FirmenName As String = ""
+        Dim Zeile As String = ""
 
         Dim breite As Integer, printWidth As Integer
         Dim hoehe As Integer, printheight As Integer
@@ -54,7 +54,7 @@ Partial Public Class Achslast
                     einstellungen.ErzeugeStandardEinstellungsFile(dateipfad)
                 End If
                 settings.ReadContentsFromFile(dateipfad)
-                FirmenName = settings.GetValue("Text", New String() {"FirmenName"})
+                Zeile = settings.GetValue("Text", New String() {"FirmenName"})
 
                 'Pdf-Document mit einer Page
                 Dim vDoc As PdfDocument = New PdfDocument
@@ -110,16 +110,16 @@ Partial Public Class Achslast
                     vGfx.DrawImage(picture, PicX, PicY, PicWidth, PicHeight)
                 End If
 
-                FirmenName = settings.GetValue("Text", New String() {"FirmenName"})
-                vGfx.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), PDF_CM, hoehe - PDF_CM)
-                ' From here on FirmenName is only a scratch string for each text drawn next.
-                FirmenName = ""
-                FirmenName = settings.GetValue("Text", New String() {"FirmenLogo"})
+                Zeile = settings.GetValue("Text", New String() {"FirmenName"})
+                vGfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(System.Drawing.Color.Black), PDF_CM, hoehe - PDF_CM)
+                ' From here on Zeile is only a scratch string for each text drawn next.
+                Zeile = ""
+                Zeile = settings.GetValue("Text", New String() {"FirmenLogo"})
                 ' FirmenLogo holds a file path. An empty value or a path to a missing file leaves
                 ' the logo out without an error.
-                If FirmenName <> String.Empty Then
-                    If System.IO.File.Exists(FirmenName) Then
-                        picture = New System.Drawing.Bitmap(FirmenName)
+                If Zeile <> String.Empty Then
+                    If System.IO.File.Exists(Zeile) Then
+                        picture = New System.Drawing.Bitmap(Zeile)
 
                         If picture IsNot Nothing Then
                             Dim X As Integer = picture.Width 'GrundWert x
@@ -188,22 +188,22 @@ Partial Public Class Achslast
 
                 ' The footer sits below the frame at hoehe - 5.67, about y 589. The timestamp uses
                 ' the current culture's date format, and the file name follows it.
-                FirmenName = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), 14.173228346456694, hoehe - 5.669291338582678)
-                FirmenName = "AXLE-LOAD 2.0"
-                Dim laenge As XSize = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 7)))
-                ' fontBreite is declared String. Every subtraction from it below converts it back
+                Zeile = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), 14.173228346456694, hoehe - 5.669291338582678)
+                Zeile = "AXLE-LOAD 2.0"
+                Dim laenge As XSize = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 7)))
+                ' textBreite is declared String. Every subtraction from it below converts it back
                 ' to a number implicitly, which only compiles with Option Strict Off.
-                Dim fontBreite As String = CSng(laenge.Width)
+                Dim textBreite As String = CSng(laenge.Width)
                 ' Right-aligned to end 14.17 pt before the page edge.
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), breite - fontBreite - 14.173228346456694, hoehe - 5.669291338582678)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), breite - textBreite - 14.173228346456694, hoehe - 5.669291338582678)
 
-                FirmenName = "Achslastberechnung  " & PrintGetLabel("Label1")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 62.36220472440945)
-                FirmenName = PrintGetTextBox("TextKunde")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 76.53543307086615)
-                FirmenName = PrintGetTextBox("TextFzg")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 90.70866141732284)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 62.36220472440945)
+                Zeile = PrintGetTextBox("TextKunde")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 76.53543307086615)
+                Zeile = PrintGetTextBox("TextFzg")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 90.70866141732284)
                 Dim VA As String
                 Dim HA1 As String
                 Dim HA2 As String
@@ -228,91 +228,91 @@ Partial Public Class Achslast
                     GG = "____"
                 End If
 
-                FirmenName = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast 1. HA: " & HA1 & " kg | Zul. Achslast 2. HA: " & HA2 & " kg | Zul. GG: " & GG & " kg"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 104.88188976377954)
+                Zeile = "Zul. Achslast VA: " & VA & " kg | Zul. Achslast 1. HA: " & HA1 & " kg | Zul. Achslast 2. HA: " & HA2 & " kg | Zul. GG: " & GG & " kg"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 104.88188976377954)
 
                 'Textbox für Aufbau
-                FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 119.05511811023624)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 10)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 119.05511811023624)
 
-                FirmenName = "SV =" & vbTab & "Sattelvormaß"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 289.13385826771656)
+                Zeile = "SV =" & vbTab & "Sattelvormaß"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 289.13385826771656)
 
-                FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 297.6377952755906)
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 297.6377952755906)
 
-                FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 306.1417322834646)
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 306.1417322834646)
 
-                FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 314.6456692913386)
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 314.6456692913386)
 
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 323.1496062992126)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 323.1496062992126)
 
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 331.65354330708664)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 331.65354330708664)
 
-                FirmenName = "Gewichte"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 377.0078740157481)
+                Zeile = "Gewichte"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 377.0078740157481)
 
-                FirmenName = "Gesamt"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 130.3937007874016, 377.0078740157481)
+                Zeile = "Gesamt"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 130.3937007874016, 377.0078740157481)
 
-                FirmenName = "VA"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 362.8346456692914, 377.0078740157481)
+                Zeile = "VA"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 362.8346456692914, 377.0078740157481)
 
-                FirmenName = "Hinterachsen gesamt"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 566.9291338582677, 377.0078740157481)
+                Zeile = "Hinterachsen gesamt"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 566.9291338582677, 377.0078740157481)
 
                 vGfx.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 379.8425196850394, breite - 70.86614173228347, 379.8425196850394)
 
-                FirmenName = PrintGetLabel("Label80")
+                Zeile = PrintGetLabel("Label80")
                 ' The six weight rows run from y 388.35 to 445.04 in steps of 11.34. The Gesamt,
                 ' VA and rear axle columns reuse exactly these y values. A new row needs an entry
                 ' in every column, and the separator at 447.87 and the totals at 459.21 and 470.55
                 ' have to move down.
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 388.3464566929134)
-                FirmenName = PrintGetLabel("Label85")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label90")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label95")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label100")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label105")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 445.0393700787402)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 388.3464566929134)
+                Zeile = PrintGetLabel("Label85")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 399.68503937007875)
+                Zeile = PrintGetLabel("Label90")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 411.02362204724415)
+                Zeile = PrintGetLabel("Label95")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 422.3622047244095)
+                Zeile = PrintGetLabel("Label100")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 433.70078740157487)
+                Zeile = PrintGetLabel("Label105")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 445.0393700787402)
 
                 vGfx.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 447.8740157480315, breite - 70.86614173228347, 447.8740157480315)
 
-                FirmenName = PrintGetLabel("Label115") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
+                Zeile = PrintGetLabel("Label115") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
                 ' The measured width is subtracted so each value ends at x 170.08 whatever its
                 ' length, giving a right-aligned Gesamt column. The VA column ends at 391.18 and
                 ' the rear axle column at 626.46 the same way.
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 388.3464566929134)
-                FirmenName = PrintGetLabel("Label113") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label111") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label109") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label77") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label73") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 445.0393700787402)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 388.3464566929134)
+                Zeile = PrintGetLabel("Label113") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 399.68503937007875)
+                Zeile = PrintGetLabel("Label111") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 411.02362204724415)
+                Zeile = PrintGetLabel("Label109") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 422.3622047244095)
+                Zeile = PrintGetLabel("Label77") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 433.70078740157487)
+                Zeile = PrintGetLabel("Label73") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 445.0393700787402)
 
                 Dim labelInfo As Label
 
@@ -324,138 +324,138 @@ Partial Public Class Achslast
                 ' built with Color.FromArgb(255, 0, 0) compares unequal and prints black.
                 If labelInfo.ForeColor <> Color.Red Then
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - fontBreite, 459.2125984251969)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 170.07874015748033 - textBreite, 459.2125984251969)
                     ' Label64 is right-aligned to end at 155.91 and Label65 starts at 158.74, so
                     ' the two read as one text with a 2.83 pt gap.
-                    FirmenName = PrintGetLabel("Label64")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 155.90551181102364 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label65")
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 158.74015748031496, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label64")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 155.90551181102364 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 158.74015748031496, 470.55118110236225)
                 Else
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 170.07874015748033 - fontBreite, 459.2125984251969)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 170.07874015748033 - textBreite, 459.2125984251969)
                     picture = PrintGetPicture("PictureBox3")
 
                     If picture IsNot Nothing Then
                         ' The warning image goes 17.01 pt left of where the red total starts, with
                         ' its top 8.5 pt above the text's y. Assigning to an Integer rounds the x.
-                        Dim PicX As Integer = 153.0708661417323 - fontBreite
+                        Dim PicX As Integer = 153.0708661417323 - textBreite
                         vGfx.DrawImage(picture, CDbl(PicX), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label64")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 155.90551181102364 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label65")
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 158.74015748031496, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label64")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 155.90551181102364 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 158.74015748031496, 470.55118110236225)
                 End If
 
                 ' The percentage text follows the total on the same line, starting just right of
                 ' the column end. VA and the rear axles do the same at 396.85 and 632.13.
-                FirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 459.2125984251969)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 459.2125984251969)
 
                 ' Rows 2 to 6 of the Gesamt column carry two more left-aligned fields at 175.75
                 ' and 255.12. The first row has none.
-                FirmenName = PrintGetLabel("Label127")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label132")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 399.68503937007875)
+                Zeile = PrintGetLabel("Label127")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 399.68503937007875)
+                Zeile = PrintGetLabel("Label132")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label126")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label131")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 411.02362204724415)
+                Zeile = PrintGetLabel("Label126")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 411.02362204724415)
+                Zeile = PrintGetLabel("Label131")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label125")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label130")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 422.3622047244095)
+                Zeile = PrintGetLabel("Label125")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 422.3622047244095)
+                Zeile = PrintGetLabel("Label130")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label124")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label129")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 433.70078740157487)
+                Zeile = PrintGetLabel("Label124")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 433.70078740157487)
+                Zeile = PrintGetLabel("Label129")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label118")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 445.0393700787402)
-                FirmenName = PrintGetLabel("Label128")
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 445.0393700787402)
+                Zeile = PrintGetLabel("Label118")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 175.74803149606302, 445.0393700787402)
+                Zeile = PrintGetLabel("Label128")
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 255.1181102362205, 445.0393700787402)
 
-                FirmenName = PrintGetLabel("Label78") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 388.3464566929134)
-                FirmenName = PrintGetLabel("Label83") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label88") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label93") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label98") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label103") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 445.0393700787402)
+                Zeile = PrintGetLabel("Label78") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 388.3464566929134)
+                Zeile = PrintGetLabel("Label83") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 399.68503937007875)
+                Zeile = PrintGetLabel("Label88") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 411.02362204724415)
+                Zeile = PrintGetLabel("Label93") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 422.3622047244095)
+                Zeile = PrintGetLabel("Label98") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 433.70078740157487)
+                Zeile = PrintGetLabel("Label103") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 445.0393700787402)
 
-                FirmenName = "Total:"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 459.2125984251969)
+                Zeile = "Total:"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), PDF_CM, 459.2125984251969)
 
                 labelInfo = PrintGetLabelSelf("LabelVA")
                 If labelInfo.ForeColor <> Color.Red Then
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - fontBreite, 459.2125984251969)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 391.18110236220474 - textBreite, 459.2125984251969)
 
-                    FirmenName = PrintGetLabel("Label57")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
+                    Zeile = PrintGetLabel("Label57")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
                     ' Same pairing as under the Gesamt column, around x 377.01 and 379.84.
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 377.0078740157481 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label35")
-                    If FirmenName.Length < 20 Then
-                        vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 379.8425196850394, 470.55118110236225)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 377.0078740157481 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label35")
+                    If Zeile.Length < 20 Then
+                        vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 379.8425196850394, 470.55118110236225)
                     Else
                         ' Labels of 20 or more characters are split at commas. The part before the
                         ' first comma stays on the value line, and the part after it goes one row
                         ' lower in red beside the warning picture. Parts after a second comma are
                         ' not drawn. Without any comma tempListe has one element, so tempListe(1)
                         ' raises an error, On Error jumps to Fehler and no PDF is saved.
-                        Dim tempListe() As String = FirmenName.Split(","c)
+                        Dim tempListe() As String = Zeile.Split(","c)
                         vGfx.DrawString(tempListe(0), (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 379.8425196850394, 470.55118110236225)
                         vGfx.DrawString(tempListe(1), (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 354.33070866141736, 481.8897637795276)
 
@@ -467,27 +467,27 @@ Partial Public Class Achslast
                     End If
                 Else
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 391.18110236220474 - fontBreite, 459.2125984251969)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 391.18110236220474 - textBreite, 459.2125984251969)
 
                     picture = PrintGetPicture("PictureBox3")
 
                     If picture IsNot Nothing Then
-                        Dim PicX As Integer = 374.1732283464567 - fontBreite
+                        Dim PicX As Integer = 374.1732283464567 - textBreite
                         vGfx.DrawImage(picture, CDbl(PicX), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label57")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 377.0078740157481 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label35")
-                    If FirmenName.Length < 20 Then
-                        vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 379.8425196850394, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label57")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 377.0078740157481 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label35")
+                    If Zeile.Length < 20 Then
+                        vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 379.8425196850394, 470.55118110236225)
                     Else
                         ' Same split as in the black branch, but here the second part starts at
                         ' 379.84 like the first part, not at 354.33.
-                        Dim tempListe() As String = FirmenName.Split(","c)
+                        Dim tempListe() As String = Zeile.Split(","c)
                         vGfx.DrawString(tempListe(0), (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 379.8425196850394, 470.55118110236225)
                         vGfx.DrawString(tempListe(1), (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 379.8425196850394, 481.8897637795276)
 
@@ -498,99 +498,99 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                FirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 396.85039370078744, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 396.85039370078744, 459.2125984251969)
 
-                FirmenName = PrintGetLabel("Label74") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 388.3464566929134)
-                FirmenName = PrintGetLabel("Label81") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label86") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label91") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label96") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label101") & " kg"
-                laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                fontBreite = CSng(laenge.Width)
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 445.0393700787402)
+                Zeile = PrintGetLabel("Label74") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 388.3464566929134)
+                Zeile = PrintGetLabel("Label81") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 399.68503937007875)
+                Zeile = PrintGetLabel("Label86") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 411.02362204724415)
+                Zeile = PrintGetLabel("Label91") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 422.3622047244095)
+                Zeile = PrintGetLabel("Label96") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 433.70078740157487)
+                Zeile = PrintGetLabel("Label101") & " kg"
+                laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                textBreite = CSng(laenge.Width)
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 445.0393700787402)
 
                 labelInfo = PrintGetLabelSelf("LabelHA")
                 If labelInfo.ForeColor <> Color.Red Then
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - fontBreite, 459.2125984251969)
-                    FirmenName = PrintGetLabel("Label58")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 612.2834645669292 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label53")
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 615.1181102362206, 470.55118110236225)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 626.4566929133858 - textBreite, 459.2125984251969)
+                    Zeile = PrintGetLabel("Label58")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 612.2834645669292 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 615.1181102362206, 470.55118110236225)
                 Else
                     laenge = vGfx.MeasureString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 626.4566929133858 - fontBreite, 459.2125984251969)
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(labelInfo.Text & " kg", (New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Red)), 626.4566929133858 - textBreite, 459.2125984251969)
 
                     picture = PrintGetPicture("PictureBox3")
 
                     If picture IsNot Nothing Then
-                        Dim PicX As Integer = 609.4488188976378 - fontBreite
+                        Dim PicX As Integer = 609.4488188976378 - textBreite
                         vGfx.DrawImage(picture, CDbl(PicX), 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label58")
-                    laenge = vGfx.MeasureString(FirmenName, (New Font("Microsoft Sans Serif", 9)))
-                    fontBreite = CSng(laenge.Width)
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 612.2834645669292 - fontBreite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label53")
-                    vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 615.1181102362206, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label58")
+                    laenge = vGfx.MeasureString(Zeile, (New Font("Microsoft Sans Serif", 9)))
+                    textBreite = CSng(laenge.Width)
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 612.2834645669292 - textBreite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Red)), 615.1181102362206, 470.55118110236225)
                 End If
-                FirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 632.1259842519686, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 9)), (New SolidBrush(System.Drawing.Color.Black)), 632.1259842519686, 459.2125984251969)
 
                 ' Strings drawn with MittendrinText are centred on the given x. The others start
                 ' at their x.
                 Dim MittendrinText As New XStringFormat
                 MittendrinText.Alignment = XStringAlignment.Center
-                FirmenName = "VA"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 362.8346456692914, 324.2834645669292, MittendrinText)
-                FirmenName = "HA1"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 493.7952755905512, 324.2834645669292, MittendrinText)
-                FirmenName = "HA2"
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 551.3385826771654, 324.2834645669292, MittendrinText)
-                FirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 524.4094488188977, 236.69291338582678)
-                FirmenName = PrintGetLabel("Label33")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 504.5669291338583, 202.67716535433073, MittendrinText)
-                FirmenName = PrintGetLabel("Label61")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), 558.4251968503937, 342.4251968503937)
+                Zeile = "VA"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 362.8346456692914, 324.2834645669292, MittendrinText)
+                Zeile = "HA1"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 493.7952755905512, 324.2834645669292, MittendrinText)
+                Zeile = "HA2"
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 551.3385826771654, 324.2834645669292, MittendrinText)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 524.4094488188977, 236.69291338582678)
+                Zeile = PrintGetLabel("Label33")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8)), (New SolidBrush(System.Drawing.Color.Black)), 504.5669291338583, 202.67716535433073, MittendrinText)
+                Zeile = PrintGetLabel("Label61")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 7)), (New SolidBrush(System.Drawing.Color.Black)), 558.4251968503937, 342.4251968503937)
 
                 'X1
-                FirmenName = PrintGetLabel("LabelZeichnungX1")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 439.3700787401575, 255.1181102362205, MittendrinText)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 439.3700787401575, 255.1181102362205, MittendrinText)
                 'X2
-                FirmenName = PrintGetLabel("LabelZeichnungX2")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 507.4015748031497, 262.20472440944883)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 507.4015748031497, 262.20472440944883)
                 'WB
-                FirmenName = PrintGetLabel("LabelZeichnungWB")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 435.1181102362205, 335.6220472440945, MittendrinText)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 435.1181102362205, 335.6220472440945, MittendrinText)
                 'WB2
-                FirmenName = PrintGetLabel("LabelZeichnungWB2")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 522.992125984252, 335.6220472440945, MittendrinText)
+                Zeile = PrintGetLabel("LabelZeichnungWB2")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 522.992125984252, 335.6220472440945, MittendrinText)
                 'WBT
-                FirmenName = PrintGetLabel("LabelZeichnungWBT")
-                vGfx.DrawString(FirmenName, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 445.0393700787402, 346.9606299212599, MittendrinText)
+                Zeile = PrintGetLabel("LabelZeichnungWBT")
+                vGfx.DrawString(Zeile, (New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), (New SolidBrush(System.Drawing.Color.Black)), 445.0393700787402, 346.9606299212599, MittendrinText)
 
                 ' EndsWith ignores case, so a name ending in ".PDF" is kept as it is.
                 If Not saver.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then

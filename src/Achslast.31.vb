@@ -14,7 +14,7 @@ Partial Public Class Achslast
         On Error GoTo Err_PDF3ASattelFront
         Dim MyDialog As New SaveFileDialog
         ' Holds every text drawn below in turn, not only the company name.
-        Dim FirmenName As String = ""
+        Dim Zeile As String = ""
         Dim pic As Image = Nothing ' Neu 2.0
         Dim breite As String
         Dim MyLabel As Label
@@ -50,7 +50,7 @@ Partial Public Class Achslast
                 End If
 
                 bagfirma.ReadContentsFromFile(mypath)
-                FirmenName = bagfirma.GetValue("Text", "FirmenName")
+                Zeile = bagfirma.GetValue("Text", "FirmenName")
 
                 Dim MyPDFDokument As New PdfDocument
                 MyPDFDokument.Info.Title = "AXLE-LOAD 2.0"
@@ -84,7 +84,7 @@ Partial Public Class Achslast
 
                 gr1 = XGraphics.FromPdfPage(p1)
 
-                Dim blackPen As New XPen(XColor.FromArgb(255, 0, 0))
+                Dim redPen As New XPen(XColor.FromArgb(255, 0, 0))
 
                 ' The frame starts 5 mm from the left and 15 mm from the top. With the sizes
                 ' above, its right edge is 5 mm from the right side and its bottom edge 5 mm above
@@ -111,16 +111,16 @@ Partial Public Class Achslast
                     gr1.DrawImage(pic, al, at, ar, ab)
                 End If
 
-                FirmenName = bagfirma.GetValue("Text", "FirmenName")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, hm - PDF_CM)
+                Zeile = bagfirma.GetValue("Text", "FirmenName")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, hm - PDF_CM)
 
                 'Berechtigung Nutzung vom Einstellungen File.
-                FirmenName = ""
-                FirmenName = bagfirma.GetValue("Text", "FirmenLogo")
+                Zeile = ""
+                Zeile = bagfirma.GetValue("Text", "FirmenLogo")
 
-                If FirmenName <> String.Empty Then
-                    If System.IO.File.Exists(FirmenName) Then
-                        pic = New System.Drawing.Bitmap(FirmenName)
+                If Zeile <> String.Empty Then
+                    If System.IO.File.Exists(Zeile) Then
+                        pic = New System.Drawing.Bitmap(Zeile)
 
 
                         If pic IsNot Nothing Then
@@ -186,26 +186,26 @@ Partial Public Class Achslast
                     End If
                 End If
 
-                FirmenName = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
+                Zeile = Date.Now & "   " & GetFileNameWithoutPath(.FileName)
                 ' Drawn 2 mm above the page bottom, outside the frame. Date.Now is formatted with
                 ' the current culture.
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14.173228346456694, hm - 5.669291338582678)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 14.173228346456694, hm - 5.669291338582678)
 
-                FirmenName = "AXLE-LOAD 2.0"
+                Zeile = "AXLE-LOAD 2.0"
                 ' Measured so that the text ends 5 mm from the right page edge.
-                Dim sz As XSize = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 7))
+                Dim sz As XSize = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 7))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), bm - breite - 14.173228346456694, hm - 5.669291338582678)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), bm - breite - 14.173228346456694, hm - 5.669291338582678)
 
                 '------------------------ Überschrift -------------------------
-                FirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 62.36220472440945)
                 '------------------------ Kundendaten -------------------------
-                FirmenName = PrintGetTextBox("TextKunde")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
+                Zeile = PrintGetTextBox("TextKunde")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 76.53543307086615)
 
-                FirmenName = PrintGetTextBox("TextFzg")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
+                Zeile = PrintGetTextBox("TextFzg")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 90.70866141732284)
                 '------------------------ Zul Achslast , Aufbauart -------------------------
                 Dim zulVA As String = PrintGetTextBox("TextZulVA")
                 Dim zulHA As String = PrintGetTextBox("TextZulHA")
@@ -219,97 +219,97 @@ Partial Public Class Achslast
                 If zulHA2 = String.Empty Then zulHA2 = "____"
                 If zulGG = String.Empty Then zulGG = "____"
 
-                FirmenName = "Zul. Achslast VA: " & zulVA & " kg | " &
+                Zeile = "Zul. Achslast VA: " & zulVA & " kg | " &
                     "Zul. Achslast 1. HA: " & zulHA & " kg | " &
                     "Zul. Achslast 2. HA: " & zulHA2 & " kg | " &
                     "Zul. GG: " & zulGG & " kg"
 
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 104.88188976377954)
 
-                FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
-                FirmenName = "Kran: " & PrintGetTextBox("TextKran")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
+                Zeile = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 119.05511811023624)
+                Zeile = "Kran: " & PrintGetTextBox("TextKran")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), PDF_CM, 133.22834645669292)
                 '------------------------ Zeichnung -------------------------
-                FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
-                FirmenName = "Y =" & vbTab & "Breite des Krans"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
-                FirmenName = "A =" & vbTab & "Schwerpunkt des Krans"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
-                FirmenName = "SV =" & vbTab & "Sattelvormaß"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
-                FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
-                FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
-                FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
+                Zeile = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 263.6220472440945)
+                Zeile = "Y =" & vbTab & "Breite des Krans"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 272.12598425196853)
+                Zeile = "A =" & vbTab & "Schwerpunkt des Krans"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 280.62992125984255)
+                Zeile = "SV =" & vbTab & "Sattelvormaß"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 289.13385826771656)
+                Zeile = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 297.6377952755906)
+                Zeile = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 306.1417322834646)
+                Zeile = "WBT =" & vbTab & "Theoretischer Radstand"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 314.6456692913386)
 
-                FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
-                FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
+                Zeile = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 323.1496062992126)
+                Zeile = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), PDF_CM, 331.65354330708664)
 
                 '------------------------ Gewichte -------------------------
-                FirmenName = "Gewichte"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
-                FirmenName = "Gesamt"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
-                FirmenName = "VA"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 377.0078740157481)
-                FirmenName = "Hinterachsen gesamt"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 566.9291338582677, 377.0078740157481)
+                Zeile = "Gewichte"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM, 377.0078740157481)
+                Zeile = "Gesamt"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 130.3937007874016, 377.0078740157481)
+                Zeile = "VA"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 377.0078740157481)
+                Zeile = "Hinterachsen gesamt"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 566.9291338582677, 377.0078740157481)
 
                 ' The rule under the column titles (133 mm from the top) runs from 10 mm to 25 mm
                 ' short of the right edge.
                 gr1.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 379.8425196850394, bm - 70.86614173228347, 379.8425196850394)
 
                 '------------------------ Gewichtstafel -------------------------
-                FirmenName = PrintGetLabel("Label80")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
-                FirmenName = PrintGetLabel("Label85")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
-                FirmenName = PrintGetLabel("Label90")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
-                FirmenName = PrintGetLabel("Label95")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
-                FirmenName = PrintGetLabel("Label100")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
-                FirmenName = PrintGetLabel("Label105")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
+                Zeile = PrintGetLabel("Label80")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 388.3464566929134)
+                Zeile = PrintGetLabel("Label85")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 399.68503937007875)
+                Zeile = PrintGetLabel("Label90")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 411.02362204724415)
+                Zeile = PrintGetLabel("Label95")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 422.3622047244095)
+                Zeile = PrintGetLabel("Label100")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 433.70078740157487)
+                Zeile = PrintGetLabel("Label105")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 445.0393700787402)
 
                 gr1.DrawLine(New Pen(Color.Black, 0.2F), PDF_CM, 447.8740157480315, bm - 70.86614173228347, 447.8740157480315)
                 'Liste links von Kg 
-                FirmenName = PrintGetLabel("Label115") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label115") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 388.3464566929134)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 388.3464566929134)
 
-                FirmenName = PrintGetLabel("Label113") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label113") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 399.68503937007875)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label111") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label111") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 411.02362204724415)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label109") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label109") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 422.3622047244095)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label77") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label77") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 433.70078740157487)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label73") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label73") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 445.0393700787402)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 170.07874015748033 - breite, 445.0393700787402)
 
                 MyLabel = PrintGetLabelSelf("LabelGG")
                 ' The red fore color of the on-screen label is the only overload flag used here.
@@ -322,12 +322,12 @@ Partial Public Class Achslast
 
                     ' Label64 is right-aligned to 55 mm and Label65 starts at 56 mm, so the two
                     ' meet with a 1 mm gap below the total.
-                    FirmenName = PrintGetLabel("Label64")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 155.90551181102364 - breite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label65")
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 158.74015748031496, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 155.90551181102364 - breite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 158.74015748031496, 470.55118110236225)
                 Else
                     sz = gr1.MeasureString(MyLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     breite = CSng(sz.Width)
@@ -342,104 +342,104 @@ Partial Public Class Achslast
                         gr1.DrawImage(pic, tmp3, 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label64")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label64")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 155.90551181102364 - breite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label65")
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 158.74015748031496, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 155.90551181102364 - breite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label65")
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 158.74015748031496, 470.55118110236225)
                 End If
 
                 ' Starts 2 mm right of the total column's edge, so the percentage follows the bold
                 ' total on the same row.
-                FirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 459.2125984251969)
+                Zeile = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 459.2125984251969)
 
-                FirmenName = PrintGetLabel("Label127")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label127")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 399.68503937007875)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label132")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label132")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 399.68503937007875)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label126")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label126")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 411.02362204724415)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label131")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label131")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 411.02362204724415)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label125")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label125")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 422.3622047244095)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label130")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label130")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 422.3622047244095)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label124")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label124")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 433.70078740157487)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label129")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label129")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 433.70078740157487)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label118")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label118")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 445.0393700787402)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 175.74803149606302, 445.0393700787402)
 
-                FirmenName = PrintGetLabel("Label128")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label128")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 445.0393700787402)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 255.1181102362205, 445.0393700787402)
 
 
                 'Liste mitte von Kg
-                FirmenName = PrintGetLabel("Label78") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label78") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 388.3464566929134)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 388.3464566929134)
 
-                FirmenName = PrintGetLabel("Label83") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label83") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 399.68503937007875)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label88") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label88") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 411.02362204724415)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label93") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label93") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 422.3622047244095)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label98") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label98") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 433.70078740157487)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label103") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label103") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 445.0393700787402)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 391.18110236220474 - breite, 445.0393700787402)
 
                 'Liste unten von Kg Total
-                FirmenName = "Total:"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
+                Zeile = "Total:"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), PDF_CM, 459.2125984251969)
 
 
                 '"Vorderachse
@@ -451,20 +451,20 @@ Partial Public Class Achslast
                     breite = CSng(sz.Width)
                     gr1.DrawString(MyLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 391.18110236220474 - breite, 459.2125984251969)
 
-                    FirmenName = PrintGetLabel("Label57")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label57")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 377.0078740157481 - breite, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 377.0078740157481 - breite, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' A text of 20 or more characters is split at its commas. The first part stays
                     ' on this row in black. The part after the first comma goes 4 mm lower in red,
                     ' with the warning picture before it. Text after a second comma is not
                     ' printed.
-                    If FirmenName.Length < 20 Then
-                        gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
+                    If Zeile.Length < 20 Then
+                        gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                     Else
-                        Dim streckentext() As String = FirmenName.Split(","c)
+                        Dim streckentext() As String = Zeile.Split(","c)
                         gr1.DrawString(streckentext(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                         gr1.DrawString(streckentext(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 354.33070866141736, 481.8897637795276)
 
@@ -487,19 +487,19 @@ Partial Public Class Achslast
                         gr1.DrawImage(pic, tmp3, 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label57")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label57")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 377.0078740157481 - breite, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 377.0078740157481 - breite, 470.55118110236225)
 
-                    FirmenName = PrintGetLabel("Label35")
+                    Zeile = PrintGetLabel("Label35")
                     ' Same split as in the branch above, but here a short text is printed in red.
                     ' The second part starts at this column's left edge rather than 9 mm further
                     ' left.
-                    If FirmenName.Length < 20 Then
-                        gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 470.55118110236225)
+                    If Zeile.Length < 20 Then
+                        gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 470.55118110236225)
                     Else
-                        Dim streckentext() As String = FirmenName.Split(","c)
+                        Dim streckentext() As String = Zeile.Split(","c)
                         gr1.DrawString(streckentext(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 379.8425196850394, 470.55118110236225)
                         gr1.DrawString(streckentext(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 379.8425196850394, 481.8897637795276)
 
@@ -510,39 +510,39 @@ Partial Public Class Achslast
                     End If
                 End If
                 ' Starts 2 mm right of the VA column's edge, on the totals row.
-                FirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 396.85039370078744, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 396.85039370078744, 459.2125984251969)
 
                 '"1. Hinterachse
-                FirmenName = PrintGetLabel("Label74") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label74") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 388.3464566929134)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 388.3464566929134)
 
-                FirmenName = PrintGetLabel("Label81") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label81") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 399.68503937007875)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 399.68503937007875)
 
-                FirmenName = PrintGetLabel("Label86") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label86") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 411.02362204724415)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 411.02362204724415)
 
-                FirmenName = PrintGetLabel("Label91") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label91") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 422.3622047244095)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 422.3622047244095)
 
-                FirmenName = PrintGetLabel("Label96") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label96") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 433.70078740157487)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 433.70078740157487)
 
-                FirmenName = PrintGetLabel("Label101") & " kg"
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                Zeile = PrintGetLabel("Label101") & " kg"
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 445.0393700787402)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 626.4566929133858 - breite, 445.0393700787402)
 
                 MyLabel = PrintGetLabelSelf("LabelHA")
                 ' The rear-axle total uses the same red rule and offsets, with its edge at 221 mm.
@@ -550,12 +550,12 @@ Partial Public Class Achslast
                     sz = gr1.MeasureString(MyLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     breite = CSng(sz.Width)
                     gr1.DrawString(MyLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 626.4566929133858 - breite, 459.2125984251969)
-                    FirmenName = PrintGetLabel("Label58")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 612.2834645669292 - breite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label53")
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 615.1181102362206, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 612.2834645669292 - breite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 615.1181102362206, 470.55118110236225)
                 Else
                     sz = gr1.MeasureString(MyLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
                     breite = CSng(sz.Width)
@@ -567,64 +567,64 @@ Partial Public Class Achslast
                         gr1.DrawImage(pic, tmp3, 450.7086614173229)
                     End If
 
-                    FirmenName = PrintGetLabel("Label58")
-                    sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 9))
+                    Zeile = PrintGetLabel("Label58")
+                    sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 9))
                     breite = CSng(sz.Width)
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 612.2834645669292 - breite, 470.55118110236225)
-                    FirmenName = PrintGetLabel("Label53")
-                    gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 615.1181102362206, 470.55118110236225)
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 612.2834645669292 - breite, 470.55118110236225)
+                    Zeile = PrintGetLabel("Label53")
+                    gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 615.1181102362206, 470.55118110236225)
                 End If
-                FirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 632.1259842519686, 459.2125984251969)
+                Zeile = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 632.1259842519686, 459.2125984251969)
 
                 '----------------
                 Dim MyXStringFormat As New XStringFormat
                 MyXStringFormat.Alignment = XStringAlignment.Center
-                FirmenName = "VA"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 324.2834645669292, MyXStringFormat)
-                FirmenName = "HA1"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 515.9055118110236, 324.2834645669292, MyXStringFormat)
-                FirmenName = "HA2"
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 573.732283464567, 324.2834645669292, MyXStringFormat)
+                Zeile = "VA"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 362.8346456692914, 324.2834645669292, MyXStringFormat)
+                Zeile = "HA1"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 515.9055118110236, 324.2834645669292, MyXStringFormat)
+                Zeile = "HA2"
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 573.732283464567, 324.2834645669292, MyXStringFormat)
 
-                FirmenName = PrintGetLabel("LabelZeichnungZ")
-                sz = gr1.MeasureString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+                Zeile = PrintGetLabel("LabelZeichnungZ")
+                sz = gr1.MeasureString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
                 breite = CSng(sz.Width)
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 379.8425196850394 - breite, 148.8188976377953)
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 379.8425196850394 - breite, 148.8188976377953)
 
                 'LabelZeichnungLaenge
-                FirmenName = PrintGetLabel("LabelZeichnungLaenge")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 545.6692913385828, 238.11023622047247)
+                Zeile = PrintGetLabel("LabelZeichnungLaenge")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 545.6692913385828, 238.11023622047247)
 
                 'LabelZeichnungY
-                FirmenName = PrintGetLabel("LabelZeichnungY")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 405.9212598425197, 141.73228346456693, MyXStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungY")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 405.9212598425197, 141.73228346456693, MyXStringFormat)
 
-                FirmenName = PrintGetLabel("LabelZeichnungA")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 436.5354330708662, 197.00787401574806)
-
-
-                FirmenName = PrintGetLabel("Label33")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 525.8267716535433, 202.67716535433073, MyXStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungA")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 436.5354330708662, 197.00787401574806)
 
 
-                FirmenName = PrintGetLabel("Label61")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 382.6771653543307, 331.65354330708664)
+                Zeile = PrintGetLabel("Label33")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 525.8267716535433, 202.67716535433073, MyXStringFormat)
 
-                FirmenName = PrintGetLabel("LabelZeichnungX1")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 464.88188976377955, 255.1181102362205, MyXStringFormat)
 
-                FirmenName = PrintGetLabel("LabelZeichnungX2")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 528.6614173228347, 262.20472440944883)
+                Zeile = PrintGetLabel("Label61")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 382.6771653543307, 331.65354330708664)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWB")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 443.6220472440945, 335.6220472440945, MyXStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungX1")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 464.88188976377955, 255.1181102362205, MyXStringFormat)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWB2")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 544.8188976377953, 335.6220472440945, MyXStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungX2")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 528.6614173228347, 262.20472440944883)
 
-                FirmenName = PrintGetLabel("LabelZeichnungWBT")
-                gr1.DrawString(FirmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 453.5433070866142, 346.9606299212599, MyXStringFormat)
+                Zeile = PrintGetLabel("LabelZeichnungWB")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 443.6220472440945, 335.6220472440945, MyXStringFormat)
+
+                Zeile = PrintGetLabel("LabelZeichnungWB2")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 544.8188976377953, 335.6220472440945, MyXStringFormat)
+
+                Zeile = PrintGetLabel("LabelZeichnungWBT")
+                gr1.DrawString(Zeile, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 453.5433070866142, 346.9606299212599, MyXStringFormat)
 
                 ' Adds the extension when the chosen name lacks it. The check ignores case.
                 If MyDialog.FileName.EndsWith(".pdf", System.StringComparison.OrdinalIgnoreCase) = False Then MyDialog.FileName += ".pdf"
