@@ -124,8 +124,8 @@ Partial Public Class Achslast
                             Dim bildorgwidth, bildorgheight, newwidth, newheight As Integer
                             bildorgwidth = CInt(tempImage.Width.ToString())
                             bildorgheight = CInt(tempImage.Height.ToString())
-                            newwidth = CInt(bildorgwidth)
-                            newheight = CInt(bildorgheight)
+                            newwidth = bildorgwidth
+                            newheight = bildorgheight
                             ' The logo is fitted into a 50 × 30 mm box, about 141.7 × 85.0 points,
                             ' since 2.834645669291339 is 72 / 25.4 points per millimetre. Its
                             ' pixel size is treated as points and the aspect ratio is kept. A logo

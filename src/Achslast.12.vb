@@ -208,7 +208,7 @@ Partial Public Class Achslast
                 Wert = CStr(CSng(size.Width))
                 ' This text is right-aligned so that it ends 0.5 * CMDot from the right page edge,
                 ' which is where the frame line runs.
-                gfx.DrawString(Inhalt, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), CInt(i) - CDbl(Wert) - 0.5 * CMDot, j - 0.2 * CMDot)
+                gfx.DrawString(Inhalt, New System.Drawing.Font("Microsoft Sans Serif", 7), New System.Drawing.SolidBrush(System.Drawing.Color.Black), i - CDbl(Wert) - 0.5 * CMDot, j - 0.2 * CMDot)
 
                 'Kunde / Fahrzeug
                 Zeile = "Achslastberechnung  " & PrintGetLabel("Label1")

@@ -100,10 +100,10 @@ Partial Public Class Achslast
                     ' The position is given directly in points (298, 142), while the size is given
                     ' in millimetres and converted. For example, 152 mm becomes 431 pt after
                     ' rounding.
-                    BPosX = CInt(298)
-                    BPosy = CInt(142)
-                    BImageBreite = CInt(152)
-                    BImageHoehe = CInt(77)
+                    BPosX = 298
+                    BPosy = 142
+                    BImageBreite = 152
+                    BImageHoehe = 77
                     BImageBreite *= mmInPoint
                     BImageHoehe *= mmInPoint
                     gfx.DrawImage(ShpImage, BPosX, BPosy, BImageBreite, BImageHoehe)

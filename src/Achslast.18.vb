@@ -438,7 +438,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 ' leer *************************************************************************
 
                 ' ---------------------------------------------------------------
@@ -449,7 +449,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels *****************************************************
 
                 ' Bodyshell -------------------------------------------------------------
@@ -459,7 +459,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 67.5 * PDF_CM / 5)
 
                 ' Bodyshell *************************************************************
 
@@ -470,7 +470,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' Gesamt --------------------------------------------------------------
                 s = PrintGetLabel("Label77") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -478,7 +478,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 ' Rahmen Pritsche -----------------------------------------------------------------
                 s = PrintGetLabel("Label73") & " kg"
@@ -487,7 +487,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    170.07874015748033 - textBreite, 1 * PDF_CM + 73.5 * PDF_CM / 5)
 
                 ' TotalAxleLoadCheck ------------------------------------
                 labeltemp = PrintGetLabelSelf("LabelGG")
@@ -502,7 +502,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        170.07874015748033 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' *******************************************
                     s = PrintGetLabel("Label64")
@@ -513,7 +513,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(155.90551181102364 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        155.90551181102364 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
@@ -530,7 +530,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(170.07874015748033 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        170.07874015748033 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
 
                     ' The warning picture goes above-left of the total, at 1 + 74.5/5 = 15.9 cm
                     ' down.
@@ -549,7 +549,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(155.90551181102364 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        155.90551181102364 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label65")
                     pdfGraphx.DrawString(s, _
@@ -565,7 +565,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 76 * PDF_CM / 5)
 
 
                 ' Two left-aligned text columns at 6.2 cm and 255.118 pt (9.0 cm), on rows two to
@@ -576,7 +576,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label132")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -584,7 +584,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    255.1181102362205, 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' ------------------------------------------------
                 s = PrintGetLabel("Label126")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -592,7 +592,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' ---------------------------------------------------------------------
                 s = PrintGetLabel("Label131")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -600,7 +600,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * PDF_CM + 67.5 * PDF_CM / 5)
+                    255.1181102362205, 1 * PDF_CM + 67.5 * PDF_CM / 5)
                 ' ----------------------------------------------------------
                 s = PrintGetLabel("Label125")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -608,7 +608,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' ----------------------------------------------------
                 s = PrintGetLabel("Label130")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -616,7 +616,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    255.1181102362205, 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------
                 s = PrintGetLabel("Label124")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -624,7 +624,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------------
                 s = PrintGetLabel("Label129")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -632,7 +632,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    255.1181102362205, 1 * PDF_CM + 71.5 * PDF_CM / 5)
 
                 ' ------------------------------------------------------------------------------
                 ' TotalAxleLoadCheck
@@ -642,7 +642,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(175.74803149606302, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    175.74803149606302, 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' -----------------------------------------------------------
                 s = PrintGetLabel("Label128")
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -650,7 +650,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(255.1181102362205, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    255.1181102362205, 1 * PDF_CM + 73.5 * PDF_CM / 5)
 
 
                 ' Spalten VA ---------------------------------------------------------------------
@@ -661,7 +661,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    391.18110236220474 - textBreite, 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label83") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -669,7 +669,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    391.18110236220474 - textBreite, 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label88") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -685,7 +685,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    391.18110236220474 - textBreite, 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label98") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -693,7 +693,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    391.18110236220474 - textBreite, 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label103") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -701,7 +701,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    391.18110236220474 - textBreite, 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ---------------------------------------------------
                 ' Total ---------------------------------------------------
                 s = "Total:"
@@ -723,7 +723,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        391.18110236220474 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label57")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -731,7 +731,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(377.0078740157481 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        377.0078740157481 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label35")
                     Dim t() As String
@@ -771,7 +771,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(391.18110236220474 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        391.18110236220474 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
@@ -787,7 +787,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(377.0078740157481 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        377.0078740157481 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
 
                     s = PrintGetLabel("Label35")
@@ -835,7 +835,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 63.5 * PDF_CM / 5)
+                    626.4566929133858 - textBreite, 1 * PDF_CM + 63.5 * PDF_CM / 5)
                 '  leere --------------------------------------------------------------------
                 s = PrintGetLabel("Label81") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -843,7 +843,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 65.5 * PDF_CM / 5)
+                    626.4566929133858 - textBreite, 1 * PDF_CM + 65.5 * PDF_CM / 5)
                 ' Wheels  -------------------------------------------------------------
                 s = PrintGetLabel("Label86") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -859,7 +859,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 69.5 * PDF_CM / 5)
+                    626.4566929133858 - textBreite, 1 * PDF_CM + 69.5 * PDF_CM / 5)
                 ' TotalAxleCheck
                 s = PrintGetLabel("Label96") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -867,7 +867,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 71.5 * PDF_CM / 5)
+                    626.4566929133858 - textBreite, 1 * PDF_CM + 71.5 * PDF_CM / 5)
                 ' Rahmenprit
                 s = PrintGetLabel("Label101") & " kg"
                 strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -875,7 +875,7 @@ Partial Public Class Achslast
                 pdfGraphx.DrawString(s, _
                     New System.Drawing.Font("Microsoft Sans Serif", 9), _
                     New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                    CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 73.5 * PDF_CM / 5)
+                    626.4566929133858 - textBreite, 1 * PDF_CM + 73.5 * PDF_CM / 5)
                 ' ------------------------------------------------------------
                 ' AxleLoadCheck
                 labeltemp = PrintGetLabelSelf("LabelHA")
@@ -890,7 +890,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        626.4566929133858 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
                     'Exceeded
                     s = PrintGetLabel("Label58")
                     strSize = pdfGraphx.MeasureString(s, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -898,7 +898,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Black), _
-                        CType(612.2834645669292 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        612.2834645669292 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _
@@ -913,7 +913,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(626.4566929133858 - textBreite, Double), 1 * PDF_CM + 76 * PDF_CM / 5)
+                        626.4566929133858 - textBreite, 1 * PDF_CM + 76 * PDF_CM / 5)
                     ' Das Bild
                     bild = PrintGetPicture("PictureBox3")
                     If Not bild Is Nothing Then
@@ -929,7 +929,7 @@ Partial Public Class Achslast
                     pdfGraphx.DrawString(s, _
                         New System.Drawing.Font("Microsoft Sans Serif", 9), _
                         New System.Drawing.SolidBrush(System.Drawing.Color.Red), _
-                        CType(612.2834645669292 - textBreite, Double), 1 * PDF_CM + 78 * PDF_CM / 5)
+                        612.2834645669292 - textBreite, 1 * PDF_CM + 78 * PDF_CM / 5)
 
                     s = PrintGetLabel("Label53")
                     pdfGraphx.DrawString(s, _

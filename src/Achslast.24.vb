@@ -158,7 +158,7 @@ Partial Public Class Achslast
      ' Image pixels are used directly as page units. A logo that fits within 5 × 3 cm is drawn
      ' unscaled. A larger one is shrunk with its aspect ratio kept.
      If breiteXGraph <= CentimeterToPixel(5.0) And hoeheXGraph <= CentimeterToPixel(3.0) Then
-      GraphicZusammenfassungSeite1.DrawImage(LogoBild, CInt(widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
+      GraphicZusammenfassungSeite1.DrawImage(LogoBild, (widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
 
      ElseIf breiteXGraph > CentimeterToPixel(5.0) Then
       ' A logo wider than 5 cm is divided in both directions by its width ratio. For example, an
@@ -178,7 +178,7 @@ Partial Public Class Achslast
        hoeheXGraph = hh
       End If
 
-      GraphicZusammenfassungSeite1.DrawImage(LogoBild, CInt(widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
+      GraphicZusammenfassungSeite1.DrawImage(LogoBild, (widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
 
      ElseIf hoeheXGraph > CentimeterToPixel(3.0) Then
       ' When only the height is too large, both directions are divided by the height ratio, so the
@@ -194,7 +194,7 @@ Partial Public Class Achslast
        breiteXGraph = ww
        hoeheXGraph = hh
       End If
-      GraphicZusammenfassungSeite1.DrawImage(LogoBild, CInt(widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
+      GraphicZusammenfassungSeite1.DrawImage(LogoBild, (widthErg - breiteXGraph) - (CentimeterToPixel(0.7)), CentimeterToPixel(1.7), breiteXGraph, hoeheXGraph)
      End If
     End If
    End If
@@ -504,7 +504,7 @@ Partial Public Class Achslast
     ' This positions the icon the same way as for the total weight, 0.6 cm before the VA figure
     ' that ends at 13.8 cm.
     Dim f As Integer = CInt(CentimeterToPixel(13.2) - CDbl(textBreite))     '   Bildspalte
-    GraphicZusammenfassungSeite1.DrawImage(bild, CInt(f), CentimeterToPixel(15.9))
+    GraphicZusammenfassungSeite1.DrawImage(bild, f, CentimeterToPixel(15.9))
    End If
 
    Zeile = PrintGetLabel("Label57")
@@ -580,7 +580,7 @@ Partial Public Class Achslast
     ' This positions the icon the same way again, 0.6 cm before the rear axle figure that ends at
     ' 22.1 cm.
     Dim f As Integer = CInt(CentimeterToPixel(21.5) - CDbl(textBreite))     '   Bildspalte
-    GraphicZusammenfassungSeite1.DrawImage(bild, CInt(f), CentimeterToPixel(15.9))
+    GraphicZusammenfassungSeite1.DrawImage(bild, f, CentimeterToPixel(15.9))
    End If
 
    Zeile = PrintGetLabel("Label58")

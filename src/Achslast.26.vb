@@ -910,7 +910,7 @@ Partial Public Class Achslast
 
                 ' Texts drawn with sf are centred on their X value. Texts drawn without it start
                 ' at their X value.
-                Dim sf As New PdfSharp.Drawing.XStringFormat() : sf.Alignment = CType(XStringAlignment.Center, PdfSharp.Drawing.XStringAlignment)
+                Dim sf As New PdfSharp.Drawing.XStringFormat() : sf.Alignment = XStringAlignment.Center
 
                 Zeile = "VA"
                 sheetFont = New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold)
@@ -1056,7 +1056,7 @@ Partial Public Class Achslast
                   PosX, 12.24 * u_Einheit, sf)
                 '---------------------------------------------------------------------
                 If .FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) = False Then
-                    .FileName = CStr(.FileName & ".pdf")
+                    .FileName = .FileName & ".pdf"
                 End If
 
                 If File.Exists(.FileName) = True Then

@@ -215,7 +215,7 @@ Partial Public Class Achslast
                 graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), DocWidth - CDbl(TextBreite) - PDF_CM * 0.5, DocHeight - PDF_CM * 1 / 5)
 
                 'Draw Projektname And Projektnummer To Document
-                Zeile = "Achslastberechnung  " & CType(PrintGetLabel("Label43"), String) & " " & CType(PrintGetLabel("Label1"), String)
+                Zeile = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 graphicSide.DrawString(Zeile, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), PDF_CM * 1, PDF_CM * 2.2)
 
                 'Print Projektkunde to Document
