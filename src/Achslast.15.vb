@@ -204,7 +204,7 @@ Partial Public Class Achslast
 
                 ' The footer sits at height - 2mm, below the frame. It shows the current date
                 ' and time in the current culture's format and the chosen file name.
-                aText = vbNullString & Date.Now & "   " & GetFileNameWithoutPath(DateiDialog.FileName)
+                aText = Date.Now & "   " & GetFileNameWithoutPath(DateiDialog.FileName)
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 5 * mmInPoint, PageHeight - 2 * mmInPoint)
                 aText = "AXLE-LOAD 2.0"
                 ' ZeichenbreiteText is a String. The measured width is therefore stored as
@@ -214,7 +214,7 @@ Partial Public Class Achslast
 
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), PageWidth - ZeichenbreiteText - 5 * mmInPoint, PageHeight - 2 * mmInPoint)
 
-                aText = vbNullString & "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+                aText = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 10 * mmInPoint, 22 * mmInPoint)
 
 
@@ -257,26 +257,26 @@ Partial Public Class Achslast
 
                 '############################## Legende ###########################
 
-                aText = vbNullString & "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
+                aText = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
                 ' Legend lines are 3mm apart, from 99mm to 117mm.
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 99 * mmInPoint)
 
-                aText = vbNullString & "AL =" & vbTab & "Aufbaulänge außen"
+                aText = "AL =" & vbTab & "Aufbaulänge außen"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 102 * mmInPoint)
 
-                aText = vbNullString & "WB =" & vbTab & "Radstand"
+                aText = "WB =" & vbTab & "Radstand"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 105 * mmInPoint)
 
-                aText = vbNullString & "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+                aText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 108 * mmInPoint)
 
-                aText = vbNullString & "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+                aText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 111 * mmInPoint)
 
-                aText = vbNullString & "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
+                aText = "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 114 * mmInPoint)
 
-                aText = vbNullString & "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+                aText = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 10 * mmInPoint, 117 * mmInPoint)
 
                 ' #############################################################
@@ -410,7 +410,7 @@ Partial Public Class Achslast
                 End If
 
                 'Prozente
-                aText = vbNullString & PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+                aText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
                 ' The percentage starts 2mm after the right edge of the totals at 60mm.
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 6.2 * 10 * mmInPoint, 162 * mmInPoint)
 
@@ -602,7 +602,7 @@ Partial Public Class Achslast
                 End If
 
                 'Prozente
-                aText = vbNullString & PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+                aText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 14 * 10 * mmInPoint, 162 * mmInPoint)
 
                 aText = PrintGetLabel("Label74") & " kg"
@@ -688,7 +688,7 @@ Partial Public Class Achslast
                 End If
 
                 'Prozente
-                aText = vbNullString & PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+                aText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
                 gfx.DrawString(aText, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 22.3 * 10 * mmInPoint, 162 * mmInPoint)
 
 
