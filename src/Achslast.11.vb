@@ -259,32 +259,25 @@ Partial Public Class Achslast
                 '--------------------------------------------------
                 ' linke Beschriftungen
                 '--------------------------------------------------
-                Dim value As String
                 ' Six caption rows at y 137 to 157, in steps of 4. Each caption shares its y with
                 ' one Gesamt, one VA and one HA value further down. Adding or moving a row means
                 ' changing the y in all four places.
-                value = PrintGetLabel("Label80")
-                Zeile = value
+                Zeile = PrintGetLabel("Label80")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 137 * mmInPoint)
 
-                value = PrintGetLabel("Label85")
-                Zeile = value
+                Zeile = PrintGetLabel("Label85")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 141 * mmInPoint)
 
-                value = PrintGetLabel("Label90")
-                Zeile = value
+                Zeile = PrintGetLabel("Label90")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 145 * mmInPoint)
 
-                value = PrintGetLabel("Label95")
-                Zeile = value
+                Zeile = PrintGetLabel("Label95")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 149 * mmInPoint)
 
-                value = PrintGetLabel("Label100")
-                Zeile = value
+                Zeile = PrintGetLabel("Label100")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 153 * mmInPoint)
 
-                value = PrintGetLabel("Label105")
-                Zeile = value
+                Zeile = PrintGetLabel("Label105")
                 gfx.DrawString(Zeile, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New System.Drawing.SolidBrush(Color.Black), 10 * mmInPoint, 157 * mmInPoint)
 
                 gfx.DrawLine(New System.Drawing.Pen(Color.Black, 0.2), 10 * mmInPoint, 158 * mmInPoint, PDFSeitenBreite - 25 * mmInPoint, 158 * mmInPoint)

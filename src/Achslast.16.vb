@@ -142,9 +142,7 @@ Partial Public Class Achslast
                             Dim intWidth As Integer = objPicture.Width
                             Dim intHeihgt As Integer = objPicture.Height
 
-                            Dim ww As Integer = intWidth
-
-                            Dim intWidthNeu As Integer = ww
+                            Dim intWidthNeu As Integer = intWidth
                             Dim intHeihgtNeu As Integer = intHeihgt
 
                             ' A logo that fits the box is drawn at its own size. In every branch

@@ -49,7 +49,6 @@ Partial Public Class Achslast
         Dim TmpZulHA1 As String
         Dim TmpZulHA2 As String
         Dim TmpZulGG As String
-        Dim TmpText As String
         Dim TextGroesse As XSize
         Dim TmpString As String
         Dim Rect As New Rectangle
@@ -381,9 +380,7 @@ Partial Public Class Achslast
 
             ' Overload is not recalculated here. The on-screen label counts as exceeded exactly
             ' when its ForeColor is Red, and the PDF mirrors that state.
-            TmpText = PrintGetLabelSelf("LabelGG").Text
-
-            TmpString = TmpText + " kg"
+            TmpString = PrintGetLabelSelf("LabelGG").Text + " kg"
             TextGroesse = gfx.MeasureString(TmpString, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             TextBreite = CSng(TextGroesse.Width)
 
@@ -534,15 +531,11 @@ Partial Public Class Achslast
 
 
 
-                Dim TmpVACount As Integer
-
-                TmpVACount = TmpString.Length
-
                 ' A remark shorter than 20 characters is drawn on one line. A longer one is split
                 ' at commas: the first part goes on the remark line and the second part goes 0.4
                 ' cm lower in red, with the warning picture at 12 cm. The long form expects at
                 ' least one comma, and any parts after the second are not printed.
-                If TmpVACount < 20 Then
+                If TmpString.Length < 20 Then
                     gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), ConvertCMToInch(13.4), ConvertCMToInch(16.6))
                 Else
                     Dim myStr() As String = TmpString.Split(","c)
@@ -578,11 +571,7 @@ Partial Public Class Achslast
 
                 TmpString = PrintGetLabel("Label35")
 
-                Dim TmpVACount As Integer
-
-                TmpVACount = TmpString.Length
-
-                If TmpVACount < 20 Then
+                If TmpString.Length < 20 Then
                     gfx.DrawString(TmpString, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), ConvertCMToInch(13.4), ConvertCMToInch(16.6))
                 Else
                     Dim myStr() As String = TmpString.Split(","c)

@@ -58,13 +58,10 @@ Partial Public Class Achslast
 
                 '############################################### NEU PDF ########################################################################
                 Dim PDFDocument As New PdfDocument
-                Dim pdfdtitle As String
-                Dim pdfdauthor As String
                 Dim propKonfig As cls_PropertyBag(Of String, String)
 
                 'Document Metadata
-                pdfdtitle = "AXLE-LOAD 2.0"
-                PDFDocument.Info.Title = pdfdtitle
+                PDFDocument.Info.Title = "AXLE-LOAD 2.0"
 
                 propKonfig = New cls_PropertyBag(Of String, String)
                 Dim settingsFile As String = AppDomain.CurrentDomain.BaseDirectory
@@ -80,8 +77,7 @@ Partial Public Class Achslast
                 propKonfig.ReadContentsFromFile(settingsFile)
                 ' The company name is both printed in the footer and stored as the PDF author.
                 PDFText = propKonfig.GetValue("Text", "FirmenName")
-                pdfdauthor = propKonfig.GetValue("Text", "FirmenName")
-                PDFDocument.Info.Author = pdfdauthor
+                PDFDocument.Info.Author = propKonfig.GetValue("Text", "FirmenName")
                 PDFDocument.Info.Subject = "Achslastberechnung"
                 PDFDocument.Info.Keywords = "AXLE-LOAD 2.0, www.vendor.example , Achslastberechnung, axle load calculation"
 

@@ -244,12 +244,10 @@ Partial Public Class Achslast
   Zeile = "Zul. Achslast VA: " + TextBoxVA + " kg | Zul. Achslast 1. HA: " + TextBoxHA1 + " kg | Zul. Achslast 2. HA: " + TextBoxHA2 + " kg | Zul. GG: " + TextBoxGG + " kg"
   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(3.7))
 
-  Dim Aufbauart As String = PrintGetTextBox("TextAufbauArt")
-  Zeile = "Aufbau: " + Aufbauart
+  Zeile = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.2))
 
-  Dim KuehlgeraetName As String = PrintGetTextBox("TextKuehlGeraet")
-  Zeile = "Kühlgerät: " + KuehlgeraetName
+  Zeile = "Kühlgerät: " + PrintGetTextBox("TextKuehlGeraet")
   GraphicZusammenfassungSeite1.DrawString(Zeile, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(System.Drawing.Color.Black), CentimeterToPixel(1.0), CentimeterToPixel(4.7))
 
   Zeile = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
