@@ -10,7 +10,7 @@ Imports PdfSharp.Pdf
 Partial Public Class Achslast
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
+#Region "PDF3AHeckkran"
 
     ''' <summary>
     ''' Draws the rear-crane axle-load report onto one landscape A4 page from the form's current
