@@ -240,8 +240,8 @@ Partial Public Class Achslast
                 ' Double, so a dpi of 0 yields Infinity rather than an exception.
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -275,8 +275,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -310,8 +310,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -346,8 +346,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -381,8 +381,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -417,8 +417,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -452,8 +452,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -487,8 +487,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -522,8 +522,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -557,8 +557,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -592,8 +592,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -627,8 +627,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -662,8 +662,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -697,8 +697,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -732,8 +732,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -767,8 +767,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -802,8 +802,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -837,8 +837,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -872,8 +872,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -907,8 +907,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -942,8 +942,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -977,8 +977,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -1012,8 +1012,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
@@ -1047,8 +1047,8 @@ Partial Public Class Achslast
                 Dim hdc As IntPtr = g.GetHdc
                 offSetX = GetDeviceCaps(hdc, PHYSICALOFFSETX) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSX)
                 offSetY = GetDeviceCaps(hdc, PHYSICALOFFSETY) * 25.4 / GetDeviceCaps(hdc, LOGPIXELSY)
-                BlattBreite = GetDeviceCaps(hdc, 4)
-                BlattHoehe = GetDeviceCaps(hdc, 6)
+                BlattBreite = GetDeviceCaps(hdc, HORZSIZE)
+                BlattHoehe = GetDeviceCaps(hdc, VERTSIZE)
                 g.ReleaseHdc(hdc)
                 g.Dispose()
                 For i = 1 To copies
