@@ -221,7 +221,7 @@ Partial Public Class Achslast
         e.Graphics.DrawString(headerPart, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, Bounds_Rand.Top + 25)
 
         headerPart = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
-        e.Graphics.DrawString(headerPart, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, Bounds_Rand.Top + LOGPIXELSX)
+        e.Graphics.DrawString(headerPart, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, Bounds_Rand.Top + 88)
         headerPart = "AL =" & vbTab & "Aufbaulänge außen"
         e.Graphics.DrawString(headerPart, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, Bounds_Rand.Top + 91)
         headerPart = "WB =" & vbTab & "Radstand"
@@ -589,7 +589,7 @@ Partial Public Class Achslast
             e.Graphics.DrawString(Aktuell.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 226, Bounds_Rand.Top + 96, strFormSel)
             MyImage = PrintGetPicture("PictureBox3")
             If (MyImage IsNot Nothing) Then
-                e.Graphics.DrawImage(MyImage, 226, Bounds_Rand.Top + LOGPIXELSY)
+                e.Graphics.DrawImage(MyImage, 226, Bounds_Rand.Top + 90)
             End If
         End If
         ' The overhang share is centred under the overhang value, 4 mm lower.

@@ -259,7 +259,7 @@ Partial Public Class Achslast
 
         str = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 8), _
-            New SolidBrush(Drawing.Color.Black), 5, mbrect.Top + LOGPIXELSX)
+            New SolidBrush(Drawing.Color.Black), 5, mbrect.Top + 88)
 
         str = "WBT =" + vbTab + "Theoretischer Radstand"
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 8), _
@@ -863,7 +863,7 @@ Partial Public Class Achslast
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
-                e.Graphics.DrawImage(img, 219, mbrect.Top + LOGPIXELSY)
+                e.Graphics.DrawImage(img, 219, mbrect.Top + 90)
             End If
         End If
 

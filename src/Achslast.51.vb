@@ -756,7 +756,7 @@ Partial Public Class Achslast
 
             If Not pic Is Nothing Then
 
-                e.Graphics.DrawImage(pic, 219, rectM.Top + LOGPIXELSY)
+                e.Graphics.DrawImage(pic, 219, rectM.Top + 90)
 
             End If
         End If

@@ -227,7 +227,7 @@ Partial Public Class Achslast
         Instring = "Y =" + vbTab + "Breite der Ladebordwand"
         e.Graphics.DrawString(Instring, _
                                 New Font("Microsoft Sans Serif", 8), _
-                                New SolidBrush(Color.Black), 5, zeichneArea.Top + LOGPIXELSX)
+                                New SolidBrush(Color.Black), 5, zeichneArea.Top + 88)
         Instring = "WB =" + vbTab + "Radstand"
         e.Graphics.DrawString(Instring, _
                                 New Font("Microsoft Sans Serif", 8), _
@@ -797,7 +797,7 @@ Partial Public Class Achslast
             CurrentImage = PrintGetPicture("PictureBox3") 'Bild des Dreiecks beziehen
             If CurrentImage IsNot Nothing Then
                 '*** Bild des Dreiecks anzeigen
-                e.Graphics.DrawImage(CurrentImage, 228, zeichneArea.Top + LOGPIXELSY)
+                e.Graphics.DrawImage(CurrentImage, 228, zeichneArea.Top + 90)
             End If
         End If
         Instring = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63") 'hinterer Überhang Prozent
