@@ -186,7 +186,7 @@ Partial Public Class Achslast
         Dim MeinMsize As SizeF
         ' MeasureString returns millimetres here because of PageUnit. Subtracting the width
         ' right-aligns the version text so it ends 1 mm past the frame's right edge.
-        MeinMsize = CType(e.Graphics.MeasureString(MeinString, New Font("Microsoft Sans Serif", 7)), System.Drawing.SizeF)
+        MeinMsize = e.Graphics.MeasureString(MeinString, New Font("Microsoft Sans Serif", 7))
         Dim widthDuty As String = MeinMsize.Width
         e.Graphics.DrawString(MeinString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), BlattRandPrint.Width + 1 - widthDuty, BlattRandPrint.Bottom + 1)
 
@@ -300,32 +300,32 @@ Partial Public Class Achslast
         Dim strSize1 As SizeF
         ' Right-aligns the value on 55 mm by starting it at 55 minus its measured width. Example:
         ' a text 12 mm wide starts at 43 mm.
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         Dim textWidth1 As String = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 120 - FreeSpace)
         'X2
         s = PrintGetLabel("Label113") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 124 - FreeSpace)
         'X1
         s = PrintGetLabel("Label111") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 128 - FreeSpace)
         'WB
         s = PrintGetLabel("Label109") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 132 - FreeSpace)
         'y
         s = PrintGetLabel("Label77") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 136 - FreeSpace)
         'AL
         s = PrintGetLabel("Label73") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 140 - FreeSpace)
         'GG
@@ -334,18 +334,18 @@ Partial Public Class Achslast
         ' Overload is not recomputed here. The printout follows the on-screen label, and a value
         ' counts as overloaded only when its ForeColor is exactly Color.Red.
         If Not meinLabel.ForeColor = Color.Red Then
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             'Zul. gesamt
             s = PrintGetLabel("Label64")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             ' The permitted-total caption ends at 51 mm, where its value Label65 begins.
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
             e.Graphics.DrawString(PrintGetLabel("Label65"), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, BlattRandPrint.Top + 149 - FreeSpace)
         Else
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             '' ---- Ueberlast Icon
@@ -359,7 +359,7 @@ Partial Public Class Achslast
             End If
             'Zul. gesamt
             s = PrintGetLabel("Label64")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
             e.Graphics.DrawString(PrintGetLabel("Label65"), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, BlattRandPrint.Top + 149 - FreeSpace)
@@ -371,79 +371,79 @@ Partial Public Class Achslast
 
         '' == FzgWerte Gesamt
         s = PrintGetLabel("Label127") 'fz gesamt
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BlattRandPrint.Top + 124 - FreeSpace)
         s = PrintGetLabel("Label132") 'fz gesamt
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BlattRandPrint.Top + 124 - FreeSpace)
 
         s = PrintGetLabel("Label126") 'aufbau va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BlattRandPrint.Top + 128 - FreeSpace)
         s = PrintGetLabel("Label131") 'aufbau va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BlattRandPrint.Top + 128 - FreeSpace)
 
         s = PrintGetLabel("Label125") 'hub+ladeberühr va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BlattRandPrint.Top + 132 - FreeSpace)
         s = PrintGetLabel("Label130") 'hub+ladeberühr va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BlattRandPrint.Top + 132 - FreeSpace)
 
         s = PrintGetLabel("Label124") 'alaufbau va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BlattRandPrint.Top + 136 - FreeSpace)
         s = PrintGetLabel("Label129") 'alaufbau va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BlattRandPrint.Top + 136 - FreeSpace)
 
         s = PrintGetLabel("Label118") 'antrieb
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BlattRandPrint.Top + 140 - FreeSpace)
         s = PrintGetLabel("Label128") 'antrieb
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BlattRandPrint.Top + 140 - FreeSpace)
         '' === == Heck
         'A
         s = PrintGetLabel("Label78") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         ' This column is right-aligned on 133 mm in the same way as the totals at 55 mm.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 120 - FreeSpace)
         'X2
         s = PrintGetLabel("Label83") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 124 - FreeSpace)
         'X1
         s = PrintGetLabel("Label88") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 128 - FreeSpace)
         'WB
         s = PrintGetLabel("Label93") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 132 - FreeSpace)
         'y
         s = PrintGetLabel("Label98") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 136 - FreeSpace)
         'AL
         s = PrintGetLabel("Label103") & " kg"
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 140 - FreeSpace)
         ''Total
@@ -452,12 +452,12 @@ Partial Public Class Achslast
         'VA
         meinLabel = PrintGetLabelSelf("LabelVA")
         If Not meinLabel.ForeColor = Color.Red Then
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             'Zul. VA
             s = PrintGetLabel("Label57")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             ' The permitted VA caption ends at 129 mm, where its value starts.
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
@@ -478,7 +478,7 @@ Partial Public Class Achslast
                 End If
             End If
         Else
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             ''überlast
@@ -489,7 +489,7 @@ Partial Public Class Achslast
             End If
             'Zul. VA
             s = PrintGetLabel("Label57")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
             s = PrintGetLabel("Label35")
@@ -512,45 +512,45 @@ Partial Public Class Achslast
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, BlattRandPrint.Top + 145 - FreeSpace)
 
         s = PrintGetLabel("Label74") & " kg" 'h/l va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         ' This column is right-aligned on 216 mm.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 120 - FreeSpace)
         s = PrintGetLabel("Label81") & " kg" 'aufbau ha
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 124 - FreeSpace)
         s = PrintGetLabel("Label86") & " kg" 'arbeitsbereit va
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 128 - FreeSpace)
         s = PrintGetLabel("Label91") & " kg" 'arbeitsbereit ha
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 132 - FreeSpace)
         s = PrintGetLabel("Label96") & " kg" 'ladung
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 136 - FreeSpace)
         s = PrintGetLabel("Label101") & " kg" 'gesamt
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
         textWidth1 = strSize1.Width
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 140 - FreeSpace)
         'HA
         meinLabel = PrintGetLabelSelf("LabelHA")
         If Not meinLabel.ForeColor = Color.Red Then
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             'Zul. HA
             s = PrintGetLabel("Label58")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
             s = PrintGetLabel("Label53")
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, BlattRandPrint.Top + 149 - FreeSpace)
         Else
-            strSize1 = CType(e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(meinLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - textWidth1, BlattRandPrint.Top + 145 - FreeSpace)
             ''überlast
@@ -561,7 +561,7 @@ Partial Public Class Achslast
             End If
             'Zul. HA
             s = PrintGetLabel("Label58")
-            strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9)), System.Drawing.SizeF)
+            strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9))
             textWidth1 = strSize1.Width
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - textWidth1, BlattRandPrint.Top + 149 - FreeSpace)
             s = PrintGetLabel("Label53")
@@ -593,7 +593,7 @@ Partial Public Class Achslast
         s = PrintGetLabel("LabelZeichnungY")
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 238, BlattRandPrint.Top + 29, textPos)
         s = PrintGetLabel("LabelZeichnungA")
-        strSize1 = CType(e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold)), System.Drawing.SizeF)
+        strSize1 = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         textWidth1 = strSize1.Width
         ' This label is right-aligned on 230 mm instead of centred.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 230 - textWidth1, BlattRandPrint.Top + 45)

@@ -247,7 +247,7 @@ Partial Public Class Achslast
         If sZul_HA = String.Empty Then sZul_HA = "____"
         If sZul_GG = String.Empty Then sZul_GG = "____"
 
-        sText = "Zul. Achslast VA: " & CType(sZul_VA, String) & " kg" & " | " & "Zul. Achslast HA: " & CType(sZul_HA, String) & " kg" & " | " & "Zul. GG: " & CType(sZul_GG, String) & " kg"
+        sText = "Zul. Achslast VA: " & sZul_VA & " kg" & " | " & "Zul. Achslast HA: " & sZul_HA & " kg" & " | " & "Zul. GG: " & sZul_GG & " kg"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
                         New SolidBrush(Black), 5, rImageSize.Top + 20)
 

@@ -196,7 +196,7 @@ Partial Public Class Achslast
         ' Right-aligns the text so it ends 1 mm past the frame width: x = width + 1 - measured
         ' width.
         e.Graphics.DrawString(txt, New Font("Microsoft Sans Serif", 7), _
-            New SolidBrush(Drawing.Color.Black), CType(mbrect.Width + 1 - stringRand, Double), mbrect.Bottom + 1)
+            New SolidBrush(Drawing.Color.Black), mbrect.Width + 1 - stringRand, mbrect.Bottom + 1)
 
         'Überschrift
         txt = "Achslastberechnung  " + PrintGetLabel("Label1")
@@ -339,7 +339,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label113") + " kg"
@@ -347,7 +347,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label111") + " kg"
@@ -355,7 +355,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label109") + " kg"
@@ -363,7 +363,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label77") + " kg"
@@ -371,7 +371,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label73") + " kg"
@@ -379,7 +379,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_7----------------------------'
         Dim lb As System.Windows.Forms.Label = PrintGetLabelSelf("LabelGG")
@@ -395,7 +395,7 @@ Partial Public Class Achslast
             ' The total sits at Top + 145, 1 mm past the usual 4 mm step, to clear the rule at
             ' 144.
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), CType(55 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             ' Label64 is right-aligned to x 51 and Label65 starts at x 51, so the two read as one
             ' line joined at that point.
@@ -404,7 +404,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), CType(51 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 51 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label65") 'kg
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -414,7 +414,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), CType(55 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 55 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
@@ -429,7 +429,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), CType(51 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 51 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label65") 'kg
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -527,7 +527,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label83") + " kg"
@@ -535,7 +535,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label88") + " kg"
@@ -543,7 +543,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label93") + " kg"
@@ -551,7 +551,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label98") + " kg"
@@ -559,7 +559,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label103") + " kg"
@@ -567,7 +567,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Total------------------------------------------------------------------'
         str = "Total:"
@@ -582,14 +582,14 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), CType(133 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label57")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), CType(129 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 129 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label35")
 
@@ -620,7 +620,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), CType(133 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 133 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
@@ -634,7 +634,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), CType(129 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 129 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label35")
 
@@ -671,7 +671,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label81") + " kg"
@@ -679,7 +679,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label86") + " kg"
@@ -687,7 +687,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label91") + " kg"
@@ -695,7 +695,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label96") + " kg" ' HINTERACHSE A 5-Zeile_5
@@ -703,7 +703,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label101") + " kg"
@@ -711,7 +711,7 @@ Partial Public Class Achslast
         stringRand = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         'Zulaessig
@@ -722,14 +722,14 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), CType(216 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label58")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), CType(212 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 212 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label53")
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -740,7 +740,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), CType(216 - stringRand, Double), mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 216 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
@@ -754,7 +754,7 @@ Partial Public Class Achslast
             stringRand = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), CType(212 - stringRand, Double), mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 212 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label53")
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -795,7 +795,7 @@ Partial Public Class Achslast
 
         ' Z is right-aligned so that it ends at x 129.
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), _
-            New SolidBrush(Drawing.Color.Black), CType(129 - stringRand, Double), mbrect.Top + 30)
+            New SolidBrush(Drawing.Color.Black), 129 - stringRand, mbrect.Top + 30)
 
         'Länge
         str = PrintGetLabel("LabelZeichnungLaenge")

@@ -89,7 +89,7 @@ Partial Public Class Achslast
         e.Graphics.DrawRectangle(New Pen(Color.Black, 0.3F), BoxGroesse)
 
         'DRUCK LINIE UNTERE MARGIN
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.3F), 0, CInt(BoxGroesse.Bottom) - 13, CInt(BoxGroesse.Width), CInt(BoxGroesse.Bottom) - 13)
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.3F), 0, BoxGroesse.Bottom - 13, BoxGroesse.Width, BoxGroesse.Bottom - 13)
 
         NewLine = 0
 
@@ -302,7 +302,7 @@ Partial Public Class Achslast
 
         ' The fixed 120 equals BoxGroesse.Top + 120 only because Top is 0. The same holds for the
         ' line at 144.
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, CInt(120 - NewLine), CInt(BoxGroesse.Right - 20), CInt(120 - NewLine))
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 120 - NewLine, BoxGroesse.Right - 20, 120 - NewLine)
 
         'Gesamt - VA - HA
         Filename = PrintGetLabel("Label80")
@@ -318,7 +318,7 @@ Partial Public Class Achslast
         Filename = PrintGetLabel("Label105")
         e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 140 - NewLine)
 
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, CInt(144 - NewLine), CInt(BoxGroesse.Right - 20), CInt(144 - NewLine))
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 144 - NewLine, BoxGroesse.Right - 20, 144 - NewLine)
 
         ' The weight table has three number columns, right-aligned so that their text ends at x =
         ' 55, 133 and 216 mm. The percentage columns start just to their right, at 57, 135 and
@@ -326,27 +326,27 @@ Partial Public Class Achslast
         Filename = PrintGetLabel("Label115") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 120 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 120 - NewLine)
         Filename = PrintGetLabel("Label113") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 124 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 124 - NewLine)
         Filename = PrintGetLabel("Label111") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 128 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 128 - NewLine)
         Filename = PrintGetLabel("Label109") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 132 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 132 - NewLine)
         Filename = PrintGetLabel("Label77") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 136 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 136 - NewLine)
         Filename = PrintGetLabel("Label73") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 140 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 140 - NewLine)
 
         '-------------------------------------------------------------
         Dim LabelTxt As Label
@@ -358,21 +358,21 @@ Partial Public Class Achslast
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 145 - NewLine)
 
             Filename = PrintGetLabel("Label64")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
             ' Label64 is right-aligned to x = 51 and Label65 starts at x = 51, so the two print as
             ' one joined pair.
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - LG, BoxGroesse.Top + 149 - NewLine)
 
             Filename = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), CInt(51), CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, BoxGroesse.Top + 149 - NewLine)
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - LG, BoxGroesse.Top + 145 - NewLine)
 
             MyImage = PrintGetPicture("PictureBox3")
             If Not (MyImage Is Nothing) Then
@@ -385,17 +385,17 @@ Partial Public Class Achslast
             Filename = PrintGetLabel("Label64")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - LG, BoxGroesse.Top + 149 - NewLine)
 
 
             Filename = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), CInt(51), CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, BoxGroesse.Top + 149 - NewLine)
 
         End If
 
         'Drukken % der GG.
         Filename = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 145 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 145 - NewLine)
 
         '-------------------------------------------------------------
         'DRUCK VA - HA1
@@ -403,138 +403,138 @@ Partial Public Class Achslast
         Filename = PrintGetLabel("Label127")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 124 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 124 - NewLine)
         Filename = PrintGetLabel("Label132")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, CInt(BoxGroesse.Top + 124 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 124 - NewLine)
 
         Filename = PrintGetLabel("Label126")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 128 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 128 - NewLine)
         Filename = PrintGetLabel("Label131")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, CInt(BoxGroesse.Top + 128 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 128 - NewLine)
 
         Filename = PrintGetLabel("Label125")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 132 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 132 - NewLine)
         Filename = PrintGetLabel("Label130")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, CInt(BoxGroesse.Top + 132 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 132 - NewLine)
 
         Filename = PrintGetLabel("Label124")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 136 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 136 - NewLine)
         Filename = PrintGetLabel("Label129")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, CInt(BoxGroesse.Top + 136 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 136 - NewLine)
 
         Filename = PrintGetLabel("Label118")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, CInt(BoxGroesse.Top + 140 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 140 - NewLine)
         Filename = PrintGetLabel("Label128")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, CInt(BoxGroesse.Top + 140 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 140 - NewLine)
 
         '-------------------------------------------------------------
         Filename = PrintGetLabel("Label78") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 120 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 120 - NewLine)
         Filename = PrintGetLabel("Label83") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 124 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 124 - NewLine)
 
         Filename = PrintGetLabel("Label88") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 128 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 128 - NewLine)
         Filename = PrintGetLabel("Label93") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 132 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 132 - NewLine)
 
         Filename = PrintGetLabel("Label98") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 136 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 136 - NewLine)
         Filename = PrintGetLabel("Label103") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 140 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 140 - NewLine)
 
         '-------------------------------------------------------------
         'Total Gewicht
         Filename = "Total:"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, CInt(BoxGroesse.Top + 145 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 145 - NewLine)
         LabelTxt = PrintGetLabelSelf("LabelVA")
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 145 - NewLine)
             Filename = PrintGetLabel("Label57")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 149 - NewLine)
             Filename = PrintGetLabel("Label35")
             ' Texts of 20 characters or more are split at the first comma. The part after the
             ' comma goes one row lower, in red, at x = 120, with the marker at x = 115. A long
             ' text without a comma has no stringparts(1), which raises an error and sends control
             ' to the error handler.
             If Filename.Length < 20 Then
-                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, CInt(BoxGroesse.Top + 149 - NewLine))
+                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
             Else
                 Dim stringparts() As String
                 stringparts = Filename.Split(","c)
-                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, CInt(BoxGroesse.Top + 149 - NewLine))
-                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, CInt(BoxGroesse.Top + 153 - NewLine))
+                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
+                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - NewLine)
 
                 MyImage = PrintGetPicture("PictureBox3")
                 If Not (MyImage Is Nothing) Then
                     ' 153 equals BoxGroesse.Top + 153 because Top is 0, so the marker lines up
                     ' with the red second part drawn just above.
-                    e.Graphics.DrawImage(MyImage, 115, CInt(153 - NewLine))
+                    e.Graphics.DrawImage(MyImage, 115, 153 - NewLine)
                 End If
 
             End If
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - LG, BoxGroesse.Top + 145 - NewLine)
 
             MyImage = PrintGetPicture("PictureBox3")
             If Not (MyImage Is Nothing) Then
                 ' The marker goes 6 mm before the value text, which begins at 133 - LG.
                 feldVA = CInt(127 - LG)
-                e.Graphics.DrawImage(MyImage, feldVA, CInt(BoxGroesse.Top + 145 - NewLine))
+                e.Graphics.DrawImage(MyImage, feldVA, BoxGroesse.Top + 145 - NewLine)
             End If
 
             Filename = PrintGetLabel("Label57")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - LG, BoxGroesse.Top + 149 - NewLine)
             Filename = PrintGetLabel("Label35")
             If Filename.Length < 20 Then
-                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, CInt(BoxGroesse.Top + 149 - NewLine))
+                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, BoxGroesse.Top + 149 - NewLine)
             Else
                 Dim stringparts() As String
                 stringparts = Filename.Split(","c)
-                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, CInt(BoxGroesse.Top + 149 - NewLine))
-                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, CInt(BoxGroesse.Top + 153 - NewLine))
+                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
+                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - NewLine)
 
                 MyImage = PrintGetPicture("PictureBox3")
                 If Not (MyImage Is Nothing) Then
-                    e.Graphics.DrawImage(MyImage, 115, CInt(153 - NewLine))
+                    e.Graphics.DrawImage(MyImage, 115, 153 - NewLine)
                 End If
             End If
         End If
@@ -542,74 +542,74 @@ Partial Public Class Achslast
         '-------------------------------------------------------------
         'Drucken % der GG.
         Filename = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, CInt(BoxGroesse.Top + 145 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, BoxGroesse.Top + 145 - NewLine)
 
         'HINTERACHSEN MARGIN
         Filename = PrintGetLabel("Label74") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 120 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 120 - NewLine)
         Filename = PrintGetLabel("Label81") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 124 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 124 - NewLine)
 
         Filename = PrintGetLabel("Label86") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 128 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 128 - NewLine)
         Filename = PrintGetLabel("Label91") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 132 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 132 - NewLine)
 
         Filename = PrintGetLabel("Label96") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 136 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 136 - NewLine)
         Filename = PrintGetLabel("Label101") + " kg"
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 140 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 140 - NewLine)
 
         'TOTAL HINTERACHSEN
         LabelTxt = PrintGetLabelSelf("LabelHA")
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 145 - NewLine)
 
             Filename = PrintGetLabel("Label58")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - LG, BoxGroesse.Top + 149 - NewLine)
             Filename = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, BoxGroesse.Top + 149 - NewLine)
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - LG, CInt(BoxGroesse.Top + 145 - NewLine))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - LG, BoxGroesse.Top + 145 - NewLine)
 
             MyImage = PrintGetPicture("PictureBox3")
 
             If Not (MyImage Is Nothing) Then
                 ' The marker goes 6 mm before the value text, which begins at 216 - LG.
                 feldHA1 = CInt(210 - LG)
-                e.Graphics.DrawImage(MyImage, feldHA1, CInt(BoxGroesse.Top + 145 - NewLine))
+                e.Graphics.DrawImage(MyImage, feldHA1, BoxGroesse.Top + 145 - NewLine)
             End If
 
             Filename = PrintGetLabel("Label58")
             textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - LG, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - LG, BoxGroesse.Top + 149 - NewLine)
             Filename = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, CInt(BoxGroesse.Top + 149 - NewLine))
+            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, BoxGroesse.Top + 149 - NewLine)
         End If
 
         '-------------------------------------------------------------
         'Drucken % der GG.
         Filename = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, CInt(BoxGroesse.Top + 145 - NewLine))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, BoxGroesse.Top + 145 - NewLine)
 
         '-------------------------------------------------------------
         'Achslasten Zeichnung
@@ -622,23 +622,23 @@ Partial Public Class Achslast
         ' The axle names and dimension values sit at fixed millimetre positions inside the
         ' PictureBox2 image area. If that image is moved or resized, all of these positions must
         ' change with it.
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(122.9), CDbl(BoxGroesse.Top + 91.7), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, BoxGroesse.Top + 91.7, Mystringformat)
         Filename = "HA1"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(182.1), CDbl(BoxGroesse.Top + 91.7), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, BoxGroesse.Top + 91.7, Mystringformat)
         Filename = "HA2"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(202.9), CDbl(BoxGroesse.Top + 91.7), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, BoxGroesse.Top + 91.7, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL "Z"
         Filename = PrintGetLabel("LabelZeichnungZ")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - LG, CInt(BoxGroesse.Top + 30))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 30)
 
         '-------------------------------------------------------------
         'LABEL AL
         Filename = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(186.5), CDbl(BoxGroesse.Top + 30), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186.5, CDbl(BoxGroesse.Top + 30), Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Y1
@@ -653,40 +653,40 @@ Partial Public Class Achslast
         '-------------------------------------------------------------
         'LABEL A1
         Filename = PrintGetLabel("LabelZeichnungA1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(147.5), CDbl(BoxGroesse.Top + 46.2))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, BoxGroesse.Top + 46.2)
 
         '-------------------------------------------------------------
         'LABEL A2
         Filename = PrintGetLabel("LabelZeichnungA2")
         textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - LG, CDbl(BoxGroesse.Top + 62.5))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - LG, BoxGroesse.Top + 62.5)
 
         '-------------------------------------------------------------
         'LABEL Gesamtlänge
         Filename = PrintGetLabel("Label33")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), CDbl(186.5), CDbl(BoxGroesse.Top + 55.5), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 186.5, BoxGroesse.Top + 55.5, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Aufbaulaenge
         Filename = PrintGetLabel("Label61")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), CDbl(146.5), CDbl(BoxGroesse.Top + 71.4))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 146.5, BoxGroesse.Top + 71.4)
 
         '-------------------------------------------------------------
         'LABEL X1, X2
         Filename = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(165), CDbl(BoxGroesse.Top + 65.8), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(165), BoxGroesse.Top + 65.8, Mystringformat)
         Filename = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(187.5), CDbl(BoxGroesse.Top + 65.8))
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 187.5, BoxGroesse.Top + 65.8)
 
         '-------------------------------------------------------------
         'LABEL WB1 - WB2 - WBT
         Filename = PrintGetLabel("LabelZeichnungWB")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(155), CDbl(BoxGroesse.Top + 95.5), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(155), BoxGroesse.Top + 95.5, Mystringformat)
         Filename = PrintGetLabel("LabelZeichnungWB2")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(192.5), CDbl(BoxGroesse.Top + 95.5), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, BoxGroesse.Top + 95.5, Mystringformat)
         Filename = PrintGetLabel("LabelZeichnungWBT")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(159), CDbl(BoxGroesse.Top + 99.5), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(159), BoxGroesse.Top + 99.5, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Überhang
@@ -704,7 +704,7 @@ Partial Public Class Achslast
         End If
 
         Filename = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), CDbl(219), CDbl(BoxGroesse.Top + 99.5), Mystringformat)
+        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), CDbl(219), BoxGroesse.Top + 99.5, Mystringformat)
 
         ' Keeps the normal path from running into the error message.
         Exit Sub

@@ -126,7 +126,7 @@ Partial Public Class Achslast
         '#################################################################################################
         FirmenName = PropertiesTopicText.GetValue("Text", {"FirmenName"})
         ' The company name goes in the footer strip under the line at r2.Bottom - 13.
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(16), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Bottom - 10)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Bottom - 10)
 
         'Firmen Logo aus dem Formular holen und im Bericht einfügen
         '##########################################################
@@ -200,30 +200,30 @@ Partial Public Class Achslast
         ' Date and time in the current culture's format, followed by the selected tab's name,
         ' printed just below the frame.
         FirmenName = CStr(Date.Now) & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(7)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7),
                                 New SolidBrush(Drawing.Color.Black), 0, r2.Bottom + 1)
         FirmenName = "AXLE-LOAD 2.0"
 
         ' The program name is measured so it ends at r2.Width + 1, on the same line as the date.
-        Dim stringSize1 As SizeF = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(7)))
+        Dim stringSize1 As SizeF = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7))
         Dim stringSize2 As String = stringSize1.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(7)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7),
                                 New SolidBrush(Drawing.Color.Black), r2.Width + 1 - stringSize2, r2.Bottom + 1)
 
         'Kopf
         FirmenName = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")   'Label43 Label1
 
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(11), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 5)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 5)
 
 
         'Kundendaten                                        TextBox-Objektnamen
         'Kunde
         FirmenName = PrintGetTextBox("TextKunde")           'TextKunde
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(10)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 10)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 10)
 
         'Fahrzeuginformationen
         FirmenName = PrintGetTextBox("TextFzg")             'TextFzg
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(10)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 16)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 16)
 
         Dim VAzGG, H_AzGG, H_AzGG2, GG As String
 
@@ -239,54 +239,54 @@ Partial Public Class Achslast
         If GG = String.Empty Then GG = "____"
 
         FirmenName = "Zul. Achslast VA: " & VAzGG & " kg | Zul. Achslast 1. HA: " & H_AzGG & " kg | Zul. Achslast 2. HA: " & H_AzGG2 & " kg | Zul. GG: " & GG & " kg"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                               New SolidBrush(Drawing.Color.Black), 5, r2.Top + 20)
 
         'Aufbau
         FirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(10)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 25)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 25)
         'Kran
         FirmenName = "Kran: " & PrintGetTextBox("TextKran")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(10)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 30)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 30)
         '4. LEGENDE TRUCK ZEICHNUNG
         '#####################################################################
 
         FirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
         ' Legend entries are 3 mm apart, from r2.Top + 76 to + 100, left of the truck drawing.
         ' They are not shifted by x1Line.
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 76)
 
         FirmenName = "Y =" & vbTab & "Breite des Krans"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 79)
 
         FirmenName = "A =" & vbTab & "Schwerpunkt des Krans"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 82)
 
         FirmenName = "SV =" & vbTab & "Sattelvormaß"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 85)
 
         FirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 88)
 
         FirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 91)
 
         FirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 94)
 
         FirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 97)
 
         FirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)),
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8),
                                 New SolidBrush(Drawing.Color.Black), 5, r2.Top + 100)
 
 
@@ -297,13 +297,13 @@ Partial Public Class Achslast
         FirmenName = "Gewichte"
         ' Table headings sit 4 mm above the first row. Like every table element, they move up by
         ' x1Line.
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 116 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 116 - x1Line)
         FirmenName = "Gesamt"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 41, r2.Top + 116 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 41, r2.Top + 116 - x1Line)
         FirmenName = "VA"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 123, r2.Top + 116 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 123, r2.Top + 116 - x1Line)
         FirmenName = "Hinterachsen gesamt"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 195, r2.Top + 116 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 195, r2.Top + 116 - x1Line)
 
         ' r2.Top is 0, so this line at 120 sits at the same height as the first row drawn at
         ' r2.Top + 120. The line at 144 works the same way.
@@ -311,47 +311,47 @@ Partial Public Class Achslast
 
         'Labels
         FirmenName = PrintGetLabel("Label80")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 120 - x1Line)
         FirmenName = PrintGetLabel("Label85")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 124 - x1Line)
         FirmenName = PrintGetLabel("Label90")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 128 - x1Line)
         FirmenName = PrintGetLabel("Label95")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 132 - x1Line)
         FirmenName = PrintGetLabel("Label100")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 136 - x1Line)
         FirmenName = PrintGetLabel("Label105")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 140 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 140 - x1Line)
         e.Graphics.DrawLine(New Drawing.Pen(Drawing.Color.Black, 0.2F), 5, 144 - x1Line, r2.Right - 20, 144 - x1Line)
 
         'Werte
         FirmenName = PrintGetLabel("Label115") & " kg"
         ' Values are right-aligned: the measured text width is subtracted from 55, so every value
         ' in this column ends at x 55 mm. The VA and rear-axle columns do the same at 133 and 216.
-        Dim stringSize As SizeF = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        Dim stringSize As SizeF = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         Dim x As String = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 120 - x1Line)
         FirmenName = PrintGetLabel("Label113") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 124 - x1Line)
         FirmenName = PrintGetLabel("Label111") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 128 - x1Line)
         FirmenName = PrintGetLabel("Label109") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
 
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 132 - x1Line)
         FirmenName = PrintGetLabel("Label77") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 136 - x1Line)
         FirmenName = PrintGetLabel("Label73") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 140 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 140 - x1Line)
 
         ' Total row at 145 mm: bold, and red with the warning picture when the form marks it.
         Dim labelRef1 As Label = PrintGetLabelSelf("LabelGG")
@@ -361,120 +361,120 @@ Partial Public Class Achslast
         ' when the label's ForeColor equals Color.Red. Color equality also compares the colour's
         ' name, so a red built from ARGB values would not count.
         If Not labelRef1.ForeColor = Drawing.Color.Red Then
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 55 - x, r2.Top + 145 - x1Line)
 
             'Prozent
             FirmenName = PrintGetLabel("Label64")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
             ' The percentage ends at 51 and Label65 starts at 51, so the two read as one text.
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 51 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 51 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label65")
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 51, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 51, r2.Top + 149 - x1Line)
 
         Else    'Pic anzeigen wenn Wert rot markiert
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 55 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 55 - x, r2.Top + 145 - x1Line)
             irgImage = PrintGetPicture("PictureBox3")
             If Not IsNothing(irgImage) Then
                 ' The warning picture is drawn at its own size. Its left edge is 6 mm left of
                 ' where the value text starts (49 versus 55).
                 Dim Width As Integer = 49 - x
-                e.Graphics.DrawImage(irgImage, CInt(Width), r2.Top + 145 - x1Line)
+                e.Graphics.DrawImage(irgImage, Width, r2.Top + 145 - x1Line)
             End If
 
             'Prozent
             FirmenName = PrintGetLabel("Label64")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 51 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 51 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label65")
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 51, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 51, r2.Top + 149 - x1Line)
         End If
 
         ' The share in percent follows the total at x 57.
         FirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 145 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 145 - x1Line)
 
 
         ' The middle columns are left-aligned at 57 and 85 mm.
         FirmenName = PrintGetLabel("Label127")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 120 - x1Line)
         FirmenName = PrintGetLabel("Label132")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 120 - x1Line)
 
         FirmenName = PrintGetLabel("Label126")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 124 - x1Line)
         FirmenName = PrintGetLabel("Label131")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 124 - x1Line)
 
         FirmenName = PrintGetLabel("Label125")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 128 - x1Line)
         FirmenName = PrintGetLabel("Label130")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 128 - x1Line)
 
         FirmenName = PrintGetLabel("Label124")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 132 - x1Line)
         FirmenName = PrintGetLabel("Label129")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 132 - x1Line)
 
         FirmenName = PrintGetLabel("Label118")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 57, r2.Top + 136 - x1Line)
         FirmenName = PrintGetLabel("Label128")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 85, r2.Top + 136 - x1Line)
 
 
         FirmenName = PrintGetLabel("Label78") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 120 - x1Line)
         FirmenName = PrintGetLabel("Label83") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 124 - x1Line)
         FirmenName = PrintGetLabel("Label88") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 128 - x1Line)
         FirmenName = PrintGetLabel("Label93") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 132 - x1Line)
         FirmenName = PrintGetLabel("Label98") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 136 - x1Line)
         FirmenName = PrintGetLabel("Label103") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 140 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 140 - x1Line)
 
 
         FirmenName = "Total:"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 145 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 5, r2.Top + 145 - x1Line)
 
 
         Dim myChars() As Char            'Char-Array für die Zerlegung
@@ -485,14 +485,14 @@ Partial Public Class Achslast
 
         'Import VA - DruckeinstellungLabel35(ExportNachParMatNr)
         If Not labelRef1.ForeColor = Drawing.Color.Red Then
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 133 - x, r2.Top + 145 - x1Line)
 
             FirmenName = PrintGetLabel("Label57")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 129 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 129 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label35")
 
             ' A Label35 text of 20 or more characters must contain a comma. The part before the
@@ -500,14 +500,14 @@ Partial Public Class Achslast
             ' lower, at 153, with the warning picture. Any further parts are not printed. Without
             ' a comma, index 1 is out of range and the error handler ends the page.
             If FirmenName.Length < 20 Then
-                e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
+                e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
             Else
                 'erst auf die einzelnen Entries zugreifen.-->String in String-Array zerlegen 
                 zStringArray = FirmenName.Split(","c)
 
                 'evtl. auch vorher auf Länge des Strings prüfen.
-                e.Graphics.DrawString(zStringArray(0), New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
-                e.Graphics.DrawString(zStringArray(1), New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 120, r2.Top + 153 - x1Line)
+                e.Graphics.DrawString(zStringArray(0), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
+                e.Graphics.DrawString(zStringArray(1), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 120, r2.Top + 153 - x1Line)
 
                 irgImage = PrintGetPicture("PictureBox3")
                 If Not IsNothing(irgImage) Then
@@ -517,31 +517,31 @@ Partial Public Class Achslast
                 End If
             End If
         Else    'Pic anzeigen wenn Wert rot markiert
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 133 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 133 - x, r2.Top + 145 - x1Line)
             irgImage = PrintGetPicture("PictureBox3")
             If Not IsNothing(irgImage) Then
                 ' The warning picture starts 6 mm left of the value text, as in the other total
                 ' columns.
                 Dim Width As Integer = 127 - x
-                e.Graphics.DrawImage(irgImage, CInt(Width), r2.Top + 145 - x1Line)
+                e.Graphics.DrawImage(irgImage, Width, r2.Top + 145 - x1Line)
             End If
             FirmenName = PrintGetLabel("Label57")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 129 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 129 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label35")
 
             If FirmenName.Length < 20 Then
-                e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 129, r2.Top + 149 - x1Line)
+                e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 129, r2.Top + 149 - x1Line)
             Else
                 'erst auf die einzelnen Entries zugreifen.-->String in String-Array zerlegen 
                 zStringArray = FirmenName.Split(","c)
 
                 'evtl. auch vorher auf Länge des Strings prüfen.
-                e.Graphics.DrawString(zStringArray(0), New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
-                e.Graphics.DrawString(zStringArray(1), New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 120, r2.Top + 153 - x1Line)
+                e.Graphics.DrawString(zStringArray(0), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 129, r2.Top + 149 - x1Line)
+                e.Graphics.DrawString(zStringArray(1), New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 120, r2.Top + 153 - x1Line)
 
                 irgImage = PrintGetPicture("PictureBox3")
                 If Not IsNothing(irgImage) Then
@@ -551,71 +551,71 @@ Partial Public Class Achslast
         End If
 
         FirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 135, r2.Top + 145 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 135, r2.Top + 145 - x1Line)
 
 
         'Gesamtanteile
         FirmenName = PrintGetLabel("Label74") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 120 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 120 - x1Line)
         FirmenName = PrintGetLabel("Label81") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 124 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 124 - x1Line)
         FirmenName = PrintGetLabel("Label86") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 128 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 128 - x1Line)
         FirmenName = PrintGetLabel("Label91") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 132 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 132 - x1Line)
         FirmenName = PrintGetLabel("Label96") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 136 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 136 - x1Line)
         FirmenName = PrintGetLabel("Label101") & " kg"
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
         x = stringSize.Width
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 140 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 140 - x1Line)
 
         ' Same pattern for the rear axles, with the value ending at 216 and the note at 212.
         ' Label53 is printed whole, without comma splitting.
         labelRef1 = PrintGetLabelSelf("LabelHA")
 
         If Not labelRef1.ForeColor = Drawing.Color.Red Then
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 216 - x, r2.Top + 145 - x1Line)
 
             FirmenName = PrintGetLabel("Label58")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 212 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 212 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 212, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 212, r2.Top + 149 - x1Line)
         Else    'Pic anzeigen wenn Wert rot markiert
-            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold))
+            stringSize = e.Graphics.MeasureString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             x = stringSize.Width
-            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9), FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 216 - x, r2.Top + 145 - x1Line)
+            e.Graphics.DrawString(labelRef1.Text & " kg", New Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Drawing.Color.Red), 216 - x, r2.Top + 145 - x1Line)
             irgImage = PrintGetPicture("PictureBox3")
             If Not IsNothing(irgImage) Then
                 Dim Width As Integer = 210 - x
-                e.Graphics.DrawImage(irgImage, CInt(Width), r2.Top + 145 - x1Line)
+                e.Graphics.DrawImage(irgImage, Width, r2.Top + 145 - x1Line)
             End If
 
             FirmenName = PrintGetLabel("Label58")
-            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)))
+            stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9))
             x = stringSize.Width
 
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 212 - x, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 212 - x, r2.Top + 149 - x1Line)
             FirmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Red), 212, r2.Top + 149 - x1Line)
+            e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Red), 212, r2.Top + 149 - x1Line)
         End If
 
         FirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(9)), New SolidBrush(Drawing.Color.Black), 218, r2.Top + 145 - x1Line)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Drawing.Color.Black), 218, r2.Top + 145 - x1Line)
 
         ' For strings drawn with sf, x is the middle of the text, not its left edge.
         Dim sf As New System.Drawing.StringFormat()
@@ -624,55 +624,55 @@ Partial Public Class Achslast
         FirmenName = "VA"
         ' r2.Top is 0, so the VA label is centred at x 122.4 mm, level with HA1 at 176 and HA2 at
         ' 196.5.
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), r2.Top + 122.4, r2.Top + 91.7, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), r2.Top + 122.4, r2.Top + 91.7, sf)
         FirmenName = "HA1"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 176, r2.Top + 91.7, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 176, r2.Top + 91.7, sf)
 
         FirmenName = "HA2"
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 196.5, r2.Top + 91.7, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 196.5, r2.Top + 91.7, sf)
 
         'Z
         FirmenName = PrintGetLabel("LabelZeichnungZ")
-        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)))
+        stringSize = e.Graphics.MeasureString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8))
         x = stringSize.Width
         ' The measured width makes Z end near x 129, left of the crane width label Y.
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 129 - x, r2.Top + 30)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 129 - x, r2.Top + 30)
 
         'Laenge
         FirmenName = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 186.5, r2.Top + 59.5)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 186.5, r2.Top + 59.5)
 
         'Y
         FirmenName = PrintGetLabel("LabelZeichnungY")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 138, r2.Top + 30, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 138, r2.Top + 30, sf)
         'A
         FirmenName = PrintGetLabel("LabelZeichnungA")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 147.5, r2.Top + 46.2)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 147.5, r2.Top + 46.2)
 
         'SV
         FirmenName = PrintGetLabel("Label33")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8)), New SolidBrush(Drawing.Color.Black), 180, r2.Top + 50.5, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Drawing.Color.Black), 180, r2.Top + 50.5, sf)
 
         'Fahrer
         FirmenName = PrintGetLabel("Label61")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(7)), New SolidBrush(Drawing.Color.Black), 128.5, r2.Top + 92)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Drawing.Color.Black), 128.5, r2.Top + 92)
 
         'X1
         FirmenName = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 161, r2.Top + 68, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 161, r2.Top + 68, sf)
         'X2
         FirmenName = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 180.5, r2.Top + 67.6)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 180.5, r2.Top + 67.6)
 
         'WB
         FirmenName = PrintGetLabel("LabelZeichnungWB")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 151, r2.Top + 95.5, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 151, r2.Top + 95.5, sf)
         'WB2
         FirmenName = PrintGetLabel("LabelZeichnungWB2")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 186.3, r2.Top + 95.5, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 186.3, r2.Top + 95.5, sf)
         'WBT
         FirmenName = PrintGetLabel("LabelZeichnungWBT")
-        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", Convert.ToInt32(8), FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 156, r2.Top + 99.5, sf)
+        e.Graphics.DrawString(FirmenName, New Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Drawing.Color.Black), 156, r2.Top + 99.5, sf)
 
         ' Normal exit. Without it, every successful page would fall into ErrorHandler and show the
         ' failure message.

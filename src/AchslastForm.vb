@@ -18,7 +18,7 @@ Partial Public Class Achslast
         iCurrPage = iCurrPage + 1
         ' Hintergrund (Rahmen usw.) zeichnen
 
-        Dim drawingArea As Rectangle = CType(e.MarginBounds, Rectangle)
+        Dim drawingArea As Rectangle = e.MarginBounds
         Dim Rect1 As Rectangle
         Rect1.Width = BlattBreite + 2
         Rect1.Height = BlattHoehe + 2
