@@ -355,7 +355,6 @@ Partial Public Class Achslast
 
         ' Total row at 145 mm: bold, and red with the warning picture when the form marks it.
         Dim labelRef1 As Label = PrintGetLabelSelf("LabelGG")
-        Dim irgImageText As String
 
         ' Overload marking follows the form: the total prints red with the warning picture only
         ' when the label's ForeColor equals Color.Red. Color equality also compares the colour's

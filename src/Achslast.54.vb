@@ -551,10 +551,8 @@ Partial Public Class Achslast
         Dim Zurückgabe As String = ""
 
         If path <> "" Then
-            Dim FullFN = path
-
             Dim TempArray() As String
-            TempArray = FullFN.Split(CType("\", Char))
+            TempArray = path.Split(CType("\", Char))
 
             'Jetzt noch den letzten Wert holen
             Zurückgabe = TempArray(TempArray.Length - 1)
