@@ -49,7 +49,7 @@ Partial Public Class Achslast
         Dim y As Int32
         Dim neuX As Int32
         Dim neuY As Int32
-        Dim zaehler1 As Int32
+        Dim neuY2 As Int32
 
 
         'Linke obere Ecke des auszugebenden Bereichs
@@ -152,10 +152,10 @@ Partial Public Class Achslast
                         ' If the result is still taller than 30 mm, it is scaled again to a height
                         ' of 30. Example: 100 x 80 becomes 50 x 40, then 38 x 30.
                         If (y > 30) Then
-                            zaehler1 = CInt(neuY / (neuY / 30))
+                            neuY2 = CInt(neuY / (neuY / 30))
                             neuX = CInt(neuX / (neuY / 30))
                             x = neuX
-                            y = zaehler1
+                            y = neuY2
                         End If
                         e.Graphics.DrawImage(MyImage, (Bounds_Rand.Right - x - 2), (Bounds_Rand.Top + 2), x, y)
                     ElseIf (y > 30) Then
@@ -166,10 +166,10 @@ Partial Public Class Achslast
                         x = neuX
                         y = neuY
                         If (neuX > 50) Then
-                            zaehler1 = CInt(neuY / (neuY / 50))
+                            neuY2 = CInt(neuY / (neuY / 50))
                             neuX = CInt(neuX / (neuY / 50))
                             x = neuX
-                            y = zaehler1
+                            y = neuY2
                         End If
                         e.Graphics.DrawImage(MyImage, (Bounds_Rand.Right - x - 2), (Bounds_Rand.Top + 2), x, y)
                     End If

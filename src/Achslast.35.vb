@@ -183,12 +183,12 @@ Partial Public Class Achslast
         '' Version als Info
         Dim MeinString As String
         MeinString = "AXLE-LOAD 2.0"
-        Dim MeinMsize As SizeF
+        Dim MeinStringSize As SizeF
         ' MeasureString returns millimetres here because of PageUnit. Subtracting the width
         ' right-aligns the version text so it ends 1 mm past the frame's right edge.
-        MeinMsize = e.Graphics.MeasureString(MeinString, New Font("Microsoft Sans Serif", 7))
-        Dim widthDuty As String = MeinMsize.Width
-        e.Graphics.DrawString(MeinString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), BlattRandPrint.Width + 1 - widthDuty, BlattRandPrint.Bottom + 1)
+        MeinStringSize = e.Graphics.MeasureString(MeinString, New Font("Microsoft Sans Serif", 7))
+        Dim MeinStringWidth As String = MeinStringSize.Width
+        e.Graphics.DrawString(MeinString, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), BlattRandPrint.Width + 1 - MeinStringWidth, BlattRandPrint.Bottom + 1)
 
         'Überschrift
         s = "Achslastberechnung  " & PrintGetLabel("Label1")

@@ -30,10 +30,10 @@ Partial Public Class Achslast
         PaperSizeX.Width = BlattBreite + 2
         PaperSizeX.Height = BlattHoehe + 2
 
-        Dim firmenName As String = ""
+        Dim printText As String = ""
         Dim datpfad As String
-        Dim med As cls_PropertyBag(Of String, String)
-        Dim eingCtrls As EinstellungenDialog
+        Dim settingsBag As cls_PropertyBag(Of String, String)
+        Dim settingsDialog As EinstellungenDialog
 
         ' Assigning a Double to the Integer Width rounds to the nearest whole millimetre. For
         ' example, 287.5 becomes 288 under banker's rounding.
@@ -56,7 +56,7 @@ Partial Public Class Achslast
         e.Graphics.DrawLine(New Pen(Color.Black, 0.3), 0, PrintRect.Bottom - 13, PrintRect.Width, PrintRect.Bottom - 13)
 
 
-        Dim iOffsetximage As Integer = 0
+        Dim iOffsetY As Integer = 0
         ' The weight table ends at Top + 153, the second line of the front-axle remark. If
         ' that would run into the 19 mm above the frame bottom (the footer band plus a gap),
         ' every table row moves up by the overlap, capped at 10 mm. Since Top is 0, this
@@ -65,9 +65,9 @@ Partial Public Class Achslast
         ' reaches 2 mm into that zone. Only rows from y 116 down are shifted; the drawing and
         ' its labels stay put.
         If PrintRect.Top + 153 > PrintRect.Bottom - 19 Then
-            iOffsetximage = PrintRect.Top + 153 - (PrintRect.Bottom - 19)
-            If iOffsetximage > 10 Then
-                iOffsetximage = 10
+            iOffsetY = PrintRect.Top + 153 - (PrintRect.Bottom - 19)
+            If iOffsetY > 10 Then
+                iOffsetY = 10
             End If
         End If
 
@@ -82,7 +82,7 @@ Partial Public Class Achslast
         End If
 
 
-        med = New cls_PropertyBag(Of String, String)
+        settingsBag = New cls_PropertyBag(Of String, String)
 
         'Firmenname
         datpfad = AppDomain.CurrentDomain.BaseDirectory
@@ -91,20 +91,20 @@ Partial Public Class Achslast
         ' A missing settings file is first created with default content, so the read below
         ' always has a file to parse.
         If Not System.IO.File.Exists(datpfad) Then
-            eingCtrls = New EinstellungenDialog
-            eingCtrls.ErzeugeStandardEinstellungsFile(datpfad)
+            settingsDialog = New EinstellungenDialog
+            settingsDialog.ErzeugeStandardEinstellungsFile(datpfad)
         End If
 
         ' The settings file is read again on every printed page.
-        med.ReadContentsFromFile(datpfad)
-        firmenName = med.GetValue("Text", "FirmenName")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Bottom - 10)
-        firmenName = ""
+        settingsBag.ReadContentsFromFile(datpfad)
+        printText = settingsBag.GetValue("Text", "FirmenName")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Bottom - 10)
+        printText = ""
         'Firmenlogo
-        firmenName = med.GetValue("Text", "FirmenLogo")
+        printText = settingsBag.GetValue("Text", "FirmenLogo")
         ' The logo is skipped when the setting is empty or names a file that does not exist.
-        If firmenName <> String.Empty AndAlso System.IO.File.Exists(firmenName) Then
-            Dim prImageLogo As New Bitmap(firmenName)
+        If printText <> String.Empty AndAlso System.IO.File.Exists(printText) Then
+            Dim prImageLogo As New Bitmap(printText)
             If Not prImageLogo Is Nothing Then
                 ' This converts pixels to millimetres: 254 / dpi * px / 10 equals px * 25.4 /
                 ' dpi. For example, 600 px at 300 dpi gives 50.8, which is stored into an
@@ -158,29 +158,29 @@ Partial Public Class Achslast
             End If
         End If
         'schöne Datumsanzeige
-        firmenName = System.DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
+        printText = System.DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
         ' This line sits 1 mm below the frame, at page y BlattHoehe − 4. It stays inside the
         ' clip, which ends at BlattHoehe + 2, as long as the 7 pt text is under 6 mm tall.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 0, PrintRect.Bottom + 1)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 0, PrintRect.Bottom + 1)
 
-        firmenName = "AXLE-LOAD 2.0"
+        printText = "AXLE-LOAD 2.0"
         Dim stringSizeFromPrint As System.Drawing.SizeF
-        stringSizeFromPrint = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 7))
-        ' dblTextLength is a String. Each use converts it back with CDbl, which parses with
+        stringSizeFromPrint = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 7))
+        ' textLength is a String. Each use converts it back with CDbl, which parses with
         ' the same current culture that formatted it.
-        Dim dblTextLength As String = stringSizeFromPrint.Width
+        Dim textLength As String = stringSizeFromPrint.Width
         ' The version text is right-aligned to 1 mm past the frame's right edge, which is page
         ' x BlattBreite − 2. That is still inside the clip width of BlattBreite + 2.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), CSng(PrintRect.Width + 1 - CDbl(dblTextLength)), PrintRect.Bottom + 1)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), CSng(PrintRect.Width + 1 - CDbl(textLength)), PrintRect.Bottom + 1)
 
-        firmenName = "Achslastberechnung  " & PrintGetLabel("Label1")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Top + 5)
+        printText = "Achslastberechnung  " & PrintGetLabel("Label1")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Top + 5)
 
-        firmenName = PrintGetTextBox("TextKunde")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 10)
+        printText = PrintGetTextBox("TextKunde")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 10)
 
-        firmenName = PrintGetTextBox("TextFzg")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 16)
+        printText = PrintGetTextBox("TextFzg")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 16)
 
         Dim vZul As String = PrintGetTextBox("TextZulVA")
         Dim hZul As String = PrintGetTextBox("TextZulHA")
@@ -191,110 +191,110 @@ Partial Public Class Achslast
         If hZul = String.Empty Then hZul = "____"
         If gZul = String.Empty Then gZul = "____"
 
-        firmenName = "Zul. Achslast VA: " & vZul & " kg | " & "Zul. Achslast HA: " & hZul & " kg | " & "Zul. GG: " & gZul & " kg"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 20)
+        printText = "Zul. Achslast VA: " & vZul & " kg | " & "Zul. Achslast HA: " & hZul & " kg | " & "Zul. GG: " & gZul & " kg"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 20)
 
-        firmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 25)
+        printText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 25)
 
-        firmenName = "Kran: " & PrintGetTextBox("TextKran")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 30)
+        printText = "Kran: " & PrintGetTextBox("TextKran")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 10, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 30)
 
-        firmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+        printText = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
         ' Legend lines are spaced 3 mm apart at y 82–100, in the left margin beside the
         ' drawing, which starts at x 100.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 82)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 82)
 
-        firmenName = "AL =" & vbTab & "Aufbaulänge außen"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 85)
+        printText = "AL =" & vbTab & "Aufbaulänge außen"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 85)
 
-        firmenName = "Y =" & vbTab & "Breite des Krans"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 88)
+        printText = "Y =" & vbTab & "Breite des Krans"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 88)
 
-        firmenName = "WB =" & vbTab & "Radstand"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 91)
+        printText = "WB =" & vbTab & "Radstand"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 91)
 
-        firmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 94)
+        printText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 94)
 
-        firmenName = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 97)
+        printText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 97)
 
-        firmenName = "A =" & vbTab & "Schwerpunkt des Krans"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 100)
+        printText = "A =" & vbTab & "Schwerpunkt des Krans"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 100)
 
-        firmenName = "Gewichte"
+        printText = "Gewichte"
         ' Header row. The table columns are total (x 41), front axle (x 123) and rear axle (x
         ' 205). The text columns at x 57 and 85 sit between the total and front-axle columns.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Top + 116 - iOffsetximage)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, PrintRect.Top + 116 - iOffsetY)
 
-        firmenName = "Gesamt"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, PrintRect.Top + 116 - iOffsetximage)
+        printText = "Gesamt"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, PrintRect.Top + 116 - iOffsetY)
 
-        firmenName = "VA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, PrintRect.Top + 116 - iOffsetximage)
+        printText = "VA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, PrintRect.Top + 116 - iOffsetY)
 
-        firmenName = "HA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 205, PrintRect.Top + 116 - iOffsetximage)
+        printText = "HA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 205, PrintRect.Top + 116 - iOffsetY)
 
         'Horizontale Linien
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - iOffsetximage, PrintRect.Right - 20, 120 - iOffsetximage)
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - iOffsetY, PrintRect.Right - 20, 120 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label80")
+        printText = PrintGetLabel("Label80")
         ' The six load rows are 4 mm apart at y 120–140. A line follows at 144, the sum row at
         ' 145, and the allowance row at 149.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 120 - iOffsetximage)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 120 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label85")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label85")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label90")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label90")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label95")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label95")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label100")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label100")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label105")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label105")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 140 - iOffsetY)
 
         'Horizontale Linien
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - iOffsetximage, PrintRect.Right - 20, 144 - iOffsetximage)
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - iOffsetY, PrintRect.Right - 20, 144 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label115") & " kg"
-        Dim stringSizeTemp As System.Drawing.SizeF = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
+        printText = PrintGetLabel("Label115") & " kg"
+        Dim stringSizeTemp As System.Drawing.SizeF = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
         ' Values are right-aligned on x = 55 by subtracting their measured width. The
         ' front-axle column ends at 133 and the rear-axle column at 216, each just right of
         ' its header (41, 123, 205).
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 120 - iOffsetximage)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 120 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label113") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label113") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label111") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label111") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label109") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label109") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label77") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label77") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label73") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label73") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 140 - iOffsetY)
 
         'Gesamtgewicht
         printLabel = PrintGetLabelSelf("LabelGG")
@@ -304,315 +304,315 @@ Partial Public Class Achslast
         ' black.
         If printLabel.ForeColor <> Color.Red Then
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(55 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label64")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
+            printText = PrintGetLabel("Label64")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
             ' Label64 is right-aligned and Label65 left-aligned on x = 51, so the pair meets
             ' at that point, 4 mm left of the value column's edge.
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(51 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(51 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label65")
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 51, PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 51, PrintRect.Top + 149 - iOffsetY)
         Else
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(55 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
-            Dim pimagicon As Image = PrintGetPicture("PictureBox3")
-            If Not pimagicon Is Nothing Then
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(55 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
+            Dim warnIcon As Image = PrintGetPicture("PictureBox3")
+            If Not warnIcon Is Nothing Then
                 ' DrawImage with only a position draws the icon at its physical size from its
                 ' own resolution. Its size in millimetres therefore follows the icon file's
                 ' dpi. Its left edge is 6 mm left of where the value text starts (55 − width),
                 ' and CInt rounds that x to whole millimetres.
-                e.Graphics.DrawImage(pimagicon, CInt(49 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+                e.Graphics.DrawImage(warnIcon, CInt(49 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
             End If
-            firmenName = PrintGetLabel("Label64")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(51 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label64")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(51 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label65")
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 51, PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 51, PrintRect.Top + 149 - iOffsetY)
         End If
 
         ' The percentage of the permitted total starts at x 57, just right of the total value
         ' column.
-        firmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 145 - iOffsetximage)
+        printText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 145 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label127")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label127")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label132")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label132")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label126")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label126")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label131")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label131")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label125")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label125")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label130")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label130")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label124")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label124")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label129")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label129")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label118")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label118")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, PrintRect.Top + 140 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label128")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label128")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, PrintRect.Top + 140 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label78") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 120 - iOffsetximage)
+        printText = PrintGetLabel("Label78") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 120 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label83") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label83") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label88") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label88") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label93") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label93") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label98") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label98") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label103") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label103") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 140 - iOffsetY)
 
         'Summenzuladung
-        firmenName = "Total:"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 145 - iOffsetximage)
+        printText = "Total:"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, PrintRect.Top + 145 - iOffsetY)
 
         'Vorderachse
         printLabel = PrintGetLabelSelf("LabelVA")
         If printLabel.ForeColor <> Color.Red Then
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(133 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label57")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(129 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label57")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(129 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label35")
+            printText = PrintGetLabel("Label35")
             ' A text of 20 characters or more must contain a comma. Without one, arrForLeft(1)
             ' does not exist and the error jumps to L0. Anything after a second comma is not
             ' printed.
-            If firmenName.Length < 20 Then
-                e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetximage)
+            If printText.Length < 20 Then
+                e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetY)
             Else
-                Dim arrForLeft() As String = firmenName.Split(","c)
-                e.Graphics.DrawString(arrForLeft(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetximage)
+                Dim arrForLeft() As String = printText.Split(","c)
+                e.Graphics.DrawString(arrForLeft(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetY)
                 ' The part after the comma goes on an extra line at y 153, shifted left to x
                 ' 120. The icon sits at x 115 on that line. This extra line is the bottom edge
-                ' that iOffsetximage is based on.
-                e.Graphics.DrawString(arrForLeft(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 120, PrintRect.Top + 153 - iOffsetximage)
-                Dim pimagicon As Image = PrintGetPicture("PictureBox3")
-                If Not pimagicon Is Nothing Then
-                    e.Graphics.DrawImage(pimagicon, 115, 153 - iOffsetximage)
+                ' that iOffsetY is based on.
+                e.Graphics.DrawString(arrForLeft(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 120, PrintRect.Top + 153 - iOffsetY)
+                Dim warnIcon As Image = PrintGetPicture("PictureBox3")
+                If Not warnIcon Is Nothing Then
+                    e.Graphics.DrawImage(warnIcon, 115, 153 - iOffsetY)
                 End If
             End If
         Else
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(133 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
-            Dim pimagicon As Image = PrintGetPicture("PictureBox3")
-            If Not pimagicon Is Nothing Then
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(133 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
+            Dim warnIcon As Image = PrintGetPicture("PictureBox3")
+            If Not warnIcon Is Nothing Then
                 ' The icon is placed 6 mm left of the start of the red value (133 − width).
-                e.Graphics.DrawImage(pimagicon, CInt(127 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+                e.Graphics.DrawImage(warnIcon, CInt(127 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
             End If
-            firmenName = PrintGetLabel("Label57")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(129 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label57")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(129 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label35")
-            If firmenName.Length < 20 Then
-                e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 129, PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label35")
+            If printText.Length < 20 Then
+                e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 129, PrintRect.Top + 149 - iOffsetY)
             Else
-                Dim arrForLeft() As String = firmenName.Split(","c)
-                e.Graphics.DrawString(arrForLeft(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetximage)
-                e.Graphics.DrawString(arrForLeft(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 120, PrintRect.Top + 153 - iOffsetximage)
-                Dim pimagicon2 As Image = PrintGetPicture("PictureBox3")
-                If Not pimagicon2 Is Nothing Then
-                    e.Graphics.DrawImage(pimagicon2, 115, 153 - iOffsetximage)
+                Dim arrForLeft() As String = printText.Split(","c)
+                e.Graphics.DrawString(arrForLeft(0), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129, PrintRect.Top + 149 - iOffsetY)
+                e.Graphics.DrawString(arrForLeft(1), New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 120, PrintRect.Top + 153 - iOffsetY)
+                Dim warnIcon2 As Image = PrintGetPicture("PictureBox3")
+                If Not warnIcon2 Is Nothing Then
+                    e.Graphics.DrawImage(warnIcon2, 115, 153 - iOffsetY)
                 End If
             End If
         End If
 
 
-        firmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 135, PrintRect.Top + 145 - iOffsetximage)
+        printText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 135, PrintRect.Top + 145 - iOffsetY)
 
         'Achslast hinten 
-        firmenName = PrintGetLabel("Label74") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 120 - iOffsetximage)
+        printText = PrintGetLabel("Label74") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 120 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label81") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 124 - iOffsetximage)
+        printText = PrintGetLabel("Label81") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 124 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label86") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 128 - iOffsetximage)
+        printText = PrintGetLabel("Label86") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 128 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label91") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 132 - iOffsetximage)
+        printText = PrintGetLabel("Label91") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 132 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label96") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 136 - iOffsetximage)
+        printText = PrintGetLabel("Label96") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 136 - iOffsetY)
 
-        firmenName = PrintGetLabel("Label101") & " kg"
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-        dblTextLength = stringSizeTemp.Width
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 140 - iOffsetximage)
+        printText = PrintGetLabel("Label101") & " kg"
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+        textLength = stringSizeTemp.Width
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 140 - iOffsetY)
 
         'Hinterachse
         printLabel = PrintGetLabelSelf("LabelHA")
         If printLabel.ForeColor <> Color.Red Then
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), CSng(216 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label58")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(212 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label58")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), CSng(212 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 212, PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 212, PrintRect.Top + 149 - iOffsetY)
         Else
             stringSizeTemp = e.Graphics.MeasureString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(216 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), CSng(216 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
 
-            Dim pimagicon As Image = PrintGetPicture("PictureBox3")
-            If Not pimagicon Is Nothing Then
+            Dim warnIcon As Image = PrintGetPicture("PictureBox3")
+            If Not warnIcon Is Nothing Then
                 ' The icon is placed 6 mm left of the start of the red value (216 − width).
-                e.Graphics.DrawImage(pimagicon, CInt(210 - CDbl(dblTextLength)), PrintRect.Top + 145 - iOffsetximage)
+                e.Graphics.DrawImage(warnIcon, CInt(210 - CDbl(textLength)), PrintRect.Top + 145 - iOffsetY)
             End If
 
-            firmenName = PrintGetLabel("Label58")
-            stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
-            dblTextLength = stringSizeTemp.Width
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(212 - CDbl(dblTextLength)), PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label58")
+            stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular))
+            textLength = stringSizeTemp.Width
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), CSng(212 - CDbl(textLength)), PrintRect.Top + 149 - iOffsetY)
 
-            firmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 212, PrintRect.Top + 149 - iOffsetximage)
+            printText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 212, PrintRect.Top + 149 - iOffsetY)
         End If
 
-        firmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 218, PrintRect.Top + 145 - iOffsetximage)
+        printText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 218, PrintRect.Top + 145 - iOffsetY)
 
         Dim oStringFormat As New StringFormat
         ' With centre alignment, the x passed to DrawString is the text's centre, not its left
         ' edge.
         oStringFormat.Alignment = StringAlignment.Center
 
-        firmenName = "VA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 125, PrintRect.Top + 92, oStringFormat)
+        printText = "VA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 125, PrintRect.Top + 92, oStringFormat)
 
-        firmenName = "HA"
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 207, PrintRect.Top + 92, oStringFormat)
+        printText = "HA"
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 207, PrintRect.Top + 92, oStringFormat)
 
-        firmenName = PrintGetLabel("LabelZeichnungZ")
-        stringSizeTemp = e.Graphics.MeasureString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
-        dblTextLength = stringSizeTemp.Width
+        printText = PrintGetLabel("LabelZeichnungZ")
+        stringSizeTemp = e.Graphics.MeasureString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+        textLength = stringSizeTemp.Width
         ' The width is measured in the bold face the text is drawn in, so its right edge lands on
         ' x 132.
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CSng(132 - CDbl(dblTextLength)), PrintRect.Top + 29)
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CSng(132 - CDbl(textLength)), PrintRect.Top + 29)
 
-        firmenName = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 193, PrintRect.Top + 29, oStringFormat)
+        printText = PrintGetLabel("LabelZeichnungLaenge")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 193, PrintRect.Top + 29, oStringFormat)
 
-        firmenName = PrintGetLabel("LabelZeichnungY")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 141, PrintRect.Top + 29, oStringFormat)
+        printText = PrintGetLabel("LabelZeichnungY")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 141, PrintRect.Top + 29, oStringFormat)
 
-        firmenName = PrintGetLabel("LabelZeichnungA")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 150, PrintRect.Top + 45)
+        printText = PrintGetLabel("LabelZeichnungA")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 150, PrintRect.Top + 45)
 
-        firmenName = PrintGetLabel("Label33")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 193, PrintRect.Top + 56, oStringFormat)
+        printText = PrintGetLabel("Label33")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 193, PrintRect.Top + 56, oStringFormat)
 
-        firmenName = PrintGetLabel("Label61")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 149, PrintRect.Top + 71)
+        printText = PrintGetLabel("Label61")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 149, PrintRect.Top + 71)
 
-        firmenName = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, PrintRect.Top + 96, oStringFormat)
+        printText = PrintGetLabel("LabelZeichnungX1")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, PrintRect.Top + 96, oStringFormat)
 
-        firmenName = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 200, PrintRect.Top + 96, oStringFormat)
+        printText = PrintGetLabel("LabelZeichnungX2")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 200, PrintRect.Top + 96, oStringFormat)
 
-        firmenName = PrintGetLabel("LabelZeichnungWB")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 165, PrintRect.Top + 101, oStringFormat)
+        printText = PrintGetLabel("LabelZeichnungWB")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 165, PrintRect.Top + 101, oStringFormat)
 
         printLabel = PrintGetLabelSelf("LabelZeichnungUeberhang")
         If printLabel.ForeColor <> Color.Red Then
             e.Graphics.DrawString(printLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 226, PrintRect.Top + 96, oStringFormat)
         Else
             e.Graphics.DrawString(printLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 226, PrintRect.Top + 96, oStringFormat)
-            Dim pimagicon As Image = PrintGetPicture("PictureBox3")
-            If Not pimagicon Is Nothing Then
+            Dim warnIcon As Image = PrintGetPicture("PictureBox3")
+            If Not warnIcon Is Nothing Then
                 ' The icon's top-left corner is at the centred text's middle and 6 mm above
                 ' it, so it sits above and to the right of the text's centre.
-                e.Graphics.DrawImage(pimagicon, 226, PrintRect.Top + 90)
+                e.Graphics.DrawImage(warnIcon, 226, PrintRect.Top + 90)
             End If
         End If
 
-        firmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-        e.Graphics.DrawString(firmenName, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 226, PrintRect.Top + 100, oStringFormat)
+        printText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+        e.Graphics.DrawString(printText, New Font("Microsoft Sans Serif", 8, FontStyle.Regular), New SolidBrush(Color.Black), 226, PrintRect.Top + 100, oStringFormat)
 
         ' Exit Sub keeps a successful page from falling through into the error message at L0.
         Exit Sub
