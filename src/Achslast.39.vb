@@ -28,7 +28,7 @@ Partial Public Class Achslast
         Dim imgPicture As Image = Nothing
 
         Dim width As String
-        Dim width1, width2 As Double
+        Dim frameWidth, frameHeight As Double
 
 
         x = offSetX + 2
@@ -36,17 +36,17 @@ Partial Public Class Achslast
 
         ' Frame right edge = (offSetX + 2) + (BlattBreite - offSetX - 5) = BlattBreite - 3 mm,
         ' whatever offSetX is. Likewise the bottom edge is BlattHoehe - 5 mm. Example: BlattBreite
-        ' 297 and offSetX 10 give width1 = 282.
-        width1 = BlattBreite - offSetX - 5
-        width2 = BlattHoehe - offSetY - 15
+        ' 297 and offSetX 10 give frameWidth = 282.
+        frameWidth = BlattBreite - offSetX - 5
+        frameHeight = BlattHoehe - offSetY - 15
 
         ' The clip rectangle is 2 mm larger than the sheet size in each direction.
         recFramePage.Width = BlattBreite + 2
         recFramePage.Height = BlattHoehe + 2
 
         ' A Rectangle holds integers, so CInt rounds the frame size to whole mm.
-        recFrameMain.Width = CInt(width1)
-        recFrameMain.Height = CInt(width2)
+        recFrameMain.Width = CInt(frameWidth)
+        recFrameMain.Height = CInt(frameHeight)
 
         ' From here on, coordinates, rectangle sizes, pen widths and MeasureString results are in
         ' millimetres. Font sizes stay in points.

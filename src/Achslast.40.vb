@@ -21,7 +21,7 @@ Partial Public Class Achslast
     ' The page counter is incremented before any drawing, so a page that fails still counts.
     iCurrPage += 1
 
-    Dim letztePosSatte As Integer
+    Dim TabellenVersatz As Integer
 
     Dim MyPropertyBag As cls_PropertyBag(Of String, String)
     Dim CL As Label
@@ -30,11 +30,11 @@ Partial Public Class Achslast
     Dim MonitorRect As Rectangle
     Dim DrawRect As Rectangle
     Dim SettingsPath As String
-    Dim Zeile As String
+    Dim TextBreite As String
 
 #Region "Reifengroesse"
 
-    Dim DateiInfoText As String
+    Dim VersionBreite As String
     Dim MsgInfoSize As SizeF
 
 #End Region
@@ -114,15 +114,15 @@ Partial Public Class Achslast
 
     ' Reicht die Seite nicht aus, wird die untere Tabelle
     ' um bis zu 10mm höher ausgegeben
-    letztePosSatte = 0
+    TabellenVersatz = 0
     ' The lowest text row is drawn at Top + 153 (the second part of a long VA label), and the
     ' footer line sits 13 mm above the frame bottom. Whatever part of that row would fall below
     ' Bottom - 19 shifts every table row up, capped at 10 mm. For example, a frame 160 mm high
     ' gives 153 > 141, a shift of 12, capped to 10. A frame 172 mm high or more gives no shift.
     If DrawRect.Top + 153 > (DrawRect.Bottom - 19) Then
-      letztePosSatte = (DrawRect.Top + 153) - (DrawRect.Bottom - 19)
-      If letztePosSatte > 10 Then
-        letztePosSatte = 10
+      TabellenVersatz = (DrawRect.Top + 153) - (DrawRect.Bottom - 19)
+      If TabellenVersatz > 10 Then
+        TabellenVersatz = 10
       End If
     End If
 
@@ -227,13 +227,13 @@ Partial Public Class Achslast
     PrintText = "AXLE-LOAD 2.0"
 
     MsgInfoSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 7))
-    ' DateiInfoText and Zeile are Strings. The measured Single width is turned into text and back
+    ' VersionBreite and TextBreite are Strings. The measured Single width is turned into text and back
     ' into a number for the subtraction, and both conversions use the current culture.
-    DateiInfoText = MsgInfoSize.Width
+    VersionBreite = MsgInfoSize.Width
     ' The x position is the frame width + 1 minus the text width, so the program name ends 1 mm
     ' right of the frame's inner edge.
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 7),
-                          New SolidBrush(Color.Black), DrawRect.Width + 1 - DateiInfoText, DrawRect.Bottom + 1)
+                          New SolidBrush(Color.Black), DrawRect.Width + 1 - VersionBreite, DrawRect.Bottom + 1)
 
 
 
@@ -301,92 +301,92 @@ Partial Public Class Achslast
     ' Column headers sit at 41, 123 and 205 mm. Their value columns end at 55, 133 and 216 mm.
     PrintText = "Gewichte"
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 116 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 116 - TabellenVersatz)
 
     PrintText = "Gesamt"
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Color.Black), 41, DrawRect.Top + 116 - letztePosSatte)
+                        New SolidBrush(Color.Black), 41, DrawRect.Top + 116 - TabellenVersatz)
 
     PrintText = "VA"
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Color.Black), 123, DrawRect.Top + 116 - letztePosSatte)
+                        New SolidBrush(Color.Black), 123, DrawRect.Top + 116 - TabellenVersatz)
 
     PrintText = "HA"
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Color.Black), 205, DrawRect.Top + 116 - letztePosSatte)
+                        New SolidBrush(Color.Black), 205, DrawRect.Top + 116 - TabellenVersatz)
 
 
     ' DrawRect.Top is 0, so the fixed 120 lines up with the header rows' Top + 120 offsets. This
     ' line and the one at 144 frame the six value rows.
-    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - letztePosSatte, DrawRect.Right - 20, 120 - letztePosSatte)
+    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - TabellenVersatz, DrawRect.Right - 20, 120 - TabellenVersatz)
 
     ' The six row captions are 4 mm apart, from Top + 120 to Top + 140, and every row value uses
     ' the same offsets.
     PrintText = PrintGetLabel("Label80")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Black), 5, DrawRect.Top + 120 - letztePosSatte)
+                          New SolidBrush(Color.Black), 5, DrawRect.Top + 120 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label85")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 124 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 124 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label90")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 128 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label95")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 132 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label100")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 136 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 136 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label105")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 140 - TabellenVersatz)
 
 
-    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - letztePosSatte, DrawRect.Right - 20, 144 - letztePosSatte)
+    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - TabellenVersatz, DrawRect.Right - 20, 144 - TabellenVersatz)
 
 
     PrintText = PrintGetLabel("Label115") & " kg"
     ' Subtracting the measured width right-aligns each total on 55 mm. The VA column uses 133 and
     ' the HA column 216 in the same way.
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                       New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 120 - letztePosSatte)
+                       New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 120 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label113") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 124 - letztePosSatte)
+                        New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 124 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label111") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 128 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label109") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 132 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label77") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                      New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 136 - letztePosSatte)
+                      New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 136 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label73") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 140 - TabellenVersatz)
 
     ' Linke, untere Seite
 
@@ -397,9 +397,9 @@ Partial Public Class Achslast
     ' ARGB values prints as a normal weight.
     If CL.ForeColor <> Color.Red Then
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                           New SolidBrush(Color.Black), 55 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                           New SolidBrush(Color.Black), 55 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
 
 
       ' Zeichnen der roten Spaltung davor
@@ -407,153 +407,153 @@ Partial Public Class Achslast
       ' Label64 is right-aligned to end at 51 mm and Label65 starts at 51 mm, so the two pieces
       ' read as one line under the total.
       StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 51 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                        New SolidBrush(Color.Black), 51 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
 
       PrintText = PrintGetLabel("Label65")
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                         New SolidBrush(Color.Black), 51, DrawRect.Top + 149 - letztePosSatte)
+                         New SolidBrush(Color.Black), 51, DrawRect.Top + 149 - TabellenVersatz)
     Else
       ' Hier die Gewichte über das Maximum hinaus           
 
 
       ' Zeichnen der roten Spaltung davor
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                       New SolidBrush(Color.Red), 55 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                       New SolidBrush(Color.Red), 55 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
       CurrentPic = PrintGetPicture("PictureBox3")
       If Not CurrentPic Is Nothing Then
         ' The warning icon starts 6 mm left of the red value's left edge (55 - width). It is drawn
         ' at the image's own physical size.
-        Dim AbstWarnunginGewichtezeile As Integer = 49 - Zeile
-        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - letztePosSatte)
+        Dim AbstWarnunginGewichtezeile As Integer = 49 - TextBreite
+        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - TabellenVersatz)
       End If
 
 
       PrintText = PrintGetLabel("Label64")
       StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                           New SolidBrush(Color.Red), 51 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                           New SolidBrush(Color.Red), 51 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
       PrintText = PrintGetLabel("Label65")
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Red), 51, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Red), 51, DrawRect.Top + 149 - TabellenVersatz)
     End If
 
     ' Rechte, untere Seite    
     PrintText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 57, DrawRect.Top + 145 - letztePosSatte)
+                        New SolidBrush(Color.Black), 57, DrawRect.Top + 145 - TabellenVersatz)
 
 
     '  "Differenz" und die entsprechenden Werte.....
     ' in Zeilen zu 4
     PrintText = PrintGetLabel("Label127")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
 
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                       New SolidBrush(Color.Black), 57, DrawRect.Top + 124 - letztePosSatte)
+                       New SolidBrush(Color.Black), 57, DrawRect.Top + 124 - TabellenVersatz)
     PrintText = PrintGetLabel("Label132")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 85, DrawRect.Top + 124 - letztePosSatte)
+                        New SolidBrush(Color.Black), 85, DrawRect.Top + 124 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label126")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 57, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 57, DrawRect.Top + 128 - TabellenVersatz)
     PrintText = PrintGetLabel("Label131")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 85, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 85, DrawRect.Top + 128 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label125")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 57, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 57, DrawRect.Top + 132 - TabellenVersatz)
     PrintText = PrintGetLabel("Label130")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 85, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 85, DrawRect.Top + 132 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label124")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 57, DrawRect.Top + 136 - letztePosSatte)
+                        New SolidBrush(Color.Black), 57, DrawRect.Top + 136 - TabellenVersatz)
     PrintText = PrintGetLabel("Label129")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 85, DrawRect.Top + 136 - letztePosSatte)
+                        New SolidBrush(Color.Black), 85, DrawRect.Top + 136 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label118")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 57, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 57, DrawRect.Top + 140 - TabellenVersatz)
     PrintText = PrintGetLabel("Label128")
     StringSizezeilText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizezeilText.Width
+    TextBreite = StringSizezeilText.Width
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 85, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 85, DrawRect.Top + 140 - TabellenVersatz)
 
 
     PrintText = PrintGetLabel("Label78") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 120 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 120 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label83") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 124 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 124 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label88") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 128 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label93") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 132 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label98") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 136 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 136 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label103") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 140 - TabellenVersatz)
 
     ' The "Total:" caption shares the Top + 145 row with the bold totals.
     PrintText = "Total:"
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 5, DrawRect.Top + 145 - letztePosSatte)
+                        New SolidBrush(Color.Black), 5, DrawRect.Top + 145 - TabellenVersatz)
 
 
     ' Mittlere, untere Seite
@@ -562,17 +562,17 @@ Partial Public Class Achslast
 
     If CL.ForeColor <> Color.Red Then
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                           New SolidBrush(Color.Black), 133 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                           New SolidBrush(Color.Black), 133 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
 
 
       ' Zeichnen der roten Spaltung davor
       PrintText = PrintGetLabel("Label57")
       StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizeZeichText.Width
+      TextBreite = StringSizeZeichText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Black), 129 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Black), 129 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
 
       'prüfen ob die länge von Bez.1 kleiner als 20 Zeichen
       'wenn ja wie bisher die ganze bez. mit rot ausgeben
@@ -584,19 +584,19 @@ Partial Public Class Achslast
       ' icon at 115 mm. This happens even when the axle is not overloaded.
       If PrintText.Length < 20 Then
         e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                           New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - letztePosSatte)
+                           New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - TabellenVersatz)
 
       Else
         ' mit split den string trennen --> 2ter text tiefer und rot und pic ran
 
         viArr = PrintText.Split(","c)
-        e.Graphics.DrawString(viArr(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - letztePosSatte)
-        e.Graphics.DrawString(viArr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, DrawRect.Top + 153 - letztePosSatte)
+        e.Graphics.DrawString(viArr(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - TabellenVersatz)
+        e.Graphics.DrawString(viArr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, DrawRect.Top + 153 - TabellenVersatz)
 
         CurrentPic = PrintGetPicture("PictureBox3")
         If Not CurrentPic Is Nothing Then
           ' Top is 0, so 153 here matches the Top + 153 row the text is drawn on.
-          e.Graphics.DrawImage(CurrentPic, 115, 153 - letztePosSatte)
+          e.Graphics.DrawImage(CurrentPic, 115, 153 - TabellenVersatz)
         End If
 
       End If
@@ -607,23 +607,23 @@ Partial Public Class Achslast
       ' Zeichnen der roten Spaltung davor
 
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                           New SolidBrush(Color.Red), 133 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                           New SolidBrush(Color.Red), 133 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
       CurrentPic = PrintGetPicture("PictureBox3")
       If Not CurrentPic Is Nothing Then
         ' The same 6 mm gap before the value applies in the VA column: 133 - 6.
-        Dim AbstWarnunginGewichtezeile As Integer = 127 - Zeile
-        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - letztePosSatte)
+        Dim AbstWarnunginGewichtezeile As Integer = 127 - TextBreite
+        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - TabellenVersatz)
       End If
 
 
       ' Zeichnen der roten Spaltung davor
       PrintText = PrintGetLabel("Label57")
       StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizeZeichText.Width
+      TextBreite = StringSizeZeichText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Red), 129 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Red), 129 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
 
       'prüfen ob die länge von Bez.1 kleiner als 20 Zeichen
       'wenn ja wie bisher die ganze bez. mit rot ausgeben
@@ -632,14 +632,14 @@ Partial Public Class Achslast
 
       If PrintText.Length < 20 Then
         e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                           New SolidBrush(Color.Red), 129, DrawRect.Top + 149 - letztePosSatte)
+                           New SolidBrush(Color.Red), 129, DrawRect.Top + 149 - TabellenVersatz)
       Else
         viArr = PrintText.Split(","c)
-        e.Graphics.DrawString(viArr(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - letztePosSatte)
-        e.Graphics.DrawString(viArr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, DrawRect.Top + 153 - letztePosSatte)
+        e.Graphics.DrawString(viArr(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, DrawRect.Top + 149 - TabellenVersatz)
+        e.Graphics.DrawString(viArr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, DrawRect.Top + 153 - TabellenVersatz)
         CurrentPic = PrintGetPicture("PictureBox3")
         If Not CurrentPic Is Nothing Then
-          e.Graphics.DrawImage(CurrentPic, 115, 153 - letztePosSatte)
+          e.Graphics.DrawImage(CurrentPic, 115, 153 - TabellenVersatz)
         End If
       End If
     End If
@@ -647,96 +647,96 @@ Partial Public Class Achslast
     ' The VA percentage starts 2 mm right of the VA total.
     PrintText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 135, DrawRect.Top + 145 - letztePosSatte)
+                        New SolidBrush(Color.Black), 135, DrawRect.Top + 145 - TabellenVersatz)
 
 
     ' Werte der HA in Zeilen zu 4
 
     PrintText = PrintGetLabel("Label74") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 120 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 120 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label81") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 124 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 124 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label86") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 128 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 128 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label91") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 132 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 132 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label96") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 136 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 136 - TabellenVersatz)
 
     PrintText = PrintGetLabel("Label101") & " kg"
     StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-    Zeile = StringSizeZeichText.Width
+    TextBreite = StringSizeZeichText.Width
 
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 140 - letztePosSatte)
+                        New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 140 - TabellenVersatz)
 
     CL = PrintGetLabelSelf("LabelHA")
 
     If CL.ForeColor <> Color.Red Then
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                           New SolidBrush(Color.Black), 216 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                           New SolidBrush(Color.Black), 216 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
 
       ' Zeichnen der roten Spaltung davor
       PrintText = PrintGetLabel("Label58")
       StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizeZeichText.Width
+      TextBreite = StringSizeZeichText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Black), 212 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Black), 212 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
       PrintText = PrintGetLabel("Label53")
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Black), 212, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Black), 212, DrawRect.Top + 149 - TabellenVersatz)
 
     Else
       ' Hier die Gewichte über das Maximum hinaus     
 
       ' Zeichnen der roten Spaltung davor
       StringSizezeilText = e.Graphics.MeasureString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
-      Zeile = StringSizezeilText.Width
+      TextBreite = StringSizezeilText.Width
       e.Graphics.DrawString(CL.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                         New SolidBrush(Color.Red), 216 - Zeile, DrawRect.Top + 145 - letztePosSatte)
+                         New SolidBrush(Color.Red), 216 - TextBreite, DrawRect.Top + 145 - TabellenVersatz)
 
 
       CurrentPic = PrintGetPicture("PictureBox3")
       If Not CurrentPic Is Nothing Then
         ' The same 6 mm gap before the value applies in the HA column: 216 - 6.
-        Dim AbstWarnunginGewichtezeile As Integer = 210 - Zeile
-        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - letztePosSatte)
+        Dim AbstWarnunginGewichtezeile As Integer = 210 - TextBreite
+        e.Graphics.DrawImage(CurrentPic, AbstWarnunginGewichtezeile, DrawRect.Top + 145 - TabellenVersatz)
       End If
 
       PrintText = PrintGetLabel("Label58")
       StringSizeZeichText = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
-      Zeile = StringSizeZeichText.Width
+      TextBreite = StringSizeZeichText.Width
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                           New SolidBrush(Color.Red), 212 - Zeile, DrawRect.Top + 149 - letztePosSatte)
+                           New SolidBrush(Color.Red), 212 - TextBreite, DrawRect.Top + 149 - TabellenVersatz)
       PrintText = PrintGetLabel("Label53")
       e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                          New SolidBrush(Color.Red), 212, DrawRect.Top + 149 - letztePosSatte)
+                          New SolidBrush(Color.Red), 212, DrawRect.Top + 149 - TabellenVersatz)
 
     End If
 
@@ -745,7 +745,7 @@ Partial Public Class Achslast
     PrintText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
     ' The HA percentage starts 2 mm right of the HA total.
     e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Color.Black), 218, DrawRect.Top + 145 - letztePosSatte)
+                        New SolidBrush(Color.Black), 218, DrawRect.Top + 145 - TabellenVersatz)
 
     ' Zeichnungsbeschriftung
 

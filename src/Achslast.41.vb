@@ -22,7 +22,7 @@ Partial Public Class Achslast
         Dim rcPage As Rectangle = New Rectangle()
         rcPage = e.MarginBounds
         Dim sep As Integer
-        Dim sTitel As String
+        Dim sText As String
         Dim pic5 As Image
         Dim ZnVa, ZnHa, ZnGG, sT() As String
         Dim col As Integer
@@ -99,16 +99,16 @@ Partial Public Class Achslast
         End If
         Eins.ReadContentsFromFile(dateiname)
 
-        sTitel = Eins.GetValue("Text", "FirmenName")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Bottom - 10)
+        sText = Eins.GetValue("Text", "FirmenName")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Bottom - 10)
 
-        sTitel = ""
-        sTitel = Eins.GetValue("Text", "FirmenLogo")
+        sText = ""
+        sText = Eins.GetValue("Text", "FirmenLogo")
 
         ' An empty logo path, or a path to a missing file, prints no logo.
-        If sTitel = String.Empty Then
-        ElseIf IO.File.Exists(sTitel) Then
-            bm = New Bitmap(sTitel)
+        If sText = String.Empty Then
+        ElseIf IO.File.Exists(sText) Then
+            bm = New Bitmap(sText)
             If bm IsNot Nothing Then
                 'Bildgröße berechnen
                 Dim width As Integer = 254 / bm.HorizontalResolution * bm.Width / 10
@@ -152,24 +152,24 @@ Partial Public Class Achslast
 
         ' The timestamp and tab name print 1 mm below the frame on the left, with the program name
         ' right-aligned on the same line.
-        sTitel = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, rectDruck.Bottom + 1)
-        sTitel = "AXLE-LOAD 2.0"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 7))
+        sText = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, rectDruck.Bottom + 1)
+        sText = "AXLE-LOAD 2.0"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 7))
         ' sBreite holds the measured width in millimetres as text. It is converted back to a
         ' number where it is subtracted, so the title ends at rectDruck.Width + 1. Both
         ' conversions use the current culture.
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), rectDruck.Width + 1 - sBreite, rectDruck.Bottom + 1)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), rectDruck.Width + 1 - sBreite, rectDruck.Bottom + 1)
 
-        sTitel = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Top + 5)
+        sText = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Top + 5)
 
-        sTitel = PrintGetTextBox("TextKunde")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 10)
+        sText = PrintGetTextBox("TextKunde")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 10)
 
-        sTitel = PrintGetTextBox("TextFzg")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 16)
+        sText = PrintGetTextBox("TextFzg")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 16)
 
         ZnVa = PrintGetTextBox("TextZulVA")
         ZnHa = PrintGetTextBox("TextZulHA")
@@ -180,117 +180,117 @@ Partial Public Class Achslast
         If ZnHa = String.Empty Then ZnHa = "____"
         If ZnGG = String.Empty Then ZnGG = "____"
 
-        sTitel = "Zul. Achslast VA: " & ZnVa & " kg | Zul. Achslast HA: " & ZnHa & " kg | Zul. GG: " & ZnGG & " kg"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 20)
+        sText = "Zul. Achslast VA: " & ZnVa & " kg | Zul. Achslast HA: " & ZnHa & " kg | Zul. GG: " & ZnGG & " kg"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 20)
 
-        sTitel = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 25)
+        sText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 25)
 
-        sTitel = "Kran: " & PrintGetTextBox("TextKran")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 30)
+        sText = "Kran: " & PrintGetTextBox("TextKran")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectDruck.Top + 30)
 
         ' The legend lines are 3 mm apart and are not moved by sep.
-        sTitel = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 82)
+        sText = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 82)
 
-        sTitel = "Y =" & vbTab & "Breite des Krans"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 85)
+        sText = "Y =" & vbTab & "Breite des Krans"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 85)
 
-        sTitel = "A =" & vbTab & "Schwerpunkt des Krans"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 88)
+        sText = "A =" & vbTab & "Schwerpunkt des Krans"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 88)
 
-        sTitel = "SV =" & vbTab & "Sattelvormaß"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 91)
+        sText = "SV =" & vbTab & "Sattelvormaß"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 91)
 
-        sTitel = "WB =" & vbTab & "Radstand"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 94)
+        sText = "WB =" & vbTab & "Radstand"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 94)
 
-        sTitel = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 97)
+        sText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 97)
 
-        sTitel = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 100)
+        sText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectDruck.Top + 100)
 
-        sTitel = "Gewichte"
+        sText = "Gewichte"
         ' The header and rows move up by sep. Rows are 4 mm apart from y = 120 to 140, the total
         ' row sits at 145 and its detail line at 149.
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Top + 116 - sep)
-        sTitel = "Gesamt"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, rectDruck.Top + 116 - sep)
-        sTitel = "VA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, rectDruck.Top + 116 - sep)
-        sTitel = "HA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 205, rectDruck.Top + 116 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectDruck.Top + 116 - sep)
+        sText = "Gesamt"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, rectDruck.Top + 116 - sep)
+        sText = "VA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, rectDruck.Top + 116 - sep)
+        sText = "HA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 205, rectDruck.Top + 116 - sep)
 
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), New Point(5, 120 - sep), New Point(rectDruck.Right - 20, 120 - sep))
 
         'Links
 
-        sTitel = PrintGetLabel("Label80")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 120 - sep)
-        sTitel = PrintGetLabel("Label85")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 124 - sep)
-        sTitel = PrintGetLabel("Label90")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 128 - sep)
-        sTitel = PrintGetLabel("Label95")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 132 - sep)
-        sTitel = PrintGetLabel("Label100")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 136 - sep)
-        sTitel = PrintGetLabel("Label105")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 140 - sep)
+        sText = PrintGetLabel("Label80")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 120 - sep)
+        sText = PrintGetLabel("Label85")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 124 - sep)
+        sText = PrintGetLabel("Label90")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 128 - sep)
+        sText = PrintGetLabel("Label95")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 132 - sep)
+        sText = PrintGetLabel("Label100")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 136 - sep)
+        sText = PrintGetLabel("Label105")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 140 - sep)
 
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), New Point(5, 144 - sep), New Point(rectDruck.Right - 20, 144 - sep))
 
         'Gesamt
-        sTitel = PrintGetLabel("Label115") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label115") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
         ' The columns are right-aligned by subtracting the measured width. Total values end at x =
         ' 55, front-axle values at 133 and rear-axle values at 216.
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 120 - sep)
-        sTitel = PrintGetLabel("Label113") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 120 - sep)
+        sText = PrintGetLabel("Label113") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 124 - sep)
-        sTitel = PrintGetLabel("Label111") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 124 - sep)
+        sText = PrintGetLabel("Label111") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 128 - sep)
-        sTitel = PrintGetLabel("Label109") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 128 - sep)
+        sText = PrintGetLabel("Label109") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 132 - sep)
-        sTitel = PrintGetLabel("Label77") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 132 - sep)
+        sText = PrintGetLabel("Label77") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 136 - sep)
-        sTitel = PrintGetLabel("Label73") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 136 - sep)
+        sText = PrintGetLabel("Label73") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 140 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 140 - sep)
 
         ' The overload state is taken from the on-screen label. A red ForeColor prints the total
         ' in red with the warning picture; any other colour prints it in black.
-        Dim nLabelVA As Label = PrintGetLabelSelf("LabelGG")
-        If nLabelVA.ForeColor <> Color.Red Then
-            sTitel = nLabelVA.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+        Dim nLabelGG As Label = PrintGetLabelSelf("LabelGG")
+        If nLabelGG.ForeColor <> Color.Red Then
+            sText = nLabelGG.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(nLabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
+            e.Graphics.DrawString(nLabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Black), 55 - sBreite, rectDruck.Top + 145 - sep)
-            sTitel = PrintGetLabel("Label64")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label64")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
             ' Label64 ends at x = 51 and Label65 starts there, so the pair reads as one line split
             ' at 51.
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label65")
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, rectDruck.Top + 149 - sep)
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, rectDruck.Top + 149 - sep)
         Else
-            sTitel = nLabelVA.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+            sText = nLabelGG.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(nLabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
+            e.Graphics.DrawString(nLabelGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Red), 55 - sBreite, rectDruck.Top + 145 - sep)
 
             pic5 = PrintGetPicture("PictureBox3")
@@ -300,121 +300,121 @@ Partial Public Class Achslast
                 col = 49 - sBreite
                 e.Graphics.DrawImage(pic5, col, rectDruck.Top + 145 - sep)
             End If
-            sTitel = PrintGetLabel("Label64")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label64")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label65")
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, rectDruck.Top + 149 - sep)
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, rectDruck.Top + 149 - sep)
         End If
 
         ' The percentage text starts at x = 57, just right of the total column.
-        sTitel = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 145 - sep)
+        sText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 145 - sep)
 
         'Mitte
-        sTitel = PrintGetLabel("Label127")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label127")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
         ' In the middle column the labels start at x = 57 and x = 85, left-aligned, so the widths
         ' measured here are not used.
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 124 - sep)
-        sTitel = PrintGetLabel("Label132")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 124 - sep)
+        sText = PrintGetLabel("Label132")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 124 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 124 - sep)
 
-        sTitel = PrintGetLabel("Label126")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label126")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 128 - sep)
-        sTitel = PrintGetLabel("Label131")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 128 - sep)
+        sText = PrintGetLabel("Label131")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 128 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 128 - sep)
 
-        sTitel = PrintGetLabel("Label125")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label125")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 132 - sep)
-        sTitel = PrintGetLabel("Label130")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 132 - sep)
+        sText = PrintGetLabel("Label130")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 132 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 132 - sep)
 
-        sTitel = PrintGetLabel("Label124")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label124")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 136 - sep)
-        sTitel = PrintGetLabel("Label129")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 136 - sep)
+        sText = PrintGetLabel("Label129")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 136 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 136 - sep)
 
-        sTitel = PrintGetLabel("Label118")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label118")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 140 - sep)
-        sTitel = PrintGetLabel("Label128")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectDruck.Top + 140 - sep)
+        sText = PrintGetLabel("Label128")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 140 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectDruck.Top + 140 - sep)
 
         'rechts
         'VA Balken
-        sTitel = PrintGetLabel("Label78") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label78") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 120 - sep)
-        sTitel = PrintGetLabel("Label83") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 120 - sep)
+        sText = PrintGetLabel("Label83") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 124 - sep)
-        sTitel = PrintGetLabel("Label88") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 124 - sep)
+        sText = PrintGetLabel("Label88") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 128 - sep)
-        sTitel = PrintGetLabel("Label93") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 128 - sep)
+        sText = PrintGetLabel("Label93") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 132 - sep)
-        sTitel = PrintGetLabel("Label98") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 132 - sep)
+        sText = PrintGetLabel("Label98") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 136 - sep)
-        sTitel = PrintGetLabel("Label103") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 136 - sep)
+        sText = PrintGetLabel("Label103") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 140 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 140 - sep)
 
-        sTitel = "Total:"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 145 - sep)
+        sText = "Total:"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectDruck.Top + 145 - sep)
 
         ' The front-axle total follows the same red ForeColor rule. Label57 ends at x = 129 and
         ' Label35 starts there.
-        Dim nLabelVA1 As Label = PrintGetLabelSelf("LabelVA")
-        If nLabelVA1.ForeColor <> Color.Red Then
-            sTitel = nLabelVA1.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+        Dim nLabelVA As Label = PrintGetLabelSelf("LabelVA")
+        If nLabelVA.ForeColor <> Color.Red Then
+            sText = nLabelVA.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(nLabelVA1.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
+            e.Graphics.DrawString(nLabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Black), 133 - sBreite, rectDruck.Top + 145 - sep)
 
-            sTitel = PrintGetLabel("Label57")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label57")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label35")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label35")
 
             ' Texts of 20 characters or more are split at commas. The first part stays on the
             ' detail line in black, and the second goes on an extra line at y = 153 in red, with
             ' the warning picture at x = 115. Such a text needs at least one comma, otherwise
             ' sT(1) raises an error and ErrorHandler ends the page. Parts after the second are not
             ' printed.
-            If sTitel.Length < 20 Then
-                e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectDruck.Top + 149 - sep)
+            If sText.Length < 20 Then
+                e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectDruck.Top + 149 - sep)
             Else
-                sT = sTitel.Split(",")
+                sT = sText.Split(",")
                 e.Graphics.DrawString(sT(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectDruck.Top + 149 - sep)
                 e.Graphics.DrawString(sT(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, rectDruck.Top + 153 - sep)
                 pic5 = PrintGetPicture("PictureBox3")
@@ -423,10 +423,10 @@ Partial Public Class Achslast
                 End If
             End If
         Else
-            sTitel = nLabelVA1.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+            sText = nLabelVA.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(nLabelVA1.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
+            e.Graphics.DrawString(nLabelVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Red), 133 - sBreite, rectDruck.Top + 145 - sep)
             pic5 = PrintGetPicture("PictureBox3")
             If pic5 IsNot Nothing Then
@@ -434,18 +434,18 @@ Partial Public Class Achslast
                 e.Graphics.DrawImage(pic5, col, rectDruck.Top + 145 - sep)
             End If
 
-            sTitel = PrintGetLabel("Label57")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label57")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label35")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label35")
 
             ' In the overload branch a short text prints red, but a split text keeps its first
             ' part black, as in the normal branch.
-            If sTitel.Length < 20 Then
-                e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, rectDruck.Top + 149 - sep)
+            If sText.Length < 20 Then
+                e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, rectDruck.Top + 149 - sep)
             Else
-                sT = sTitel.Split(",")
+                sT = sText.Split(",")
                 e.Graphics.DrawString(sT(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectDruck.Top + 149 - sep)
                 e.Graphics.DrawString(sT(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, rectDruck.Top + 153 - sep)
 
@@ -455,55 +455,55 @@ Partial Public Class Achslast
                 End If
             End If
         End If
-        sTitel = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, rectDruck.Top + 145 - sep)
+        sText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, rectDruck.Top + 145 - sep)
 
         'HA Balken
 
-        sTitel = PrintGetLabel("Label74") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        sText = PrintGetLabel("Label74") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 120 - sep)
-        sTitel = PrintGetLabel("Label81") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 120 - sep)
+        sText = PrintGetLabel("Label81") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 124 - sep)
-        sTitel = PrintGetLabel("Label86") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 124 - sep)
+        sText = PrintGetLabel("Label86") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 128 - sep)
-        sTitel = PrintGetLabel("Label91") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 128 - sep)
+        sText = PrintGetLabel("Label91") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 132 - sep)
-        sTitel = PrintGetLabel("Label96") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 132 - sep)
+        sText = PrintGetLabel("Label96") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 136 - sep)
-        sTitel = PrintGetLabel("Label101") & " kg"
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 136 - sep)
+        sText = PrintGetLabel("Label101") & " kg"
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sBreite = CStr(s.Width)
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 140 - sep)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 140 - sep)
 
         ' The rear-axle total follows the same red ForeColor rule. The detail pair Label58/Label53
         ' meets at x = 212.
         Dim nLabelHA As Label = PrintGetLabelSelf("LabelHA")
         If nLabelHA.ForeColor <> Color.Red Then
-            sTitel = nLabelHA.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+            sText = nLabelHA.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
             e.Graphics.DrawString(nLabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Black), 216 - sBreite, rectDruck.Top + 145 - sep)
 
-            sTitel = PrintGetLabel("Label58")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label58")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label53")
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, rectDruck.Top + 149 - sep)
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, rectDruck.Top + 149 - sep)
         Else
-            sTitel = nLabelHA.Text & " kg"
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
+            sText = nLabelHA.Text & " kg"
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sBreite = CStr(s.Width)
             e.Graphics.DrawString(nLabelHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                   New SolidBrush(Color.Red), 216 - sBreite, rectDruck.Top + 145 - sep)
@@ -513,17 +513,17 @@ Partial Public Class Achslast
                 e.Graphics.DrawImage(pic5, col, rectDruck.Top + 145 - sep)
             End If
 
-            sTitel = PrintGetLabel("Label58")
-            s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 9))
+            sText = PrintGetLabel("Label58")
+            s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sBreite = CStr(s.Width)
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - sBreite, rectDruck.Top + 149 - sep)
-            sTitel = PrintGetLabel("Label53")
-            e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, rectDruck.Top + 149 - sep)
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - sBreite, rectDruck.Top + 149 - sep)
+            sText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, rectDruck.Top + 149 - sep)
 
         End If
 
-        sTitel = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, rectDruck.Top + 145 - sep)
+        sText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, rectDruck.Top + 145 - sep)
 
         'Zeichnung
 
@@ -531,40 +531,40 @@ Partial Public Class Achslast
         ' Centre alignment makes x the middle of the text, so these labels are centred on their
         ' drawing positions. Labels drawn without LGZeich start at x.
         LGZeich.Alignment = StringAlignment.Center
-        sTitel = "VA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 125, rectDruck.Top + 92, LGZeich)
-        sTitel = "HA"
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 195, rectDruck.Top + 92, LGZeich)
+        sText = "VA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 125, rectDruck.Top + 92, LGZeich)
+        sText = "HA"
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 195, rectDruck.Top + 92, LGZeich)
 
-        sTitel = PrintGetLabel("LabelZeichnungZ")
-        s = e.Graphics.MeasureString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+        sText = PrintGetLabel("LabelZeichnungZ")
+        s = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         sBreite = CStr(s.Width)
         ' The right edge is placed at x = 132 using the width of the bold 8 pt font the text is
         ' drawn in.
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 132 - sBreite, rectDruck.Top + 29)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 132 - sBreite, rectDruck.Top + 29)
 
-        sTitel = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186, rectDruck.Top + 68)
+        sText = PrintGetLabel("LabelZeichnungLaenge")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186, rectDruck.Top + 68)
 
-        sTitel = PrintGetLabel("LabelZeichnungY")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 141, rectDruck.Top + 29, LGZeich)
+        sText = PrintGetLabel("LabelZeichnungY")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 141, rectDruck.Top + 29, LGZeich)
 
-        sTitel = PrintGetLabel("LabelZeichnungA")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 150, rectDruck.Top + 45)
+        sText = PrintGetLabel("LabelZeichnungA")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 150, rectDruck.Top + 45)
 
-        sTitel = PrintGetLabel("Label33")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 180, rectDruck.Top + 57, LGZeich)
+        sText = PrintGetLabel("Label33")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 180, rectDruck.Top + 57, LGZeich)
 
-        sTitel = PrintGetLabel("Label61")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 132, rectDruck.Top + 92)
+        sText = PrintGetLabel("Label61")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 132, rectDruck.Top + 92)
 
-        sTitel = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 154, rectDruck.Top + 96, LGZeich)
-        sTitel = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 188, rectDruck.Top + 96, LGZeich)
-        sTitel = PrintGetLabel("LabelZeichnungWB")
+        sText = PrintGetLabel("LabelZeichnungX1")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 154, rectDruck.Top + 96, LGZeich)
+        sText = PrintGetLabel("LabelZeichnungX2")
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 188, rectDruck.Top + 96, LGZeich)
+        sText = PrintGetLabel("LabelZeichnungWB")
 
-        e.Graphics.DrawString(sTitel, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 161, rectDruck.Top + 101, LGZeich)
+        e.Graphics.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 161, rectDruck.Top + 101, LGZeich)
 
         ' This keeps the normal path from running into the error message.
         Exit Sub
