@@ -33,7 +33,7 @@ Partial Public Class Achslast
         Dim dOffsetY As Double = Me.offSetY + 10                                ' Y-Nullpunkt Drucken
         Dim BlattBreite As Double = Me.BlattBreite - Me.offSetX - 5             ' Druckbereich Breite
         Dim BlattHoehe As Double = Me.BlattHoehe - Me.offSetY - 15              ' Druckbereich HÃ¶he
-        Dim breiteVA, breiteHA, breiteHA2, breiteGG As String                   ' Texte
+        Dim zulVA, zulHA, zulHA2, zulGG As String                               ' Texte
         Dim StrFormat As StringFormat                                           ' Formatierung fÃ¼r DrawString()
         Dim iOffsetY As Int32                                                   ' zur Aufnahme des Y-Offstes (bei KÃ¶pfen mit FÃ¶rder usw.)
 
@@ -206,12 +206,12 @@ Partial Public Class Achslast
 
         ' Label Copyrights
         sPaintText = "AXLE-LOAD 2.0"
-        ' iTextlaenge is a String holding the measured width in millimetres, and CDbl turns it
+        ' sTextlaenge is a String holding the measured width in millimetres, and CDbl turns it
         ' back into a number. The text is placed so it ends 1 mm right of the area's right edge.
-        Dim iTextlaenge As String = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 7)).Width
+        Dim sTextlaenge As String = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 7)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 7), _
-          New SolidBrush(Drawing.Color.Black), (RectDinA4.Width + 1) - CDbl(iTextlaenge), RectDinA4.Bottom + 1)
+          New SolidBrush(Drawing.Color.Black), (RectDinA4.Width + 1) - CDbl(sTextlaenge), RectDinA4.Bottom + 1)
 
         ' Ãœberschrift Berechnung + Modell
         sPaintText = "Achslastberechnung  " & PrintGetLabel("Label17") & " " & PrintGetLabel("Label1")
@@ -232,18 +232,18 @@ Partial Public Class Achslast
           New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 16)
 
         ' Texte fÃ¼r Achslasten erzeugen
-        breiteVA = PrintGetTextBox("TextZulVA")
-        breiteHA = PrintGetTextBox("TextZulHA")
-        breiteHA2 = PrintGetTextBox("TextZulHA2")
-        breiteGG = PrintGetTextBox("TextZulGG")
-        If breiteVA = String.Empty Then breiteVA = "____"
-        If breiteHA = String.Empty Then breiteHA = "____"
-        If breiteHA2 = String.Empty Then breiteHA2 = "____"
-        If breiteGG = String.Empty Then breiteGG = "____"
-        sPaintText = "Zul. Achslast VA: " & breiteVA & " kg | " & _
-          "Zul. Achslast 1. HA: " & breiteHA & " kg | " & _
-          "Zul. Achslast 2. HA: " & breiteHA2 & " kg | " & _
-           "Zul. GG: " & breiteGG & " kg"
+        zulVA = PrintGetTextBox("TextZulVA")
+        zulHA = PrintGetTextBox("TextZulHA")
+        zulHA2 = PrintGetTextBox("TextZulHA2")
+        zulGG = PrintGetTextBox("TextZulGG")
+        If zulVA = String.Empty Then zulVA = "____"
+        If zulHA = String.Empty Then zulHA = "____"
+        If zulHA2 = String.Empty Then zulHA2 = "____"
+        If zulGG = String.Empty Then zulGG = "____"
+        sPaintText = "Zul. Achslast VA: " & zulVA & " kg | " & _
+          "Zul. Achslast 1. HA: " & zulHA & " kg | " & _
+          "Zul. Achslast 2. HA: " & zulHA2 & " kg | " & _
+           "Zul. GG: " & zulGG & " kg"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
           New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 20)
@@ -388,45 +388,45 @@ Partial Public Class Achslast
         sPaintText = PrintGetLabel("Label115") & " kg"
         ' Subtracting the measured width makes every value in this column end at 55 mm. The VA
         ' column uses the same scheme at 133 mm and the rear-axle column at 216 mm.
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
 
         ' Label LeergewichtVA kg
         sPaintText = PrintGetLabel("Label113") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA kg
         sPaintText = PrintGetLabel("Label111") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
 
         ' Label BruttogewichtHA kg
         sPaintText = PrintGetLabel("Label109") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
 
         ' Label AnhÃ¤ngelast kg
         sPaintText = PrintGetLabel("Label77") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
 
         ' Label Aufbaugewicht kg
         sPaintText = PrintGetLabel("Label73") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
 
         ' AnhÃ¤ngelast GG
         Dim Labelside As Label
@@ -434,20 +434,20 @@ Partial Public Class Achslast
         ' The on-screen label colour carries the overload state. Red prints the value in red with
         ' the PictureBox3 warning image to its left; any other colour prints it in black.
         If Labelside.ForeColor <> Drawing.Color.Red Then
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 55 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
 
             ' AnhÃ¤ngelast GG Text
             sPaintText = PrintGetLabel("Label64")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             ' Label64 is right-aligned to 51 mm and Label65 starts at 51 mm, so the two parts meet
             ' at the same point.
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Black), 51 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Black), 51 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' AnhÃ¤ngelast GG Text(%)
             sPaintText = PrintGetLabel("Label65")
@@ -456,26 +456,26 @@ Partial Public Class Achslast
              New SolidBrush(Drawing.Color.Black), 51, RectDinA4.Top + 149 - iOffsetY)
 
         Else
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 55 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 55 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
             If img IsNot Nothing Then
                 ' The image starts 6 mm left of where the right-aligned value begins. DrawImage
                 ' without a size draws it at its physical size taken from its resolution.
-                Dim iPosX As Integer = 49 - CDbl(iTextlaenge)
+                Dim iPosX As Integer = 49 - CDbl(sTextlaenge)
                 e.Graphics.DrawImage(img, iPosX, RectDinA4.Top + 145 - iOffsetY)
             End If
 
             ' AnhÃ¤ngelast GG Text
             sPaintText = PrintGetLabel("Label64")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Red), 51 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Red), 51 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' AnhÃ¤ngelast GG Text(%)
             sPaintText = PrintGetLabel("Label65")
@@ -493,7 +493,7 @@ Partial Public Class Achslast
 
         ' Label LeergewichtVA kg VA
         sPaintText = PrintGetLabel("Label127")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         ' The split of these rows onto VA and HA1 is printed left-aligned in two narrow columns at
         ' 57 mm and 85 mm, between the total column and the VA column.
         e.Graphics.DrawString(sPaintText, _
@@ -502,108 +502,108 @@ Partial Public Class Achslast
 
         ' Label LeergewichtVA kg HA1
         sPaintText = PrintGetLabel("Label132")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA kg VA
         sPaintText = PrintGetLabel("Label126")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 128 - iOffsetY)
 
         ' Label LeergewichtHA kg HA1
         sPaintText = PrintGetLabel("Label131")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 128 - iOffsetY)
 
         ' Label BruttoHA kg VA
         sPaintText = PrintGetLabel("Label125")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 132 - iOffsetY)
 
         ' Label BruttoHA kg HA1
         sPaintText = PrintGetLabel("Label130")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 132 - iOffsetY)
 
         ' Label Anhaengelast kg VA
         sPaintText = PrintGetLabel("Label124")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 136 - iOffsetY)
 
         ' Label Anhaengelast kg HA1
         sPaintText = PrintGetLabel("Label129")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 136 - iOffsetY)
         '----------------------------------
         ' Label Aufbaugewicht kg VA
         sPaintText = PrintGetLabel("Label118")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 140 - iOffsetY)
 
         ' Label Aufbaugewicht kg HA1
         sPaintText = PrintGetLabel("Label128")
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
           New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 140 - iOffsetY)
 
         ' Label Leergewicht 
         sPaintText = PrintGetLabel("Label78") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
 
         ' Label LeergewichtVA 
         sPaintText = PrintGetLabel("Label83") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
          New Font("Microsoft Sans Serif", 9), _
-         New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+         New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA 
         sPaintText = PrintGetLabel("Label88") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
 
         ' Label BruttogewichtHA 
         sPaintText = PrintGetLabel("Label93") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
 
         ' Label Anhaengelast 
         sPaintText = PrintGetLabel("Label98") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
 
         ' Label Aufbaugewicht  
         sPaintText = PrintGetLabel("Label103") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
 
 
         '-----------------------------------------------------------------------------------
@@ -618,17 +618,17 @@ Partial Public Class Achslast
         ' This follows the same colour rule as the GG total, but in the VA column ending at 133
         ' mm. The warning image again goes 6 mm left of where the value begins.
         If Labelside.ForeColor <> Drawing.Color.Red Then
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 133 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
             ' Label Endergebnis VA kg
             sPaintText = PrintGetLabel("Label57")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Black), 129 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 129 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' Text
             sPaintText = PrintGetLabel("Label35")
@@ -654,24 +654,24 @@ Partial Public Class Achslast
                 If img IsNot Nothing Then e.Graphics.DrawImage(img, 115, 153 - iOffsetY)
             End If
         Else
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 133 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 133 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
             If img IsNot Nothing Then
-                Dim iPos As Integer = 127 - CDbl(iTextlaenge)
+                Dim iPos As Integer = 127 - CDbl(sTextlaenge)
                 e.Graphics.DrawImage(img, iPos, RectDinA4.Top + 145 - iOffsetY)
             End If
 
             ' Label Endergebnis VA kg
             sPaintText = PrintGetLabel("Label57")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Red), 129 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 129 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label35")
@@ -701,61 +701,61 @@ Partial Public Class Achslast
 
         ' Label LeergewichtHA kg HA2
         sPaintText = PrintGetLabel("Label74") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
 
         ' Label LeergewichtHA kg HA2
         sPaintText = PrintGetLabel("Label81") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
 
         ' Label BruttoHA kg HA2
         sPaintText = PrintGetLabel("Label86") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
 
         ' Label Anhaengelast kg HA2
         sPaintText = PrintGetLabel("Label91") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
 
         ' Label Aufbaugewicht kg HA2
         sPaintText = PrintGetLabel("Label96") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
 
         ' Endergebnis HA
         sPaintText = PrintGetLabel("Label101") & " kg"
-        iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+        sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
 
         ' Total HA
         Labelside = PrintGetLabelSelf("LabelHA")
         ' This follows the same colour rule in the rear-axle column ending at 216 mm.
         If Labelside.ForeColor <> Drawing.Color.Red Then
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 216 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
             ' Label Anhaengelast kg HA2
             sPaintText = PrintGetLabel("Label58")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Black), 212 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 212 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label53")
@@ -763,24 +763,24 @@ Partial Public Class Achslast
               New Font("Microsoft Sans Serif", 9), _
               New SolidBrush(Drawing.Color.Black), 212, RectDinA4.Top + 149 - iOffsetY)
         Else
-            iTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+            sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 216 - CDbl(iTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 216 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
             If img IsNot Nothing Then
-                Dim iPos As Integer = 210 - CDbl(iTextlaenge)
+                Dim iPos As Integer = 210 - CDbl(sTextlaenge)
                 e.Graphics.DrawImage(img, iPos, RectDinA4.Top + 145 - iOffsetY)
             End If
 
             ' Label Anhaengelast kg HA2
             sPaintText = PrintGetLabel("Label58")
-            iTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
+            sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Red), 212 - CDbl(iTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 212 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label53")

@@ -46,8 +46,8 @@ Partial Public Class Achslast
         Dim BildAusgabeBreitePxNeu As Integer
         Dim BildAusgabeHoehePxNeu As Integer
         Dim BildEntfernung As Integer
-        Dim iRandOben As Double
         Dim iRandLinks As Double
+        Dim iRandOben As Double
         Dim iRandRechts As Double
         Dim iRandUnten As Double
         Dim DatBasis As cls_PropertyBag(Of String, String)
@@ -56,8 +56,8 @@ Partial Public Class Achslast
         Dim BasisDirectory As String
         Dim Einrueckung As Integer = 0
 
-        iRandOben = offSetX + 2
-        iRandLinks = offSetY + 10
+        iRandLinks = offSetX + 2
+        iRandOben = offSetY + 10
         iRandRechts = BlattBreite - offSetX - 5
         iRandUnten = BlattHoehe - offSetY - 15
 
@@ -75,9 +75,9 @@ Partial Public Class Achslast
         e.Graphics.SetClip(Rand)
 
         ' Called after SetClip, so the clip stays anchored at the page origin while all later
-        ' drawing is shifted by the margins. iRandOben is the horizontal shift here and iRandLinks
+        ' drawing is shifted by the margins. iRandLinks is the horizontal shift here and iRandOben
         ' the vertical one.
-        e.Graphics.TranslateTransform(iRandOben, iRandLinks) 'Rand oberer Druckrand
+        e.Graphics.TranslateTransform(iRandLinks, iRandOben) 'Rand oberer Druckrand
 
         'Seite drucken
         e.Graphics.DrawRectangle(New System.Drawing.Pen(System.Drawing.Color.Black, 0.3), Ausgaberechteck)

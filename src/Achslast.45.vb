@@ -30,7 +30,7 @@ Partial Public Class Achslast
             ' to a number implicitly, so this file depends on Option Strict Off.
             Dim StringLaenge As String
             Dim X1, Y1, X2, Y2 As Double
-            Dim HoeheRahmen As Integer
+            Dim TabellenVersatz As Integer
             X1 = offSetX + 2
             Y1 = offSetY + 10
             X2 = BlattBreite - offSetX - 5
@@ -67,17 +67,17 @@ Partial Public Class Achslast
             e.Graphics.DrawLine(New Pen(Color.Black, 0.3), 0, RectGrafik.Bottom - 13, RectGrafik.Width, RectGrafik.Bottom - 13)
 
             'Hier wird das Logo positioniert 
-            HoeheRahmen = 0
+            TabellenVersatz = 0
 
-            ' HoeheRahmen moves the weight table up when the frame is shorter than 172 mm (153 +
+            ' TabellenVersatz moves the weight table up when the frame is shorter than 172 mm (153 +
             ' 19), so the table's lowest row at 153 mm (108 + Seitenabstand) stays clear of the
             ' footer line at Bottom - 13. Example: a frame height of 167 gives 153 - 148 = 5 mm; a
             ' height of 150 would give 22, which is capped at 10. Only the table rows subtract it;
             ' the title, legend and sketch labels do not move.
             If RectGrafik.Top + 153 > RectGrafik.Bottom - 19 Then
-                HoeheRahmen = (RectGrafik.Top + 153) - (RectGrafik.Bottom - 19)
-                If HoeheRahmen > 10 Then
-                    HoeheRahmen = 10
+                TabellenVersatz = (RectGrafik.Top + 153) - (RectGrafik.Bottom - 19)
+                If TabellenVersatz > 10 Then
+                    TabellenVersatz = 10
                 End If
             End If
 
@@ -104,9 +104,9 @@ Partial Public Class Achslast
             ' If settings.dat is absent from the application folder,
             ' ErzeugeStandardEinstellungsFile is asked to write it before it is read.
             If Not File.Exists(strFileOut) Then
-                Dim einstimp As New EinstellungenDialog()
+                Dim dlgEinst As New EinstellungenDialog()
 
-                einstimp.ErzeugeStandardEinstellungsFile(strFileOut)
+                dlgEinst.ErzeugeStandardEinstellungsFile(strFileOut)
             End If
 
             pb.ReadContentsFromFile(strFileOut)
@@ -257,34 +257,34 @@ Partial Public Class Achslast
 
             '---Drucken der Darunter liegenden Felder
             Text = "Gewichte"
-            ' The header row sits at 116 mm minus HoeheRahmen, with column headings starting at 5,
+            ' The header row sits at 116 mm minus TabellenVersatz, with column headings starting at 5,
             ' 41, 123 and 195 mm.
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectGrafik.Top + 71 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectGrafik.Top + 71 + Seitenabstand - TabellenVersatz)
             Text = "Gesamt"
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, RectGrafik.Top + 71 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, RectGrafik.Top + 71 + Seitenabstand - TabellenVersatz)
             Text = "VA"
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, RectGrafik.Top + 71 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, RectGrafik.Top + 71 + Seitenabstand - TabellenVersatz)
             Text = "Hinterachsen gesamt"
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, RectGrafik.Top + 71 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, RectGrafik.Top + 71 + Seitenabstand - TabellenVersatz)
 
             ' The literal 75 equals RectGrafik.Top + 75 because Top is 0; the separator runs to 20
             ' mm short of the frame's right edge.
-            e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 75 + Seitenabstand - HoeheRahmen, RectGrafik.Right - 20, 75 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 75 + Seitenabstand - TabellenVersatz, RectGrafik.Right - 20, 75 + Seitenabstand - TabellenVersatz)
 
             Text = Me.PrintGetLabel("Label80")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 75 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 75 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label85")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label90")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label95")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label100")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label105")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
 
-            e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 99 + Seitenabstand - HoeheRahmen, RectGrafik.Right - 20, 99 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 99 + Seitenabstand - TabellenVersatz, RectGrafik.Right - 20, 99 + Seitenabstand - TabellenVersatz)
 
             '---Drucken der Felder oben
             Text = Me.PrintGetLabel("Label115") & " kg"
@@ -292,130 +292,130 @@ Partial Public Class Achslast
             ' Amounts are right-aligned by drawing at anchor minus measured width, so each one
             ' ends at 55 mm (Gesamt), 133 mm (VA) or 216 mm (HA). Example: a text 12 mm wide
             ' starts at 43 and ends at 55. Rows are 4 mm apart, from 75 to 95 plus Seitenabstand.
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label113") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label111") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label109") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label77") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label73") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
 
             '---Drucken der Gesamtsumme
             '--- Geändert 16.10.2009
-            Dim x77 As Label
-            x77 = Me.PrintGetLabelSelf("LabelGG")
+            Dim lblGG As Label
+            lblGG = Me.PrintGetLabelSelf("LabelGG")
 
             ' A red ForeColor on the form label marks an overload, and the page mirrors it with
             ' red text plus the PictureBox3 icon. Color equality also compares the color's name,
             ' so only a ForeColor set to the known Color.Red matches; the same red built with
             ' FromArgb does not.
-            If x77.ForeColor <> Color.Red Then
-                StringLaenge = e.Graphics.MeasureString(x77.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x77.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            If lblGG.ForeColor <> Color.Red Then
+                StringLaenge = e.Graphics.MeasureString(lblGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label64")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
                 ' Label64 ends at 51 mm and Label65 starts there, so the two read as one line. The
                 ' VA and HA columns split the same way at 129 and 212 mm.
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label65")
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
             Else
-                StringLaenge = e.Graphics.MeasureString(x77.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x77.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+                StringLaenge = e.Graphics.MeasureString(lblGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 ImagePrint = Me.PrintGetPicture("PictureBox3")
                 If Not ImagePrint Is Nothing Then
                     ' The icon's left edge sits 6 mm before the start of the red total. Example: a
                     ' total 14 mm wide starts at 41, so the icon is drawn at 35.
-                    Dim pix6 As Integer = 49 - StringLaenge
-                    e.Graphics.DrawImage(ImagePrint, pix6, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+                    Dim iconX As Integer = 49 - StringLaenge
+                    e.Graphics.DrawImage(ImagePrint, iconX, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 End If
                 Text = Me.PrintGetLabel("Label64")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label65")
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
             End If
 
             ' The percentage starts at 57 mm, just right of the total that ends at 55.
             Text = Me.PrintGetLabel("Label119") & "% " & Me.PrintGetLabel("Label117")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
 
             '---Drucken der Spalten Gewichte hinten
             Text = Me.PrintGetLabel("Label127")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
             ' These labels are left-aligned at 57 and 85 mm, between the Gesamt and VA columns;
             ' the measured width does not set their position.
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label132")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label126")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label131")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label125")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label130")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label124")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label129")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label118")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label128")
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
 
             Text = Me.PrintGetLabel("Label78") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label83") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label88") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label93") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label98") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label103") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
 
             Text = "Total:"
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
 
             '--- Geändert 16.10.2009
-            Dim x90 As Label
-            x90 = Me.PrintGetLabelSelf("LabelVA")
+            Dim lblVA As Label
+            lblVA = Me.PrintGetLabelSelf("LabelVA")
 
             'Achslast VA hinten 
-            If x90.ForeColor <> Color.Red Then
-                StringLaenge = e.Graphics.MeasureString(x90.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x90.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            If lblVA.ForeColor <> Color.Red Then
+                StringLaenge = e.Graphics.MeasureString(lblVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label57")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 'Überhang VA
                 Text = Me.PrintGetLabel("Label35")
                 ' Texts of 20 or more characters are split at commas over two rows. The first part
@@ -423,98 +423,98 @@ Partial Public Class Achslast
                 ' with the icon at 115. Such a text must contain a comma, or strText(1) throws and
                 ' the page ends through L0. Any parts after the second are not printed.
                 If Text.Length < 20 Then
-                    e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                    e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 Else
                     Dim strText As String() = Text.Split(",")
-                    e.Graphics.DrawString(strText(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
-                    e.Graphics.DrawString(strText(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectGrafik.Top + 108 + Seitenabstand - HoeheRahmen)
+                    e.Graphics.DrawString(strText(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
+                    e.Graphics.DrawString(strText(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectGrafik.Top + 108 + Seitenabstand - TabellenVersatz)
                     ImagePrint = Me.PrintGetPicture("PictureBox3")
                     If Not ImagePrint Is Nothing Then
-                        e.Graphics.DrawImage(ImagePrint, 115, (108 + Seitenabstand - HoeheRahmen))
+                        e.Graphics.DrawImage(ImagePrint, 115, (108 + Seitenabstand - TabellenVersatz))
                     End If
                 End If
             Else
-                StringLaenge = e.Graphics.MeasureString(x90.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x90.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+                StringLaenge = e.Graphics.MeasureString(lblVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 ImagePrint = Me.PrintGetPicture("PictureBox3")
                 If Not ImagePrint Is Nothing Then
-                    Dim pix7 As Integer = 127 - StringLaenge
-                    e.Graphics.DrawImage(ImagePrint, pix7, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+                    Dim iconX As Integer = 127 - StringLaenge
+                    e.Graphics.DrawImage(ImagePrint, iconX, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 End If
                 Text = Me.PrintGetLabel("Label57")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label35")
                 If Text.Length < 20 Then
-                    e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                    e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 Else
                     ' In the overload branch only a short text is printed red; after a split the
                     ' first part stays black.
                     Dim strText2 As String() = Text.Split(",")
-                    e.Graphics.DrawString(strText2(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
-                    e.Graphics.DrawString(strText2(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectGrafik.Top + 108 + Seitenabstand - HoeheRahmen)
+                    e.Graphics.DrawString(strText2(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
+                    e.Graphics.DrawString(strText2(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectGrafik.Top + 108 + Seitenabstand - TabellenVersatz)
                     ImagePrint = Me.PrintGetPicture("PictureBox3")
                     If Not ImagePrint Is Nothing Then
-                        e.Graphics.DrawImage(ImagePrint, 115, (108 + Seitenabstand - HoeheRahmen))
+                        e.Graphics.DrawImage(ImagePrint, 115, (108 + Seitenabstand - TabellenVersatz))
                     End If
                 End If
             End If
 
             Text = Me.PrintGetLabel("LabelProzVA") & "% " & Me.PrintGetLabel("Label69")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
 
             '---Dritte Spalte hinten
             Text = Me.PrintGetLabel("Label74") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 75 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label81") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 79 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label86") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 83 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label91") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 87 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label96") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 91 + Seitenabstand - TabellenVersatz)
             Text = Me.PrintGetLabel("Label101") & " kg"
             StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 95 + Seitenabstand - TabellenVersatz)
 
             '--- Geändert 16.10.2009
             'Achslast HA hinten
-            Dim x91 As Label
-            x91 = Me.PrintGetLabelSelf("LabelHA")
+            Dim lblHA As Label
+            lblHA = Me.PrintGetLabelSelf("LabelHA")
 
-            If x91.ForeColor <> Color.Red Then
-                StringLaenge = e.Graphics.MeasureString(x91.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x91.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            If lblHA.ForeColor <> Color.Red Then
+                StringLaenge = e.Graphics.MeasureString(lblHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 Text = Me.PrintGetLabel("Label58")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 'Überhang 3. Spalte
                 Text = Me.PrintGetLabel("Label53")
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
             Else
-                StringLaenge = e.Graphics.MeasureString(x91.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-                e.Graphics.DrawString(x91.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+                StringLaenge = e.Graphics.MeasureString(lblHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
+                e.Graphics.DrawString(lblHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - StringLaenge, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
                 ImagePrint = Me.PrintGetPicture("PictureBox3")
                 If Not ImagePrint Is Nothing Then
-                    Dim pix1 As Integer = 210 - StringLaenge
-                    e.Graphics.DrawImage(ImagePrint, pix1, (RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen))
+                    Dim iconX As Integer = 210 - StringLaenge
+                    e.Graphics.DrawImage(ImagePrint, iconX, (RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz))
                 End If
                 Text = Me.PrintGetLabel("Label58")
                 StringLaenge = e.Graphics.MeasureString(Text, New Font("Microsoft Sans Serif", 9)).Width
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - StringLaenge, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
                 'Überhang 3. Spalte
                 Text = Me.PrintGetLabel("Label53")
-                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, RectGrafik.Top + 104 + Seitenabstand - HoeheRahmen)
+                e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, RectGrafik.Top + 104 + Seitenabstand - TabellenVersatz)
             End If
 
             Text = Me.PrintGetLabel("LabelProzHA") & "% " & Me.PrintGetLabel("Label68")
-            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, RectGrafik.Top + 100 + Seitenabstand - HoeheRahmen)
+            e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, RectGrafik.Top + 100 + Seitenabstand - TabellenVersatz)
 
             'Rechte Spalte
             sfTextAusrichtung = New StringFormat
@@ -560,14 +560,14 @@ Partial Public Class Achslast
             Text = Me.PrintGetLabel("LabelZeichnungWBT")
             e.Graphics.DrawString(Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, RectGrafik.Top + Seitenabstand + 54.5, sfTextAusrichtung)
 
-            ' x77 is reused here for the overhang label, because the total it held has already
+            ' lblGG is reused here for the overhang label, because the total it held has already
             ' been printed.
-            x77 = Me.PrintGetLabelSelf("LabelZeichnungUeberhang")
+            lblGG = Me.PrintGetLabelSelf("LabelZeichnungUeberhang")
 
-            If x77.ForeColor <> Color.Red Then
-                e.Graphics.DrawString(x77.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 219, RectGrafik.Top + 51 + Seitenabstand, sfTextAusrichtung)
+            If lblGG.ForeColor <> Color.Red Then
+                e.Graphics.DrawString(lblGG.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 219, RectGrafik.Top + 51 + Seitenabstand, sfTextAusrichtung)
             Else
-                e.Graphics.DrawString(x77.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 219, RectGrafik.Top + 51 + Seitenabstand, sfTextAusrichtung)
+                e.Graphics.DrawString(lblGG.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 219, RectGrafik.Top + 51 + Seitenabstand, sfTextAusrichtung)
                 ImagePrint = Me.PrintGetPicture("PictureBox3")
                 If Not ImagePrint Is Nothing Then
                     ' The icon is drawn 6 mm above the overhang value (90 against 96 mm), with its

@@ -27,7 +27,7 @@ Partial Public Class Achslast
         Dim rectBackground As Rectangle
         Dim rect As Rectangle
         Dim margPage As Rectangle = e.MarginBounds
-        Dim rvtext As String
+        Dim strWidthOfString As String
         Dim sngWidthOfString As Single
 
         ' The clip area is 2 mm larger than the sheet in each direction.
@@ -169,12 +169,12 @@ Partial Public Class Achslast
         ' The timestamp and tab name sit just below the frame, in the bottom margin.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), 0, rect.Bottom + 1)
         s = "AXLE-LOAD 2.0"
-        ' Right-aligns the program name so that it ends 1 mm past the frame's right edge. rvtext
+        ' Right-aligns the program name so that it ends 1 mm past the frame's right edge. strWidthOfString
         ' holds the measured width as text, and the subtraction converts it back to a number.
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 7, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
 
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), rect.Width + 1 - rvtext, rect.Bottom + 1)
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 7, FontStyle.Regular), New SolidBrush(Color.Black), rect.Width + 1 - strWidthOfString, rect.Bottom + 1)
 
         s = "Achslastberechnung  " & PrintGetLabel("Label17") & " " & PrintGetLabel("Label1")
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, rect.Top + 5)
@@ -259,33 +259,33 @@ Partial Public Class Achslast
         ' starts at x 43.
         s = PrintGetLabel("Label115") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 120 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 120 - CorrectorHoehe)
 
         s = PrintGetLabel("Label113") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 124 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 124 - CorrectorHoehe)
 
         s = PrintGetLabel("Label111") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 128 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 128 - CorrectorHoehe)
 
         s = PrintGetLabel("Label109") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 132 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 132 - CorrectorHoehe)
 
         s = PrintGetLabel("Label77") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 136 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 136 - CorrectorHoehe)
 
         s = PrintGetLabel("Label73") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 140 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 140 - CorrectorHoehe)
 
         Dim lGG As Label
         lGG = PrintGetLabelSelf("LabelGG")
@@ -295,32 +295,32 @@ Partial Public Class Achslast
         If lGG.ForeColor <> Color.Red Then
 
             sngWidthOfString = e.Graphics.MeasureString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
             s = PrintGetLabel("Label64")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 51 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 51 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label65")
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 51, rect.Top + 149 - CorrectorHoehe)
 
         Else
             sngWidthOfString = e.Graphics.MeasureString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lGG.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
             Dim img As Image
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
                 ' The warning icon sits 6 mm left of the bold value's left edge. DrawImage without
                 ' a size draws the icon at the physical size given by its resolution.
-                Dim tmpX As Integer = 49 - rvtext
+                Dim tmpX As Integer = 49 - strWidthOfString
                 e.Graphics.DrawImage(img, tmpX, rect.Top + 145 - CorrectorHoehe)
             End If
 
             s = PrintGetLabel("Label64")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 51 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 51 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label65")
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 51, rect.Top + 149 - CorrectorHoehe)
         End If
@@ -331,86 +331,86 @@ Partial Public Class Achslast
 
         s = PrintGetLabel("Label127")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         ' Two left-aligned text columns, at x 57 and x 85, beside the weight rows.
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, rect.Top + 124 - CorrectorHoehe)
 
         s = PrintGetLabel("Label132")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, rect.Top + 124 - CorrectorHoehe)
 
         s = PrintGetLabel("Label126")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, rect.Top + 128 - CorrectorHoehe)
 
         s = PrintGetLabel("Label131")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, rect.Top + 128 - CorrectorHoehe)
 
         s = PrintGetLabel("Label125")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, rect.Top + 132 - CorrectorHoehe)
 
         s = PrintGetLabel("Label130")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, rect.Top + 132 - CorrectorHoehe)
 
         s = PrintGetLabel("Label124")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, rect.Top + 136 - CorrectorHoehe)
 
         s = PrintGetLabel("Label129")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, rect.Top + 136 - CorrectorHoehe)
 
         s = PrintGetLabel("Label118")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 57, rect.Top + 140 - CorrectorHoehe)
 
         s = PrintGetLabel("Label128")
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
+        strWidthOfString = sngWidthOfString
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 85, rect.Top + 140 - CorrectorHoehe)
 
         'VA
 
         s = PrintGetLabel("Label78") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 120 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 120 - CorrectorHoehe)
 
         s = PrintGetLabel("Label83") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 124 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 124 - CorrectorHoehe)
 
         s = PrintGetLabel("Label88") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 128 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 128 - CorrectorHoehe)
 
         s = PrintGetLabel("Label93") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 132 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 132 - CorrectorHoehe)
 
         s = PrintGetLabel("Label98") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 136 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 136 - CorrectorHoehe)
 
         s = PrintGetLabel("Label103") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 140 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 140 - CorrectorHoehe)
 
         s = "Total:"
         e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 5, rect.Top + 145 - CorrectorHoehe)
@@ -420,13 +420,13 @@ Partial Public Class Achslast
 
         If lVA.ForeColor <> Color.Red Then
             sngWidthOfString = e.Graphics.MeasureString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
 
             s = PrintGetLabel("Label57")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 129 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label35")
             ' Text of 20 or more characters is split at commas. It must contain at least one
             ' comma, or taking the second part raises an error and the page ends at endHere. Parts
@@ -447,19 +447,19 @@ Partial Public Class Achslast
             End If
         Else
             sngWidthOfString = e.Graphics.MeasureString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lVA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
             Dim img As Image
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
-                Dim tmph As Integer = 127 - rvtext
+                Dim tmph As Integer = 127 - strWidthOfString
                 e.Graphics.DrawImage(img, tmph, rect.Top + 145 - CorrectorHoehe)
             End If
 
             s = PrintGetLabel("Label57")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 129 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 129 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label35")
             If s.Length < 20 Then
                 e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 129, rect.Top + 149 - CorrectorHoehe)
@@ -484,33 +484,33 @@ Partial Public Class Achslast
 
         s = PrintGetLabel("Label74") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 120 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 120 - CorrectorHoehe)
 
         s = PrintGetLabel("Label81") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 124 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 124 - CorrectorHoehe)
 
         s = PrintGetLabel("Label86") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 128 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 128 - CorrectorHoehe)
 
         s = PrintGetLabel("Label91") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 132 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 132 - CorrectorHoehe)
 
         s = PrintGetLabel("Label96") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 136 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 136 - CorrectorHoehe)
 
         s = PrintGetLabel("Label101") & " kg"
         sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-        rvtext = sngWidthOfString
-        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 140 - CorrectorHoehe)
+        strWidthOfString = sngWidthOfString
+        e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 140 - CorrectorHoehe)
 
         Dim lHA As Label
         lHA = PrintGetLabelSelf("LabelHA")
@@ -519,29 +519,29 @@ Partial Public Class Achslast
         ' icon.
         If lHA.ForeColor <> Color.Red Then
             sngWidthOfString = e.Graphics.MeasureString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
             s = PrintGetLabel("Label58")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 212 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 212 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label53")
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Black), 212, rect.Top + 149 - CorrectorHoehe)
         Else
             sngWidthOfString = e.Graphics.MeasureString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - rvtext, rect.Top + 145 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(lHA.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - strWidthOfString, rect.Top + 145 - CorrectorHoehe)
             Dim img As Image
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
-                Dim tmpw As Integer = 210 - rvtext
+                Dim tmpw As Integer = 210 - strWidthOfString
                 e.Graphics.DrawImage(img, tmpw, rect.Top + 145 - CorrectorHoehe)
             End If
 
             s = PrintGetLabel("Label58")
             sngWidthOfString = e.Graphics.MeasureString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular)).Width
-            rvtext = sngWidthOfString
-            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 212 - rvtext, rect.Top + 149 - CorrectorHoehe)
+            strWidthOfString = sngWidthOfString
+            e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 212 - strWidthOfString, rect.Top + 149 - CorrectorHoehe)
             s = PrintGetLabel("Label53")
             e.Graphics.DrawString(s, New Font("Microsoft Sans Serif", 9, FontStyle.Regular), New SolidBrush(Color.Red), 212, rect.Top + 149 - CorrectorHoehe)
         End If
