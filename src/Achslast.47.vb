@@ -189,14 +189,14 @@ Partial Public Class Achslast
         'Copyright
         txt = "AXLE-LOAD 2.0"
         Dim stringSize As System.Drawing.SizeF = e.Graphics.MeasureString(txt, New Font("Microsoft Sans Serif", 7))
-        ' stringRand is declared String, so the measured width is stored as text and converted
+        ' stringBreite is declared String, so the measured width is stored as text and converted
         ' back to a number in the subtraction. This relies on Option Strict being off.
-        Dim stringRand As String = stringSize.Width
+        Dim stringBreite As String = stringSize.Width
 
         ' Right-aligns the text so it ends 1 mm past the frame width: x = width + 1 - measured
         ' width.
         e.Graphics.DrawString(txt, New Font("Microsoft Sans Serif", 7), _
-            New SolidBrush(Drawing.Color.Black), mbrect.Width + 1 - stringRand, mbrect.Bottom + 1)
+            New SolidBrush(Drawing.Color.Black), mbrect.Width + 1 - stringBreite, mbrect.Bottom + 1)
 
         'Überschrift
         txt = "Achslastberechnung  " + PrintGetLabel("Label1")
@@ -336,50 +336,50 @@ Partial Public Class Achslast
         ' Weights are right-aligned by subtracting the measured width from the column edge (55
         ' here). The percentage text in this column starts at 57, 2 mm to the right.
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label113") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label111") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label109") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label77") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label73") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_7----------------------------'
         Dim lb As System.Windows.Forms.Label = PrintGetLabelSelf("LabelGG")
@@ -390,46 +390,46 @@ Partial Public Class Achslast
         ' black.
         If lb.ForeColor <> Drawing.Color.Red Then
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             ' The total sits at Top + 145, 1 mm past the usual 4 mm step, to clear the rule at
             ' 144.
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), 55 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 55 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             ' Label64 is right-aligned to x 51 and Label65 starts at x 51, so the two read as one
             ' line joined at that point.
             str = PrintGetLabel("Label64")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), 51 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 51 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label65") 'kg
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
                 New SolidBrush(Drawing.Color.Black), 51, mbrect.Top + 149 - VerschiebungNachUnten)
         Else
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), 55 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 55 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
                 ' The warning icon goes 6 mm left of where the red number starts (55 - width), in
                 ' front of it.
-                Dim iMaxBreite As Integer = CInt(49 - stringRand)
-                e.Graphics.DrawImage(img, iMaxBreite, mbrect.Top + 145 - VerschiebungNachUnten)
+                Dim iconX As Integer = CInt(49 - stringBreite)
+                e.Graphics.DrawImage(img, iconX, mbrect.Top + 145 - VerschiebungNachUnten)
             End If
 
             str = PrintGetLabel("Label64")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), 51 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 51 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label65") 'kg
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -448,14 +448,14 @@ Partial Public Class Achslast
         ' entry. The first value column starts at x 57 and the second at x 85.
         str = PrintGetLabel("Label127")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 57, mbrect.Top + 124 - VerschiebungNachUnten)
 
         str = PrintGetLabel("Label132")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 85, mbrect.Top + 124 - VerschiebungNachUnten)
@@ -463,14 +463,14 @@ Partial Public Class Achslast
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label126")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 57, mbrect.Top + 128 - VerschiebungNachUnten)
 
         str = PrintGetLabel("Label131")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 85, mbrect.Top + 128 - VerschiebungNachUnten)
@@ -478,14 +478,14 @@ Partial Public Class Achslast
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label125")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 57, mbrect.Top + 132 - VerschiebungNachUnten)
 
         str = PrintGetLabel("Label130")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 85, mbrect.Top + 132 - VerschiebungNachUnten)
@@ -493,14 +493,14 @@ Partial Public Class Achslast
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label124")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 57, mbrect.Top + 136 - VerschiebungNachUnten)
 
         str = PrintGetLabel("Label129")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 85, mbrect.Top + 136 - VerschiebungNachUnten)
@@ -508,14 +508,14 @@ Partial Public Class Achslast
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label118")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 57, mbrect.Top + 140 - VerschiebungNachUnten)
 
         str = PrintGetLabel("Label128")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
             New SolidBrush(Drawing.Color.Black), 85, mbrect.Top + 140 - VerschiebungNachUnten)
@@ -524,50 +524,50 @@ Partial Public Class Achslast
         '-----------------------------Zeile_1----------------------------'
         str = PrintGetLabel("Label78") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label83") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label88") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label93") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label98") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label103") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Total------------------------------------------------------------------'
         str = "Total:"
@@ -579,17 +579,17 @@ Partial Public Class Achslast
 
         If lb.ForeColor <> Drawing.Color.Red Then
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), 133 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 133 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label57")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), 129 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 129 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label35")
 
@@ -617,24 +617,24 @@ Partial Public Class Achslast
             End If
         Else
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), 133 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 133 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
                 ' The icon goes 6 mm left of the red number's start (133 - width).
-                Dim iMaxBreite As Integer = CInt(127 - stringRand)
-                e.Graphics.DrawImage(img, iMaxBreite, mbrect.Top + 145 - VerschiebungNachUnten)
+                Dim iconX As Integer = CInt(127 - stringBreite)
+                e.Graphics.DrawImage(img, iconX, mbrect.Top + 145 - VerschiebungNachUnten)
             End If
 
             str = PrintGetLabel("Label57")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), 129 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 129 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label35")
 
@@ -668,50 +668,50 @@ Partial Public Class Achslast
         '-----------------------------Zeile_1----------------------------'
         str = PrintGetLabel("Label74") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 120 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 120 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_2----------------------------'
         str = PrintGetLabel("Label81") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 124 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 124 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         str = PrintGetLabel("Label86") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 128 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 128 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_4----------------------------'
         str = PrintGetLabel("Label91") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 132 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 132 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_5----------------------------'
         str = PrintGetLabel("Label96") + " kg" ' HINTERACHSE A 5-Zeile_5
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 136 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 136 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_6----------------------------'
         str = PrintGetLabel("Label101") + " kg"
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-            New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 140 - VerschiebungNachUnten)
+            New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 140 - VerschiebungNachUnten)
 
         '-----------------------------Zeile_3----------------------------'
         'Zulaessig
@@ -719,17 +719,17 @@ Partial Public Class Achslast
 
         If lb.ForeColor <> Drawing.Color.Red Then
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Black), 216 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 216 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label58")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Black), 212 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Black), 212 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label53")
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -737,24 +737,24 @@ Partial Public Class Achslast
 
         Else
             stringSize = e.Graphics.MeasureString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(lb.Text + " kg", New Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), _
-                New SolidBrush(Drawing.Color.Red), 216 - stringRand, mbrect.Top + 145 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 216 - stringBreite, mbrect.Top + 145 - VerschiebungNachUnten)
 
             img = PrintGetPicture("PictureBox3")
             If Not img Is Nothing Then
                 ' The icon goes 6 mm left of the red number's start (216 - width).
-                Dim iMaxBreite As Integer = CInt(210 - stringRand)
-                e.Graphics.DrawImage(img, iMaxBreite, mbrect.Top + 145 - VerschiebungNachUnten)
+                Dim iconX As Integer = CInt(210 - stringBreite)
+                e.Graphics.DrawImage(img, iconX, mbrect.Top + 145 - VerschiebungNachUnten)
             End If
 
             str = PrintGetLabel("Label58")
             stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9))
-            stringRand = stringSize.Width
+            stringBreite = stringSize.Width
 
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
-                New SolidBrush(Drawing.Color.Red), 212 - stringRand, mbrect.Top + 149 - VerschiebungNachUnten)
+                New SolidBrush(Drawing.Color.Red), 212 - stringBreite, mbrect.Top + 149 - VerschiebungNachUnten)
 
             str = PrintGetLabel("Label53")
             e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 9), _
@@ -791,11 +791,11 @@ Partial Public Class Achslast
         'Z
         str = PrintGetLabel("LabelZeichnungZ")
         stringSize = e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 8))
-        stringRand = stringSize.Width
+        stringBreite = stringSize.Width
 
         ' Z is right-aligned so that it ends at x 129.
         e.Graphics.DrawString(str, New Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), _
-            New SolidBrush(Drawing.Color.Black), 129 - stringRand, mbrect.Top + 30)
+            New SolidBrush(Drawing.Color.Black), 129 - stringBreite, mbrect.Top + 30)
 
         'Länge
         str = PrintGetLabel("LabelZeichnungLaenge")

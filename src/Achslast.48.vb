@@ -113,9 +113,9 @@ Partial Public Class Achslast
             e.Graphics.DrawImage(PictureBox, 100, 30, iWidth, iHeight)
         End If
 
-        Dim a_Prop3 As New cls_PropertyBag(Of String, String)
+        Dim einstellungen As New cls_PropertyBag(Of String, String)
 
-        Dim al_tempText_Prop3() As String
+        Dim textTeile() As String
 
         ' The file name is appended without a separator, so the base directory string must end
         ' with one.
@@ -129,8 +129,8 @@ Partial Public Class Achslast
             CEinst.ErzeugeStandardEinstellungsFile(strWorkingPath)
         End If
 
-        a_Prop3.ReadContentsFromFile(strWorkingPath)
-        strInput = a_Prop3.GetValue("Text", New String() {"FirmenName"})
+        einstellungen.ReadContentsFromFile(strWorkingPath)
+        strInput = einstellungen.GetValue("Text", New String() {"FirmenName"})
 
         ' The company name sits at Bottom - 10, inside the footer band below the separating line.
         e.Graphics.DrawString(strInput, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), _
@@ -138,7 +138,7 @@ Partial Public Class Achslast
 
         strInput = ""
 
-        strInput = a_Prop3.GetValue("Text", New String() {"FirmenLogo"})
+        strInput = einstellungen.GetValue("Text", New String() {"FirmenLogo"})
         If Not strInput = String.Empty Then
             ' An empty logo setting, or a path that does not exist, prints no logo and raises no
             ' error.
@@ -598,11 +598,11 @@ Partial Public Class Achslast
                                             New SolidBrush(System.Drawing.Color.Black), 129, Rectangle.Top + 149 - iOffset)
             Else
 
-                al_tempText_Prop3 = (strInput).Split(CChar(","))
-                e.Graphics.DrawString(al_tempText_Prop3(0), New Font("Microsoft Sans Serif", 9), _
+                textTeile = (strInput).Split(CChar(","))
+                e.Graphics.DrawString(textTeile(0), New Font("Microsoft Sans Serif", 9), _
                                  New SolidBrush(System.Drawing.Color.Black), 129, Rectangle.Top + 149 - iOffset)
 
-                e.Graphics.DrawString(al_tempText_Prop3(1), New Font("Microsoft Sans Serif", 9), _
+                e.Graphics.DrawString(textTeile(1), New Font("Microsoft Sans Serif", 9), _
                                                 New SolidBrush(System.Drawing.Color.Red), 120, Rectangle.Top + 153 - iOffset)
 
                 PictureBox = PrintGetPicture("PictureBox3")
@@ -639,11 +639,11 @@ Partial Public Class Achslast
                                             New SolidBrush(System.Drawing.Color.Red), 129, Rectangle.Top + 149 - iOffset)
             Else
 
-                al_tempText_Prop3 = (strInput).Split(CChar(","))
-                e.Graphics.DrawString(al_tempText_Prop3(0), New Font("Microsoft Sans Serif", 9), _
+                textTeile = (strInput).Split(CChar(","))
+                e.Graphics.DrawString(textTeile(0), New Font("Microsoft Sans Serif", 9), _
                                  New SolidBrush(System.Drawing.Color.Black), 129, Rectangle.Top + 149 - iOffset)
 
-                e.Graphics.DrawString(al_tempText_Prop3(1), New Font("Microsoft Sans Serif", 9), _
+                e.Graphics.DrawString(textTeile(1), New Font("Microsoft Sans Serif", 9), _
                                                 New SolidBrush(System.Drawing.Color.Red), 120, Rectangle.Top + 153 - iOffset)
 
                 PictureBox = PrintGetPicture("PictureBox3")

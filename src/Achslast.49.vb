@@ -13,7 +13,7 @@ Partial Public Class Achslast
     ' Any runtime error skips the rest of the page and jumps to Fehler, which cancels the partly
     ' drawn page.
     On Error GoTo Fehler
-    Dim ARect, RectDatum As New Rectangle
+    Dim ARect, RectRahmen As New Rectangle
     ' This is the form's page counter. It is not reset in this handler.
     iCurrPage += 1
     Dim drawText As String = ""
@@ -40,22 +40,22 @@ Partial Public Class Achslast
     X2 = BlattBreite - Me.offSetX - 5
     Y2 = BlattHoehe - Me.offSetY - 15
 
-    RectDatum.Width = X2
-    RectDatum.Height = Y2
+    RectRahmen.Width = X2
+    RectRahmen.Height = Y2
 
 
     ' The page unit must be set before SetClip and TranslateTransform. Only then are the clip
     ' rectangle, the offsets and every coordinate below read as millimetres.
     e.Graphics.PageUnit = GraphicsUnit.Millimeter  ' Format: millimeters
     e.Graphics.SetClip(ARect)
-    ' After this shift the origin is the frame's top-left corner. RectDatum has only its width and
-    ' height set, so its Top and Left are 0, and every "RectDatum.Top + n" below means n mm from
+    ' After this shift the origin is the frame's top-left corner. RectRahmen has only its width and
+    ' height set, so its Top and Left are 0, and every "RectRahmen.Top + n" below means n mm from
     ' the frame top.
     e.Graphics.TranslateTransform(x1, y1)
-    e.Graphics.DrawRectangle(New Pen(Color.Black, 0.3), RectDatum)
+    e.Graphics.DrawRectangle(New Pen(Color.Black, 0.3), RectRahmen)
     ' The 13 mm strip between this line and the frame bottom holds the company name at Bottom −
     ' 10. The date and program name go 1 mm below the frame.
-    e.Graphics.DrawLine(New Pen(Color.Black, 0.3), 0, RectDatum.Bottom - 13, RectDatum.Width, RectDatum.Bottom - 13)
+    e.Graphics.DrawLine(New Pen(Color.Black, 0.3), 0, RectRahmen.Bottom - 13, RectRahmen.Width, RectRahmen.Bottom - 13)
 
 
     ' Differenz is how far the lowest table line (Top + 153) would reach into the footer zone,
@@ -63,8 +63,8 @@ Partial Public Class Achslast
     ' raised by it; the legend and the sketch labels stay where they are. Example: a frame 160 mm
     ' high gives 153 − 141 = 12, capped to 10, so the table rows start at 110 instead of 120.
     Dim Differenz% = 0
-    If RectDatum.Top + 153 > RectDatum.Bottom - 19 Then
-      Differenz = (RectDatum.Top + 153) - (RectDatum.Bottom - 19)
+    If RectRahmen.Top + 153 > RectRahmen.Bottom - 19 Then
+      Differenz = (RectRahmen.Top + 153) - (RectRahmen.Bottom - 19)
       If Differenz > 10 Then Differenz = 10
     End If
 
@@ -93,7 +93,7 @@ Partial Public Class Achslast
     PropBag.ReadContentsFromFile(myFilename)
     drawText = PropBag.GetValue("Text", "FirmenName")
 
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectDatum.Bottom - 10)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectRahmen.Bottom - 10)
     drawText = ""
     '------------------------------------------------------------------------- Firmenlogo -------------------
     drawText = PropBag.GetValue("Text", "FirmenLogo")
@@ -112,7 +112,7 @@ Partial Public Class Achslast
           ' fitted into that box. Every variant is right-aligned 2 mm inside the frame's top-right
           ' corner.
           If ImageWidth <= 50 And ImageHeigth <= 30 Then
-            e.Graphics.DrawImage(Image1, RectDatum.Right - ImageWidth - 2, RectDatum.Top + 2, ImageWidth, ImageHeigth)
+            e.Graphics.DrawImage(Image1, RectRahmen.Right - ImageWidth - 2, RectRahmen.Top + 2, ImageWidth, ImageHeigth)
           ElseIf ImageWidth > 50 Then
             ' Dividing by ImageWidth / 50 sets the width to exactly 50 mm and shrinks the height
             ' by the same factor, so the aspect ratio is kept. Example: 127 × 40 mm gives a factor
@@ -129,7 +129,7 @@ Partial Public Class Achslast
               ImageWidth = neuWidth
               ImageHeigth = neuHeigth
             End If
-            e.Graphics.DrawImage(Image1, RectDatum.Right - ImageWidth - 2, RectDatum.Top + 2, ImageWidth, ImageHeigth)
+            e.Graphics.DrawImage(Image1, RectRahmen.Right - ImageWidth - 2, RectRahmen.Top + 2, ImageWidth, ImageHeigth)
           ElseIf ImageHeigth > 30 Then
             ' This branch is reached only when the width is already within 50 mm. The height is
             ' fitted to exactly 30 mm and the width is scaled by the same factor.
@@ -143,26 +143,26 @@ Partial Public Class Achslast
               ImageWidth = neuWidth
               ImageHeigth = neuHeigth
             End If
-            e.Graphics.DrawImage(Image1, RectDatum.Right - ImageWidth - 2, RectDatum.Top + 2, ImageWidth, ImageHeigth)
+            e.Graphics.DrawImage(Image1, RectRahmen.Right - ImageWidth - 2, RectRahmen.Top + 2, ImageWidth, ImageHeigth)
           End If
           Image1.Dispose()
         End If
       End If
     End If
     drawText = Date.Now & "   " & Me.GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, RectDatum.Bottom + 1)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, RectRahmen.Bottom + 1)
     drawText = "AXLE-LOAD 2.0"
     ' Right-aligns the program name so it ends 1 mm past the frame's right edge: x = Width + 1 −
     ' measured text width.
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 7)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), RectDatum.Width + 1 - stringLength, RectDatum.Bottom + 1)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), RectRahmen.Width + 1 - stringLength, RectRahmen.Bottom + 1)
 
     drawText = "Achslastberechnung  " + PrintGetLabel("Label43") + " " + PrintGetLabel("Label1")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectDatum.Top + 5)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectRahmen.Top + 5)
     drawText = PrintGetTextBox("TextKunde") ' Eingabefeld Kunde
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectDatum.Top + 10)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectRahmen.Top + 10)
     drawText = PrintGetTextBox("TextFzg") ' Eingabefeld Fahrzeugtypen Anhänger
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectDatum.Top + 16)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectRahmen.Top + 16)
     Dim ZulVA, ZulHA, ZulHA2, ZulGG As String
     ZulVA = PrintGetTextBox("TextZulVA") ' Eingabefeld Zulässige Achslast VA Anhänger
     ZulHA = PrintGetTextBox("TextZulHA") ' Eingabefeld Zulässige Achslast HA Anhänger
@@ -175,83 +175,83 @@ Partial Public Class Achslast
     If ZulHA2 = String.Empty Then ZulHA2 = "____"
     If ZulGG = String.Empty Then ZulGG = "____"
     drawText = "Zul. Achslast VA: " & ZulVA & " kg | Zul. Achslast 1. HA: " & ZulHA & " kg | Zul. Achslast 2. HA: " & ZulHA2 & " kg | Zul. GG: " & ZulGG & " kg"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 20)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 20)
     drawText = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectDatum.Top + 25)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectRahmen.Top + 25)
     drawText = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectDatum.Top + 30)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectRahmen.Top + 30)
     drawText = "Kühlgerät: " + PrintGetTextBox("TextKuehlGeraet")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectDatum.Top + 35)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, RectRahmen.Top + 35)
     ' Legend lines are 3 mm apart, from Top + 79 to Top + 103. Chr(9) separates each symbol from
     ' its meaning.
     drawText = "Z =" & Chr(9) & "Mitte VA bis Aufbaubeginn"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 79)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 79)
     drawText = "AL =" & Chr(9) & "Aufbaulänge außen"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 82)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 82)
     drawText = "WB1 =" & Chr(9) & "Radstand von 1. - 2. Achse"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 85)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 85)
     drawText = "WB2 =" & Chr(9) & "Radstand von 2. - 3. Achse"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 88)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 88)
     drawText = "WBT =" & Chr(9) & "Theoretischer Radstand"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 91)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 91)
     drawText = "X1 =" & Chr(9) & "Schwerpunktsabstand von Mitte VA"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 94)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 94)
     drawText = "X2 =" & Chr(9) & "Schwerpunktsabstand vom theoretischen Radstand"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 97)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 97)
     drawText = "A1 =" & Chr(9) & "Schwerpunkt des Kühlgerätes"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 100)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 100)
     drawText = "A2 =" & Chr(9) & "Schwerpunkt der Ladebordwand"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectDatum.Top + 103)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, RectRahmen.Top + 103)
 
     '-------------------------------- Bereich Tabelle "Gewichte"------------------
     drawText = "Gewichte"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectDatum.Top + 116 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, RectRahmen.Top + 116 - Differenz)
     drawText = "Gesamt"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, RectDatum.Top + 116 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, RectRahmen.Top + 116 - Differenz)
     drawText = "VA"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, RectDatum.Top + 116 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, RectRahmen.Top + 116 - Differenz)
     drawText = "Hinterachsen gesamt"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, RectDatum.Top + 116 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, RectRahmen.Top + 116 - Differenz)
     'Abstandsstrich
-    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - Differenz, RectDatum.Right - 20, 120 - Differenz)
+    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - Differenz, RectRahmen.Right - 20, 120 - Differenz)
     'Bereich 1 – Aufbau Gesamt
     drawText = PrintGetLabel("Label80") ' Position Erstes Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 120 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 120 - Differenz)
     drawText = PrintGetLabel("Label85") ' Position Zweites Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 124 - Differenz)
     drawText = PrintGetLabel("Label90") ' Position Drittes Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 128 - Differenz)
     drawText = PrintGetLabel("Label95") ' Position Viertes Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 132 - Differenz)
     drawText = PrintGetLabel("Label100") ' Position Fünftes Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 136 - Differenz)
     drawText = PrintGetLabel("Label105") ' Position Sechstes Fahrgestell
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 140 - Differenz)
 
     'Abstandsstrich
-    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - Differenz, RectDatum.Right - 20, 144 - Differenz)
+    e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - Differenz, RectRahmen.Right - 20, 144 - Differenz)
 
     ' Weight columns are right-aligned by subtracting the measured text width from a fixed right
     ' edge: 55 mm for the total, 133 for the front axle and 216 for the rear axles. Rows are 4 mm
     ' apart from Top + 120 to Top + 140, and all are shifted up by Differenz.
     drawText = PrintGetLabel("Label115") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 120 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 120 - Differenz)
     drawText = PrintGetLabel("Label113") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 124 - Differenz)
     drawText = PrintGetLabel("Label111") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 128 - Differenz)
     drawText = PrintGetLabel("Label109") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 132 - Differenz)
     drawText = PrintGetLabel("Label77") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 136 - Differenz)
     drawText = PrintGetLabel("Label73") & " kg" ' Gewicht Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 140 - Differenz)
     '---------------------------------------
 
     CLabel = PrintGetLabelSelf("LabelGG") ' Gesamt Gesamt
@@ -260,107 +260,107 @@ Partial Public Class Achslast
     ' when printing starts.
     If CLabel.ForeColor <> Color.Red Then
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - stringLength, RectRahmen.Top + 145 - Differenz)
       drawText = PrintGetLabel("Label64") ' Überschrift Zulässig und Vorhanden
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
       ' Label64 ends at x = 51 and Label65 starts there, so the two headings read as one line
       ' split at that point.
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label65") ' Überschrift kg und %
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, RectRahmen.Top + 149 - Differenz)
     Else
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - stringLength, RectRahmen.Top + 145 - Differenz)
       Image1 = PrintGetPicture("PictureBox3")
       If Not (Image1 Is Nothing) Then
         ' The icon goes 6 mm left of the value's left edge. The value's right edge is at 55, so a
         ' 20 mm wide text starts at 35 and the icon at 29.
         iAbstand = 49 - stringLength
-        e.Graphics.DrawImage(Image1, iAbstand, RectDatum.Top + 145 - Differenz)
+        e.Graphics.DrawImage(Image1, iAbstand, RectRahmen.Top + 145 - Differenz)
       End If
       drawText = PrintGetLabel("Label64") ' Überschrift Zulässig und Vorhanden
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label65") ' Überschrift kg und %
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, RectRahmen.Top + 149 - Differenz)
     End If
     ' The percentages start at x 57, 2 mm right of the column's right edge at 55. A right-aligned
     ' value ends there, so the two never overlap.
     drawText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 145 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 145 - Differenz)
 
     ' These five rows start one row below the first weight row (Top + 124). The count is placed at
     ' x 57 and the percentage at x 85.
     drawText = PrintGetLabel("Label127") ' Anzahl Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 124 - Differenz)
     drawText = PrintGetLabel("Label132") ' Prozent Achsen bei Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectRahmen.Top + 124 - Differenz)
 
     drawText = PrintGetLabel("Label126") ' 2. Anzahl Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 128 - Differenz)
     drawText = PrintGetLabel("Label131") ' 2.Prozent Achsen bei Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectRahmen.Top + 128 - Differenz)
 
     drawText = PrintGetLabel("Label125") ' 3. Anzahl Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 132 - Differenz)
     drawText = PrintGetLabel("Label130") ' 3.Prozent Achsen bei Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectRahmen.Top + 132 - Differenz)
 
     drawText = PrintGetLabel("Label124") ' 4. Anzahl Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 136 - Differenz)
     drawText = PrintGetLabel("Label129") ' 4.Prozent Achsen bei Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectRahmen.Top + 136 - Differenz)
 
     drawText = PrintGetLabel("Label118") ' 5. Anzahl Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, RectRahmen.Top + 140 - Differenz)
     drawText = PrintGetLabel("Label128") ' 5.Prozent Achsen bei Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, RectRahmen.Top + 140 - Differenz)
 
 
     drawText = PrintGetLabel("Label78") & " kg" ' Gewicht VA Gesamt
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 120 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 120 - Differenz)
     drawText = PrintGetLabel("Label83") & " kg" ' Gewicht VA Gesamt 1. Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 124 - Differenz)
     drawText = PrintGetLabel("Label88") & " kg" ' Gewicht VA Gesamt 2. Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 128 - Differenz)
     drawText = PrintGetLabel("Label93") & " kg" ' Gewicht VA Gesamt 3. Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 132 - Differenz)
     drawText = PrintGetLabel("Label98") & " kg" ' Gewicht VA Gesamt 4. Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 136 - Differenz)
     drawText = PrintGetLabel("Label103") & " kg" ' Gewicht VA Gesamt 5. Fahrgestell
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 140 - Differenz)
     drawText = "Total:"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectDatum.Top + 145 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, RectRahmen.Top + 145 - Differenz)
     CLabel = PrintGetLabelSelf("LabelVA") ' Gesamt VA
     If CLabel.ForeColor <> Color.Red Then
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - stringLength, RectRahmen.Top + 145 - Differenz)
       drawText = PrintGetLabel("Label57") ' Überschrift Zulässig und Vorhanden aufzählung Total:
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label35") ' Überschrift kg und %
       If drawText.Length < 20 Then
-        e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectDatum.Top + 149 - Differenz)
+        e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectRahmen.Top + 149 - Differenz)
       Else
         hs = drawText.Split(","c)
-        e.Graphics.DrawString(hs(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectDatum.Top + 149 - Differenz)
-        e.Graphics.DrawString(hs(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectDatum.Top + 153 - Differenz)
+        e.Graphics.DrawString(hs(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectRahmen.Top + 149 - Differenz)
+        e.Graphics.DrawString(hs(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectRahmen.Top + 153 - Differenz)
         Image1 = PrintGetPicture("PictureBox3")
         If Not (Image1 Is Nothing) Then
           ' This position has no Top term. It still equals Top + 153 because the frame's Top is 0.
@@ -369,23 +369,23 @@ Partial Public Class Achslast
       End If
     Else
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - stringLength, RectRahmen.Top + 145 - Differenz)
       Image1 = PrintGetPicture("PictureBox3")
       If Not (Image1 Is Nothing) Then
         ' This keeps the same 6 mm gap as in the total column: 127 = 133 − 6.
         iAbstand = 127 - stringLength
-        e.Graphics.DrawImage(Image1, iAbstand, RectDatum.Top + 145 - Differenz)
+        e.Graphics.DrawImage(Image1, iAbstand, RectRahmen.Top + 145 - Differenz)
       End If
       drawText = PrintGetLabel("Label57") ' Überschrift Zulässig und Vorhanden
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label35") ' Überschrift kg und %
       If drawText.Length < 20 Then
-        e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, RectDatum.Top + 149 - Differenz)
+        e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, RectRahmen.Top + 149 - Differenz)
       Else
         hs = drawText.Split(","c)
-        e.Graphics.DrawString(hs(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectDatum.Top + 149 - Differenz)
-        e.Graphics.DrawString(hs(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectDatum.Top + 153 - Differenz)
+        e.Graphics.DrawString(hs(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, RectRahmen.Top + 149 - Differenz)
+        e.Graphics.DrawString(hs(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, RectRahmen.Top + 153 - Differenz)
         Image1 = PrintGetPicture("PictureBox3")
         If Not (Image1 Is Nothing) Then
           e.Graphics.DrawImage(Image1, 115, 153 - Differenz)
@@ -393,55 +393,55 @@ Partial Public Class Achslast
       End If
     End If
     drawText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, RectDatum.Top + 145 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, RectRahmen.Top + 145 - Differenz)
 
     drawText = PrintGetLabel("Label74") & " kg" ' Gewicht HA Gesamt 0
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 120 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 120 - Differenz)
     drawText = PrintGetLabel("Label81") & " kg" ' Gewicht HA Gesamt 1
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 124 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 124 - Differenz)
     drawText = PrintGetLabel("Label86") & " kg" ' Gewicht HA Gesamt 2
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 128 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 128 - Differenz)
 
     drawText = PrintGetLabel("Label91") & " kg" ' Gewicht HA Gesamt 3
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 132 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 132 - Differenz)
     drawText = PrintGetLabel("Label96") & " kg" ' Gewicht HA Gesamt 4
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 136 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 136 - Differenz)
     drawText = PrintGetLabel("Label101") & " kg" ' Gewicht HA Gesamt 5
     stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 140 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 140 - Differenz)
 
     CLabel = PrintGetLabelSelf("LabelHA") ' Gesamt Hinterachse
     If CLabel.ForeColor <> Color.Red Then
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - stringLength, RectRahmen.Top + 145 - Differenz)
       drawText = PrintGetLabel("Label58") ' Überschrift Zulässig und Vorhanden aufzählung Total:
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label53") ' Überschrift kg und %
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, RectRahmen.Top + 149 - Differenz)
     Else
       stringLength = e.Graphics.MeasureString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
-      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - stringLength, RectDatum.Top + 145 - Differenz)
+      e.Graphics.DrawString(CLabel.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - stringLength, RectRahmen.Top + 145 - Differenz)
       Image1 = PrintGetPicture("PictureBox3")
       If Not (Image1 Is Nothing) Then
         ' This keeps the same 6 mm gap as in the other columns: 210 = 216 − 6.
         iAbstand = 210 - stringLength
-        e.Graphics.DrawImage(Image1, iAbstand, RectDatum.Top + 145 - Differenz)
+        e.Graphics.DrawImage(Image1, iAbstand, RectRahmen.Top + 145 - Differenz)
       End If
       drawText = PrintGetLabel("Label58") ' Überschrift Zulässig und Vorhanden
       stringLength = e.Graphics.MeasureString(drawText, New Font("Microsoft Sans Serif", 9)).Width
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - stringLength, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - stringLength, RectRahmen.Top + 149 - Differenz)
       drawText = PrintGetLabel("Label53") ' Überschrift kg und %
-      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, RectDatum.Top + 149 - Differenz)
+      e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, RectRahmen.Top + 149 - Differenz)
     End If
 
     drawText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, RectDatum.Top + 145 - Differenz)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, RectRahmen.Top + 145 - Differenz)
     ' With this format the given x is the centre of the text. Calls below that omit it use x as
     ' the left edge.
     objStringFormat = New StringFormat()
@@ -450,48 +450,48 @@ Partial Public Class Achslast
     drawText = "VA"
     ' These axle names and dimension values are placed over the sketch drawn at (100, 30). Their
     ' coordinates only fit that fixed sketch position and size.
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, RectDatum.Top + 91.7, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, RectRahmen.Top + 91.7, objStringFormat)
     drawText = "HA1"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, RectDatum.Top + 91.7, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, RectRahmen.Top + 91.7, objStringFormat)
     drawText = "HA2"
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, RectDatum.Top + 91.7, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, RectRahmen.Top + 91.7, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungZ")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 127, RectDatum.Top + 30, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 127, RectRahmen.Top + 30, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungLaenge")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 183, RectDatum.Top + 30, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 183, RectRahmen.Top + 30, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungA2")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 222, RectDatum.Top + 63)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 222, RectRahmen.Top + 63)
     drawText = PrintGetLabel("LabelZeichnungA1")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 133, RectDatum.Top + 44.5)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 133, RectRahmen.Top + 44.5)
     drawText = PrintGetLabel("Label33") ' Kühlgerät Bereich
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 184, RectDatum.Top + 55.5, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 184, RectRahmen.Top + 55.5, objStringFormat)
     drawText = PrintGetLabel("Label61") ' Labele zur Beschriftung des kleinen X1 Abstand
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 132.5, RectDatum.Top + 73)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 132.5, RectRahmen.Top + 73)
     drawText = PrintGetLabel("LabelZeichnungX1")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 153, RectDatum.Top + 66, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 153, RectRahmen.Top + 66, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungX2")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186, RectDatum.Top + 66)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186, RectRahmen.Top + 66)
     drawText = PrintGetLabel("LabelZeichnungWB")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 155, RectDatum.Top + 95.5, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 155, RectRahmen.Top + 95.5, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungWB2")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, RectDatum.Top + 95.5, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, RectRahmen.Top + 95.5, objStringFormat)
     drawText = PrintGetLabel("LabelZeichnungWBT")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, RectDatum.Top + 99.5, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, RectRahmen.Top + 99.5, objStringFormat)
     ' The overhang value is red only when its label on the form is red. In that case the warning
     ' icon is drawn 6 mm above the value.
     CLabel = PrintGetLabelSelf("LabelZeichnungUeberhang")
     If CLabel.ForeColor <> Color.Red Then
-      e.Graphics.DrawString(CLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 219, RectDatum.Top + 96, objStringFormat)
+      e.Graphics.DrawString(CLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 219, RectRahmen.Top + 96, objStringFormat)
     Else
-      e.Graphics.DrawString(CLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 219, RectDatum.Top + 96, objStringFormat)
+      e.Graphics.DrawString(CLabel.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 219, RectRahmen.Top + 96, objStringFormat)
       Image1 = PrintGetPicture("PictureBox3")
       If Not (Image1 Is Nothing) Then
-        e.Graphics.DrawImage(Image1, 219, RectDatum.Top + 90)
+        e.Graphics.DrawImage(Image1, 219, RectRahmen.Top + 90)
       End If
     End If
 
     drawText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
-    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 219, RectDatum.Top + 99.5, objStringFormat)
+    e.Graphics.DrawString(drawText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 219, RectRahmen.Top + 99.5, objStringFormat)
     Exit Sub
 Fehler:
     ' This message appears after any error in this handler. The job is cancelled, so the partly
