@@ -27,18 +27,18 @@ Partial Public Class Achslast
         'PAGE VARIABLES
         Dim BlattGroesse As Rectangle
         ' BoxGroesse keeps X = Y = 0, so BoxGroesse.Top is 0 and Right equals Width. The separator
-        ' lines and the markers at 153 - NewLine use bare numbers and rely on this. Giving the box
+        ' lines and the markers at 153 - TabellenVersatz use bare numbers and rely on this. Giving the box
         ' an offset would split them from the text beside them.
         Dim BoxGroesse As Rectangle
 
         'TOP MARGIN 
-        Dim Filename As String = ""
+        Dim PrintText As String = ""
 
         'BOTTOM MARGIN 
         Dim F1, F2, F3, F4, LG As String
         ' These hold the x positions of the overload marker in the VA and rear-axle total columns.
         Dim feldVA, feldHA1 As Integer
-        Dim NewLine As Integer
+        Dim TabellenVersatz As Integer
 
         'FORMAT MARGIN TEXT
         Dim Mystringformat As StringFormat
@@ -48,8 +48,8 @@ Partial Public Class Achslast
         Dim Ypos As Double
 
         'X&W und Y&H Endekoordinaten
-        Dim Ywidth As Double
-        Dim Xheight As Double
+        Dim BoxWidth As Double
+        Dim BoxHeight As Double
 
         'BILD TEMP
         Dim MyImage As Image = Nothing
@@ -60,11 +60,11 @@ Partial Public Class Achslast
 
         'HAUPTMARGIN TOP, BOTONM ETC..
         Xpos = offSetX + 2
-        ' Ywidth holds the box width and Xheight its height, both in millimetres after the
+        ' BoxWidth holds the box width and BoxHeight its height, both in millimetres after the
         ' translation below.
         Ypos = offSetY + 10
-        Ywidth = BlattBreite - offSetX - 5
-        Xheight = BlattHoehe - offSetY - 15
+        BoxWidth = BlattBreite - offSetX - 5
+        BoxHeight = BlattHoehe - offSetY - 15
 
 
         '1) RAHMEN BLATTGROESSE
@@ -72,8 +72,8 @@ Partial Public Class Achslast
         BlattGroesse.Height = CInt(BlattHoehe + 2)
 
         '2) RANDGRÖßE
-        BoxGroesse.Width = CInt(Ywidth)
-        BoxGroesse.Height = CInt(Xheight)
+        BoxGroesse.Width = CInt(BoxWidth)
+        BoxGroesse.Height = CInt(BoxHeight)
 
         'EINSTELLUNG DES BLATTES IN MM
         e.Graphics.PageUnit = GraphicsUnit.Millimeter
@@ -91,15 +91,15 @@ Partial Public Class Achslast
         'DRUCK LINIE UNTERE MARGIN
         e.Graphics.DrawLine(New Pen(Color.Black, 0.3F), 0, BoxGroesse.Bottom - 13, BoxGroesse.Width, BoxGroesse.Bottom - 13)
 
-        NewLine = 0
+        TabellenVersatz = 0
 
-        ' NewLine is how far the lowest table row (Top + 153) would reach past Bottom - 19, capped
+        ' TabellenVersatz is how far the lowest table row (Top + 153) would reach past Bottom - 19, capped
         ' at 10 mm. Only the weight table is moved up by it. Example: Bottom 165 gives 153 - 146 =
         ' 7, so the table rises 7 mm. Bottom 130 gives 42, which is capped to 10.
         If BoxGroesse.Top + 153 > BoxGroesse.Bottom - 19 Then
-            NewLine = (BoxGroesse.Top + 153) - (BoxGroesse.Bottom - 19)
-            If NewLine > 10 Then
-                NewLine = 10
+            TabellenVersatz = (BoxGroesse.Top + 153) - (BoxGroesse.Bottom - 19)
+            If TabellenVersatz > 10 Then
+                TabellenVersatz = 10
             End If
         End If
 
@@ -136,16 +136,16 @@ Partial Public Class Achslast
         PropertyBag.ReadContentsFromFile(FilePath)
 
         'DRUCK FIRMENNAME
-        Filename = PropertyBag.GetValue("Text", "FirmenName")
+        PrintText = PropertyBag.GetValue("Text", "FirmenName")
         ' The company name sits 10 mm above the box bottom, just under the footer rule at Bottom -
         ' 13.
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Bottom - 10)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Bottom - 10)
 
         'FIRMENLOGO
-        Filename = ""
-        Filename = PropertyBag.GetValue("Text", "FirmenLogo")
-        If Filename <> String.Empty AndAlso System.IO.File.Exists(Filename) Then
-            MyImage = New Bitmap(Filename)
+        PrintText = ""
+        PrintText = PropertyBag.GetValue("Text", "FirmenLogo")
+        If PrintText <> String.Empty AndAlso System.IO.File.Exists(PrintText) Then
+            MyImage = New Bitmap(PrintText)
 
             If Not MyImage Is Nothing Then
 
@@ -204,29 +204,29 @@ Partial Public Class Achslast
 
         '-------------------------------------------------------------
         '-------------------------------------------------------------
-        Filename = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, BoxGroesse.Bottom + 1)
+        PrintText = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, BoxGroesse.Bottom + 1)
 
-        Filename = "AXLE-LOAD 2.0"
+        PrintText = "AXLE-LOAD 2.0"
 
         ' LG holds the measured width as a String. Expressions like "Width + 1 - LG" convert it
         ' back to a number with the current culture, which is the same culture CStr used. Text
         ' placed at "X - LG" therefore ends at X, so it is right-aligned.
-        Dim textSize As SizeF = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 7))
+        Dim textSize As SizeF = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 7))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), BoxGroesse.Width + 1 - LG, BoxGroesse.Bottom + 1)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), BoxGroesse.Width + 1 - LG, BoxGroesse.Bottom + 1)
 
         '-------------------------------------------------------------
         'DRUCK DES PLATE NAME
-        Filename = "Achslastberechnung" + "  " + PrintGetLabel("Label43") + " " + PrintGetLabel("Label1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 5)
+        PrintText = "Achslastberechnung" + "  " + PrintGetLabel("Label43") + " " + PrintGetLabel("Label1")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 5)
 
         '-------------------------------------------------------------
         'DRUCKEN KUNDE / FZG
-        Filename = PrintGetTextBox("TextKunde")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 10)
-        Filename = PrintGetTextBox("TextFzg")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 16)
+        PrintText = PrintGetTextBox("TextKunde")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 10)
+        PrintText = PrintGetTextBox("TextFzg")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 16)
 
         '-------------------------------------------------------------
         'DRUCKEN GEWICHTE
@@ -240,113 +240,113 @@ Partial Public Class Achslast
         If F3 = String.Empty Then F3 = "____"
         If F4 = String.Empty Then F4 = "____"
 
-        Filename = "Zul. Achslast VA: " + F1 + " kg | Zul. Achslast 1. HA: " + F2 + " kg | Zul. Achslast 2. HA: " + F3 + " kg | Zul. GG: " + F4 + " kg"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 20)
+        PrintText = "Zul. Achslast VA: " + F1 + " kg | Zul. Achslast 1. HA: " + F2 + " kg | Zul. Achslast 2. HA: " + F3 + " kg | Zul. GG: " + F4 + " kg"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 20)
 
-        Filename = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 25)
-        Filename = "Kran: " + PrintGetTextBox("TextKran")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 30)
-        Filename = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 35)
+        PrintText = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 25)
+        PrintText = "Kran: " + PrintGetTextBox("TextKran")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 30)
+        PrintText = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 35)
 
         '-------------------------------------------------------------
         'DRUCKEN DER ZEICHNUNG
-        Filename = "Z =" + vbTab + "Mitte VA bis Kranbeginn"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 70)
+        PrintText = "Z =" + vbTab + "Mitte VA bis Kranbeginn"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 70)
 
-        Filename = "Y1 =" + vbTab + "Breite des Krans"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 73)
+        PrintText = "Y1 =" + vbTab + "Breite des Krans"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 73)
 
-        Filename = "AL =" + vbTab + "Aufbaulänge außen"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 76)
+        PrintText = "AL =" + vbTab + "Aufbaulänge außen"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 76)
 
-        Filename = "Y2 =" + vbTab + "Breite der Ladebordwand"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 79)
+        PrintText = "Y2 =" + vbTab + "Breite der Ladebordwand"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 79)
 
-        Filename = "WB1 =" + vbTab + "Radstand von 1. - 2. Achse"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 82)
+        PrintText = "WB1 =" + vbTab + "Radstand von 1. - 2. Achse"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 82)
 
-        Filename = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 85)
+        PrintText = "WB2 =" + vbTab + "Radstand von 2. - 3. Achse"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 85)
 
-        Filename = "WBT =" + vbTab + "Theoretischer Radstand"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 88)
+        PrintText = "WBT =" + vbTab + "Theoretischer Radstand"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 88)
 
-        Filename = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 91)
+        PrintText = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 91)
 
-        Filename = "X2 =" + vbTab + "Schwerpunktsabstand vom theoretischen Radstand"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 94)
+        PrintText = "X2 =" + vbTab + "Schwerpunktsabstand vom theoretischen Radstand"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 94)
 
-        Filename = "A1 =" + vbTab + "Schwerpunkt des Krans"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 97)
+        PrintText = "A1 =" + vbTab + "Schwerpunkt des Krans"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 97)
 
-        Filename = "A2 =" + vbTab + "Schwerpunkt der Ladebordwand"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 100)
+        PrintText = "A2 =" + vbTab + "Schwerpunkt der Ladebordwand"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 100)
 
 
         '-------------------------------------------------------------
         'Distance Gewicht
-        Filename = "Gewichte"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 116 - NewLine)
+        PrintText = "Gewichte"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 116 - TabellenVersatz)
 
-        Filename = "Gesamt"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, BoxGroesse.Top + 116 - NewLine)
+        PrintText = "Gesamt"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, BoxGroesse.Top + 116 - TabellenVersatz)
 
-        Filename = "VA"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, BoxGroesse.Top + 116 - NewLine)
+        PrintText = "VA"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, BoxGroesse.Top + 116 - TabellenVersatz)
 
-        Filename = "Hinterachsen gesamt"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, BoxGroesse.Top + 116 - NewLine)
+        PrintText = "Hinterachsen gesamt"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, BoxGroesse.Top + 116 - TabellenVersatz)
 
         ' The fixed 120 equals BoxGroesse.Top + 120 only because Top is 0. The same holds for the
         ' line at 144.
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 120 - NewLine, BoxGroesse.Right - 20, 120 - NewLine)
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 120 - TabellenVersatz, BoxGroesse.Right - 20, 120 - TabellenVersatz)
 
         'Gesamt - VA - HA
-        Filename = PrintGetLabel("Label80")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 120 - NewLine)
-        Filename = PrintGetLabel("Label85")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 124 - NewLine)
-        Filename = PrintGetLabel("Label90")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 128 - NewLine)
-        Filename = PrintGetLabel("Label95")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 132 - NewLine)
-        Filename = PrintGetLabel("Label100")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 136 - NewLine)
-        Filename = PrintGetLabel("Label105")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 140 - NewLine)
+        PrintText = PrintGetLabel("Label80")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 120 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label85")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 124 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label90")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 128 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label95")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 132 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label100")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 136 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label105")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 140 - TabellenVersatz)
 
-        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 144 - NewLine, BoxGroesse.Right - 20, 144 - NewLine)
+        e.Graphics.DrawLine(New Pen(Color.Black, 0.2F), 5, 144 - TabellenVersatz, BoxGroesse.Right - 20, 144 - TabellenVersatz)
 
         ' The weight table has three number columns, right-aligned so that their text ends at x =
         ' 55, 133 and 216 mm. The percentage columns start just to their right, at 57, 135 and
         ' 218.
-        Filename = PrintGetLabel("Label115") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label115") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 120 - NewLine)
-        Filename = PrintGetLabel("Label113") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 120 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label113") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 124 - NewLine)
-        Filename = PrintGetLabel("Label111") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 124 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label111") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 128 - NewLine)
-        Filename = PrintGetLabel("Label109") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 128 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label109") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 132 - NewLine)
-        Filename = PrintGetLabel("Label77") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 132 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label77") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 136 - NewLine)
-        Filename = PrintGetLabel("Label73") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 136 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label73") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 140 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 140 - TabellenVersatz)
 
         '-------------------------------------------------------------
         Dim LabelTxt As Label
@@ -358,258 +358,258 @@ Partial Public Class Achslast
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 145 - NewLine)
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
 
-            Filename = PrintGetLabel("Label64")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            PrintText = PrintGetLabel("Label64")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
             ' Label64 is right-aligned to x = 51 and Label65 starts at x = 51, so the two print as
             ' one joined pair.
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - LG, BoxGroesse.Top + 149 - NewLine)
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
 
-            Filename = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, BoxGroesse.Top + 149 - NewLine)
+            PrintText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, BoxGroesse.Top + 149 - TabellenVersatz)
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - LG, BoxGroesse.Top + 145 - NewLine)
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
 
             MyImage = PrintGetPicture("PictureBox3")
             If Not (MyImage Is Nothing) Then
                 ' 49 - LG puts the marker's left edge 6 mm before the start of the value text,
                 ' which begins at 55 - LG. The marker is drawn at its own physical size.
                 Dim feldGG As Integer = CInt(49 - LG)
-                e.Graphics.DrawImage(MyImage, feldGG, BoxGroesse.Top + 145 - NewLine)
+                e.Graphics.DrawImage(MyImage, feldGG, BoxGroesse.Top + 145 - TabellenVersatz)
             End If
 
-            Filename = PrintGetLabel("Label64")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            PrintText = PrintGetLabel("Label64")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - LG, BoxGroesse.Top + 149 - NewLine)
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
 
 
-            Filename = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, BoxGroesse.Top + 149 - NewLine)
+            PrintText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, BoxGroesse.Top + 149 - TabellenVersatz)
 
         End If
 
         'Drukken % der GG.
-        Filename = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 145 - NewLine)
+        PrintText = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 145 - TabellenVersatz)
 
         '-------------------------------------------------------------
         'DRUCK VA - HA1
         '-------------------------------------------------------------
-        Filename = PrintGetLabel("Label127")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label127")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 124 - NewLine)
-        Filename = PrintGetLabel("Label132")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 124 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label132")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 124 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 124 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label126")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label126")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 128 - NewLine)
-        Filename = PrintGetLabel("Label131")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 128 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label131")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 128 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 128 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label125")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label125")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 132 - NewLine)
-        Filename = PrintGetLabel("Label130")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 132 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label130")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 132 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 132 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label124")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label124")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 136 - NewLine)
-        Filename = PrintGetLabel("Label129")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 136 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label129")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 136 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 136 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label118")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label118")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 140 - NewLine)
-        Filename = PrintGetLabel("Label128")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, BoxGroesse.Top + 140 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label128")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 140 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, BoxGroesse.Top + 140 - TabellenVersatz)
 
         '-------------------------------------------------------------
-        Filename = PrintGetLabel("Label78") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label78") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 120 - NewLine)
-        Filename = PrintGetLabel("Label83") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 120 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label83") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 124 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 124 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label88") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label88") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 128 - NewLine)
-        Filename = PrintGetLabel("Label93") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 128 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label93") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 132 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 132 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label98") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label98") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 136 - NewLine)
-        Filename = PrintGetLabel("Label103") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 136 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label103") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 140 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 140 - TabellenVersatz)
 
         '-------------------------------------------------------------
         'Total Gewicht
-        Filename = "Total:"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 145 - NewLine)
+        PrintText = "Total:"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, BoxGroesse.Top + 145 - TabellenVersatz)
         LabelTxt = PrintGetLabelSelf("LabelVA")
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 145 - NewLine)
-            Filename = PrintGetLabel("Label57")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
+            PrintText = PrintGetLabel("Label57")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 149 - NewLine)
-            Filename = PrintGetLabel("Label35")
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
+            PrintText = PrintGetLabel("Label35")
             ' Texts of 20 characters or more are split at the first comma. The part after the
             ' comma goes one row lower, in red, at x = 120, with the marker at x = 115. A long
             ' text without a comma has no stringparts(1), which raises an error and sends control
             ' to the error handler.
-            If Filename.Length < 20 Then
-                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
+            If PrintText.Length < 20 Then
+                e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - TabellenVersatz)
             Else
                 Dim stringparts() As String
-                stringparts = Filename.Split(","c)
-                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
-                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - NewLine)
+                stringparts = PrintText.Split(","c)
+                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - TabellenVersatz)
+                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - TabellenVersatz)
 
                 MyImage = PrintGetPicture("PictureBox3")
                 If Not (MyImage Is Nothing) Then
                     ' 153 equals BoxGroesse.Top + 153 because Top is 0, so the marker lines up
                     ' with the red second part drawn just above.
-                    e.Graphics.DrawImage(MyImage, 115, 153 - NewLine)
+                    e.Graphics.DrawImage(MyImage, 115, 153 - TabellenVersatz)
                 End If
 
             End If
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - LG, BoxGroesse.Top + 145 - NewLine)
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
 
             MyImage = PrintGetPicture("PictureBox3")
             If Not (MyImage Is Nothing) Then
                 ' The marker goes 6 mm before the value text, which begins at 133 - LG.
                 feldVA = CInt(127 - LG)
-                e.Graphics.DrawImage(MyImage, feldVA, BoxGroesse.Top + 145 - NewLine)
+                e.Graphics.DrawImage(MyImage, feldVA, BoxGroesse.Top + 145 - TabellenVersatz)
             End If
 
-            Filename = PrintGetLabel("Label57")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            PrintText = PrintGetLabel("Label57")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - LG, BoxGroesse.Top + 149 - NewLine)
-            Filename = PrintGetLabel("Label35")
-            If Filename.Length < 20 Then
-                e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, BoxGroesse.Top + 149 - NewLine)
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
+            PrintText = PrintGetLabel("Label35")
+            If PrintText.Length < 20 Then
+                e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, BoxGroesse.Top + 149 - TabellenVersatz)
             Else
                 Dim stringparts() As String
-                stringparts = Filename.Split(","c)
-                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - NewLine)
-                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - NewLine)
+                stringparts = PrintText.Split(","c)
+                e.Graphics.DrawString(stringparts(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, BoxGroesse.Top + 149 - TabellenVersatz)
+                e.Graphics.DrawString(stringparts(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, BoxGroesse.Top + 153 - TabellenVersatz)
 
                 MyImage = PrintGetPicture("PictureBox3")
                 If Not (MyImage Is Nothing) Then
-                    e.Graphics.DrawImage(MyImage, 115, 153 - NewLine)
+                    e.Graphics.DrawImage(MyImage, 115, 153 - TabellenVersatz)
                 End If
             End If
         End If
 
         '-------------------------------------------------------------
         'Drucken % der GG.
-        Filename = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, BoxGroesse.Top + 145 - NewLine)
+        PrintText = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, BoxGroesse.Top + 145 - TabellenVersatz)
 
         'HINTERACHSEN MARGIN
-        Filename = PrintGetLabel("Label74") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label74") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 120 - NewLine)
-        Filename = PrintGetLabel("Label81") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 120 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label81") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 124 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 124 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label86") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label86") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 128 - NewLine)
-        Filename = PrintGetLabel("Label91") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 128 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label91") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 132 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 132 - TabellenVersatz)
 
-        Filename = PrintGetLabel("Label96") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        PrintText = PrintGetLabel("Label96") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 136 - NewLine)
-        Filename = PrintGetLabel("Label101") + " kg"
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 136 - TabellenVersatz)
+        PrintText = PrintGetLabel("Label101") + " kg"
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 140 - NewLine)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 140 - TabellenVersatz)
 
         'TOTAL HINTERACHSEN
         LabelTxt = PrintGetLabelSelf("LabelHA")
         If Not (LabelTxt.ForeColor = Color.Red) Then
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 145 - NewLine)
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
 
-            Filename = PrintGetLabel("Label58")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            PrintText = PrintGetLabel("Label58")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - LG, BoxGroesse.Top + 149 - NewLine)
-            Filename = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, BoxGroesse.Top + 149 - NewLine)
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
+            PrintText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, BoxGroesse.Top + 149 - TabellenVersatz)
         Else
             textSize = e.Graphics.MeasureString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - LG, BoxGroesse.Top + 145 - NewLine)
+            e.Graphics.DrawString(LabelTxt.Text + " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - LG, BoxGroesse.Top + 145 - TabellenVersatz)
 
             MyImage = PrintGetPicture("PictureBox3")
 
             If Not (MyImage Is Nothing) Then
                 ' The marker goes 6 mm before the value text, which begins at 216 - LG.
                 feldHA1 = CInt(210 - LG)
-                e.Graphics.DrawImage(MyImage, feldHA1, BoxGroesse.Top + 145 - NewLine)
+                e.Graphics.DrawImage(MyImage, feldHA1, BoxGroesse.Top + 145 - TabellenVersatz)
             End If
 
-            Filename = PrintGetLabel("Label58")
-            textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 9))
+            PrintText = PrintGetLabel("Label58")
+            textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 9))
             LG = CStr(textSize.Width)
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - LG, BoxGroesse.Top + 149 - NewLine)
-            Filename = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, BoxGroesse.Top + 149 - NewLine)
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - LG, BoxGroesse.Top + 149 - TabellenVersatz)
+            PrintText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, BoxGroesse.Top + 149 - TabellenVersatz)
         End If
 
         '-------------------------------------------------------------
         'Drucken % der GG.
-        Filename = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, BoxGroesse.Top + 145 - NewLine)
+        PrintText = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, BoxGroesse.Top + 145 - TabellenVersatz)
 
         '-------------------------------------------------------------
         'Achslasten Zeichnung
@@ -618,75 +618,75 @@ Partial Public Class Achslast
         Mystringformat.Alignment = StringAlignment.Center
 
         '-------------------------------------------------------------
-        Filename = "VA"
+        PrintText = "VA"
         ' The axle names and dimension values sit at fixed millimetre positions inside the
         ' PictureBox2 image area. If that image is moved or resized, all of these positions must
         ' change with it.
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, BoxGroesse.Top + 91.7, Mystringformat)
-        Filename = "HA1"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, BoxGroesse.Top + 91.7, Mystringformat)
-        Filename = "HA2"
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, BoxGroesse.Top + 91.7, Mystringformat)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, BoxGroesse.Top + 91.7, Mystringformat)
+        PrintText = "HA1"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, BoxGroesse.Top + 91.7, Mystringformat)
+        PrintText = "HA2"
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, BoxGroesse.Top + 91.7, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL "Z"
-        Filename = PrintGetLabel("LabelZeichnungZ")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8))
+        PrintText = PrintGetLabel("LabelZeichnungZ")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 8))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 30)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - LG, BoxGroesse.Top + 30)
 
         '-------------------------------------------------------------
         'LABEL AL
-        Filename = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186.5, CDbl(BoxGroesse.Top + 30), Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungLaenge")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186.5, CDbl(BoxGroesse.Top + 30), Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Y1
-        Filename = PrintGetLabel("LabelZeichnungY1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(138), CDbl(BoxGroesse.Top + 30), Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungY1")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(138), CDbl(BoxGroesse.Top + 30), Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Y2
-        Filename = PrintGetLabel("LabelZeichnungY2")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(239), CDbl(BoxGroesse.Top + 30), Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungY2")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(239), CDbl(BoxGroesse.Top + 30), Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL A1
-        Filename = PrintGetLabel("LabelZeichnungA1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, BoxGroesse.Top + 46.2)
+        PrintText = PrintGetLabel("LabelZeichnungA1")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, BoxGroesse.Top + 46.2)
 
         '-------------------------------------------------------------
         'LABEL A2
-        Filename = PrintGetLabel("LabelZeichnungA2")
-        textSize = e.Graphics.MeasureString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+        PrintText = PrintGetLabel("LabelZeichnungA2")
+        textSize = e.Graphics.MeasureString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         LG = CStr(textSize.Width)
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - LG, BoxGroesse.Top + 62.5)
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - LG, BoxGroesse.Top + 62.5)
 
         '-------------------------------------------------------------
         'LABEL Gesamtlänge
-        Filename = PrintGetLabel("Label33")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 186.5, BoxGroesse.Top + 55.5, Mystringformat)
+        PrintText = PrintGetLabel("Label33")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 186.5, BoxGroesse.Top + 55.5, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Aufbaulaenge
-        Filename = PrintGetLabel("Label61")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 146.5, BoxGroesse.Top + 71.4)
+        PrintText = PrintGetLabel("Label61")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 146.5, BoxGroesse.Top + 71.4)
 
         '-------------------------------------------------------------
         'LABEL X1, X2
-        Filename = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(165), BoxGroesse.Top + 65.8, Mystringformat)
-        Filename = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 187.5, BoxGroesse.Top + 65.8)
+        PrintText = PrintGetLabel("LabelZeichnungX1")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(165), BoxGroesse.Top + 65.8, Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungX2")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 187.5, BoxGroesse.Top + 65.8)
 
         '-------------------------------------------------------------
         'LABEL WB1 - WB2 - WBT
-        Filename = PrintGetLabel("LabelZeichnungWB")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(155), BoxGroesse.Top + 95.5, Mystringformat)
-        Filename = PrintGetLabel("LabelZeichnungWB2")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, BoxGroesse.Top + 95.5, Mystringformat)
-        Filename = PrintGetLabel("LabelZeichnungWBT")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(159), BoxGroesse.Top + 99.5, Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungWB")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(155), BoxGroesse.Top + 95.5, Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungWB2")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, BoxGroesse.Top + 95.5, Mystringformat)
+        PrintText = PrintGetLabel("LabelZeichnungWBT")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), CDbl(159), BoxGroesse.Top + 99.5, Mystringformat)
 
         '-------------------------------------------------------------
         'LABEL Überhang
@@ -703,8 +703,8 @@ Partial Public Class Achslast
             End If
         End If
 
-        Filename = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
-        e.Graphics.DrawString(Filename, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), CDbl(219), BoxGroesse.Top + 99.5, Mystringformat)
+        PrintText = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
+        e.Graphics.DrawString(PrintText, New Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), CDbl(219), BoxGroesse.Top + 99.5, Mystringformat)
 
         ' Keeps the normal path from running into the error message.
         Exit Sub

@@ -28,7 +28,7 @@ Partial Public Class Achslast
         Dim rectA As Rectangle = e.MarginBounds
         Dim pInfo As cls_PropertyBag(Of String, String)
         Dim strXmlFilePath As String
-        Dim strFirmenName As String = ""
+        Dim strText As String = ""
         Dim ZulVA, ZulHA, ZulHA2, ZulGG, w As String
 
         Dim pic As Image = Nothing
@@ -115,25 +115,25 @@ Partial Public Class Achslast
 
         pInfo.ReadContentsFromFile(strXmlFilePath)
 
-        strFirmenName = pInfo.GetValue("Text", "FirmenName")
+        strText = pInfo.GetValue("Text", "FirmenName")
 
         ' Company name in 16 pt bold, 10 mm above the frame bottom, inside the footer strip.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Bottom - 10)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Bottom - 10)
 
 
         ' Firmenlogo
 
-        strFirmenName = ""
+        strText = ""
         ' The FirmenLogo setting is a file path. An empty value or a path that does not exist
         ' simply prints no logo.
-        strFirmenName = pInfo.GetValue("Text", "FirmenLogo")
-        If strFirmenName <> String.Empty Then
+        strText = pInfo.GetValue("Text", "FirmenLogo")
+        If strText <> String.Empty Then
             'Load a file
-            If System.IO.File.Exists(strFirmenName) Then
+            If System.IO.File.Exists(strText) Then
 
                 ' An unreadable or non-image file throws here and ends the page in Fehler. The
                 ' frame, drawing and company name are already on the page by then.
-                pic = New System.Drawing.Bitmap(strFirmenName)
+                pic = New System.Drawing.Bitmap(strText)
 
                 'If not successful don't run the code
                 If Not pic Is Nothing Then
@@ -195,27 +195,27 @@ Partial Public Class Achslast
 
         ' Date and time plus the selected tab's name, left-aligned just below the frame at Bottom
         ' + 1.
-        strFirmenName = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, rectM.Bottom + 1)
-        strFirmenName = "AXLE-LOAD 2.0"
+        strText = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, rectM.Bottom + 1)
+        strText = "AXLE-LOAD 2.0"
         ' MeasureString reports in the current page unit, so w is in millimetres and can be
         ' subtracted from mm coordinates for right alignment.
-        Dim len As SizeF = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7))
+        Dim len As SizeF = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7))
         w = len.Width
         ' Right-aligned so the text ends 1 mm beyond the frame's right edge, which is still inside
         ' the clip.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), rectM.Width + 1 - w, rectM.Bottom + 1)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), rectM.Width + 1 - w, rectM.Bottom + 1)
 
 
-        strFirmenName = "Achslastberechnung" & "  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Top + 5)
-        strFirmenName = PrintGetTextBox("TextKunde")
+        strText = "Achslastberechnung" & "  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 11, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Top + 5)
+        strText = PrintGetTextBox("TextKunde")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 10)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 10)
 
-        strFirmenName = PrintGetTextBox("TextFzg")
+        strText = PrintGetTextBox("TextFzg")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 16)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 16)
 
         'zugelassene Achslasten
         ZulVA = PrintGetTextBox("TextZulVA")
@@ -232,142 +232,142 @@ Partial Public Class Achslast
 
         ' One 8 pt line at y 20. The logo box can reach down to y 32 at the right edge, so a long
         ' line can run under the logo.
-        strFirmenName = "Zul. Achslast VA: " & ZulVA & " kg | " & _
+        strText = "Zul. Achslast VA: " & ZulVA & " kg | " & _
                 "Zul. Achslast 1. HA: " & ZulHA & " kg | " & _
                 "Zul. Achslast 2. HA: " & ZulHA2 & " kg | " & _
                 "Zul. GG: " & ZulGG & " kg"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 20)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 20)
 
-        strFirmenName = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+        strText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 25)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 25)
 
-        strFirmenName = "Kran: " & PrintGetTextBox("TextKran")
+        strText = "Kran: " & PrintGetTextBox("TextKran")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 30)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 30)
 
-        strFirmenName = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+        strText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 35)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, rectM.Top + 35)
 
 
         'zusätzliche Bemassung
-        strFirmenName = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
+        strText = "Z =" & vbTab & "Mitte VA bis Kranbeginn"
 
         ' Legend rows are 3 mm apart from y 73 to 100 and are not shifted by offset.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 73)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 73)
 
-        strFirmenName = "Y =" & vbTab & "Breite des Krans"
+        strText = "Y =" & vbTab & "Breite des Krans"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 76)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 76)
 
-        strFirmenName = "AL =" & vbTab & "Aufbaulänge außen"
+        strText = "AL =" & vbTab & "Aufbaulänge außen"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 79)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 79)
 
-        strFirmenName = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
+        strText = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 82)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 82)
 
-        strFirmenName = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
+        strText = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 85)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 85)
 
-        strFirmenName = "WBT =" & vbTab & "Theoretischer Radstand"
+        strText = "WBT =" & vbTab & "Theoretischer Radstand"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 88)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 88)
 
-        strFirmenName = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
+        strText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 91)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 91)
 
-        strFirmenName = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
+        strText = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 94)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 94)
 
-        strFirmenName = "A1 =" & vbTab & "Schwerpunkt des Krans"
+        strText = "A1 =" & vbTab & "Schwerpunkt des Krans"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 97)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 97)
 
-        strFirmenName = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
+        strText = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 100)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, rectM.Top + 100)
 
-        strFirmenName = "Gewichte"
+        strText = "Gewichte"
 
         ' Column headers. Values below right-align at x 55 (total), 133 (VA) and 216 (rear axles);
         ' percentages follow at 57, 135 and 218.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Top + 116 - offset)
-        strFirmenName = "Gesamt"
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 5, rectM.Top + 116 - offset)
+        strText = "Gesamt"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, rectM.Top + 116 - offset)
-        strFirmenName = "VA"
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 41, rectM.Top + 116 - offset)
+        strText = "VA"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, rectM.Top + 116 - offset)
-        strFirmenName = "Hinterachsen gesamt"
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 123, rectM.Top + 116 - offset)
+        strText = "Hinterachsen gesamt"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, rectM.Top + 116 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 195, rectM.Top + 116 - offset)
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - offset, rectM.Right - 20, 120 - offset)
 
         ' Row labels at 4 mm spacing from y 120 to 140. The value rows of all three columns use
         ' the same y values, so changing one spacing means changing all of them.
-        strFirmenName = PrintGetLabel("Label80")
+        strText = PrintGetLabel("Label80")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 120 - offset)
-        strFirmenName = PrintGetLabel("Label85")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 120 - offset)
+        strText = PrintGetLabel("Label85")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 124 - offset)
-        strFirmenName = PrintGetLabel("Label90")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 124 - offset)
+        strText = PrintGetLabel("Label90")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 128 - offset)
-        strFirmenName = PrintGetLabel("Label95")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 128 - offset)
+        strText = PrintGetLabel("Label95")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 132 - offset)
-        strFirmenName = PrintGetLabel("Label100")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 132 - offset)
+        strText = PrintGetLabel("Label100")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 136 - offset)
-        strFirmenName = PrintGetLabel("Label105")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 136 - offset)
+        strText = PrintGetLabel("Label105")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 140 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 140 - offset)
 
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - offset, rectM.Right - 20, 144 - offset)
 
-        strFirmenName = PrintGetLabel("Label115") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label115") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
         ' Right-aligned so the number ends at x 55.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 120 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 120 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label113") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label113") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 124 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 124 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label111") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label111") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 128 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 128 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label109") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label109") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 132 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 132 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label77") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label77") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 136 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 136 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label73") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label73") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 140 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - w, rectM.Top + 140 - offset)
 
         Dim ueberGGText As System.Windows.Forms.Label
 
@@ -385,13 +385,13 @@ Partial Public Class Achslast
             ' there and Label65 starts there.
             e.Graphics.DrawString(ueberGGText.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - w, rectM.Top + 145 - offset)
 
-            strFirmenName = PrintGetLabel("Label64")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label64")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - w, rectM.Top + 149 - offset)
-            strFirmenName = PrintGetLabel("Label65")
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - w, rectM.Top + 149 - offset)
+            strText = PrintGetLabel("Label65")
 
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, rectM.Top + 149 - offset)
 
         Else
 
@@ -413,95 +413,95 @@ Partial Public Class Achslast
 
             End If
 
-            strFirmenName = PrintGetLabel("Label64")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label64")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - w, rectM.Top + 149 - offset)
-            strFirmenName = PrintGetLabel("Label65")
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - w, rectM.Top + 149 - offset)
+            strText = PrintGetLabel("Label65")
 
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, rectM.Top + 149 - offset)
 
         End If
 
-        strFirmenName = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
+        strText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
 
         ' Percentage for the total column; it is drawn in black in both branches.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 145 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 145 - offset)
 
-        strFirmenName = PrintGetLabel("Label127")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label127")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
         ' Two more text columns inside the total block, at x 57 and 85, on rows 124 to 140.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 124 - offset)
-        strFirmenName = PrintGetLabel("Label132")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 124 - offset)
+        strText = PrintGetLabel("Label132")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 124 - offset)
-        strFirmenName = PrintGetLabel("Label126")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 124 - offset)
+        strText = PrintGetLabel("Label126")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 128 - offset)
-        strFirmenName = PrintGetLabel("Label131")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 128 - offset)
+        strText = PrintGetLabel("Label131")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 128 - offset)
-        strFirmenName = PrintGetLabel("Label125")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 128 - offset)
+        strText = PrintGetLabel("Label125")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 132 - offset)
-        strFirmenName = PrintGetLabel("Label130")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 132 - offset)
+        strText = PrintGetLabel("Label130")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 132 - offset)
-        strFirmenName = PrintGetLabel("Label124")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 132 - offset)
+        strText = PrintGetLabel("Label124")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 136 - offset)
-        strFirmenName = PrintGetLabel("Label129")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 136 - offset)
+        strText = PrintGetLabel("Label129")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 136 - offset)
-        strFirmenName = PrintGetLabel("Label118")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 136 - offset)
+        strText = PrintGetLabel("Label118")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 140 - offset)
-        strFirmenName = PrintGetLabel("Label128")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, rectM.Top + 140 - offset)
+        strText = PrintGetLabel("Label128")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 140 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 85, rectM.Top + 140 - offset)
 
-        strFirmenName = PrintGetLabel("Label78") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label78") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 120 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 120 - offset)
 
-        strFirmenName = PrintGetLabel("Label83") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label83") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 124 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 124 - offset)
 
-        strFirmenName = PrintGetLabel("Label88") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label88") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 128 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 128 - offset)
 
-        strFirmenName = PrintGetLabel("Label93") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label93") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 132 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 132 - offset)
 
-        strFirmenName = PrintGetLabel("Label98") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label98") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 136 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 136 - offset)
 
-        strFirmenName = PrintGetLabel("Label103") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label103") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 140 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 133 - w, rectM.Top + 140 - offset)
 
-        strFirmenName = "Total:"
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 145 - offset)
+        strText = "Total:"
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, rectM.Top + 145 - offset)
 
         Dim ueberVAText As System.Windows.Forms.Label
 
@@ -514,22 +514,22 @@ Partial Public Class Achslast
 
             e.Graphics.DrawString(ueberVAText.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 133 - w, rectM.Top + 145 - offset)
 
-            strFirmenName = PrintGetLabel("Label57")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label57")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - w, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129 - w, rectM.Top + 149 - offset)
 
-            strFirmenName = PrintGetLabel("Label35")
+            strText = PrintGetLabel("Label35")
             ' Texts of 20 or more characters are expected to hold a comma. The part before it goes
             ' on the normal row; the part after it goes in red on the extra row at y 153 with the
             ' warning symbol. Without a comma teile(1) does not exist, the index error jumps to
             ' Fehler and the rest of the page is not drawn. Parts after a second comma are
             ' dropped.
-            If strFirmenName.Length < 20 Then
-                e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectM.Top + 149 - offset)
+            If strText.Length < 20 Then
+                e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectM.Top + 149 - offset)
 
             Else
-                Dim s As String = strFirmenName
+                Dim s As String = strText
                 Dim teile() As String = s.Split(","c)
 
                 e.Graphics.DrawString(teile(0), New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, rectM.Top + 149 - offset)
@@ -563,17 +563,17 @@ Partial Public Class Achslast
                 e.Graphics.DrawImage(pic, picX, rectM.Top + 145 - offset)
             End If
 
-            strFirmenName = PrintGetLabel("Label57")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label57")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - w, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129 - w, rectM.Top + 149 - offset)
 
-            strFirmenName = PrintGetLabel("Label35")
-            If strFirmenName.Length < 20 Then
-                e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, rectM.Top + 149 - offset)
+            strText = PrintGetLabel("Label35")
+            If strText.Length < 20 Then
+                e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 129, rectM.Top + 149 - offset)
 
             Else
-                Dim s As String = strFirmenName
+                Dim s As String = strText
                 Dim teile() As String = s.Split(","c)
 
                 ' In the overload branch a split text keeps its first part black; only the part
@@ -594,39 +594,39 @@ Partial Public Class Achslast
 
         End If
 
-        strFirmenName = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, rectM.Top + 145 - offset)
+        strText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, rectM.Top + 145 - offset)
 
 
-        strFirmenName = PrintGetLabel("Label74") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label74") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 120 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 120 - offset)
 
-        strFirmenName = PrintGetLabel("Label81") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label81") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 124 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 124 - offset)
 
-        strFirmenName = PrintGetLabel("Label86") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label86") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 128 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 128 - offset)
 
-        strFirmenName = PrintGetLabel("Label91") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label91") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 132 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 132 - offset)
 
-        strFirmenName = PrintGetLabel("Label96") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label96") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 136 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 136 - offset)
 
-        strFirmenName = PrintGetLabel("Label101") & " kg"
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        strText = PrintGetLabel("Label101") & " kg"
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 140 - offset)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 216 - w, rectM.Top + 140 - offset)
 
 
         Dim ueberHAText As System.Windows.Forms.Label
@@ -640,13 +640,13 @@ Partial Public Class Achslast
 
             e.Graphics.DrawString(ueberHAText.Text & " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 216 - w, rectM.Top + 145 - offset)
 
-            strFirmenName = PrintGetLabel("Label58")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label58")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - w, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212 - w, rectM.Top + 149 - offset)
 
-            strFirmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, rectM.Top + 149 - offset)
+            strText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 212, rectM.Top + 149 - offset)
 
         Else
 
@@ -665,80 +665,80 @@ Partial Public Class Achslast
                 e.Graphics.DrawImage(pic, picX, rectM.Top + 145 - offset)
             End If
 
-            strFirmenName = PrintGetLabel("Label58")
-            len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            strText = PrintGetLabel("Label58")
+            len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             w = len.Width
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - w, rectM.Top + 149 - offset)
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212 - w, rectM.Top + 149 - offset)
 
-            strFirmenName = PrintGetLabel("Label53")
-            e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, rectM.Top + 149 - offset)
+            strText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, rectM.Top + 149 - offset)
 
 
         End If
 
-        strFirmenName = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, rectM.Top + 145 - offset)
+        strText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, rectM.Top + 145 - offset)
 
         'Grafik mit Beschriftung
         sf = New StringFormat()
         ' With Center alignment, the x passed to DrawString is the text's horizontal centre, not
         ' its left edge.
         sf.Alignment = StringAlignment.Center
-        strFirmenName = "VA"
+        strText = "VA"
 
         ' Axle labels share one baseline at y 91.7, centred over the axle positions of the
         ' drawing.
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, rectM.Top + 91.7, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 122.9, rectM.Top + 91.7, sf)
 
-        strFirmenName = "HA1"
+        strText = "HA1"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, rectM.Top + 91.7, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 182.1, rectM.Top + 91.7, sf)
 
-        strFirmenName = "HA2"
+        strText = "HA2"
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, rectM.Top + 91.7, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 202.9, rectM.Top + 91.7, sf)
 
-        strFirmenName = PrintGetLabel("LabelZeichnungZ")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8))
+        strText = PrintGetLabel("LabelZeichnungZ")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - w, rectM.Top + 30)
-        strFirmenName = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186.5, rectM.Top + 30, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 129 - w, rectM.Top + 30)
+        strText = PrintGetLabel("LabelZeichnungLaenge")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 186.5, rectM.Top + 30, sf)
 
-        strFirmenName = PrintGetLabel("LabelZeichnungY")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 138, rectM.Top + 30, sf)
-        strFirmenName = PrintGetLabel("LabelZeichnungA1")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, rectM.Top + 46.2)
-        strFirmenName = PrintGetLabel("LabelZeichnungA2")
-        len = e.Graphics.MeasureString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold))
+        strText = PrintGetLabel("LabelZeichnungY")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 138, rectM.Top + 30, sf)
+        strText = PrintGetLabel("LabelZeichnungA1")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 147.5, rectM.Top + 46.2)
+        strText = PrintGetLabel("LabelZeichnungA2")
+        len = e.Graphics.MeasureString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold))
         w = len.Width
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - w, rectM.Top + 63)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 235 - w, rectM.Top + 63)
 
-        strFirmenName = PrintGetLabel("Label33")
+        strText = PrintGetLabel("Label33")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 186.5, rectM.Top + 55.5, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 186.5, rectM.Top + 55.5, sf)
 
-        strFirmenName = PrintGetLabel("Label61")
+        strText = PrintGetLabel("Label61")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 146.5, rectM.Top + 71.4)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 146.5, rectM.Top + 71.4)
 
-        strFirmenName = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 165, rectM.Top + 65.8, sf)
-        strFirmenName = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 187.5, rectM.Top + 65.8)
+        strText = PrintGetLabel("LabelZeichnungX1")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 165, rectM.Top + 65.8, sf)
+        strText = PrintGetLabel("LabelZeichnungX2")
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 187.5, rectM.Top + 65.8)
 
 
-        strFirmenName = PrintGetLabel("LabelZeichnungWB")
+        strText = PrintGetLabel("LabelZeichnungWB")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 155, rectM.Top + 95.5, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 155, rectM.Top + 95.5, sf)
 
-        strFirmenName = PrintGetLabel("LabelZeichnungWB2")
+        strText = PrintGetLabel("LabelZeichnungWB2")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, rectM.Top + 95.5, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 192.5, rectM.Top + 95.5, sf)
 
-        strFirmenName = PrintGetLabel("LabelZeichnungWBT")
+        strText = PrintGetLabel("LabelZeichnungWBT")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, rectM.Top + 99.5, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Black), 159, rectM.Top + 99.5, sf)
 
         Dim ueberUeberhangText As System.Windows.Forms.Label
 
@@ -761,9 +761,9 @@ Partial Public Class Achslast
             End If
         End If
 
-        strFirmenName = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
+        strText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
 
-        e.Graphics.DrawString(strFirmenName, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 219, rectM.Top + 99.5, sf)
+        e.Graphics.DrawString(strText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 219, rectM.Top + 99.5, sf)
 
 
         ' Without this Return the normal path would run on into the Fehler label and show the

@@ -83,21 +83,21 @@ Partial Public Class Achslast
             Dim pictureHeight As Integer = 74
             e.Graphics.DrawImage(picImage, 100, 30, pictureWidth, pictureHeight)
         End If
-        Dim zw As cls_PropertyBag(Of String, String) = New cls_PropertyBag(Of String, String)()
+        Dim einstellungen As cls_PropertyBag(Of String, String) = New cls_PropertyBag(Of String, String)()
 
         Dim fnameEinstellungsdatei As String = AppDomain.CurrentDomain.BaseDirectory
         fnameEinstellungsdatei &= "settings.dat"
         ' If the settings file is missing, a default one is created first, so ReadContentsFromFile
         ' always has a file to read. The file is read again on every page.
         If Not File.Exists(fnameEinstellungsdatei) Then
-            Dim zzw As EinstellungenDialog = New EinstellungenDialog()
-            zzw.ErzeugeStandardEinstellungsFile(fnameEinstellungsdatei)
+            Dim dlg As EinstellungenDialog = New EinstellungenDialog()
+            dlg.ErzeugeStandardEinstellungsFile(fnameEinstellungsdatei)
         End If
-        zw.ReadContentsFromFile(fnameEinstellungsdatei)
-        strAktenText = zw.GetValue("Text", {"FirmenName"})
+        einstellungen.ReadContentsFromFile(fnameEinstellungsdatei)
+        strAktenText = einstellungen.GetValue("Text", {"FirmenName"})
         e.Graphics.DrawString(strAktenText, New Font("Microsoft Sans Serif", 16, FontStyle.Bold), New SolidBrush(Color.Black), 5, useBox.Bottom - 10)
         strAktenText = ""
-        strAktenText = zw.GetValue("Text", {"FirmenLogo"})
+        strAktenText = einstellungen.GetValue("Text", {"FirmenLogo"})
         If strAktenText <> String.Empty AndAlso File.Exists(strAktenText) Then
             Dim img As Image = New Bitmap(strAktenText)
             Dim scaleX As Integer
@@ -362,9 +362,9 @@ Partial Public Class Achslast
             e.Graphics.DrawString(labelvw.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - strWidth, useBox.Top + 145 - vergr)
             picImage = PrintGetPicture("PictureBox3")
             If Not picImage Is Nothing Then
-                Dim y1 As Integer
-                y1 = 127 - CDbl(strWidth)
-                e.Graphics.DrawImage(picImage, y1, useBox.Top + 145 - vergr)
+                Dim x2 As Integer
+                x2 = 127 - CDbl(strWidth)
+                e.Graphics.DrawImage(picImage, x2, useBox.Top + 145 - vergr)
             End If
             str = PrintGetLabel("Label57")
             strWidth = CStr(e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9)).Width)
@@ -419,9 +419,9 @@ Partial Public Class Achslast
             e.Graphics.DrawString(labelhw.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - strWidth, useBox.Top + 145 - vergr)
             picImage = PrintGetPicture("PictureBox3")
             If Not picImage Is Nothing Then
-                Dim z As Integer
-                z = 210 - CDbl(strWidth)
-                e.Graphics.DrawImage(picImage, z, useBox.Top + 145 - vergr)
+                Dim x3 As Integer
+                x3 = 210 - CDbl(strWidth)
+                e.Graphics.DrawImage(picImage, x3, useBox.Top + 145 - vergr)
             End If
             str = PrintGetLabel("Label58")
             strWidth = CStr(e.Graphics.MeasureString(str, New Font("Microsoft Sans Serif", 9)).Width)
