@@ -577,25 +577,25 @@ Partial Public Class Achslast
         ' breaks opening files from Explorer.
         aktDir += "Achslastberechnung.exe"
 
-        Dim OpenMode As Microsoft.Win32.RegistryKey
-        OpenMode = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Axle-Load-Dat")
-        OpenMode.SetValue(Nothing, "Axle-Load-Datei")
+        Dim regKey As Microsoft.Win32.RegistryKey
+        regKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Axle-Load-Dat")
+        regKey.SetValue(Nothing, "Axle-Load-Datei")
 
-        Dim tmpHoleHier As Microsoft.Win32.RegistryKey
-        tmpHoleHier = OpenMode.CreateSubKey("DefaultIcon")
+        Dim subKey As Microsoft.Win32.RegistryKey
+        subKey = regKey.CreateSubKey("DefaultIcon")
         ' The icon file is expected in the program directory, next to the executable.
-        tmpHoleHier.SetValue(Nothing, System.AppDomain.CurrentDomain.BaseDirectory & "axl_icon.ICO", Microsoft.Win32.RegistryValueKind.String)
+        subKey.SetValue(Nothing, System.AppDomain.CurrentDomain.BaseDirectory & "axl_icon.ICO", Microsoft.Win32.RegistryValueKind.String)
 
-        tmpHoleHier = OpenMode.CreateSubKey("shell\open\command")
+        subKey = regKey.CreateSubKey("shell\open\command")
         ' The document path is passed as a quoted "%1" so that paths containing spaces reach the
         ' program as a single argument.
-        tmpHoleHier.SetValue(Nothing, aktDir & " " & Chr(34) & "%1" & Chr(34))
+        subKey.SetValue(Nothing, aktDir & " " & Chr(34) & "%1" & Chr(34))
 
         'Extension "AXL"
-        OpenMode = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(".axl")
+        regKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey(".axl")
         ' This value must match the ProgID key name created above. Otherwise the extension points
         ' to no handler.
-        OpenMode.SetValue(Nothing, "Axle-Load-Dat")
+        regKey.SetValue(Nothing, "Axle-Load-Dat")
     End Sub
 
     Public Sub DateiUeberClickOeffnen()

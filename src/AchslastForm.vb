@@ -37,7 +37,7 @@ Partial Public Class Achslast
         Dim pagey As Double
         Dim m_szText As String = ""
         Dim DownSize As Integer = 0
-        Dim imgLogo2 As Image = Nothing
+        Dim imgBild As Image = Nothing
 
         pagex = offSetX + 2
         pagey = offSetY + 10
@@ -71,11 +71,11 @@ Partial Public Class Achslast
 
         ' This image is drawn stretched to a fixed 152 x 77 mm at (100, 30), whatever its own
         ' aspect ratio.
-        imgLogo2 = PrintGetPicture("PictureBox2")
-        If Not imgLogo2 Is Nothing Then
+        imgBild = PrintGetPicture("PictureBox2")
+        If Not imgBild Is Nothing Then
             Dim wp As Integer = 152
             Dim hp As Integer = 77
-            e.Graphics.DrawImage(imgLogo2, 100, 30, wp, hp)
+            e.Graphics.DrawImage(imgBild, 100, 30, wp, hp)
         End If
 
 
@@ -345,12 +345,12 @@ Partial Public Class Achslast
             breiteString = CStr(stringSize.Width)
             e.Graphics.DrawString(LabelR.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 55 - breiteString, Rect3.Top + 145 - DownSize)
 
-            imgLogo2 = PrintGetPicture("PictureBox3")
-            If Not imgLogo2 Is Nothing Then
+            imgBild = PrintGetPicture("PictureBox3")
+            If Not imgBild Is Nothing Then
                 ' The warning picture starts 6 mm to the left of where the right-aligned total
                 ' begins. The Integer assignment rounds the position.
                 Dim xp As Integer = 49 - breiteString
-                e.Graphics.DrawImage(imgLogo2, xp, Rect3.Top + 145 - DownSize)
+                e.Graphics.DrawImage(imgBild, xp, Rect3.Top + 145 - DownSize)
             End If
 
 
@@ -506,12 +506,12 @@ Partial Public Class Achslast
                 ' The second part goes one row lower (4 mm), starting 9 mm left of the first part,
                 ' with the warning picture another 5 mm further left.
                 e.Graphics.DrawString(arr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, Rect3.Top + 153 - DownSize)
-                imgLogo2 = PrintGetPicture("PictureBox3")
-                If Not imgLogo2 Is Nothing Then
+                imgBild = PrintGetPicture("PictureBox3")
+                If Not imgBild Is Nothing Then
                     ' With no size argument, the picture is drawn at the size given by its own
                     ' resolution. 153 - DownSize equals Rect3.Top + 153 - DownSize because
                     ' Rect3.Top is 0.
-                    e.Graphics.DrawImage(imgLogo2, 115, 153 - DownSize)
+                    e.Graphics.DrawImage(imgBild, 115, 153 - DownSize)
                 End If
             End If
         Else
@@ -522,11 +522,11 @@ Partial Public Class Achslast
             ' picture.
             e.Graphics.DrawString(LabelR.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 133 - breiteString, Rect3.Top + 145 - DownSize)
 
-            imgLogo2 = PrintGetPicture("PictureBox3")
-            If Not imgLogo2 Is Nothing Then
+            imgBild = PrintGetPicture("PictureBox3")
+            If Not imgBild Is Nothing Then
                 ' The picture goes 6 mm to the left of the start of the right-aligned VA total.
                 Dim xp As Integer = 127 - breiteString
-                e.Graphics.DrawImage(imgLogo2, xp, Rect3.Top + 145 - DownSize)
+                e.Graphics.DrawImage(imgBild, xp, Rect3.Top + 145 - DownSize)
             End If
 
             'Ladegew.Vorlad ======================================================================================================================
@@ -545,9 +545,9 @@ Partial Public Class Achslast
                 e.Graphics.DrawString(arr(0), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 129, Rect3.Top + 149 - DownSize)
 
                 e.Graphics.DrawString(arr(1), New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 120, Rect3.Top + 153 - DownSize)
-                imgLogo2 = PrintGetPicture("PictureBox3")
-                If Not imgLogo2 Is Nothing Then
-                    e.Graphics.DrawImage(imgLogo2, 115, 153 - DownSize)
+                imgBild = PrintGetPicture("PictureBox3")
+                If Not imgBild Is Nothing Then
+                    e.Graphics.DrawImage(imgBild, 115, 153 - DownSize)
                 End If
             End If
 
@@ -619,11 +619,11 @@ Partial Public Class Achslast
             breiteString = CStr(stringSize.Width)
             e.Graphics.DrawString(LabelR.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), 216 - breiteString, Rect3.Top + 145 - DownSize)
 
-            imgLogo2 = PrintGetPicture("PictureBox3")
-            If Not imgLogo2 Is Nothing Then
+            imgBild = PrintGetPicture("PictureBox3")
+            If Not imgBild Is Nothing Then
                 ' The picture goes 6 mm to the left of the start of the right-aligned HA total.
                 Dim xp As Integer = 210 - breiteString
-                e.Graphics.DrawImage(imgLogo2, xp, Rect3.Top + 145 - DownSize)
+                e.Graphics.DrawImage(imgBild, xp, Rect3.Top + 145 - DownSize)
             End If
 
             'Ladegew.Vorlad ======================================================================================================================
@@ -698,9 +698,9 @@ Partial Public Class Achslast
 
             e.Graphics.DrawString(LabelR.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold), New SolidBrush(Color.Red), 228, Rect3.Top + 96, centerFormat2)
 
-            imgLogo2 = PrintGetPicture("PictureBox3")
-            If Not imgLogo2 Is Nothing Then
-                e.Graphics.DrawImage(imgLogo2, 228, Rect3.Top + 90)
+            imgBild = PrintGetPicture("PictureBox3")
+            If Not imgBild Is Nothing Then
+                e.Graphics.DrawImage(imgBild, 228, Rect3.Top + 90)
             End If
 
         End If

@@ -30,7 +30,7 @@ Partial Public Class Achslast
         ' This counter is kept outside the handler and grows by one on every page printed.
         iCurrPage = iCurrPage + 1
 
-        Dim Firmenname As String
+        Dim druckText As String
 
         Dim image1 As Image = Nothing  ' Grafik Nothing
         Dim image2 As Image = Nothing  ' Grafik Underload
@@ -41,15 +41,15 @@ Partial Public Class Achslast
         Dim text1b As String = ""
         Dim text2b As String = ""
 
-        Dim offSetXcm As Double
-        Dim offSetYcm As Double
+        Dim offSetXmm As Double
+        Dim offSetYmm As Double
         Dim boundsX As Double
         Dim boundsY As Double
         ' Origin shift: 2 mm right and 10 mm down from the configured offsets. The frame is 5 mm
         ' short of the right edge and 15 mm short of the bottom. For example, a 297 mm wide sheet
         ' with offSetX 5 gives a frame 287 mm wide.
-        offSetXcm = offSetX + 2
-        offSetYcm = offSetY + 10
+        offSetXmm = offSetX + 2
+        offSetYmm = offSetY + 10
         boundsX = BlattBreite - offSetX - 5 'X mm Offset für rechten Blattrand
         boundsY = BlattHoehe - offSetY - 15 'X mm Offset für unteren Blattrand
 
@@ -74,7 +74,7 @@ Partial Public Class Achslast
         ' measured from the page corner, not from the shifted origin. The timestamp line at Bottom
         ' + 1 depends on this margin to stay visible.
         e.Graphics.SetClip(pageAreaInMm)
-        e.Graphics.TranslateTransform(offSetXcm, offSetYcm)
+        e.Graphics.TranslateTransform(offSetXmm, offSetYmm)
 
         ' Print boarder
         e.Graphics.DrawRectangle(New Pen(Color.Black, 0.3), printAreaInMm)
@@ -106,7 +106,7 @@ Partial Public Class Achslast
             e.Graphics.DrawImage(image1, 100, 30, SkizzeBreite, SkizzeHoehe)
         End If
 
-        Dim sBText As New cls_PropertyBag(Of String, String)
+        Dim settingsBag As New cls_PropertyBag(Of String, String)
         Dim path As String
         path = System.AppDomain.CurrentDomain.BaseDirectory
         path = path + "settings.dat"
@@ -117,19 +117,19 @@ Partial Public Class Achslast
             Dim einstellungen As New EinstellungenDialog
             einstellungen.ErzeugeStandardEinstellungsFile(path)
         End If
-        sBText.ReadContentsFromFile(path)
-        Firmenname = sBText.GetValue("Text", "FirmenName")
+        settingsBag.ReadContentsFromFile(path)
+        druckText = settingsBag.GetValue("Text", "FirmenName")
         ' The company name goes into the footer strip, below the line drawn 13 mm above the frame
         ' bottom.
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Bottom - 10)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 16, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Bottom - 10)
 
-        Firmenname = ""
-        Firmenname = sBText.GetValue("Text", "FirmenLogo")
+        druckText = ""
+        druckText = settingsBag.GetValue("Text", "FirmenLogo")
 
         ' FirmenLogo holds a file path. An empty value or a path to a missing file prints no logo.
-        If Not Firmenname = String.Empty Then
-            If System.IO.File.Exists(Firmenname) Then
-                image2 = New Bitmap(Firmenname)
+        If Not druckText = String.Empty Then
+            If System.IO.File.Exists(druckText) Then
+                image2 = New Bitmap(druckText)
                 If Not image2 Is Nothing Then
                     ' This converts pixels to millimetres using the image's own dpi, since 254 /
                     ' dpi / 10 equals 25.4 / dpi. For example, 600 px at 300 dpi gives 50.8,
@@ -187,27 +187,27 @@ Partial Public Class Achslast
 
         ' The timestamp and tab name are printed just below the frame, inside the 2 mm clip
         ' margin. DateTime.Now uses the current culture's format.
-        Firmenname = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, printAreaInMm.Bottom + 1)
-        Firmenname = "AXLE-LOAD 2.0"
-        Dim stringSize As SizeF = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7))
+        druckText = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 0, printAreaInMm.Bottom + 1)
+        druckText = "AXLE-LOAD 2.0"
+        Dim stringSize As SizeF = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 7))
         ' The measured width is kept as text and turned back into a number in the subtraction.
         ' Both conversions use the current culture, so the value survives the round trip.
         Dim textlaengeGes As String = CStr(stringSize.Width)
         ' The text is right-aligned to the frame's right edge plus 1 mm, by subtracting its
         ' measured width in millimetres.
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), printAreaInMm.Width + 1 - textlaengeGes, printAreaInMm.Bottom + 1)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), printAreaInMm.Width + 1 - textlaengeGes, printAreaInMm.Bottom + 1)
 
         ' Kopfdaten 
 
-        Firmenname = "Achslastberechnung  " + PrintGetLabel("Label43") + " " + PrintGetLabel("Label1")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 5)
+        druckText = "Achslastberechnung  " + PrintGetLabel("Label43") + " " + PrintGetLabel("Label1")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 11, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 5)
 
-        Firmenname = PrintGetTextBox("TextKunde")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 10)
+        druckText = PrintGetTextBox("TextKunde")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 10)
 
-        Firmenname = PrintGetTextBox("TextFzg")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 16)
+        druckText = PrintGetTextBox("TextFzg")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 16)
 
         Dim zulVA As String = PrintGetTextBox("TextZulVA")
         Dim zulHA As String = PrintGetTextBox("TextZulHA")
@@ -217,103 +217,103 @@ Partial Public Class Achslast
         If zulHA = String.Empty Then zulHA = "____"
         If zulGG = String.Empty Then zulGG = "____"
 
-        Firmenname = "Zul. Achslast VA: " + zulVA + " kg | Zul. Achslast HA: " + zulHA + " kg | Zul. GG: " + zulGG + " kg"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 20)
+        druckText = "Zul. Achslast VA: " + zulVA + " kg | Zul. Achslast HA: " + zulHA + " kg | Zul. GG: " + zulGG + " kg"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 20)
 
-        Firmenname = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 25)
+        druckText = "Aufbau: " + PrintGetTextBox("TextAufbauArt")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 25)
 
-        Firmenname = "Kran: " + PrintGetTextBox("TextKran")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 30)
+        druckText = "Kran: " + PrintGetTextBox("TextKran")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 30)
 
-        Firmenname = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 35)
+        druckText = "Ladebordwand: " + PrintGetTextBox("TextSELLAVIO")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 10), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 35)
 
         ' The legend lines are 3 mm apart. The tab separates each symbol from its meaning.
-        Firmenname = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 76)
+        druckText = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 76)
 
-        Firmenname = "Y1 =" + vbTab + "Breite des Krans"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 79)
+        druckText = "Y1 =" + vbTab + "Breite des Krans"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 79)
 
-        Firmenname = "AL =" + vbTab + "Aufbaulänge außen"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 82)
+        druckText = "AL =" + vbTab + "Aufbaulänge außen"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 82)
 
-        Firmenname = "Y2 =" + vbTab + "Breite der Ladebordwand"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 85)
+        druckText = "Y2 =" + vbTab + "Breite der Ladebordwand"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 85)
 
-        Firmenname = "WB =" + vbTab + "Radstand"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 88)
+        druckText = "WB =" + vbTab + "Radstand"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 88)
 
-        Firmenname = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 91)
+        druckText = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 91)
 
-        Firmenname = "X2 =" + vbTab + "Schwerpunktsabstand von Mitte HA"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 94)
+        druckText = "X2 =" + vbTab + "Schwerpunktsabstand von Mitte HA"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 94)
 
-        Firmenname = "A1 =" + vbTab + "Schwerpunkt des Krans"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 97)
+        druckText = "A1 =" + vbTab + "Schwerpunkt des Krans"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 97)
 
-        Firmenname = "A2 =" + vbTab + "Schwerpunkt der Ladebordwand"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 100)
+        druckText = "A2 =" + vbTab + "Schwerpunkt der Ladebordwand"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 100)
 
         ' Zahlenfeld
-        Firmenname = "Gewichte"
+        druckText = "Gewichte"
         ' Table layout: the header is at 116, item rows every 4 mm from 120 to 140, totals at 145,
         ' then 149 and 153 below. Every row moves up by VersatzY.
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 116 - VersatzY)
-        Firmenname = "Gesamt"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 41, printAreaInMm.Top + 116 - VersatzY)
-        Firmenname = "VA"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 123, printAreaInMm.Top + 116 - VersatzY)
-        Firmenname = "HA"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 205, printAreaInMm.Top + 116 - VersatzY)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 116 - VersatzY)
+        druckText = "Gesamt"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 41, printAreaInMm.Top + 116 - VersatzY)
+        druckText = "VA"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 123, printAreaInMm.Top + 116 - VersatzY)
+        druckText = "HA"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 205, printAreaInMm.Top + 116 - VersatzY)
 
         ' These lines and the images at 153 - VersatzY leave out printAreaInMm.Top. They still
         ' line up with the rows only because Top is 0.
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - VersatzY, printAreaInMm.Right - 20, 120 - VersatzY)
 
-        Firmenname = PrintGetLabel("Label80")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 120 - VersatzY)
-        Firmenname = PrintGetLabel("Label85")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 124 - VersatzY)
-        Firmenname = PrintGetLabel("Label90")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 128 - VersatzY)
-        Firmenname = PrintGetLabel("Label95")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 132 - VersatzY)
-        Firmenname = PrintGetLabel("Label100")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 136 - VersatzY)
-        Firmenname = PrintGetLabel("Label105")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 140 - VersatzY)
+        druckText = PrintGetLabel("Label80")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 120 - VersatzY)
+        druckText = PrintGetLabel("Label85")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 124 - VersatzY)
+        druckText = PrintGetLabel("Label90")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 128 - VersatzY)
+        druckText = PrintGetLabel("Label95")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 132 - VersatzY)
+        druckText = PrintGetLabel("Label100")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 136 - VersatzY)
+        druckText = PrintGetLabel("Label105")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 5, printAreaInMm.Top + 140 - VersatzY)
 
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - VersatzY, printAreaInMm.Right - 20, 144 - VersatzY)
 
-        Firmenname = PrintGetLabel("Label115") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        druckText = PrintGetLabel("Label115") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
         ' The Gesamt column is right-aligned to 55 mm. The VA and HA columns use the same scheme,
         ' aligned to 133 and 216 mm.
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 120 - VersatzY)
-        Firmenname = PrintGetLabel("Label113") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 120 - VersatzY)
+        druckText = PrintGetLabel("Label113") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 124 - VersatzY)
-        Firmenname = PrintGetLabel("Label111") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 124 - VersatzY)
+        druckText = PrintGetLabel("Label111") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 128 - VersatzY)
-        Firmenname = PrintGetLabel("Label109") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 128 - VersatzY)
+        druckText = PrintGetLabel("Label109") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 132 - VersatzY)
-        Firmenname = PrintGetLabel("Label77") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 132 - VersatzY)
+        druckText = PrintGetLabel("Label77") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 136 - VersatzY)
-        Firmenname = PrintGetLabel("Label73") + " kg"
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 136 - VersatzY)
+        druckText = PrintGetLabel("Label73") + " kg"
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 140 - VersatzY)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 140 - VersatzY)
 
         ' ''''''''''''''''' GG 
         ' PATCH
@@ -325,12 +325,12 @@ Partial Public Class Achslast
             stringSize = e.Graphics.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textlaengeGes = CStr(stringSize.Width)
             e.Graphics.DrawString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), 55 - textlaengeGes, printAreaInMm.Top + 145 - VersatzY)
-            Firmenname = PrintGetLabel("Label64")
-            stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            druckText = PrintGetLabel("Label64")
+            stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             textlaengeGes = CStr(stringSize.Width)
-            e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - textlaengeGes, printAreaInMm.Top + 149 - VersatzY)
-            Firmenname = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, printAreaInMm.Top + 149 - VersatzY)
+            e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51 - textlaengeGes, printAreaInMm.Top + 149 - VersatzY)
+            druckText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 51, printAreaInMm.Top + 149 - VersatzY)
         Else
             stringSize = e.Graphics.MeasureString(lbl.Text + " kg", New System.Drawing.Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             textlaengeGes = CStr(stringSize.Width)
@@ -343,19 +343,19 @@ Partial Public Class Achslast
                 Dim fx As Integer = 49 - textlaengeGes
                 e.Graphics.DrawImage(image1, fx, printAreaInMm.Top + 145 - VersatzY)
             End If
-            Firmenname = PrintGetLabel("Label64")
-            stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9))
+            druckText = PrintGetLabel("Label64")
+            stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9))
             textlaengeGes = CStr(stringSize.Width)
-            e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - textlaengeGes, printAreaInMm.Top + 149 - VersatzY)
-            Firmenname = PrintGetLabel("Label65")
-            e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, printAreaInMm.Top + 149 - VersatzY)
+            e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51 - textlaengeGes, printAreaInMm.Top + 149 - VersatzY)
+            druckText = PrintGetLabel("Label65")
+            e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 51, printAreaInMm.Top + 149 - VersatzY)
         End If
         ' Patch end
 
         ''''''''' GG ende
 
-        Firmenname = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, printAreaInMm.Top + 145 - VersatzY)
+        druckText = PrintGetLabel("Label119") + "% " + PrintGetLabel("Label117")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 57, printAreaInMm.Top + 145 - VersatzY)
 
         text1b = PrintGetLabel("Label127")
         stringSize = e.Graphics.MeasureString(text1b, New System.Drawing.Font("Microsoft Sans Serif", 9))
@@ -495,8 +495,8 @@ Partial Public Class Achslast
             End If
         End If
         ' PATCH Ende
-        Firmenname = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, printAreaInMm.Top + 145 - VersatzY)
+        druckText = PrintGetLabel("LabelProzVA") + "% " + PrintGetLabel("Label69")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 135, printAreaInMm.Top + 145 - VersatzY)
 
         ' Zahlenfeld HA
 
@@ -556,8 +556,8 @@ Partial Public Class Achslast
             e.Graphics.DrawString(text1b, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), 212, printAreaInMm.Top + 149 - VersatzY)
         End If
         ' PATCH Ende
-        Firmenname = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, printAreaInMm.Top + 145 - VersatzY)
+        druckText = PrintGetLabel("LabelProzHA") + "% " + PrintGetLabel("Label68")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), 218, printAreaInMm.Top + 145 - VersatzY)
 
 
         ' Feldbeschriftungen 
@@ -566,45 +566,45 @@ Partial Public Class Achslast
         sFormatH = New StringFormat
         sFormatH.Alignment = StringAlignment.Center
 
-        Firmenname = "VA"
+        druckText = "VA"
         ' With Center alignment, the x value is the middle of the text. These sketch labels are
         ' not shifted by VersatzY.
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 125, printAreaInMm.Top + 92, sFormatH)
-        Firmenname = "HA"
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 207, printAreaInMm.Top + 92, sFormatH)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 125, printAreaInMm.Top + 92, sFormatH)
+        druckText = "HA"
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 207, printAreaInMm.Top + 92, sFormatH)
 
         ' Graphikbeschriftung
 
-        Firmenname = PrintGetLabel("LabelZeichnungZ")
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8))
+        druckText = PrintGetLabel("LabelZeichnungZ")
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 132 - textlaengeGes, printAreaInMm.Top + 29)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 132 - textlaengeGes, printAreaInMm.Top + 29)
 
-        Firmenname = PrintGetLabel("LabelZeichnungLaenge")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 193, printAreaInMm.Top + 29, sFormatH)
-        Firmenname = PrintGetLabel("LabelZeichnungY1")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 141, printAreaInMm.Top + 29, sFormatH)
-        Firmenname = PrintGetLabel("LabelZeichnungY2")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 247, printAreaInMm.Top + 29, sFormatH)
-        Firmenname = PrintGetLabel("LabelZeichnungA1")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 150, printAreaInMm.Top + 45)
-        Firmenname = PrintGetLabel("LabelZeichnungA2")
-        stringSize = e.Graphics.MeasureString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
+        druckText = PrintGetLabel("LabelZeichnungLaenge")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 193, printAreaInMm.Top + 29, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungY1")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 141, printAreaInMm.Top + 29, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungY2")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 247, printAreaInMm.Top + 29, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungA1")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 150, printAreaInMm.Top + 45)
+        druckText = PrintGetLabel("LabelZeichnungA2")
+        stringSize = e.Graphics.MeasureString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold))
         textlaengeGes = CStr(stringSize.Width)
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 241 - textlaengeGes, printAreaInMm.Top + 61)
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 241 - textlaengeGes, printAreaInMm.Top + 61)
 
-        Firmenname = PrintGetLabel("Label33")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 193, printAreaInMm.Top + 56, sFormatH)
+        druckText = PrintGetLabel("Label33")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 193, printAreaInMm.Top + 56, sFormatH)
 
-        Firmenname = PrintGetLabel("Label61")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 149, printAreaInMm.Top + 71)
+        druckText = PrintGetLabel("Label61")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 7), New SolidBrush(Color.Black), 149, printAreaInMm.Top + 71)
 
-        Firmenname = PrintGetLabel("LabelZeichnungX1")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 159, printAreaInMm.Top + 96, sFormatH)
-        Firmenname = PrintGetLabel("LabelZeichnungX2")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 200, printAreaInMm.Top + 96, sFormatH)
-        Firmenname = PrintGetLabel("LabelZeichnungWB")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 168, printAreaInMm.Top + 101, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungX1")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 159, printAreaInMm.Top + 96, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungX2")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 200, printAreaInMm.Top + 96, sFormatH)
+        druckText = PrintGetLabel("LabelZeichnungWB")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8, System.Drawing.FontStyle.Bold), New SolidBrush(Color.Black), 168, printAreaInMm.Top + 101, sFormatH)
 
         ' PATCH
         lbl = PrintGetLabelSelf("LabelZeichnungUeberhang")
@@ -620,8 +620,8 @@ Partial Public Class Achslast
             End If
         End If
         ' PATCH Ende
-        Firmenname = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
-        e.Graphics.DrawString(Firmenname, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 228, printAreaInMm.Top + 100, sFormatH)
+        druckText = PrintGetLabel("LabelProzUeberhang") + " % " + PrintGetLabel("Label63")
+        e.Graphics.DrawString(druckText, New System.Drawing.Font("Microsoft Sans Serif", 8), New SolidBrush(Color.Black), 228, printAreaInMm.Top + 100, sFormatH)
 
 
         ' Leaves before the handler, so a successful page shows no error message.

@@ -24,7 +24,7 @@ Partial Public Class Achslast
         Dim i As Integer
         Dim cPfad As String
         Dim Rechteck As Rectangle = e.MarginBounds
-        Dim Instring As String
+        Dim sText As String
         Dim sFirmenname As String = ""
         Dim oStringFormat As StringFormat
         Dim BlattBreiteVSeite, BlattHoeheVSeite, iInnenRandLinks, iInnenRandOben As Double
@@ -59,7 +59,7 @@ Partial Public Class Achslast
         '*** Veränderbare Offset-Werte auf null setzen
 
         Dim iOffsetY As Integer = 0
-        Dim i_add As Integer
+        Dim iPosHA As Integer
         ' Since Top is 0, this tests whether the frame is shorter than 172 mm (153 + 19). For
         ' example, a height of 166 moves the weight table up 6 mm, and a height of 150 gives 22,
         ' which is capped at 10. Only the weight table rows subtract iOffsetY. The header, legend
@@ -104,23 +104,23 @@ Partial Public Class Achslast
                                New SolidBrush(Color.Black), 5, zeichneArea.Bottom - 10)
 
         ' This starts as Nothing so the check below skips the logo when none was loaded.
-        Dim bintermediate As Bitmap
-        bintermediate = Nothing
+        Dim bmpLogo As Bitmap
+        bmpLogo = Nothing
 
         ' sFirmenname is reused from here on as a scratch string for unrelated texts.
         sFirmenname = ""
         Dim FirmenLogoname As String = oEinstellungen.GetValue("Text", "FirmenLogo")
         ' An empty or missing logo path just prints no logo; no error is raised.
         If Not FirmenLogoname = String.Empty Then
-            If System.IO.File.Exists(FirmenLogoname) Then bintermediate = New Bitmap(FirmenLogoname)
+            If System.IO.File.Exists(FirmenLogoname) Then bmpLogo = New Bitmap(FirmenLogoname)
         End If
 
-        If bintermediate IsNot Nothing Then
+        If bmpLogo IsNot Nothing Then
             Dim FirmenLogoname_size_X, FirmenLogoname_size_Y As Integer
             ' This converts pixels to millimetres: 254 / dpi * pixels / 10 = 25.4 mm per inch /
             ' dpi * pixels. For example, 600 px at 300 dpi gives 50.8, and CInt makes that 51 mm.
-            FirmenLogoname_size_X = CInt(((254.0F / bintermediate.HorizontalResolution) * bintermediate.Width) / 10)
-            FirmenLogoname_size_Y = CInt(((254.0F / bintermediate.VerticalResolution) * bintermediate.Height) / 10)
+            FirmenLogoname_size_X = CInt(((254.0F / bmpLogo.HorizontalResolution) * bmpLogo.Width) / 10)
+            FirmenLogoname_size_Y = CInt(((254.0F / bmpLogo.VerticalResolution) * bmpLogo.Height) / 10)
 
             Dim new_PL_with, new_with, new_PL_Height, new_Height, neu_with, neu_Height As Integer
             new_PL_with = FirmenLogoname_size_X
@@ -128,7 +128,7 @@ Partial Public Class Achslast
             ' The logo must fit a 50 x 30 mm box in the top-right corner, 2 mm inside the frame. A
             ' logo that already fits is drawn at its natural size.
             If FirmenLogoname_size_X <= 50 And FirmenLogoname_size_Y <= 30 Then
-                e.Graphics.DrawImage(bintermediate, zeichneArea.Right - FirmenLogoname_size_X - 2, zeichneArea.Top + 2, FirmenLogoname_size_X, FirmenLogoname_size_Y)
+                e.Graphics.DrawImage(bmpLogo, zeichneArea.Right - FirmenLogoname_size_X - 2, zeichneArea.Top + 2, FirmenLogoname_size_X, FirmenLogoname_size_Y)
             ElseIf (FirmenLogoname_size_X > 50) Then
                 '*** Sinkmaß berechnen
                 new_PL_with = CInt(FirmenLogoname_size_X / (FirmenLogoname_size_X / 50))
@@ -146,7 +146,7 @@ Partial Public Class Achslast
                 End If
                 ' The x position is the right frame edge minus the final width minus 2 mm, so the
                 ' logo stays right-aligned whatever its size.
-                e.Graphics.DrawImage(bintermediate, zeichneArea.Right - neu_with - 2, zeichneArea.Top + 2, neu_with, neu_Height)
+                e.Graphics.DrawImage(bmpLogo, zeichneArea.Right - neu_with - 2, zeichneArea.Top + 2, neu_with, neu_Height)
             ElseIf (FirmenLogoname_size_Y > 30) Then
                 '*** Sinkmaß berechnen
                 new_PL_with = CInt(FirmenLogoname_size_X / (FirmenLogoname_size_Y / 30))
@@ -159,9 +159,9 @@ Partial Public Class Achslast
                     '*** und neues Zeichnen von der Höhe gefaktort
                     neu_with = new_with : neu_Height = new_Height
                 End If
-                e.Graphics.DrawImage(bintermediate, zeichneArea.Right - neu_with - 2, zeichneArea.Top + 2, neu_with, neu_Height)
+                e.Graphics.DrawImage(bmpLogo, zeichneArea.Right - neu_with - 2, zeichneArea.Top + 2, neu_with, neu_Height)
             End If
-            bintermediate.Dispose()
+            bmpLogo.Dispose()
         End If
         ' The footer shows the current date and time, formatted by the current culture, plus the
         ' selected tab's Name (not its Text). It is drawn 1 mm below the frame.
@@ -202,141 +202,141 @@ Partial Public Class Achslast
         If sZulVA = String.Empty Then sZulVA = "____"
         If sZulHA = String.Empty Then sZulHA = "____"
         If sZulGG = String.Empty Then sZulGG = "____"
-        Instring = "Zul. Achslast VA: " & sZulVA & " kg | Zul. Achslast HA: " & sZulHA & " kg | Zul. GG: " & sZulGG & " kg"
-        e.Graphics.DrawString(Instring, _
+        sText = "Zul. Achslast VA: " & sZulVA & " kg | Zul. Achslast HA: " & sZulHA & " kg | Zul. GG: " & sZulGG & " kg"
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8), _
                               New SolidBrush(Color.Black), 5, zeichneArea.Top + 20)
-        Instring = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
-        e.Graphics.DrawString(Instring, _
+        sText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 10), _
                               New SolidBrush(Color.Black), 5, zeichneArea.Top + 25)
-        Instring = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
-        e.Graphics.DrawString(Instring, _
+        sText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 10), _
                               New SolidBrush(Color.Black), 5, zeichneArea.Top + 30)
         '*** Formel Zeichen
-        Instring = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
+        sText = "Z =" + vbTab + "Mitte VA bis Aufbaubeginn"
         ' Legend rows are spaced 3 mm apart from 82 to 100 mm.
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8), _
                                New SolidBrush(Color.Black), 5, zeichneArea.Top + 82)
-        Instring = "AL =" + vbTab + "Aufbaulänge außen"
-        e.Graphics.DrawString(Instring, _
+        sText = "AL =" + vbTab + "Aufbaulänge außen"
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8), _
                                New SolidBrush(Color.Black), 5, zeichneArea.Top + 85)
-        Instring = "Y =" + vbTab + "Breite der Ladebordwand"
-        e.Graphics.DrawString(Instring, _
+        sText = "Y =" + vbTab + "Breite der Ladebordwand"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 8), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 88)
-        Instring = "WB =" + vbTab + "Radstand"
-        e.Graphics.DrawString(Instring, _
+        sText = "WB =" + vbTab + "Radstand"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 8), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 91)
-        Instring = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
-        e.Graphics.DrawString(Instring, _
+        sText = "X1 =" + vbTab + "Schwerpunktsabstand von Mitte VA"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 8), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 94)
-        Instring = "X2 =" + vbTab + "Schwerpunktsabstand von Mitte HA"
-        e.Graphics.DrawString(Instring, _
+        sText = "X2 =" + vbTab + "Schwerpunktsabstand von Mitte HA"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 8), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 97)
-        Instring = "A =" + vbTab + "Schwerpunkt der Ladebordwand"
-        e.Graphics.DrawString(Instring, _
+        sText = "A =" + vbTab + "Schwerpunkt der Ladebordwand"
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8), _
                                New SolidBrush(Color.Black), 5, zeichneArea.Top + 100)
         ' *** Gewichte Formulare eintragen ***
-        Instring = "Gewichte"
+        sText = "Gewichte"
         ' Column headers sit at x 5, 41, 123 and 205. The numbers below are right-aligned to 55,
         ' 133 and 216.
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 116 - iOffsetY)
-        Instring = "Gesamt"
-        e.Graphics.DrawString(Instring, _
+        sText = "Gesamt"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                 New SolidBrush(Color.Black), 41, zeichneArea.Top + 116 - iOffsetY)
-        Instring = "VA"
-        e.Graphics.DrawString(Instring, _
+        sText = "VA"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                 New SolidBrush(Color.Black), 123, zeichneArea.Top + 116 - iOffsetY)
-        Instring = "HA"
-        e.Graphics.DrawString(Instring, _
+        sText = "HA"
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
                                 New SolidBrush(Color.Black), 205, zeichneArea.Top + 116 - iOffsetY)
         ' The table separator lines also use absolute y values, relying on Top being 0. They end
         ' 20 mm before the right frame edge.
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 120 - iOffsetY, zeichneArea.Right - 20, 120 - iOffsetY)
         '*** linke seite drucken
-        Instring = PrintGetLabel("Label80") ' Leergewicht gesamt
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label80") ' Leergewicht gesamt
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 120 - iOffsetY)
-        Instring = PrintGetLabel("Label85") ' Leergew VA
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label85") ' Leergew VA
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 124 - iOffsetY)
-        Instring = PrintGetLabel("Label90") ' Leergew HA
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label90") ' Leergew HA
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 128 - iOffsetY)
-        Instring = PrintGetLabel("Label95") ' gemessenes Achslast VA
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label95") ' gemessenes Achslast VA
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 132 - iOffsetY)
-        Instring = PrintGetLabel("Label100") ' gemessenes Achslast HA
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label100") ' gemessenes Achslast HA
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 136 - iOffsetY)
-        Instring = PrintGetLabel("Label105") ' Ladung
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label105") ' Ladung
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), _
                                 New SolidBrush(Color.Black), 5, zeichneArea.Top + 140 - iOffsetY)
         e.Graphics.DrawLine(New Pen(Color.Black, 0.2), 5, 144 - iOffsetY, zeichneArea.Right - 20, 144 - iOffsetY)
 
 
         ' *** rechte seite Zahlen drucken ***
-        Instring = PrintGetLabel("Label115") & " kg" ' Leergewicht gesamt
+        sText = PrintGetLabel("Label115") & " kg" ' Leergewicht gesamt
         ' Numbers are right-aligned at x 55 mm: x = 55 - text width. For example, text 12.4 mm
         ' wide starts at 42.6. The VA column uses 133 and the HA column 216 in the same way.
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 120 - iOffsetY)
-        Instring = PrintGetLabel("Label113") & " kg" ' gemessenes ACH-Gewicht VA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label113") & " kg" ' gemessenes ACH-Gewicht VA
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 124 - iOffsetY)
-        Instring = PrintGetLabel("Label111") & " kg" ' gemessenes ACH-Gewicht HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label111") & " kg" ' gemessenes ACH-Gewicht HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 128 - iOffsetY)
-        Instring = PrintGetLabel("Label109") & " kg" ' Gemessene Gesamtgewicht
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label109") & " kg" ' Gemessene Gesamtgewicht
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 132 - iOffsetY)
-        Instring = PrintGetLabel("Label77") & " kg" ' Gemessene Gesamtladung
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label77") & " kg" ' Gemessene Gesamtladung
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 136 - iOffsetY)
-        Instring = PrintGetLabel("Label73") & " kg" ' Gemessene Gesamtladung
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label73") & " kg" ' Gemessene Gesamtladung
+        oGroesse = e.Graphics.MeasureString(sText, _
                               New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                               CType(55 - CType(sString, Double), Single), zeichneArea.Top + 140 - iOffsetY)
 
@@ -348,32 +348,32 @@ Partial Public Class Achslast
         ' set to the named Color.Red counts as an overload; an equal ARGB value created another
         ' way does not.
         If Not LabelSelf.ForeColor = Color.Red Then
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), _
                                   CType(55 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
             ' Label64 is right-aligned to end at 51 and Label65 starts at 51, so the two labels
             ' read as one line that meets at that point.
-            Instring = PrintGetLabel("Label64") ' gemessenes Gesamtgewicht
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label64") ' gemessenes Gesamtgewicht
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                   CType(51 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label65") ' gemessenes Gesamtgewicht
-            e.Graphics.DrawString(Instring, _
+            sText = PrintGetLabel("Label65") ' gemessenes Gesamtgewicht
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                    51, zeichneArea.Top + 149 - iOffsetY)
         Else
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), _
                                   CType(55 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
             CurrentImage = PrintGetPicture("PictureBox3") 'Bild des Dreiecks beziehen
@@ -382,186 +382,186 @@ Partial Public Class Achslast
                 i = CType(49 - CType(sString, Double), Integer)
                 e.Graphics.DrawImage(CurrentImage, i, zeichneArea.Top + 145 - iOffsetY)
             End If
-            Instring = PrintGetLabel("Label64") ' gemessenes Gesamtgewicht
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label64") ' gemessenes Gesamtgewicht
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                                   CType(51 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label65") ' gemessenes Gesamtgewicht
-            e.Graphics.DrawString(Instring, _
+            sText = PrintGetLabel("Label65") ' gemessenes Gesamtgewicht
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                                    51, zeichneArea.Top + 149 - iOffsetY)
         End If
         ' The overall percentage starts at 57, just right of the right-aligned total at 55.
-        Instring = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117") ' gemessen Gesamtgewicht Prozent
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117") ' gemessen Gesamtgewicht Prozent
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), _
                               New SolidBrush(Color.Black), 57, zeichneArea.Top + 145 - iOffsetY)
 
         ' Each table row shows a left-aligned value at x 57 and another at x 85. These rows use
         ' the same y steps as the weight columns (120 to 140 in 4 mm steps).
-        Instring = PrintGetLabel("Label127") ' Offset zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label127") ' Offset zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          57, zeichneArea.Top + 124 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label132") ' Actual kg VA zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label132") ' Actual kg VA zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          85, zeichneArea.Top + 124 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label126") ' Offset zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label126") ' Offset zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          57, zeichneArea.Top + 128 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label131") ' Actual kg HA zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label131") ' Actual kg HA zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          85, zeichneArea.Top + 128 - iOffsetY)
 
-        Instring = PrintGetLabel("Label125") ' Offset zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label125") ' Offset zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          57, zeichneArea.Top + 132 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label130") ' Actual kg HA zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label130") ' Actual kg HA zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          85, zeichneArea.Top + 132 - iOffsetY)
 
-        Instring = PrintGetLabel("Label124") ' Offset zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label124") ' Offset zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          57, zeichneArea.Top + 136 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label129") ' Actual kg HA zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label129") ' Actual kg HA zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          85, zeichneArea.Top + 136 - iOffsetY)
 
-        Instring = PrintGetLabel("Label118") ' Offset zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label118") ' Offset zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          57, zeichneArea.Top + 140 - iOffsetY)
 
 
-        Instring = PrintGetLabel("Label128") ' Actual kg HA zeichnen
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label128") ' Actual kg HA zeichnen
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          85, zeichneArea.Top + 140 - iOffsetY)
 
-        Instring = PrintGetLabel("Label78") & " kg" ' Eig Ach Gew VA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label78") & " kg" ' Eig Ach Gew VA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 120 - iOffsetY)
-        Instring = PrintGetLabel("Label83") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label83") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 124 - iOffsetY)
-        Instring = PrintGetLabel("Label88") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label88") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 128 - iOffsetY)
-        Instring = PrintGetLabel("Label93") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label93") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 132 - iOffsetY)
-        Instring = PrintGetLabel("Label98") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label98") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 136 - iOffsetY)
-        Instring = PrintGetLabel("Label103") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label103") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(133 - CType(sString, Double), Single), zeichneArea.Top + 140 - iOffsetY)
         '*** Achslast Gewicht VA
-        Instring = "Total:" ' Titel
-        e.Graphics.DrawString(Instring, _
+        sText = "Total:" ' Titel
+        e.Graphics.DrawString(sText, _
                                 New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                 5, zeichneArea.Top + 145 - iOffsetY)
 
         LabelSelf = PrintGetLabelSelf("LabelVA")
         If Not LabelSelf.ForeColor = Color.Red Then
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), _
                                   CType(133 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
-            Instring = PrintGetLabel("Label57") ' Achslast VA
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label57") ' Achslast VA
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                   CType(129 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label35")
+            sText = PrintGetLabel("Label35")
             '*** Abfragen, ob der Bezeichner zweizeilig ist in der Liste
-            If Instring.Length < 20 Then
-                e.Graphics.DrawString(Instring, _
+            If sText.Length < 20 Then
+                e.Graphics.DrawString(sText, _
                              New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                              129, zeichneArea.Top + 149 - iOffsetY)
             Else
                 ' In this non-red branch the second part is still printed red with the triangle,
                 ' so a long Label35 always carries its own warning.
-                Strings = Instring.Split(CChar(","))
+                Strings = sText.Split(CChar(","))
                 e.Graphics.DrawString(Strings(0), _
                              New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                              129, zeichneArea.Top + 149 - iOffsetY)
@@ -575,36 +575,36 @@ Partial Public Class Achslast
                 End If
             End If
         Else
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), _
                                   CType(133 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
             CurrentImage = PrintGetPicture("PictureBox3") 'Bild des Dreiecks beziehen
             If CurrentImage IsNot Nothing Then
                 '*** Bild des Dreiecks anzeigen
-                Dim iString As Integer = CType(127 - CType(sString, Double), Integer)
-                e.Graphics.DrawImage(CurrentImage, iString, zeichneArea.Top + 145 - iOffsetY)
+                Dim iPosVA As Integer = CType(127 - CType(sString, Double), Integer)
+                e.Graphics.DrawImage(CurrentImage, iPosVA, zeichneArea.Top + 145 - iOffsetY)
             End If
-            Instring = PrintGetLabel("Label57") ' Achslast VA
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label57") ' Achslast VA
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                                   CType(129 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label35")
+            sText = PrintGetLabel("Label35")
             '*** Abfragen, ob der Bezeichner zweizeilig ist in der Liste
-            If Instring.Length < 20 Then
-                e.Graphics.DrawString(Instring, _
+            If sText.Length < 20 Then
+                e.Graphics.DrawString(sText, _
                              New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                              129, zeichneArea.Top + 149 - iOffsetY)
             Else
                 ' In the red branch the first part is printed black while the rest of the row is
                 ' red.
-                Strings2 = Instring.Split(CChar(","))
+                Strings2 = sText.Split(CChar(","))
                 e.Graphics.DrawString(Strings2(0), _
                              New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                              129, zeichneArea.Top + 149 - iOffsetY)
@@ -620,104 +620,104 @@ Partial Public Class Achslast
         End If
         ' The percentage starts 2 mm right of the VA column anchor at 133; the HA percentage does
         ' the same at 218.
-        Instring = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69") ' Achslast VA Prozent
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69") ' Achslast VA Prozent
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), _
                               New SolidBrush(Color.Black), 135, zeichneArea.Top + 145 - iOffsetY)
         '*** Achslast Gewicht HA
-        Instring = PrintGetLabel("Label74") & " kg" ' Eig Ach Gew VA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label74") & " kg" ' Eig Ach Gew VA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 120 - iOffsetY)
-        Instring = PrintGetLabel("Label81") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label81") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 124 - iOffsetY)
-        Instring = PrintGetLabel("Label86") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label86") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 128 - iOffsetY)
-        Instring = PrintGetLabel("Label91") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label91") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 132 - iOffsetY)
-        Instring = PrintGetLabel("Label96") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label96") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 136 - iOffsetY)
-        Instring = PrintGetLabel("Label101") & " kg" ' Eig Ach Gew HA
-        oGroesse = e.Graphics.MeasureString(Instring, _
+        sText = PrintGetLabel("Label101") & " kg" ' Eig Ach Gew HA
+        oGroesse = e.Graphics.MeasureString(sText, _
                          New Font("Microsoft Sans Serif", 9))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                          New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                          CType(216 - CType(sString, Double), Single), zeichneArea.Top + 140 - iOffsetY)
 
 
         LabelSelf = PrintGetLabelSelf("LabelHA")
         If Not LabelSelf.ForeColor = Color.Red Then
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Black), _
                                   CType(216 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
-            Instring = PrintGetLabel("Label58") ' Achslast VA
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label58") ' Achslast VA
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                   CType(212 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Instring, _
+            sText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Black), _
                                   212, zeichneArea.Top + 149 - iOffsetY)
         Else
-            Instring = LabelSelf.Text & " kg"
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = LabelSelf.Text & " kg"
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9, FontStyle.Bold), New SolidBrush(Color.Red), _
                                   CType(216 - CType(sString, Double), Single), zeichneArea.Top + 145 - iOffsetY)
             CurrentImage = PrintGetPicture("PictureBox3") 'Bild des Dreiecks beziehen
             If CurrentImage IsNot Nothing Then
                 '*** Bild des Dreiecks anzeigen
-                i_add = CType(210 - CType(sString, Double), Integer)
-                e.Graphics.DrawImage(CurrentImage, i_add, zeichneArea.Top + 145 - iOffsetY)
+                iPosHA = CType(210 - CType(sString, Double), Integer)
+                e.Graphics.DrawImage(CurrentImage, iPosHA, zeichneArea.Top + 145 - iOffsetY)
             End If
-            Instring = PrintGetLabel("Label58") ' Achslast VA
-            oGroesse = e.Graphics.MeasureString(Instring, _
+            sText = PrintGetLabel("Label58") ' Achslast VA
+            oGroesse = e.Graphics.MeasureString(sText, _
                                   New Font("Microsoft Sans Serif", 9))
             sString = oGroesse.Width
-            e.Graphics.DrawString(Instring, _
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                                   CType(212 - CType(sString, Double), Single), zeichneArea.Top + 149 - iOffsetY)
-            Instring = PrintGetLabel("Label53")
-            e.Graphics.DrawString(Instring, _
+            sText = PrintGetLabel("Label53")
+            e.Graphics.DrawString(sText, _
                                   New Font("Microsoft Sans Serif", 9), New SolidBrush(Color.Red), _
                                   212, zeichneArea.Top + 149 - iOffsetY)
         End If
 
-        Instring = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68") ' Achslast VA Prozent
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68") ' Achslast VA Prozent
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 9), _
                               New SolidBrush(Color.Black), 218, zeichneArea.Top + 145 - iOffsetY)
 
@@ -726,60 +726,60 @@ Partial Public Class Achslast
         ' With centre alignment, the x given to DrawString is the middle of the text, so each
         ' dimension label centres on its point in the drawing.
         oStringFormat.Alignment = StringAlignment.Center
-        Instring = "VA" ' VA
-        e.Graphics.DrawString(Instring, _
+        sText = "VA" ' VA
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                                New SolidBrush(Color.Black), 125, zeichneArea.Top + 92, oStringFormat)
 
-        Instring = "HA" ' HA
-        e.Graphics.DrawString(Instring, _
+        sText = "HA" ' HA
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                                New SolidBrush(Color.Black), 207, zeichneArea.Top + 92, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungZ") 'Z
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungZ") 'Z
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                                New SolidBrush(Color.Black), 130, zeichneArea.Top + 29, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungLaenge") ' Länge
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungLaenge") ' Länge
+        e.Graphics.DrawString(sText, _
                                New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                                New SolidBrush(Color.Black), 189, zeichneArea.Top + 29, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungY") ' Label Ladebordwand breit
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungY") ' Label Ladebordwand breit
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                               New SolidBrush(Color.Black), 247, zeichneArea.Top + 29, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungA") 'A
-        oGroesse = e.Graphics.MeasureString(Instring, New Font("Microsoft Sans Serif", 8))
+        sText = PrintGetLabel("LabelZeichnungA") 'A
+        oGroesse = e.Graphics.MeasureString(sText, New Font("Microsoft Sans Serif", 8))
         sString = oGroesse.Width
-        e.Graphics.DrawString(Instring, _
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                               New SolidBrush(Color.Black), CType(244 - CType(sString, Double), Single), zeichneArea.Top + 61)
 
-        Instring = PrintGetLabel("Label33") 'WB
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label33") 'WB
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8), _
                               New SolidBrush(Color.Black), 189, zeichneArea.Top + 61, oStringFormat)
 
-        Instring = PrintGetLabel("Label61") ' Rahmen
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("Label61") ' Rahmen
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 7), _
                               New SolidBrush(Color.Black), 135, zeichneArea.Top + 74)
 
-        Instring = PrintGetLabel("LabelZeichnungX1") 'X1
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungX1") 'X1
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                               New SolidBrush(Color.Black), 158, zeichneArea.Top + 96, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungX2") 'X2
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungX2") 'X2
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                               New SolidBrush(Color.Black), 198, zeichneArea.Top + 96, oStringFormat)
 
-        Instring = PrintGetLabel("LabelZeichnungWB") 'WB
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelZeichnungWB") 'WB
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
                               New SolidBrush(Color.Black), 168, zeichneArea.Top + 101, oStringFormat)
 
@@ -800,8 +800,8 @@ Partial Public Class Achslast
                 e.Graphics.DrawImage(CurrentImage, 228, zeichneArea.Top + 90)
             End If
         End If
-        Instring = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63") 'hinterer Überhang Prozent
-        e.Graphics.DrawString(Instring, _
+        sText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63") 'hinterer Überhang Prozent
+        e.Graphics.DrawString(sText, _
                               New Font("Microsoft Sans Serif", 8), _
                               New SolidBrush(Color.Black), 228, zeichneArea.Top + 100, oStringFormat)
         ' This exit keeps the normal path from falling into the error handler.
