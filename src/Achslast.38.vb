@@ -43,14 +43,14 @@ Partial Public Class Achslast
         ' Frame geometry in millimetres. The right edge lands at offSetX + 2 + BlattBreite -
         ' offSetX - 5 = BlattBreite - 3, and the bottom at BlattHoehe - 5, whatever the offsets
         ' are.
-        Dim imgX As Double = offSetX + 2
-        Dim imgY As Double = offSetY + 10
-        Dim imgW As Double = BlattBreite - offSetX - 5
-        Dim imgH As Double = BlattHoehe - offSetY - 15
+        Dim frameX As Double = offSetX + 2
+        Dim frameY As Double = offSetY + 10
+        Dim frameW As Double = BlattBreite - offSetX - 5
+        Dim frameH As Double = BlattHoehe - offSetY - 15
 
         Dim rClipping As New Rectangle
         Dim rPageSize As New Rectangle
-        Dim rImageSize As New Rectangle
+        Dim rFrame As New Rectangle
 
         ' New Rectangle has X and Y equal to 0. Only the size is set, so the clip and frame both
         ' start at the origin.
@@ -59,8 +59,8 @@ Partial Public Class Achslast
 
         ' Assigning the Double sizes to the Integer rectangle rounds to the nearest whole
         ' millimetre, with .5 rounding to even.
-        rImageSize.Width = imgW
-        rImageSize.Height = imgH
+        rFrame.Width = frameW
+        rFrame.Height = frameH
 
         ' Set before SetClip, the pen and every coordinate, so all numbers below are millimetres.
         ' Moving this line later would make them device units.
@@ -73,26 +73,26 @@ Partial Public Class Achslast
 
         ' From here on, 0,0 is the top-left corner of the frame. All later x and y values are
         ' measured from it.
-        g.TranslateTransform(imgX, imgY) ' to point at which you want to anchor the drawing
+        g.TranslateTransform(frameX, frameY) ' to point at which you want to anchor the drawing
 
 
         ' The pen width is 0.3 mm, because the page unit is already millimetres.
         Dim penRechteck As New Pen(Black, 0.3)
-        g.DrawRectangle(penRechteck, rImageSize)
+        g.DrawRectangle(penRechteck, rFrame)
 
         ' Separates a 13 mm footer band at the bottom of the frame, which holds the company name
         ' drawn at Bottom - 10.
-        g.DrawLine(penRechteck, 0, rImageSize.Bottom - 13, rImageSize.Width, rImageSize.Bottom - 13)
+        g.DrawLine(penRechteck, 0, rFrame.Bottom - 13, rFrame.Width, rFrame.Bottom - 13)
 
         Dim toffset As Integer = 0
 
-        ' rImageSize.Top is always 0 here, so this tests whether the frame is shorter than 172 mm.
+        ' rFrame.Top is always 0 here, so this tests whether the frame is shorter than 172 mm.
         ' The lowest table line sits at Top + 153 and must stay above the footer band that starts
         ' 19 mm above the bottom. For example, a frame 165 mm high gives toffset = 172 - 165 = 7,
         ' so every table row moves up 7 mm. Any frame 162 mm high or less stops at the 10 mm cap.
-        If rImageSize.Top + 153 > rImageSize.Bottom - 19 Then
+        If rFrame.Top + 153 > rFrame.Bottom - 19 Then
             ' Fläche reicht nicht aus
-            toffset = (rImageSize.Top + 153) - (rImageSize.Bottom - 19)
+            toffset = (rFrame.Top + 153) - (rFrame.Bottom - 19)
             If toffset > 10 Then
                 toffset = 10
             End If
@@ -132,7 +132,7 @@ Partial Public Class Achslast
         FirmaName = cEGList.GetValue("Text", "FirmenName")
         ' Company name in the footer band, 3 mm below the separator line.
         g.DrawString(FirmaName, New Font("Microsoft Sans Serif", 16, FontStyle.Bold),
-                     New SolidBrush(Black), 5, rImageSize.Bottom - 10)
+                     New SolidBrush(Black), 5, rFrame.Bottom - 10)
 
         FirmaName = ""
         FirmaName = cEGList.GetValue("Text", "FirmenLogo")
@@ -163,7 +163,7 @@ Partial Public Class Achslast
                 ' The logo must fit a 50 x 30 mm box anchored 2 mm inside the top-right corner of
                 ' the frame. A logo that already fits is drawn at its physical size.
                 If iWidth <= 50 And iHeight <= 30 Then
-                    g.DrawImage(Logo, rImageSize.Right - iWidth - 2, rImageSize.Top + 2, iWidth, iHeight)
+                    g.DrawImage(Logo, rFrame.Right - iWidth - 2, rFrame.Top + 2, iWidth, iHeight)
                 ElseIf iWidth > 50 Then
                     ' Scales the width to 50 mm and keeps the aspect ratio. For example, 100 x 40
                     ' becomes 50 x 20. If the height is then still above 30, it is scaled again to
@@ -179,7 +179,7 @@ Partial Public Class Achslast
                         iWidth = xxx
                         iHeight = zz
                     End If
-                    g.DrawImage(Logo, rImageSize.Right - iWidth - 2, rImageSize.Top + 2, iWidth, iHeight)
+                    g.DrawImage(Logo, rFrame.Right - iWidth - 2, rFrame.Top + 2, iWidth, iHeight)
                 ElseIf iHeight > 30 Then
                     ' This is reached only when the width is at most 50. Height is scaled to 30,
                     ' and width by the same factor. For example, 40 x 60 becomes 20 x 30.
@@ -193,7 +193,7 @@ Partial Public Class Achslast
                         iWidth = xxx
                         iHeight = zz
                     End If
-                    g.DrawImage(Logo, rImageSize.Right - iWidth - 2, rImageSize.Top + 2, iWidth, iHeight)
+                    g.DrawImage(Logo, rFrame.Right - iWidth - 2, rFrame.Top + 2, iWidth, iHeight)
                 End If
                 Logo.Dispose()
             End If
@@ -207,7 +207,7 @@ Partial Public Class Achslast
         ' by the handler.
         sText = CStr(DateTime.Now) & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
         g.DrawString(sText, New Font("Microsoft Sans Serif", 7),
-                    New SolidBrush(Black), 0, rImageSize.Bottom + 1)
+                    New SolidBrush(Black), 0, rFrame.Bottom + 1)
 
         sText = "AXLE-LOAD 2.0"
         Dim textsize2 As SizeF = g.MeasureString(sText, New Font("Microsoft Sans Serif", 7))
@@ -218,7 +218,7 @@ Partial Public Class Achslast
         ' Right-aligned so the text ends 1 mm beyond the frame's right edge, on the line just
         ' below the frame.
         g.DrawString(sText, New Font("Microsoft Sans Serif", 7),
-                    New SolidBrush(Black), rImageSize.Width + 1 - CDbl(sText2), rImageSize.Bottom + 1)
+                    New SolidBrush(Black), rFrame.Width + 1 - CDbl(sText2), rFrame.Bottom + 1)
 
 #End Region
 
@@ -227,15 +227,15 @@ Partial Public Class Achslast
 
         sText = "Achslastberechnung  " & PrintGetLabel("Label43") & " " & PrintGetLabel("Label1")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 11, FontStyle.Bold),
-                        New SolidBrush(Black), 5, rImageSize.Top + 5)
+                        New SolidBrush(Black), 5, rFrame.Top + 5)
 
         sText = PrintGetTextBox("TextKunde")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 10),
-                        New SolidBrush(Black), 5, rImageSize.Top + 10)
+                        New SolidBrush(Black), 5, rFrame.Top + 10)
 
         sText = PrintGetTextBox("TextFzg")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 10),
-                        New SolidBrush(Black), 5, rImageSize.Top + 16)
+                        New SolidBrush(Black), 5, rFrame.Top + 16)
 
         sZul_VA = PrintGetTextBox("TextZulVA")
         sZul_HA = PrintGetTextBox("TextZulHA")
@@ -249,20 +249,20 @@ Partial Public Class Achslast
 
         sText = "Zul. Achslast VA: " & sZul_VA & " kg" & " | " & "Zul. Achslast HA: " & sZul_HA & " kg" & " | " & "Zul. GG: " & sZul_GG & " kg"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 20)
+                        New SolidBrush(Black), 5, rFrame.Top + 20)
 
         sText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 10),
-                        New SolidBrush(Black), 5, rImageSize.Top + 25)
+                        New SolidBrush(Black), 5, rFrame.Top + 25)
 
         sText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 10),
-                        New SolidBrush(Black), 5, rImageSize.Top + 30)
+                        New SolidBrush(Black), 5, rFrame.Top + 30)
 
         sText = "Kühlgerät: " & PrintGetTextBox("TextKuehlGeraet")
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 10),
-                        New SolidBrush(Black), 5, rImageSize.Top + 35)
+                        New SolidBrush(Black), 5, rFrame.Top + 35)
 
 #End Region
 
@@ -271,31 +271,31 @@ Partial Public Class Achslast
         ' The legend starts at Top + 82, under the drawing, with 3 mm between lines.
         sText = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 82)
+                        New SolidBrush(Black), 5, rFrame.Top + 82)
 
         sText = "AL =" & vbTab & "Aufbaulänge außen"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 85)
+                        New SolidBrush(Black), 5, rFrame.Top + 85)
 
         sText = "WB =" & vbTab & "Radstand"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 88)
+                        New SolidBrush(Black), 5, rFrame.Top + 88)
 
         sText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 91)
+                        New SolidBrush(Black), 5, rFrame.Top + 91)
 
         sText = "X2 =" & vbTab & "Schwerpunktsabstand von Mitte HA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 94)
+                        New SolidBrush(Black), 5, rFrame.Top + 94)
 
         sText = "A1 =" & vbTab & "Schwerpunkt des Kühlgerätes"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 97)
+                        New SolidBrush(Black), 5, rFrame.Top + 97)
 
         sText = "A2 =" & vbTab & "Schwerpunkt der Ladebordwand"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                        New SolidBrush(Black), 5, rImageSize.Top + 100)
+                        New SolidBrush(Black), 5, rFrame.Top + 100)
 
 #End Region
 
@@ -305,52 +305,52 @@ Partial Public Class Achslast
         ' 55, 133 and 216.
         sText = "Gewichte"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Black), 5, rImageSize.Top + 116 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 116 - toffset)
 
         sText = "Gesamt"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Black), 41, rImageSize.Top + 116 - toffset)
+                        New SolidBrush(Black), 41, rFrame.Top + 116 - toffset)
 
         sText = "VA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Black), 123, rImageSize.Top + 116 - toffset)
+                        New SolidBrush(Black), 123, rFrame.Top + 116 - toffset)
 
         sText = "HA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                        New SolidBrush(Black), 205, rImageSize.Top + 116 - toffset)
+                        New SolidBrush(Black), 205, rFrame.Top + 116 - toffset)
 
         Dim penD As New Pen(Black, 0.2)
 
-        ' The separator lines use 120 and 144 without rImageSize.Top and rely on Top being 0. If
+        ' The separator lines use 120 and 144 without rFrame.Top and rely on Top being 0. If
         ' the frame origin ever moved, they would drift away from the rows drawn at Top + 120 and
         ' Top + 144.
-        g.DrawLine(penD, 5, 120 - toffset, rImageSize.Right - 20, 120 - toffset)
+        g.DrawLine(penD, 5, 120 - toffset, rFrame.Right - 20, 120 - toffset)
 
         sText = PrintGetLabel("Label80")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 120 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 120 - toffset)
 
         sText = PrintGetLabel("Label85")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label90")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label95")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label100")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label105")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 140 - toffset)
 
-        g.DrawLine(penD, 5, 144 - toffset, rImageSize.Right - 20, 144 - toffset)
+        g.DrawLine(penD, 5, 144 - toffset, rFrame.Right - 20, 144 - toffset)
 
 
         ' Right-aligned: each value starts at the column edge minus its measured width. For
@@ -360,42 +360,42 @@ Partial Public Class Achslast
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 120 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 120 - toffset)
 
         sText = PrintGetLabel("Label113") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label111") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label109") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label77") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label73") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 140 - toffset)
 
         Dim cl As Label = PrintGetLabelSelf("LabelGG")
 
@@ -406,43 +406,43 @@ Partial Public Class Achslast
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Black), 55 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Black), 55 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             sText = PrintGetLabel("Label64")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             ' Label64 ends at x 51 and Label65 starts there, so the two texts meet at that point.
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 51 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 51 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             sText = PrintGetLabel("Label65")
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 51, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 51, rFrame.Top + 149 - toffset)
 
         Else
 
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Red), 55 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Red), 55 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             pImg = PrintGetPicture("PictureBox3")
             If Not (pImg Is Nothing) Then
                 ' The warning image starts 6 mm left of the right-aligned total, at 49 versus 55,
                 ' so it sits in front of the number.
                 Dim ww As Integer = 49 - CDbl(sText2)
-                g.DrawImage(pImg, ww, rImageSize.Top + 145 - toffset)
+                g.DrawImage(pImg, ww, rFrame.Top + 145 - toffset)
             End If
 
             sText = PrintGetLabel("Label64")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 51 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 51 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             sText = PrintGetLabel("Label65")
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 51, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 51, rFrame.Top + 149 - toffset)
 
         End If
 
@@ -450,68 +450,68 @@ Partial Public Class Achslast
         ' Left-aligned at 57, just right of the total's column edge at 55.
         sText = PrintGetLabel("Label119") & "% " & PrintGetLabel("Label117")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 145 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 145 - toffset)
 
         sText = PrintGetLabel("Label127")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         ' The middle block is left-aligned in two columns at x 57 and x 85.
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label132")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 85, rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 85, rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label126")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label131")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 85, rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 85, rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label125")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label130")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 85, rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 85, rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label124")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label129")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 85, rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 85, rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label118")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 57, rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 57, rFrame.Top + 140 - toffset)
 
         sText = PrintGetLabel("Label128")
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 85, rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 85, rFrame.Top + 140 - toffset)
 
         'VA
 
@@ -520,47 +520,47 @@ Partial Public Class Achslast
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 120 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 120 - toffset)
 
         sText = PrintGetLabel("Label83") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label88") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label93") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label98") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label103") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 140 - toffset)
 
 
         sText = "Total:"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 5, rImageSize.Top + 145 - toffset)
+                        New SolidBrush(Black), 5, rFrame.Top + 145 - toffset)
 
         cl = PrintGetLabelSelf("LabelVA")
 
@@ -571,13 +571,13 @@ Partial Public Class Achslast
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Black), 133 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Black), 133 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             sText = PrintGetLabel("Label57")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 129 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 129 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             ' ab Achslast 9999, oder 999.99 PLW
 
@@ -588,16 +588,16 @@ Partial Public Class Achslast
             ' jumps to the error handler.
             If sText.Length < 20 Then
                 g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 129, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 129, rFrame.Top + 149 - toffset)
             Else
                 Dim sTT As String() = sText.Split(",")
                 g.DrawString(sTT(0), New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 129, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 129, rFrame.Top + 149 - toffset)
                 g.DrawString(sTT(1), New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 120, rImageSize.Top + 153 - toffset)
+                     New SolidBrush(Red), 120, rFrame.Top + 153 - toffset)
                 pImg = PrintGetPicture("PictureBox3")
                 If Not (pImg Is Nothing) Then
-                    ' The y position omits rImageSize.Top and relies on Top being 0. Without a
+                    ' The y position omits rFrame.Top and relies on Top being 0. Without a
                     ' size, DrawImage uses the image's own physical size.
                     g.DrawImage(pImg, 115, 153 - toffset)
                 End If
@@ -609,36 +609,36 @@ Partial Public Class Achslast
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Red), 133 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Red), 133 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             pImg = PrintGetPicture("PictureBox3")
             If Not (pImg Is Nothing) Then
                 ' Same layout as the total column: the image starts 6 mm before the VA total's
                 ' start, at 127 versus 133.
                 pp = 127 - CDbl(sText2)
-                g.DrawImage(pImg, pp, rImageSize.Top + 145 - toffset)
+                g.DrawImage(pImg, pp, rFrame.Top + 145 - toffset)
             End If
 
             sText = PrintGetLabel("Label57")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 129 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 129 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             ' ab Achslast 9999, oder 999.99 PLW
 
             sText = PrintGetLabel("Label35")
             If sText.Length < 20 Then
                 g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 129, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 129, rFrame.Top + 149 - toffset)
             Else
                 ' The red second line and warning image depend only on text length here. This
                 ' gives the same output as the black branch, regardless of the label colour.
                 Dim sTT As String() = sText.Split(",")
                 g.DrawString(sTT(0), New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 129, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 129, rFrame.Top + 149 - toffset)
                 g.DrawString(sTT(1), New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 120, rImageSize.Top + 153 - toffset)
+                     New SolidBrush(Red), 120, rFrame.Top + 153 - toffset)
                 pImg = PrintGetPicture("PictureBox3")
                 If Not (pImg Is Nothing) Then
                     g.DrawImage(pImg, 115, 153 - toffset)
@@ -650,7 +650,7 @@ Partial Public Class Achslast
 
         sText = PrintGetLabel("LabelProzVA") & "% " & PrintGetLabel("Label69")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                    New SolidBrush(Black), 135, rImageSize.Top + 145 - toffset)
+                    New SolidBrush(Black), 135, rFrame.Top + 145 - toffset)
 
         'HA
 
@@ -659,42 +659,42 @@ Partial Public Class Achslast
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 120 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 120 - toffset)
 
         sText = PrintGetLabel("Label81") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 124 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 124 - toffset)
 
         sText = PrintGetLabel("Label86") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 128 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 128 - toffset)
 
         sText = PrintGetLabel("Label91") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 132 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 132 - toffset)
 
         sText = PrintGetLabel("Label96") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 136 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 136 - toffset)
 
         sText = PrintGetLabel("Label101") & " kg"
         textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
         sText2 = textsize2.Width
 
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 140 - toffset)
+                        New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 140 - toffset)
 
         cl = PrintGetLabelSelf("LabelHA")
 
@@ -703,47 +703,47 @@ Partial Public Class Achslast
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Black), 216 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Black), 216 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             sText = PrintGetLabel("Label58")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 212 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 212 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             sText = PrintGetLabel("Label53")
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Black), 212, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Black), 212, rFrame.Top + 149 - toffset)
 
         Else
 
             textsize2 = g.MeasureString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold))
             sText2 = textsize2.Width
             g.DrawString(cl.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold),
-                     New SolidBrush(Red), 216 - CDbl(sText2), rImageSize.Top + 145 - toffset)
+                     New SolidBrush(Red), 216 - CDbl(sText2), rFrame.Top + 145 - toffset)
 
             pImg = PrintGetPicture("PictureBox3")
             If Not (pImg Is Nothing) Then
                 ' The image starts 6 mm before the HA total's start, at 210 versus 216.
                 Dim ww As Integer = 210 - CDbl(sText2)
-                g.DrawImage(pImg, ww, rImageSize.Top + 145 - toffset)
+                g.DrawImage(pImg, ww, rFrame.Top + 145 - toffset)
             End If
 
             sText = PrintGetLabel("Label58")
             textsize2 = g.MeasureString(sText, New Font("Microsoft Sans Serif", 9))
             sText2 = textsize2.Width
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 212 - CDbl(sText2), rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 212 - CDbl(sText2), rFrame.Top + 149 - toffset)
 
             sText = PrintGetLabel("Label53")
             g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                     New SolidBrush(Red), 212, rImageSize.Top + 149 - toffset)
+                     New SolidBrush(Red), 212, rFrame.Top + 149 - toffset)
 
         End If
 
         sText = PrintGetLabel("LabelProzHA") & "% " & PrintGetLabel("Label68")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 9),
-                        New SolidBrush(Black), 218, rImageSize.Top + 145 - toffset)
+                        New SolidBrush(Black), 218, rFrame.Top + 145 - toffset)
 
 #End Region
 
@@ -760,70 +760,70 @@ Partial Public Class Achslast
 
         sText = "VA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 125, rImageSize.Top + 92, sf)
+                                    New SolidBrush(Black), 125, rFrame.Top + 92, sf)
 
         sText = "HA"
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 207, rImageSize.Top + 92, sf)
+                                    New SolidBrush(Black), 207, rFrame.Top + 92, sf)
 
         sText = PrintGetLabel("LabelZeichnungZ")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 130, rImageSize.Top + 29, sf)
+                                    New SolidBrush(Black), 130, rFrame.Top + 29, sf)
 
 
         sText = PrintGetLabel("LabelZeichnungLaenge")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 189, rImageSize.Top + 29, sf)
+                                    New SolidBrush(Black), 189, rFrame.Top + 29, sf)
 
 
         sText = PrintGetLabel("LabelZeichnungA1")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 135, rImageSize.Top + 49)
+                                    New SolidBrush(Black), 135, rFrame.Top + 49)
 
         sText = PrintGetLabel("LabelZeichnungA2")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 237, rImageSize.Top + 61, sf)
+                                    New SolidBrush(Black), 237, rFrame.Top + 61, sf)
 
         sText = PrintGetLabel("Label33")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                                    New SolidBrush(Black), 189, rImageSize.Top + 61, sf)
+                                    New SolidBrush(Black), 189, rFrame.Top + 61, sf)
 
         sText = PrintGetLabel("Label61")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 7),
-                                    New SolidBrush(Black), 135, rImageSize.Top + 74)
+                                    New SolidBrush(Black), 135, rFrame.Top + 74)
 
 
         sText = PrintGetLabel("LabelZeichnungX1")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 158, rImageSize.Top + 96, sf)
+                                    New SolidBrush(Black), 158, rFrame.Top + 96, sf)
 
         sText = PrintGetLabel("LabelZeichnungX2")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 198, rImageSize.Top + 96, sf)
+                                    New SolidBrush(Black), 198, rFrame.Top + 96, sf)
 
         sText = PrintGetLabel("LabelZeichnungWB")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 168, rImageSize.Top + 101, sf)
+                                    New SolidBrush(Black), 168, rFrame.Top + 101, sf)
 
         ' ab Achslast 9999, oder 999.99 PLW
         Dim lZU As Label = PrintGetLabelSelf("LabelZeichnungUeberhang")
         ' A red overhang label is printed in red, with the warning image 6 mm above its value.
         If Not (lZU.ForeColor = Red) Then
             g.DrawString(lZU.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Black), 226, rImageSize.Top + 96, sf)
+                                    New SolidBrush(Black), 226, rFrame.Top + 96, sf)
         Else
             g.DrawString(lZU.Text, New Font("Microsoft Sans Serif", 8, FontStyle.Bold),
-                                    New SolidBrush(Red), 226, rImageSize.Top + 96, sf)
+                                    New SolidBrush(Red), 226, rFrame.Top + 96, sf)
             pImg = PrintGetPicture("PictureBox3")
             If Not (pImg Is Nothing) Then
-                g.DrawImage(pImg, 226, rImageSize.Top + 90)
+                g.DrawImage(pImg, 226, rFrame.Top + 90)
             End If
         End If
 
         ' Centred on the same x as the overhang value, one row below it.
         sText = PrintGetLabel("LabelProzUeberhang") & " % " & PrintGetLabel("Label63")
         g.DrawString(sText, New Font("Microsoft Sans Serif", 8),
-                                    New SolidBrush(Black), 226, rImageSize.Top + 100, sf)
+                                    New SolidBrush(Black), 226, rFrame.Top + 100, sf)
 
 
 #End Region

@@ -24,7 +24,7 @@ Partial Public Class Achslast
         iCurrPage += 1
 
         Dim sPaintText As String = ""                                           ' Druck-Text
-        Dim RectPage, RectDinA4 As Rectangle                                    ' Rechtecke DinA4 + PageArea
+        Dim RectPage, RectRahmen As Rectangle                                   ' Rechtecke DinA4 + PageArea
         Dim bounds As Rectangle = e.MarginBounds                                ' Seiten-Dimensionen  310/473
         ' The origin moves 2 mm right and 10 mm down from the sheet offsets. The area shrinks by
         ' offset + 5 mm in width and offset + 15 mm in height. Example: a 297 mm wide sheet with
@@ -43,10 +43,10 @@ Partial Public Class Achslast
         ' Rechtecke(Druckseite + Druckbereich) erzeugen (Auflistungsklasse Rectangle)
         RectPage.Width = Me.BlattBreite + 2
         RectPage.Height = Me.BlattHoehe + 2
-        ' RectDinA4 keeps X and Y at 0. The Double sizes are rounded to whole millimetres when
+        ' RectRahmen keeps X and Y at 0. The Double sizes are rounded to whole millimetres when
         ' stored in the Integer fields of Rectangle.
-        RectDinA4.Width = BlattBreite
-        RectDinA4.Height = BlattHoehe
+        RectRahmen.Width = BlattBreite
+        RectRahmen.Height = BlattHoehe
 
         ' From here on, every coordinate, size and pen width is in millimetres, so the 0.3F pens
         ' are 0.3 mm wide. Font sizes stay in points because the Font constructors below use their
@@ -55,19 +55,19 @@ Partial Public Class Achslast
         ' The clip is set before the translation below. It therefore covers the full sheet plus 2
         ' mm from the physical page origin and does not move with the drawing origin.
         e.Graphics.SetClip(RectPage)                                        ' Seite festlegen
-        ' After this translation, (0,0) is the top-left corner of RectDinA4. So RectDinA4.Top is
-        ' always 0, and an absolute value such as 120 - iOffsetY lines up with RectDinA4.Top + 120
+        ' After this translation, (0,0) is the top-left corner of RectRahmen. So RectRahmen.Top is
+        ' always 0, and an absolute value such as 120 - iOffsetY lines up with RectRahmen.Top + 120
         ' - iOffsetY.
         e.Graphics.TranslateTransform(dOffsetX, dOffsetY)                   ' Nullpunkt setzen
 
 
         ' Druckbereich zeichnen
-        e.Graphics.DrawRectangle(New Pen(Drawing.Color.Black, 0.3F), RectDinA4)
+        e.Graphics.DrawRectangle(New Pen(Drawing.Color.Black, 0.3F), RectRahmen)
 
         ' Trennlinie (ca. 15mm)
         e.Graphics.DrawLine(New Pen(Drawing.Color.Black, 0.3F), _
-          0, RectDinA4.Bottom - 13, _
-          RectDinA4.Width, RectDinA4.Bottom - 13)
+          0, RectRahmen.Bottom - 13, _
+          RectRahmen.Width, RectRahmen.Bottom - 13)
 
         ' Versatz ermitteln (bei KÃ¶pfen mit FÃ¶rder etc.)
         iOffsetY = 0
@@ -75,8 +75,8 @@ Partial Public Class Achslast
         ' the bottom of the area. If they would overlap, the table moves up by the overlap, but by
         ' at most 10 mm. Example: an area height of 160 gives 153 - 141 = 12, which is capped to
         ' 10. A height of 175 gives 156, so there is no shift.
-        If (RectDinA4.Top + 153 > (RectDinA4.Bottom - 19)) Then
-            iOffsetY = (RectDinA4.Top + 153) - (RectDinA4.Bottom - 19)
+        If (RectRahmen.Top + 153 > (RectRahmen.Bottom - 19)) Then
+            iOffsetY = (RectRahmen.Top + 153) - (RectRahmen.Bottom - 19)
             If iOffsetY > 10 Then iOffsetY = 10
         End If
 
@@ -119,7 +119,7 @@ Partial Public Class Achslast
         ' with default values if it is missing.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 16, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Bottom - 10)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Bottom - 10)
 
 
         ' Logo bzw. Firmenschriftzug einlesen und zeichnen
@@ -147,7 +147,7 @@ Partial Public Class Achslast
                     ' The logo must fit a 50 x 30 mm box in the top right corner, 2 mm in from the
                     ' right edge and from the top.
                     If BildX <= 50 And BildY <= 30 Then                             ' passt GrÃ¶ÃŸe ?
-                        e.Graphics.DrawImage(img, (RectDinA4.Right - BildX) - 2, RectDinA4.Top + 2, BildX, BildY)
+                        e.Graphics.DrawImage(img, (RectRahmen.Right - BildX) - 2, RectRahmen.Top + 2, BildX, BildY)
                     Else
                         ' Width is checked first. The height branch only runs when the width
                         ' already fits.
@@ -170,7 +170,7 @@ Partial Public Class Achslast
                                 BildY = iNeueY1
                             End If
 
-                            e.Graphics.DrawImage(img, (RectDinA4.Right - BildX) - 2, RectDinA4.Top + 2, BildX, BildY)
+                            e.Graphics.DrawImage(img, (RectRahmen.Right - BildX) - 2, RectRahmen.Top + 2, BildX, BildY)
 
                         ElseIf BildY > 30 Then                                      ' Bild zu groÃŸ? vertikal verkleinern
                             ' Dividing by BildY / 30 makes the height exactly 30 mm and keeps the
@@ -188,7 +188,7 @@ Partial Public Class Achslast
                                 BildY = iNeueY1
                             End If
 
-                            e.Graphics.DrawImage(img, (RectDinA4.Right - BildX) - 2, RectDinA4.Top + 2, BildX, BildY)
+                            e.Graphics.DrawImage(img, (RectRahmen.Right - BildX) - 2, RectRahmen.Top + 2, BildX, BildY)
                         End If
                     End If
                     img.Dispose()
@@ -198,11 +198,11 @@ Partial Public Class Achslast
 
         ' Dateiname und Datum aufzeichnen
         sPaintText = DateTime.Now & "   " & GetFileNameWithoutPath(RegisterKarte.SelectedTab.Name)
-        ' The timestamp and tab name are drawn 1 mm below the frame, outside RectDinA4 but still
+        ' The timestamp and tab name are drawn 1 mm below the frame, outside RectRahmen but still
         ' inside the clip rectangle.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 7), _
-          New SolidBrush(Drawing.Color.Black), 0, RectDinA4.Bottom + 1)
+          New SolidBrush(Drawing.Color.Black), 0, RectRahmen.Bottom + 1)
 
         ' Label Copyrights
         sPaintText = "AXLE-LOAD 2.0"
@@ -211,25 +211,25 @@ Partial Public Class Achslast
         Dim sTextlaenge As String = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 7)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 7), _
-          New SolidBrush(Drawing.Color.Black), (RectDinA4.Width + 1) - CDbl(sTextlaenge), RectDinA4.Bottom + 1)
+          New SolidBrush(Drawing.Color.Black), (RectRahmen.Width + 1) - CDbl(sTextlaenge), RectRahmen.Bottom + 1)
 
         ' Ãœberschrift Berechnung + Modell
         sPaintText = "Achslastberechnung  " & PrintGetLabel("Label17") & " " & PrintGetLabel("Label1")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 11, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 5)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 5)
 
         ' Kunde-Feld auslesen und eintragen
         sPaintText = PrintGetTextBox("TextKunde")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 10), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 10)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 10)
 
         ' Fahrzeugnummer-Feld auslesen und eintragen
         sPaintText = PrintGetTextBox("TextFzg")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 10), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 16)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 16)
 
         ' Texte fÃ¼r Achslasten erzeugen
         zulVA = PrintGetTextBox("TextZulVA")
@@ -246,19 +246,19 @@ Partial Public Class Achslast
            "Zul. GG: " & zulGG & " kg"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 20)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 20)
 
         ' Label Aufbau
         sPaintText = "Aufbau: " & PrintGetTextBox("TextAufbauArt")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 10), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 25)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 25)
 
         ' Label LadebordWand
         sPaintText = "Ladebordwand: " & PrintGetTextBox("TextSELLAVIO")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 10), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 30)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 30)
 
         ' Infotext Z 
         sPaintText = "Z =" & vbTab & "Mitte VA bis Aufbaubeginn"
@@ -266,49 +266,49 @@ Partial Public Class Achslast
         ' placed on the plan drawing.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 79)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 79)
 
         ' Infotext AL 
         sPaintText = "AL =" & vbTab & "Aufbaulänge außen"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 82)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 82)
 
         ' Infotext WB1
         sPaintText = "WB1 =" & vbTab & "Radstand von 1. - 2. Achse"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 85)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 85)
 
         ' Infotext WB2
         sPaintText = "WB2 =" & vbTab & "Radstand von 2. - 3. Achse"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 88)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 88)
 
         ' Infotext WBT
         sPaintText = "WBT =" & vbTab & "Theoretischer Radstand"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 91)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 91)
 
         ' Infotext X1
         sPaintText = "X1 =" & vbTab & "Schwerpunktsabstand von Mitte VA"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 94)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 94)
 
         ' Infotext X2
         sPaintText = "X2 =" & vbTab & "Schwerpunktsabstand vom theoretischen Radstand"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 97)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 97)
 
         ' Infotext A
         sPaintText = "A =" & vbTab & "Schwerpunkt der Ladebordwand"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 100)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 100)
 
         ' Label Gewichte
         sPaintText = "Gewichte"
@@ -316,73 +316,73 @@ Partial Public Class Achslast
         ' block above are not.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 116 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 116 - iOffsetY)
 
         ' Label Gesamt
         sPaintText = "Gesamt"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 5 + 36, RectDinA4.Top + 116 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5 + 36, RectRahmen.Top + 116 - iOffsetY)
 
         ' Label VA
         sPaintText = "VA"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 118 + 5, RectDinA4.Top + 116 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 118 + 5, RectRahmen.Top + 116 - iOffsetY)
 
         ' Label HA
         sPaintText = "Hinterachsen gesamt"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-          New SolidBrush(Drawing.Color.Black), 190 + 5, RectDinA4.Top + 116 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 190 + 5, RectRahmen.Top + 116 - iOffsetY)
 
 
         ' -------------------------------------------------------------------------
 
         ' Linie
         e.Graphics.DrawLine(New Pen(Drawing.Color.Black, 0.2F), 5, 120 - iOffsetY, _
-          RectDinA4.Right - 20, 120 - iOffsetY)
+          RectRahmen.Right - 20, 120 - iOffsetY)
 
 
         ' Label Leergewicht
         sPaintText = PrintGetLabel("Label80")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 120 - iOffsetY)
 
         ' Label LeergewichtVA
         sPaintText = PrintGetLabel("Label85")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA
         sPaintText = PrintGetLabel("Label90")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 128 - iOffsetY)
 
         ' Label BruttogewichtHA
         sPaintText = PrintGetLabel("Label95")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 132 - iOffsetY)
 
         ' Label Anhaengelast
         sPaintText = PrintGetLabel("Label100")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 136 - iOffsetY)
 
         ' Label Aufbaugewicht
         sPaintText = PrintGetLabel("Label105")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 140 - iOffsetY)
 
         ' Linie
         e.Graphics.DrawLine(New Pen(Drawing.Color.Black, 0.2F), 5, 144 - iOffsetY, _
-          RectDinA4.Right - 20, 144 - iOffsetY)
+          RectRahmen.Right - 20, 144 - iOffsetY)
 
         ' Label Leergewicht kg
         sPaintText = PrintGetLabel("Label115") & " kg"
@@ -391,42 +391,42 @@ Partial Public Class Achslast
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 120 - iOffsetY)
 
         ' Label LeergewichtVA kg
         sPaintText = PrintGetLabel("Label113") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA kg
         sPaintText = PrintGetLabel("Label111") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 128 - iOffsetY)
 
         ' Label BruttogewichtHA kg
         sPaintText = PrintGetLabel("Label109") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 132 - iOffsetY)
 
         ' Label AnhÃ¤ngelast kg
         sPaintText = PrintGetLabel("Label77") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 136 - iOffsetY)
 
         ' Label Aufbaugewicht kg
         sPaintText = PrintGetLabel("Label73") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 140 - iOffsetY)
 
         ' AnhÃ¤ngelast GG
         Dim Labelside As Label
@@ -437,7 +437,7 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 55 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
 
             ' AnhÃ¤ngelast GG Text
@@ -447,19 +447,19 @@ Partial Public Class Achslast
             ' at the same point.
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Black), 51 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Black), 51 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' AnhÃ¤ngelast GG Text(%)
             sPaintText = PrintGetLabel("Label65")
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Black), 51, RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Black), 51, RectRahmen.Top + 149 - iOffsetY)
 
         Else
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 55 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 55 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
@@ -467,7 +467,7 @@ Partial Public Class Achslast
                 ' The image starts 6 mm left of where the right-aligned value begins. DrawImage
                 ' without a size draws it at its physical size taken from its resolution.
                 Dim iPosX As Integer = 49 - CDbl(sTextlaenge)
-                e.Graphics.DrawImage(img, iPosX, RectDinA4.Top + 145 - iOffsetY)
+                e.Graphics.DrawImage(img, iPosX, RectRahmen.Top + 145 - iOffsetY)
             End If
 
             ' AnhÃ¤ngelast GG Text
@@ -475,13 +475,13 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Red), 51 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Red), 51 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' AnhÃ¤ngelast GG Text(%)
             sPaintText = PrintGetLabel("Label65")
             e.Graphics.DrawString(sPaintText, _
              New Font("Microsoft Sans Serif", 9), _
-             New SolidBrush(Drawing.Color.Red), 51, RectDinA4.Top + 149 - iOffsetY)
+             New SolidBrush(Drawing.Color.Red), 51, RectRahmen.Top + 149 - iOffsetY)
         End If
 
         ' Label Anteil Leergewicht kg
@@ -489,7 +489,7 @@ Partial Public Class Achslast
         ' The percentage follows directly right of the column that ends at 55 mm.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 145 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 145 - iOffsetY)
 
         ' Label LeergewichtVA kg VA
         sPaintText = PrintGetLabel("Label127")
@@ -498,112 +498,112 @@ Partial Public Class Achslast
         ' 57 mm and 85 mm, between the total column and the VA column.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 124 - iOffsetY)
 
         ' Label LeergewichtVA kg HA1
         sPaintText = PrintGetLabel("Label132")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57 + 28, RectRahmen.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA kg VA
         sPaintText = PrintGetLabel("Label126")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 128 - iOffsetY)
 
         ' Label LeergewichtHA kg HA1
         sPaintText = PrintGetLabel("Label131")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57 + 28, RectRahmen.Top + 128 - iOffsetY)
 
         ' Label BruttoHA kg VA
         sPaintText = PrintGetLabel("Label125")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 132 - iOffsetY)
 
         ' Label BruttoHA kg HA1
         sPaintText = PrintGetLabel("Label130")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57 + 28, RectRahmen.Top + 132 - iOffsetY)
 
         ' Label Anhaengelast kg VA
         sPaintText = PrintGetLabel("Label124")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 136 - iOffsetY)
 
         ' Label Anhaengelast kg HA1
         sPaintText = PrintGetLabel("Label129")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57 + 28, RectRahmen.Top + 136 - iOffsetY)
         '----------------------------------
         ' Label Aufbaugewicht kg VA
         sPaintText = PrintGetLabel("Label118")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57, RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57, RectRahmen.Top + 140 - iOffsetY)
 
         ' Label Aufbaugewicht kg HA1
         sPaintText = PrintGetLabel("Label128")
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 57 + 28, RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 57 + 28, RectRahmen.Top + 140 - iOffsetY)
 
         ' Label Leergewicht 
         sPaintText = PrintGetLabel("Label78") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 120 - iOffsetY)
 
         ' Label LeergewichtVA 
         sPaintText = PrintGetLabel("Label83") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
          New Font("Microsoft Sans Serif", 9), _
-         New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+         New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 124 - iOffsetY)
 
         ' Label LeergewichtHA 
         sPaintText = PrintGetLabel("Label88") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 128 - iOffsetY)
 
         ' Label BruttogewichtHA 
         sPaintText = PrintGetLabel("Label93") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 132 - iOffsetY)
 
         ' Label Anhaengelast 
         sPaintText = PrintGetLabel("Label98") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 136 - iOffsetY)
 
         ' Label Aufbaugewicht  
         sPaintText = PrintGetLabel("Label103") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 140 - iOffsetY)
 
 
         '-----------------------------------------------------------------------------------
@@ -611,7 +611,7 @@ Partial Public Class Achslast
         sPaintText = "Total:"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 5, RectDinA4.Top + 145 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 5, RectRahmen.Top + 145 - iOffsetY)
 
         ' Label Total LeergewichtVA kg 
         Labelside = PrintGetLabelSelf("LabelVA")
@@ -621,14 +621,14 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 133 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
             ' Label Endergebnis VA kg
             sPaintText = PrintGetLabel("Label57")
             sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Black), 129 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 129 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' Text
             sPaintText = PrintGetLabel("Label35")
@@ -639,17 +639,17 @@ Partial Public Class Achslast
             If sPaintText.Length < 20 Then
                 e.Graphics.DrawString(sPaintText, _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Black), 129, RectDinA4.Top + 149 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Black), 129, RectRahmen.Top + 149 - iOffsetY)
             Else
                 Dim arrSidename() As String = sPaintText.Split(",")
                 e.Graphics.DrawString(arrSidename(0), _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Black), 129, RectDinA4.Top + 149 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Black), 129, RectRahmen.Top + 149 - iOffsetY)
                 e.Graphics.DrawString(arrSidename(1), _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Red), 129 - 9, RectDinA4.Top + 149 + 4 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Red), 129 - 9, RectRahmen.Top + 149 + 4 - iOffsetY)
                 img = PrintGetPicture("PictureBox3")
-                ' The absolute y of 153 equals RectDinA4.Top + 153 because Top is 0. The image
+                ' The absolute y of 153 equals RectRahmen.Top + 153 because Top is 0. The image
                 ' sits beside the red second text part.
                 If img IsNot Nothing Then e.Graphics.DrawImage(img, 115, 153 - iOffsetY)
             End If
@@ -657,13 +657,13 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 133 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 133 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
             If img IsNot Nothing Then
                 Dim iPos As Integer = 127 - CDbl(sTextlaenge)
-                e.Graphics.DrawImage(img, iPos, RectDinA4.Top + 145 - iOffsetY)
+                e.Graphics.DrawImage(img, iPos, RectRahmen.Top + 145 - iOffsetY)
             End If
 
             ' Label Endergebnis VA kg
@@ -671,22 +671,22 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Red), 129 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 129 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label35")
             If sPaintText.Length < 20 Then
                 e.Graphics.DrawString(sPaintText, _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Red), 129, RectDinA4.Top + 149 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Red), 129, RectRahmen.Top + 149 - iOffsetY)
             Else
                 Dim arrSidename() As String = sPaintText.Split(",")
                 e.Graphics.DrawString(arrSidename(0), _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Black), 129, RectDinA4.Top + 149 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Black), 129, RectRahmen.Top + 149 - iOffsetY)
                 e.Graphics.DrawString(arrSidename(1), _
                   New Font("Microsoft Sans Serif", 9), _
-                  New SolidBrush(Drawing.Color.Red), 129 - 9, RectDinA4.Top + 149 + 4 - iOffsetY)
+                  New SolidBrush(Drawing.Color.Red), 129 - 9, RectRahmen.Top + 149 + 4 - iOffsetY)
                 img = PrintGetPicture("PictureBox3")
                 If img IsNot Nothing Then e.Graphics.DrawImage(img, 115, 153 - iOffsetY)
             End If
@@ -697,49 +697,49 @@ Partial Public Class Achslast
         ' The percentage follows directly right of the VA column that ends at 133 mm.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 135, RectDinA4.Top + 145 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 135, RectRahmen.Top + 145 - iOffsetY)
 
         ' Label LeergewichtHA kg HA2
         sPaintText = PrintGetLabel("Label74") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 120 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 120 - iOffsetY)
 
         ' Label LeergewichtHA kg HA2
         sPaintText = PrintGetLabel("Label81") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 124 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 124 - iOffsetY)
 
         ' Label BruttoHA kg HA2
         sPaintText = PrintGetLabel("Label86") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 128 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 128 - iOffsetY)
 
         ' Label Anhaengelast kg HA2
         sPaintText = PrintGetLabel("Label91") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 132 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 132 - iOffsetY)
 
         ' Label Aufbaugewicht kg HA2
         sPaintText = PrintGetLabel("Label96") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 136 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 136 - iOffsetY)
 
         ' Endergebnis HA
         sPaintText = PrintGetLabel("Label101") & " kg"
         sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 140 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 140 - iOffsetY)
 
         ' Total HA
         Labelside = PrintGetLabelSelf("LabelHA")
@@ -748,31 +748,31 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 216 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
             ' Label Anhaengelast kg HA2
             sPaintText = PrintGetLabel("Label58")
             sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Black), 212 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 212 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label53")
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Black), 212, RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Black), 212, RectRahmen.Top + 149 - iOffsetY)
         Else
             sTextlaenge = e.Graphics.MeasureString(Labelside.Text & " kg", New Font("Microsoft Sans Serif", 9, FontStyle.Bold)).Width
             e.Graphics.DrawString(Labelside.Text & " kg", _
               New Font("Microsoft Sans Serif", 9, FontStyle.Bold), _
-              New SolidBrush(Drawing.Color.Red), 216 - CDbl(sTextlaenge), RectDinA4.Top + 145 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 216 - CDbl(sTextlaenge), RectRahmen.Top + 145 - iOffsetY)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
             If img IsNot Nothing Then
                 Dim iPos As Integer = 210 - CDbl(sTextlaenge)
-                e.Graphics.DrawImage(img, iPos, RectDinA4.Top + 145 - iOffsetY)
+                e.Graphics.DrawImage(img, iPos, RectRahmen.Top + 145 - iOffsetY)
             End If
 
             ' Label Anhaengelast kg HA2
@@ -780,13 +780,13 @@ Partial Public Class Achslast
             sTextlaenge = e.Graphics.MeasureString(sPaintText, New Font("Microsoft Sans Serif", 9)).Width
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Red), 212 - CDbl(sTextlaenge), RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 212 - CDbl(sTextlaenge), RectRahmen.Top + 149 - iOffsetY)
 
             ' text
             sPaintText = PrintGetLabel("Label53")
             e.Graphics.DrawString(sPaintText, _
               New Font("Microsoft Sans Serif", 9), _
-              New SolidBrush(Drawing.Color.Red), 212, RectDinA4.Top + 149 - iOffsetY)
+              New SolidBrush(Drawing.Color.Red), 212, RectRahmen.Top + 149 - iOffsetY)
         End If
 
         ' Total % HA
@@ -794,7 +794,7 @@ Partial Public Class Achslast
         ' The percentage follows directly right of the rear-axle column that ends at 216 mm.
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 9), _
-          New SolidBrush(Drawing.Color.Black), 218, RectDinA4.Top + 145 - iOffsetY)
+          New SolidBrush(Drawing.Color.Black), 218, RectRahmen.Top + 145 - iOffsetY)
 
         ' Formatierung für DrawString erzeugen
         StrFormat = New StringFormat
@@ -811,21 +811,21 @@ Partial Public Class Achslast
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           122.9, _
-          RectDinA4.Top + 91.7, StrFormat)
+          RectRahmen.Top + 91.7, StrFormat)
 
         sPaintText = "HA1"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           182.1, _
-          RectDinA4.Top + 91.7, StrFormat)
+          RectRahmen.Top + 91.7, StrFormat)
 
         sPaintText = "HA2"
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           202.9, _
-          RectDinA4.Top + 91.7, StrFormat)
+          RectRahmen.Top + 91.7, StrFormat)
 
         ' The sums give absolute millimetres on the translated page. Example: 73 + 54 = 127 mm
         ' across and 65 - 35 = 30 mm down, which is the top edge of the plan drawing.
@@ -834,7 +834,7 @@ Partial Public Class Achslast
          New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
          New SolidBrush(Drawing.Color.Black), _
          73 + 54, _
-         RectDinA4.Top + 65 - 35, StrFormat)
+         RectRahmen.Top + 65 - 35, StrFormat)
 
 
         ' Elemente zeichnen mit allen aktuellen MaÃŸen
@@ -843,63 +843,63 @@ Partial Public Class Achslast
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           73 + 110, _
-          RectDinA4.Top + 65 - 35, StrFormat)
+          RectRahmen.Top + 65 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("LabelZeichnungA")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           73 + 157.5, _
-          RectDinA4.Top + 98 - 35, StrFormat)
+          RectRahmen.Top + 98 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("Label33")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8), _
           New SolidBrush(Drawing.Color.Black), _
           73 + 111, _
-          RectDinA4.Top + 90.5 - 35, StrFormat)
+          RectRahmen.Top + 90.5 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("Label61")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 7), _
           New SolidBrush(Drawing.Color.Black), _
           59.5 + 73, _
-          RectDinA4.Top + 108 - 35)
+          RectRahmen.Top + 108 - 35)
 
         sPaintText = PrintGetLabel("LabelZeichnungX1")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           80 + 73, _
-          RectDinA4.Top + 100 - 35, StrFormat)
+          RectRahmen.Top + 100 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("LabelZeichnungX2")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           113 + 73, _
-          RectDinA4.Top + 100 - 35)
+          RectRahmen.Top + 100 - 35)
 
         sPaintText = PrintGetLabel("LabelZeichnungWB")
         e.Graphics.DrawString(sPaintText, _
          New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
          New SolidBrush(Drawing.Color.Black), _
          82 + 73, _
-         RectDinA4.Top + 130.5 - 35, StrFormat)
+         RectRahmen.Top + 130.5 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("LabelZeichnungWB2")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           119.5 + 73, _
-          RectDinA4.Top + 130.5 - 35, StrFormat)
+          RectRahmen.Top + 130.5 - 35, StrFormat)
 
         sPaintText = PrintGetLabel("LabelZeichnungWBT")
         e.Graphics.DrawString(sPaintText, _
           New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
           New SolidBrush(Drawing.Color.Black), _
           86 + 73, _
-          RectDinA4.Top + 134.5 - 35, StrFormat)
+          RectRahmen.Top + 134.5 - 35, StrFormat)
 
         ' An overhang shown in red also gets the warning image at (219, 90) at its physical size,
         ' just above the value at y 96.
@@ -909,17 +909,17 @@ Partial Public Class Achslast
               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
               New SolidBrush(Drawing.Color.Black), _
               173 + 46, _
-              RectDinA4.Top + 131 - 35, StrFormat)
+              RectRahmen.Top + 131 - 35, StrFormat)
         Else
             e.Graphics.DrawString(Labelside.Text, _
               New Font("Microsoft Sans Serif", 8, FontStyle.Bold), _
               New SolidBrush(Drawing.Color.Red), _
               173 + 46, _
-              RectDinA4.Top + 131 - 35, StrFormat)
+              RectRahmen.Top + 131 - 35, StrFormat)
 
             ' Bild rein
             img = PrintGetPicture("PictureBox3")
-            If img IsNot Nothing Then e.Graphics.DrawImage(img, 219, RectDinA4.Top + 90)
+            If img IsNot Nothing Then e.Graphics.DrawImage(img, 219, RectRahmen.Top + 90)
         End If
 
         ' This is centred at 219 mm like the overhang value, 3.5 mm below it.
@@ -928,7 +928,7 @@ Partial Public Class Achslast
           New Font("Microsoft Sans Serif", 8), _
           New SolidBrush(Drawing.Color.Black), _
           219, _
-          RectDinA4.Top + 99.5, StrFormat)
+          RectRahmen.Top + 99.5, StrFormat)
 
         ' Leaving here skips the error handler, so a successful page shows no message.
         Exit Sub
