@@ -14,8 +14,6 @@ Handles ButtonStartCalc.Click
         ' marks the calculation as not valid.
         On Error GoTo Fehler
 
-        Dim msg As String = e.ToString()
-
 
         ' Old error icons are cleared before the early exits, so no stale warning remains after
         ' incomplete input.

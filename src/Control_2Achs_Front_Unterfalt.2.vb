@@ -10,8 +10,6 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         ' text, here or in the functions called from here.
         On Error GoTo zeigefehler
 
-        Dim Dummy As String = e.ToString()
-
         ' The error icons are cleared first because the limit checks further down only ever set
         ' them. Without this, a warning from the previous run would stay visible.
         ErrTxtIconsVA.SetError(Label51, "")

@@ -14,12 +14,10 @@ Partial Public Class Control_2Achs_Frontkran
 
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
 
-        Dim EventTypeName As String
         ' Any failed conversion jumps to ErrLabel, which clears the results and marks the
         ' calculation as failed. This covers non-numeric text read by CInt or CDbl, here or inside
         ' EsFehlenNochDaten, and Integer overflow.
         On Error GoTo ErrLabel
-        EventTypeName = e.ToString
 
         ' Error icons from an earlier run are cleared first, so they cannot outlive a corrected
         ' input.

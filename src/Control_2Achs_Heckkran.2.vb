@@ -11,9 +11,6 @@ Partial Public Class Control_2Achs_Heckkran
         ' to L0. L0 clears the results, shows a message and marks the calculation as not done.
         On Error GoTo L0
 
-        Dim sEventArgs As String
-        sEventArgs = e.ToString
-
         ' All loads are whole kg and all distances whole mm. CInt rounds to the nearest integer,
         ' with halves going to the even number.
         Dim AchsGewichtVA, AchsGewichtHA, GW_DiffVA, GW_DiffHA, GW_Diff_GG, Ueberhang, Kran_Ueberhang_Prozent As Integer

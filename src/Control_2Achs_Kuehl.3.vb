@@ -16,10 +16,6 @@ Partial Public Class Control_2Achs_Kuehl
         ' of their own.
         On Error GoTo ErrorHandler
 
-        Dim strTest As String
-
-        strTest = e.ToString
-
         ' Passing an empty string removes the error icons left by the previous run.
         ErrTxtIconsVA.SetError(Label51, "")
         ErrTxtIconsHA.SetError(Label52, "")

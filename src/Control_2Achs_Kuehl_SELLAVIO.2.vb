@@ -19,8 +19,6 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
         'Falls keine gültigen Daten: Sprung zum Fehleranfang:
         On Error GoTo BerechnenFehlerAnfang
 
-        Dim tmp As String = e.ToString()
-
         Dim PropBag As cls_PropertyBag(Of String, String)
         Dim BagFile As String
         Dim XVaPr#, XHaPr#, XGGPr#, XVaGGPr#

@@ -26,7 +26,6 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         ' results and marks the calculation as failed. Exceptions thrown inside EsFehlenNochDaten
         ' and AlleDatenPlausibel land there too.
         On Error GoTo L0
-        Dim mouse As String = e.ToString
         Dim VA As Integer
         Dim HA As Integer
         Dim GG As Integer

@@ -12,8 +12,6 @@ Partial Public Class Control_2Achs_Normal
         ' are then cleared and TextCheckedBerechnung is set to "FALSE".
         On Error GoTo NewError
 
-        Dim parameter As String = e.ToString
-
         'Fehlermeldungen löschen
         ErrTxtIconsVA.SetError(Label51, "") 'Vorderachse
         ErrTxtIconsHA.SetError(Label52, "") 'Hinterachse

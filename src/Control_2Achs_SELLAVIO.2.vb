@@ -13,7 +13,6 @@ Partial Public Class Control_2Achs_SELLAVIO
 
         ' kurzer ON ERROR GOTO Handler um ungültige Daten abzufangen
         On Error GoTo Handler
-        Dim msg As String = e.ToString
         Dim iHA_2A_d As Integer         ' berechnete Gewichtsreserve HA
         Dim iVA_2A_d As Integer         ' berechnete Gewichtsreserve VA
         Dim iGG_2A_d As Integer         ' berechnete Gewichtsreserve Gesamtgewicht

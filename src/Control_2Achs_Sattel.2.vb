@@ -67,8 +67,6 @@ Partial Public Class Control_2Achs_Sattel
         Dim Minimale_VA_Last As Integer
         Dim MindVA As Integer
 
-        Dim StrError As String = e.ToString
-
         ' Error icons from the previous run are cleared first, because the limit checks below only
         ' set icons and never remove them.
         ErrTxtIconsVA.SetError(Label51, "")

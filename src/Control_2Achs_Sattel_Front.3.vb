@@ -15,7 +15,6 @@ Partial Public Class Control_2Achs_Sattel_Front
         ' FALSE.
         On Error GoTo FehlerBlock_OnError
 
-        Dim Senderstring As String = e.ToString
         Dim Differenz_VA, Differenz_HA, Differenz_GG, LeerGewicht_GG As Integer
 
         'Fehlerpanels zurücksetzen

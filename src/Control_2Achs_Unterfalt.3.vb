@@ -19,8 +19,6 @@ Partial Public Class Control_2Achs_Unterfalt
 
         On Error GoTo Fehler
 
-        Dim sTypButtonClicl As String = e.ToString
-
 
         'Lösch evtl. vorhandene VA/HA-Fehleranzeigen!
         ErrTxtIconsVA.SetError(Label51, "")
