@@ -49,7 +49,6 @@ Partial Public Class Control_2Achs_Kuehl
         Dim dWertModerado As Double
         Dim dLadeProzVA, dLadeProzHA, dLadeProzGG As Double
         Dim dUeberhang, intProzUeberhang As Integer
-        Dim intSchmalFSAchsHA As Integer
         Dim intMindVA, intMindestLadeGew_VA As Integer
 
         '****AXLES
@@ -60,8 +59,6 @@ Partial Public Class Control_2Achs_Kuehl
         intLeerVA = CInt(TextLeerVA.Text)
         intLeerHA = CInt(TextLeerHA.Text)
         intLeerGG = CInt(TextLeerGG.Text)
-
-        intSchmalFSAchsHA = intLeerGG
 
         '****BUILD-UP
         intAufbauGewicht = CInt(TextAufbauGew.Text)

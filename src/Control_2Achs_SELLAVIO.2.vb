@@ -26,7 +26,7 @@ Partial Public Class Control_2Achs_SELLAVIO
         Dim HA_2A As Integer
         Dim GG_2A As Integer
         Dim Ueberhang_2A As Integer
-        Dim G_2A_gesamt, L_2A_VA As Integer
+        Dim L_2A_VA As Integer
         Dim Fahrer_G_2A, Sonst1_G_2A, Sonst2_G_2A, SELLAVIO_G_2A As Integer
         Dim X3_2A_VA, X4_2A_VA As Integer
         Dim X3_2A_HA, X4_2A_HA As Integer
@@ -68,7 +68,6 @@ Partial Public Class Control_2Achs_SELLAVIO
         xLeerVA = CInt(Me.TextLeerVA.Text)
         zLeerHA = CInt(Me.TextLeerHA.Text)
         zLeerGG = CInt(Me.TextLeerGG.Text)
-        G_2A_gesamt = zLeerGG
 
         zAufbauGew = CInt(Me.TextAufbauGew.Text)
         cmAufbauLaenge = CInt(Me.TextAufbauLaenge.Text)
