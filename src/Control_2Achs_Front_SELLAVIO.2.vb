@@ -406,7 +406,7 @@ Handles ButtonStartCalc.Click
                     Label35.ForeColor = Color.Red
                     ' This appends to the reserve text written above, so that text must be set
                     ' first.
-                    Label35.Text &= ", Mindest-VA-Last (" & CStr(ds.GetValue("Integer", "Mind_VA_2A")) & "% vom GG) nicht erreicht!"
+                    Label35.Text &= ", Mindest-VA-Last (" & ds.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
                     If ResVA >= 0 Then

@@ -294,11 +294,11 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         End If
 
         ''Prozent ausrechnen
-        Dim ProzVA As Double = Math.Round(CDbl(SummeVA * 100 / ZulVA), 1)
+        Dim ProzVA As Double = Math.Round(SummeVA * 100 / ZulVA, 1)
         ' EsFehlenNochDaten rejects a zero permitted load, so these divisions are defined.
         ' Example: 6800 kg on a 7500 kg front axle gives 90.7 %.
-        Dim ProzHA As Double = Math.Round(CDbl(SummeHA * 100 / ZulHA), 1)
-        Dim ProzGG As Double = Math.Round(CDbl(SummeGG * 100 / ZulGG), 1)
+        Dim ProzHA As Double = Math.Round(SummeHA * 100 / ZulHA, 1)
+        Dim ProzGG As Double = Math.Round(SummeGG * 100 / ZulGG, 1)
 
         LabelProzVA.Font = StandardFont
         LabelProzHA.Font = StandardFont
@@ -404,7 +404,7 @@ Partial Public Class Control_2Achs_Front_Unterfalt
                 Label69.Text = "(max. " & CStr(ZulVA) & " kg)"
             End If
 
-            Dim Mind_VA_Ist As Double = Math.Round(CDbl(SummeVA * 100 / SummeGG), 1)
+            Dim Mind_VA_Ist As Double = Math.Round(SummeVA * 100 / SummeGG, 1)
 
             If Mind_VA_Ist < settings.GetValue("Integer", "Mind_VA_2A") Then
                 ' The under-load warning is raised only while the front axle stays below its VA_2A

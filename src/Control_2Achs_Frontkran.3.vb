@@ -131,7 +131,7 @@ Partial Public Class Control_2Achs_Frontkran
         If CDbl(TextFahrerGewicht.Text) > 0 Then
             Fahrer_G = CInt(TextFahrerGewicht.Text)
             Fahrer_X1 = CInt(TextFahrerX1.Text)
-            Fahrer_X2 = CInt(WB - Fahrer_X1)
+            Fahrer_X2 = WB - Fahrer_X1
             ' Each share is rounded on its own by CInt, which rounds halves to even, so front plus
             ' rear can differ from the weight by 1 kg. Example: 75 kg at X1 2500 with WB 5000
             ' gives 37.5 on each axle, and both round to 38.
@@ -144,12 +144,12 @@ Partial Public Class Control_2Achs_Frontkran
             Label127.Text = "(X1 = " & CStr(Fahrer_X1) & " mm"
             Label132.Text = "X2 = " & CStr(Fahrer_X2) & " mm)"
         Else
-            Fahrer_VA = CInt(0)
-            Fahrer_HA = CInt(0)
+            Fahrer_VA = 0
+            Fahrer_HA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
-            Fahrer_G_Real = CInt(0)
+            Fahrer_G_Real = 0
             Label127.Text = ""
             Label132.Text = ""
         End If
@@ -159,7 +159,7 @@ Partial Public Class Control_2Achs_Frontkran
         If CDbl(TextBeschreibungGew1.Text) > 0 Then
             Sonstig1_G = CInt(TextBeschreibungGew1.Text)
             Sonstig1_X1 = CInt(TextBeschreibung1X1.Text)
-            Sonstig1_X2 = CInt(WB - Sonstig1_X1)
+            Sonstig1_X2 = WB - Sonstig1_X1
             Sonstig1_VA = CInt((Sonstig1_G * Sonstig1_X2) / WB)
             Sonstig1_HA = CInt((Sonstig1_G * Sonstig1_X1) / WB)
             Label88.Text = CStr(Sonstig1_VA)
@@ -169,12 +169,12 @@ Partial Public Class Control_2Achs_Frontkran
             Label126.Text = "(X1 = " & CStr(Sonstig1_X1) & " mm"
             Label131.Text = "X2 = " & CStr(Sonstig1_X2) & " mm)"
         Else
-            Sonstig1_VA = CInt(0)
-            Sonstig1_HA = CInt(0)
+            Sonstig1_VA = 0
+            Sonstig1_HA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
-            Sonstig1_G_Real = CInt(0)
+            Sonstig1_G_Real = 0
             Label126.Text = ""
             Label131.Text = ""
 
@@ -185,7 +185,7 @@ Partial Public Class Control_2Achs_Frontkran
         If CDbl(TextBeschreibungGew2.Text) > 0 Then
             Sonstig2_G = CInt(TextBeschreibungGew2.Text)
             Sonstig2_X1 = CInt(TextBeschreibung2X1.Text)
-            Sonstig2_X2 = CInt(WB - Sonstig2_X1)
+            Sonstig2_X2 = WB - Sonstig2_X1
             Sonstig2_VA = CInt((Sonstig2_G * Sonstig2_X2) / WB)
             Sonstig2_HA = CInt((Sonstig2_G * Sonstig2_X1) / WB)
             Label93.Text = CStr(Sonstig2_VA)
@@ -195,12 +195,12 @@ Partial Public Class Control_2Achs_Frontkran
             Label125.Text = "(X1 = " & CStr(Sonstig2_X1) & " mm"
             Label130.Text = "X2 = " & CStr(Sonstig2_X2) & " mm)"
         Else
-            Sonstig2_VA = CInt(0)
-            Sonstig2_HA = CInt(0)
+            Sonstig2_VA = 0
+            Sonstig2_HA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
-            Sonstig2_G_Real = CInt(0)
+            Sonstig2_G_Real = 0
             Label125.Text = ""
             Label130.Text = ""
         End If
@@ -212,7 +212,7 @@ Partial Public Class Control_2Achs_Frontkran
             ' The crane's centre of gravity lies A ahead of its rear edge, and that edge is Z + Y
             ' from the front axle. Example: Z 700, Y 800 and A 400 give X1 = 1100.
             Kran_X1 = CInt(Z_Neu + Y_Kran - CDbl(TextKran_A.Text))
-            Kran_X2 = CInt(WB - Kran_X1)
+            Kran_X2 = WB - Kran_X1
             Kran_VA = CInt((Kran_G * Kran_X2) / WB)
             Kran_HA = CInt((Kran_G * Kran_X1) / WB)
             Label98.Text = CStr(Kran_VA)
@@ -222,12 +222,12 @@ Partial Public Class Control_2Achs_Frontkran
             Label124.Text = "(X1 = " & CStr(Kran_X1) & " mm"
             Label129.Text = "X2 = " & CStr(Kran_X2) & " mm)"
         Else
-            Kran_VA = CInt(0)
-            Kran_HA = CInt(0)
+            Kran_VA = 0
+            Kran_HA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
-            Kran_G_Real = CInt(0)
+            Kran_G_Real = 0
             Label124.Text = ""
             Label129.Text = ""
         End If
@@ -253,9 +253,9 @@ Partial Public Class Control_2Achs_Frontkran
         Dim Reserve_VA As Integer
         Dim Reserve_HA As Integer
         Dim Reserve_GG As Integer
-        Reserve_VA = CInt(Zul_VA - VA_Real)
-        Reserve_HA = CInt(Zul_HA - HA_Real)
-        Reserve_GG = CInt(Zul_GG - G_Real)
+        Reserve_VA = Zul_VA - VA_Real
+        Reserve_HA = Zul_HA - HA_Real
+        Reserve_GG = Zul_GG - G_Real
 
         ' Only the magnitude is shown. The text and colour below tell whether it is a reserve or
         ' an excess.
@@ -336,7 +336,7 @@ Partial Public Class Control_2Achs_Frontkran
 
         ''Berechnungen Überhang         
         ''-----------------------------------------------------------   
-        Ueberhang_Neu = CInt(Z_Neu - WB + Y_Kran + AL)
+        Ueberhang_Neu = Z_Neu - WB + Y_Kran + AL
         Dim Ueberhang_Neu_Proz As Integer
 
         ' The overhang is rounded to a whole percent before it is compared with the limit.
@@ -447,10 +447,10 @@ Partial Public Class Control_2Achs_Frontkran
                 If VA_3A_Proz < CDbl(Settings.GetValue("Integer", "VA_2A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
-                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" + CStr(VA_Mind_Proz) + "%)" + Chr(13) + "Mindest-Vorderachslast muss mind. " + CStr(Settings.GetValue("Integer", "Mind_VA_2A")) + "% des jeweiligen Fahrzeuggewichtes sein")
+                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" + CStr(VA_Mind_Proz) + "%)" + Chr(13) + "Mindest-Vorderachslast muss mind. " + Settings.GetValue("Integer", "Mind_VA_2A") + "% des jeweiligen Fahrzeuggewichtes sein")
                     Label57.ForeColor = Drawing.Color.Red
                     Label35.ForeColor = Drawing.Color.Red
-                    Label35.Text = Label35.Text + ", Mindest-VA-Last (" + CStr(Settings.GetValue("Integer", "Mind_VA_2A")) + "% vom GG) nicht erreicht!" 'neweinstellungen
+                    Label35.Text = Label35.Text + ", Mindest-VA-Last (" + Settings.GetValue("Integer", "Mind_VA_2A") + "% vom GG) nicht erreicht!" 'neweinstellungen
                 Else
                     Label69.ForeColor = Drawing.Color.Black
                     If Reserve_VA >= 0 Then

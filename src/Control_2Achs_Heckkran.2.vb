@@ -319,11 +319,11 @@ Partial Public Class Control_2Achs_Heckkran
         'Prozentwerte ausgeben:
         '*********************
         'Achslast VA:
-        AchsProzentVA = Math.Round(CDbl(Summe_FahrerPlatz_VA * 100 / zulVA), 1)
+        AchsProzentVA = Math.Round(Summe_FahrerPlatz_VA * 100 / zulVA, 1)
         'Achslast HA:
-        AchsProzentHA = Math.Round(CDbl(Summe_FahrerPlatz_HA * 100 / zulHA), 1)
+        AchsProzentHA = Math.Round(Summe_FahrerPlatz_HA * 100 / zulHA, 1)
         'Gesamtgewicht:
-        GGProzent = Math.Round(CDbl(Summe_FahrerPlatz_GG * 100 / zulGG), 1)
+        GGProzent = Math.Round(Summe_FahrerPlatz_GG * 100 / zulGG, 1)
 
         'Ergebnisfeld anzeigen:
         LabelProzVA.Font = Font_ergebnis
@@ -336,7 +336,7 @@ Partial Public Class Control_2Achs_Heckkran
 
 
         'Fahrzeugüberhang ermitteln und ausgeben:
-        Ueberhang = CInt(AufbauZ + AufbauLaenge + Kran_Breite - AufbauWB)
+        Ueberhang = AufbauZ + AufbauLaenge + Kran_Breite - AufbauWB
         Kran_Ueberhang_Prozent = CInt(Ueberhang * 100 / AufbauWB)
 
         'Ergebnisfeld anzeigen:
@@ -458,7 +458,7 @@ Partial Public Class Control_2Achs_Heckkran
             Dim AchsProzentVA_mit_aufbau As Double
             ' This is the front share of the vehicle's own total weight, not of the permitted
             ' front load.
-            AchsProzentVA_mit_aufbau = Math.Round(CDbl(Summe_FahrerPlatz_VA * 100 / Summe_FahrerPlatz_GG), 1)
+            AchsProzentVA_mit_aufbau = Math.Round(Summe_FahrerPlatz_VA * 100 / Summe_FahrerPlatz_GG, 1)
             If AchsProzentVA_mit_aufbau < CDbl(obj_Einstellungen.GetValue("Integer", New String() {"Mind_VA_2A"})) Then
                 'setzt Icon vor Textfeld:
                 'Setzt Icon in errorProvider, Ausrichtung links, Iconabstand zu Text -15, Fehlermeldung:

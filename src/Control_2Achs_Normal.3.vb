@@ -110,7 +110,7 @@ Partial Public Class Control_2Achs_Normal
             Label83.Text = CStr(tmplastfahrerVA)
             Label81.Text = CStr(tmplastfahrerHA)
             Label113.Text = CStr(tmpFahrerGew)
-            tmp_fahrer_1 = CInt(tmpFahrerGew)
+            tmp_fahrer_1 = tmpFahrerGew
 
             'X-Positionen
             Label127.Text = "(X1 = " & CStr(tmpFahrerX1) & " mm"
@@ -138,7 +138,7 @@ Partial Public Class Control_2Achs_Normal
             Label88.Text = CStr(tmplastzusatzVA1)
             Label86.Text = CStr(tmplastzusatzHA1)
             Label111.Text = CStr(tmpZusatzGew1)
-            tmp_zusatzgewicht_1 = CInt(tmpZusatzGew1)
+            tmp_zusatzgewicht_1 = tmpZusatzGew1
             'X-Positionen
             Label126.Text = "(X1 = " & CStr(tmpZusatzX1) & " mm"
             Label131.Text = "X2 = " & CStr(tmpZusatzX2) & " mm)"
@@ -168,7 +168,7 @@ Partial Public Class Control_2Achs_Normal
             Label93.Text = CStr(tmplastzusatzVA2)
             Label91.Text = CStr(tmplastzusatzHA2)
             Label109.Text = CStr(tmpZusatzGew2)
-            tmp_zusatzgewicht_2 = CInt(tmpZusatzGew2)
+            tmp_zusatzgewicht_2 = tmpZusatzGew2
 
             'X-Positionen
             Label125.Text = "(X1 = " & CStr(tmpZusatzX1) & " mm"
@@ -198,7 +198,7 @@ Partial Public Class Control_2Achs_Normal
             Label98.Text = CStr(tmplastaufbauzusatzVA2)      'VAL
             Label96.Text = CStr(tmplastaufbauzusatzHA2)     'HAL
             Label77.Text = CStr(tmpZusatzGew3)      'Gesamt
-            tmp_zusatzgewicht_3 = CInt(tmpZusatzGew3)
+            tmp_zusatzgewicht_3 = tmpZusatzGew3
 
             'X-Positionen
             Label124.Text = "(X1 = " & CStr(tmpZusatzX1) & " mm"
@@ -327,7 +327,7 @@ Partial Public Class Control_2Achs_Normal
         Label78.Text = CStr(tmpLeerVA)
         Label74.Text = CStr(tmpLeerHA)
 
-        tmpLeer_LS_VG = (CInt(tmpLeerVA + tmpLeerHA))
+        tmpLeer_LS_VG = tmpLeerVA + tmpLeerHA
         Label115.Text = CStr(tmpLeer_LS_VG)
 
         ' tmpX1 holds the body's front-axle share and tmpX2 its rear-axle share.
@@ -343,28 +343,28 @@ Partial Public Class Control_2Achs_Normal
         If TextFahrerBeschreibung.Text = "" Then
             Label85.Text = "Fahrer:"
         Else
-            Label85.Text = CStr(TextFahrerBeschreibung.Text) & ":"
+            Label85.Text = TextFahrerBeschreibung.Text & ":"
         End If
 
         'Prüfung, ob Bezeichnung Zusatz1 eingegeben wurde
         If TextBeschreibung1.Text = "" Then
             Label90.Text = "Sonstiges 1:"
         Else
-            Label90.Text = CStr(TextBeschreibung1.Text) & ":"
+            Label90.Text = TextBeschreibung1.Text & ":"
         End If
 
         'Prüfung, ob Bezeichnung Zusatz2 eingegeben wurde
         If TextBeschreibung2.Text = "" Then
             Label95.Text = "Sonstiges 2:"
         Else
-            Label95.Text = CStr(TextBeschreibung2.Text) & ":"
+            Label95.Text = TextBeschreibung2.Text & ":"
         End If
 
         'Prüfung, ob Bezeichnung Zusatz3 eingegeben wurde
         If TextBeschreibung3.Text = "" Then
             Label100.Text = "Sonstiges 3:"
         Else
-            Label100.Text = CStr(TextBeschreibung3.Text) & ":"
+            Label100.Text = TextBeschreibung3.Text & ":"
         End If
 
         'Berechnungen anhand der hinterlegten Fahrzeug-Daten

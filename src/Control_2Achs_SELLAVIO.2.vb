@@ -193,8 +193,8 @@ Partial Public Class Control_2Achs_SELLAVIO
             Label96.Text = CStr(SELLAVIO_LX_2A_VA)
             Label77.Text = CStr(SELLAVIO_FW_2A)
             SELLAVIO_G_2A = SELLAVIO_FW_2A
-            Label124.Text = "(X1 = " & CInt(SELLAVIO_FX1_2A) & " mm"
-            Label129.Text = "X2 = " & CInt(SELLAVIO_FX2_2A) & " mm)"
+            Label124.Text = "(X1 = " & SELLAVIO_FX1_2A & " mm"
+            Label129.Text = "X2 = " & SELLAVIO_FX2_2A & " mm)"
         Else
             SELLAVIO_LX_2A_HA = 0
             SELLAVIO_LX_2A_VA = 0

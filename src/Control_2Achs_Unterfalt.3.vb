@@ -317,9 +317,9 @@ Partial Public Class Control_2Achs_Unterfalt
 
         ' Percent of the permitted load, rounded to one decimal. The divisors are never zero
         ' because EsFehlenNochDaten rejects zero. Example: 6300 of 7100 kg gives 88.7.
-        AchslastProzVA = Math.Round(CInt(sumVA * 100) / iZulVA, 1)
-        AchslastProzHA = Math.Round(CInt(sumHA * 100) / iZulHA, 1)
-        AchslastProzGG = Math.Round(CInt(sumGG * 100) / iZulGG, 1)
+        AchslastProzVA = Math.Round(sumVA * 100 / iZulVA, 1)
+        AchslastProzHA = Math.Round(sumHA * 100 / iZulHA, 1)
+        AchslastProzGG = Math.Round(sumGG * 100 / iZulGG, 1)
 
         LabelProzVA.Font = bFont
         LabelProzHA.Font = bFont
@@ -443,7 +443,7 @@ Partial Public Class Control_2Achs_Unterfalt
             End If
 
             ' Reelles verhältnis der Vorderlast zu dem Gesamtgewicht
-            Dim VA_2A As Double = Math.Round(CInt(sumVA * 100) / sumGG, 1)
+            Dim VA_2A As Double = Math.Round(sumVA * 100 / sumGG, 1)
 
             If VA_2A < CDbl(oStg.GetValue("Integer", "Mind_VA_2A")) Then
                 ' wenn die "Grenzlast (SUM VA) eingefügt wurde und OHNE die Restlast gerechnet wurde. 
