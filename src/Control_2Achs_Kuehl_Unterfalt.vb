@@ -81,7 +81,7 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
 #End Region
 
 #Region " --- Form Load (nicht Form Activate verwenden, da Eventuell keine Reaktion beim Schliessen und erneuten Öffnen weil keine primäre Live-Instance) ---"
-    Private Sub Control_2Achs_Kuehl_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_2Achs_Kuehl_Unterfalt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         'Tagesdatum als Standard einsetzen:
         TextDatum.Text = DateTime.Today

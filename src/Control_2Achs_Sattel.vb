@@ -144,7 +144,7 @@ TextLeerVA.KeyPress, TextLeerHA.KeyPress
     ''' The control starts with no unsaved changes and no calculation done. The calculation flag is
     ''' kept as the text "FALSE", not a Boolean.
     ''' </summary>
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_2Achs_Sattel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Converting the Date to text uses the current culture's date format.
         TextDatum.Text = Date.Today
         TextKunde.Focus()

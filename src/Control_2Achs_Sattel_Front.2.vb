@@ -49,7 +49,7 @@ Partial Public Class Control_2Achs_Sattel_Front
     End Sub
 
     '############################ UserControl_Load ############################
-    Private Sub Control_2Achs_Frontkran_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_2Achs_Sattel_Front_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TextDatum.Text = CStr(Date.Today)
         TextKunde.Focus()
         CheckBoxSpeichern.Checked = False

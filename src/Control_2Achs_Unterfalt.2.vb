@@ -35,7 +35,7 @@ Partial Public Class Control_2Achs_Unterfalt
     ''' <summary>
     ''' Starts with the box unchecked, so only edits made after loading mark the data as changed.
     ''' </summary>
-    Private Sub Control_2Achs_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_2Achs_Unterfalt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The Date is turned into text in the current culture's date format.
         TextDatum.Text = Date.Today
