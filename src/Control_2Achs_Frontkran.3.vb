@@ -113,8 +113,8 @@ Partial Public Class Control_2Achs_Frontkran
 
         Dim VA_Aufbau As Integer
         Dim HA_Aufbau As Integer
-        Dim Hubyankl1 As Integer
-        Dim Hubyankl2 As Integer
+        Dim Nutzlast_VA As Integer
+        Dim Nutzlast_HA As Integer
 
         ''Berechnungen Fahrer
         ''---------------------------------------------------------
@@ -355,15 +355,15 @@ Partial Public Class Control_2Achs_Frontkran
         GG_Leer = VA_Leer + HA_Leer
         Label115.Text = CStr(GG_Leer)
 
-        ''Auf und Abfliegerlast und Hubyänkl mit Gewicht Leer (m_Leer_Leer) berechnen
+        ''Auf und Abfliegerlast und Nutzlast_VA/_HA mit Gewicht Leer (m_Leer_Leer) berechnen
         ''-----------------------------------------------------------                    
 
-        Hubyankl1 = CInt((m_Aufbau * X2) / WB)
-        Hubyankl2 = CInt((m_Aufbau * X1) / WB)
+        Nutzlast_VA = CInt((m_Aufbau * X2) / WB)
+        Nutzlast_HA = CInt((m_Aufbau * X1) / WB)
 
-        Label103.Text = CStr(Hubyankl1)
-        Label101.Text = CStr(Hubyankl2)
-        Label73.Text = CStr(Hubyankl1 + Hubyankl2)
+        Label103.Text = CStr(Nutzlast_VA)
+        Label101.Text = CStr(Nutzlast_HA)
+        Label73.Text = CStr(Nutzlast_VA + Nutzlast_HA)
 
         ''Eintragen vom Schriftzug auf dem Papiergewicht
         If Me.TextFahrerBeschreibung.Text = "" Then
