@@ -57,7 +57,7 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         ZusaetzlicheGewichteAbfragen()
 
         If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
-        Dim StandardFont As Font = fontBoldBerechnung
+        Dim FontBold As Font = fontBoldBerechnung
 
         ''Fahrergewicht verteilen/berechnen
         Dim FahrerGewicht As Integer
@@ -218,9 +218,9 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         Dim AufbauHA As Integer = CInt((AufbauGew * AufbauX1) / AufbauWB + LeerHA)
 
         ''Einzelgewichte addieren
-        LabelVA.Font = StandardFont
-        LabelHA.Font = StandardFont
-        LabelGG.Font = StandardFont
+        LabelVA.Font = FontBold
+        LabelHA.Font = FontBold
+        LabelGG.Font = FontBold
 
         Dim SummeVA As Integer      = AufbauVA + FahrerVA + Sonst1VA + KranVA + LBWVA
         Dim SummeHA As Integer      = AufbauHA + FahrerHA + Sonst1HA + KranHA + LBWHA
@@ -300,9 +300,9 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         Dim ProzHA As Double = Math.Round(SummeHA * 100 / ZulHA, 1)
         Dim ProzGG As Double = Math.Round(SummeGG * 100 / ZulGG, 1)
 
-        LabelProzVA.Font = StandardFont
-        LabelProzHA.Font = StandardFont
-        Label119.Font = StandardFont
+        LabelProzVA.Font = FontBold
+        LabelProzHA.Font = FontBold
+        Label119.Font = FontBold
 
         LabelProzVA.Text = CStr(ProzVA)
         LabelProzHA.Text = CStr(ProzHA)
@@ -314,7 +314,7 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         ' wheelbase. Example: 300 + 800 + 6000 - 4500 = 2600 mm, and 2600 × 100 / 4500 = 58 %.
         Dim ProzUeberhang As Integer = CInt((AufbauUeberhang * 100) / AufbauWB)
 
-        LabelProzUeberhang.Font = StandardFont
+        LabelProzUeberhang.Font = FontBold
         LabelProzUeberhang.Text = CStr(ProzUeberhang)
 
         ''Fahrgestell summieren
@@ -324,12 +324,12 @@ Partial Public Class Control_2Achs_Front_Unterfalt
         Label115.Text = CStr(GewichtFahrgestell)
 
         ''Nutzlastverteilung Labels füllen
-        Dim lABEL1 As Integer = CInt((AufbauGew * AufbauX2) / AufbauWB)
+        Dim NutzlastVA As Integer = CInt((AufbauGew * AufbauX2) / AufbauWB)
         ' The two shares are rounded separately, so Label73 can differ from AufbauGew by 1 kg.
-        Dim lABEL2 As Integer = CInt((AufbauGew * AufbauX1) / AufbauWB)
-        Label103.Text = CStr(lABEL1)
-        Label101.Text = CStr(lABEL2)
-        Label73.Text = CStr(lABEL1 + lABEL2)
+        Dim NutzlastHA As Integer = CInt((AufbauGew * AufbauX1) / AufbauWB)
+        Label103.Text = CStr(NutzlastVA)
+        Label101.Text = CStr(NutzlastHA)
+        Label73.Text = CStr(NutzlastVA + NutzlastHA)
 
         ''Gewichte verteilen, daher Eingabefenstereinstellen        
         If TextFahrerBeschreibung.Text = "" Then
@@ -520,97 +520,97 @@ zeigefehler:
     ''' </summary>
     Private Function EsFehlenNochDaten() As Boolean
 
-        Dim schaltmoeglich As Boolean = False
+        Dim DatenFehlen As Boolean = False
         Dim meldung As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
 
         ''Fahrgestelldaten checken
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then
             ' OrElse keeps CDbl from running on an empty box. Non-numeric text still throws, and
             ' the caller's On Error handler catches it.
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "zul. Achslast Vorderachse" + vbCr
             TextZulVA.Focus()
         End If
         If TextZulHA.Text = "" OrElse CDbl(TextZulHA.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "zul. Achslast Hinterachse" + vbCr
             TextZulHA.Focus()
         End If
         If TextZulGG.Text = "" OrElse CDbl(TextZulGG.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "zul. Gesamtgewicht" + vbCr
             TextZulGG.Focus()
         End If
         If TextLeerVA.Text = "" OrElse CDbl(TextLeerVA.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Fahrgestell leer Vorderachse" + vbCr
             TextLeerVA.Focus()
         End If
         If TextLeerHA.Text = "" OrElse CDbl(TextLeerHA.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Fahrgestell leer Hinterachse" + vbCr
             TextLeerHA.Focus()
         End If
         If TextLeerGG.Text = "" OrElse CDbl(TextLeerGG.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Fahrgestell Leergewicht" + vbCr
             TextLeerGG.Focus()
         End If
         ''Aufbaudaten checken
         If TextAufbauGew.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Gewicht Nutzlast/Aufbau" + vbCr
             TextAufbauGew.Focus()
         End If
 
         ''Kranbodywerte checken
         If TextKranGewicht.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Gewicht des Krans" + vbCr
             TextKranGewicht.Focus()
         End If
         If TextSELLAVIOGewicht.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Gewicht Ladebordwand" + vbCr
             TextSELLAVIOGewicht.Focus()
         End If
 
         If TextAufbauLaenge.Text = "" OrElse CDbl(TextAufbauLaenge.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "AL - Aufbaulänge außen" + vbCr
             TextAufbauLaenge.Focus()
         End If
         If TextAufbauZ.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Z - Mitte VA bis Kranbeginn" + vbCr
             TextAufbauZ.Focus()
         End If
         If TextKran_Y.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "Y - Breite des Krans" + vbCr
             TextKran_Y.Focus()
         End If
         If TextKran_A.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "A1 - Schwerpunkt des Krans" + vbCr
             TextKran_A.Focus()
         End If
         If TextSELLAVIO_A.Text = "" Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "A2 - Schwerpunkt der Ladebordwand" + vbCr
             TextSELLAVIO_A.Focus()
         End If
         If TextAufbauWB.Text = "" OrElse CDbl(TextAufbauWB.Text) = 0 Then
-            schaltmoeglich = True
+            DatenFehlen = True
             meldung += "WB - Radstand" + vbCr
             TextAufbauWB.Focus()
         End If
 
-        If schaltmoeglich = True Then
+        If DatenFehlen = True Then
             MessageBox.Show(meldung, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        Return schaltmoeglich
+        Return DatenFehlen
 
     End Function
 
