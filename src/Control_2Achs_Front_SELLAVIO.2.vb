@@ -29,8 +29,8 @@ Handles ButtonStartCalc.Click
 
         ' Variablen deklarieren
         Dim X2, X1, X2Fahrer, X1Fahrer, X2Sonstiges, X1Sonstiges, X2Kran, X1Kran, _
-            X2SELLAVIO, X1SELLAVIO, Ueberhang As Integer
-        Dim Temp1, Temp2, Temp3, Temp4, HA1, HA2, HA3, HA4 As Integer
+            X2SELLAVIO, X1SELLAVIO, GewVorne As Integer
+        Dim VA1, VA2, VA3, VA4, HA1, HA2, HA3, HA4 As Integer
         Dim FahrerGesamt, SonstigesGesamt, KranGesamt, SELLAVIOGesamt As Integer
 
         ' Eingabe-Textboxen lesen und in die Variablen schreiben
@@ -82,9 +82,9 @@ Handles ButtonStartCalc.Click
             ' Lever rule: the front share uses the distance to the rear axle. For example, 75 kg
             ' at X1 = 500 with WB = 4000 gives 66 kg front and 9 kg rear. Each share is rounded on
             ' its own, so the two together can differ from the weight by 1 kg.
-            Temp1 = CInt((FahrerGewicht * X2Fahrer) / WB)  ' gibt den Vorderachsdruck durch Fahrer an
+            VA1 = CInt((FahrerGewicht * X2Fahrer) / WB)  ' gibt den Vorderachsdruck durch Fahrer an
             HA1 = CInt((FahrerGewicht * X1Fahrer) / WB)  ' gibt den Hinterachsdruck durch Fahrer an
-            Label83.Text = CStr(Temp1)
+            Label83.Text = CStr(VA1)
             Label81.Text = CStr(HA1)
             Label113.Text = CStr(FahrerGewicht)
             FahrerGesamt = FahrerGewicht
@@ -92,7 +92,7 @@ Handles ButtonStartCalc.Click
             Label127.Text = "(X1 = " & CStr(X1Fahrer) & " mm"
             Label132.Text = "X2 = " & CStr(X2Fahrer) & " mm)"
         Else
-            Temp1 = 0
+            VA1 = 0
             HA1 = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
@@ -107,9 +107,9 @@ Handles ButtonStartCalc.Click
             Dim SonstigesGewicht As Integer = CInt(TextBeschreibungGew1.Text)
             X1Sonstiges = CInt(TextBeschreibung1X1.Text)
             X2Sonstiges = WB - X1Sonstiges
-            Temp2 = CInt((SonstigesGewicht * X2Sonstiges) / WB)  ' gibt den Vorderachsdruck durch Sonstiges an
+            VA2 = CInt((SonstigesGewicht * X2Sonstiges) / WB)  ' gibt den Vorderachsdruck durch Sonstiges an
             HA2 = CInt((SonstigesGewicht * X1Sonstiges) / WB)  ' gibt den Hinterachsdruck durch Sonstiges an
-            Label88.Text = CStr(Temp2)
+            Label88.Text = CStr(VA2)
             Label86.Text = CStr(HA2)
             Label111.Text = CStr(SonstigesGewicht)
             SonstigesGesamt = SonstigesGewicht
@@ -117,7 +117,7 @@ Handles ButtonStartCalc.Click
             Label126.Text = "(X1 = " & CStr(X1Sonstiges) & " mm"
             Label131.Text = "X2 = " & CStr(X2Sonstiges) & " mm)"
         Else
-            Temp2 = 0
+            VA2 = 0
             HA2 = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
@@ -135,9 +135,9 @@ Handles ButtonStartCalc.Click
             ' the front share is larger than the crane weight and the rear share is negative.
             X1Kran = CInt(Aufbau_Z + Kran_Y - TextKran_A.Text)
             X2Kran = WB - X1Kran
-            Temp3 = CInt((KranGewicht * X2Kran) / WB)  ' gibt den Vorderachsdruck durch Kran an
+            VA3 = CInt((KranGewicht * X2Kran) / WB)  ' gibt den Vorderachsdruck durch Kran an
             HA3 = CInt((KranGewicht * X1Kran) / WB)  ' gibt den Hinterachsdruck durch Kran an
-            Label93.Text = CStr(Temp3)
+            Label93.Text = CStr(VA3)
             Label91.Text = CStr(HA3)
             Label109.Text = CStr(KranGewicht)
             KranGesamt = KranGewicht
@@ -145,7 +145,7 @@ Handles ButtonStartCalc.Click
             Label125.Text = "(X1 = " & CStr(X1Kran) & " mm"
             Label130.Text = "X2 = " & CStr(X2Kran) & " mm)"
         Else
-            Temp3 = 0
+            VA3 = 0
             HA3 = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
@@ -161,9 +161,9 @@ Handles ButtonStartCalc.Click
             ' The tail lift is placed at the rear end of the body, less A2.
             X1SELLAVIO = CInt(Aufbau_Z + Kran_Y + AufbauLaenge - TextSELLAVIO_A.Text)
             X2SELLAVIO = WB - X1SELLAVIO
-            Temp4 = CInt((SELLAVIOGewicht * X2SELLAVIO) / WB)  ' gibt den Vorderachsdruck durch SELLAVIO an
+            VA4 = CInt((SELLAVIOGewicht * X2SELLAVIO) / WB)  ' gibt den Vorderachsdruck durch SELLAVIO an
             HA4 = CInt((SELLAVIOGewicht * X1SELLAVIO) / WB)  ' gibt den Hinterachsdruck durch SELLAVIO an
-            Label98.Text = CStr(Temp4)
+            Label98.Text = CStr(VA4)
             Label96.Text = CStr(HA4)
             Label77.Text = CStr(SELLAVIOGewicht)
             SELLAVIOGesamt = SELLAVIOGewicht
@@ -171,7 +171,7 @@ Handles ButtonStartCalc.Click
             Label124.Text = "(X1 = " & CStr(X1SELLAVIO) & " mm"
             Label129.Text = "X2 = " & CStr(X2SELLAVIO) & " mm)"
         Else
-            Temp4 = 0
+            VA4 = 0
             HA4 = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
@@ -181,10 +181,9 @@ Handles ButtonStartCalc.Click
             Label129.Text = ""
         End If
 
-        ' Despite its name, this is the front-axle load from the empty vehicle plus the body's
-        ' front share. GewHinten below is the matching rear load. The actual overhang is
-        ' AbsUEberhang.
-        Ueberhang = CInt(AufbauGew * X2 / WB + LeerVA)
+        ' GewVorne is the front-axle load from the empty vehicle plus the body's front share.
+        ' GewHinten below is the matching rear load. The actual overhang is AbsUEberhang.
+        GewVorne = CInt(AufbauGew * X2 / WB + LeerVA)
         Dim GewHinten As Integer = CInt(AufbauGew * X1 / WB + LeerHA)
 
         ' Geamtgewichte in Variablen schreiben und anzeigen
@@ -194,7 +193,7 @@ Handles ButtonStartCalc.Click
         LabelGG.Font = FontBold
 
         ' Vorderachslast setzt sich aus Aufbau-vorn, Leer-vorn, Fahrer-vorn, Sonstiges-vorn, Kran-vorn und SELLAVIO-vorn zusammen
-        Dim GesamtVA As Integer = Ueberhang + Temp1 + Temp2 + Temp3 + Temp4
+        Dim GesamtVA As Integer = GewVorne + VA1 + VA2 + VA3 + VA4
         ' Hinterachslast setzt sich aus Aufbau-hinten, Leer-hinten, Fahrer-hinten, Sonstiges-hinten, Kran-hinten und SELLAVIO-hinten zusammen
         Dim GesamtHA As Integer = GewHinten + HA1 + HA2 + HA3 + HA4
         ' Gesamtgewicht setzt sich aus Leergewicht gesamt, Knickaufbau, KranGewicht, SELLAVIOGewicht, Fahrer und Sonstiges zusammen

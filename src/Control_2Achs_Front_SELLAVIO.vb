@@ -221,7 +221,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
         End If
 
         'wenn noch nicht ausgefüllt, dann gleich 0 setzen, damit überschrieben werden kann
-        Dim Check2 As Double = 0
+        Dim AufbauGewAlt As Double = 0
         Try
             'Zusatzgewichte ÜBERPRÜFEN
             ZusaetzlicheGewichteAbfragen()
@@ -230,7 +230,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
             ' 0. The subtraction that follows relies on Option Strict Off to turn each text into a
             ' number, so every box in it must hold digits. For example, 7490 - 4200 - 600 - 75 - 0 -
             ' 1100 gives 1515.
-            If TextAufbauGew.Text <> "" Then Check2 = CDbl(TextAufbauGew.Text)
+            If TextAufbauGew.Text <> "" Then AufbauGewAlt = CDbl(TextAufbauGew.Text)
 
             'GEWICHT Aufbau: Gesamtgewicht - Fahrgestell Leergewicht - Gewicht Ladebordwand - Fahrergewicht - 2 Gewichte aus Liste -Kran
             TextAufbauGew.Text = TextZulGG.Text - TextLeerGG.Text - TextSELLAVIOGewicht.Text - TextFahrerGewicht.Text - TextBeschreibungGew1.Text - TextKranGewicht.Text
@@ -255,7 +255,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
             TextAufbauGew.Focus()
             Exit Sub
 
-        ElseIf Check2 <> CDbl(TextAufbauGew.Text) Then 'Wenn Werte geändert wurden, dann Ergebnis löschen
+        ElseIf AufbauGewAlt <> CDbl(TextAufbauGew.Text) Then 'Wenn Werte geändert wurden, dann Ergebnis löschen
 
             'Ergebniszellen leeren:
             ClearErgebnis()
