@@ -81,8 +81,8 @@ Partial Public Class Control_2Achs_Normal
         Dim tmplastzusatzHA1 As Integer
         Dim tmplastzusatzVA2 As Integer
         Dim tmplastzusatzHA2 As Integer
-        Dim tmplastaufbauzusatzVA2 As Integer
-        Dim tmplastaufbauzusatzHA2 As Integer
+        Dim tmplastzusatzVA3 As Integer
+        Dim tmplastzusatzHA3 As Integer
 
         ZusaetzlicheGewichteAbfragen()
 
@@ -192,11 +192,11 @@ Partial Public Class Control_2Achs_Normal
             tmpZusatzX2 = tmpAufbauWB - tmpZusatzX1
 
             'WICHTIG: Berechnung lastverteilung hat als bezug die jeweilige positions-variable x (z.B. beim sonstigen gewicht 1)
-            tmplastaufbauzusatzVA2 = (CInt((tmpZusatzGew3 * tmpZusatzX2) / tmpAufbauWB))
-            tmplastaufbauzusatzHA2 = CInt((tmpZusatzGew3 * tmpZusatzX1) / tmpAufbauWB)
+            tmplastzusatzVA3 = (CInt((tmpZusatzGew3 * tmpZusatzX2) / tmpAufbauWB))
+            tmplastzusatzHA3 = CInt((tmpZusatzGew3 * tmpZusatzX1) / tmpAufbauWB)
 
-            Label98.Text = CStr(tmplastaufbauzusatzVA2)      'VAL
-            Label96.Text = CStr(tmplastaufbauzusatzHA2)     'HAL
+            Label98.Text = CStr(tmplastzusatzVA3)      'VAL
+            Label96.Text = CStr(tmplastzusatzHA3)     'HAL
             Label77.Text = CStr(tmpZusatzGew3)      'Gesamt
             tmp_zusatzgewicht_3 = tmpZusatzGew3
 
@@ -204,8 +204,8 @@ Partial Public Class Control_2Achs_Normal
             Label124.Text = "(X1 = " & CStr(tmpZusatzX1) & " mm"
             Label129.Text = "X2 = " & CStr(tmpZusatzX2) & " mm)"
         Else
-            tmplastaufbauzusatzVA2 = 0      'VAL
-            tmplastaufbauzusatzHA2 = 0      'HAL
+            tmplastzusatzVA3 = 0      'VAL
+            tmplastzusatzHA3 = 0      'HAL
             Label98.Text = "--- " & ""      'VAL
             Label96.Text = "--- " & ""      'HAL
             Label77.Text = "--- " & ""      'Gesamt
@@ -230,8 +230,8 @@ Partial Public Class Control_2Achs_Normal
         '------------------------------------------------------
         'ZWISCHENSUMME
         '------------------------------------------------------
-        Dim tmpges_lastvertVA As Integer = tmplastleerVA + tmplastfahrerVA + tmplastzusatzVA1 + tmplastzusatzVA2 + tmplastaufbauzusatzVA2
-        Dim tmpges_lastvertHA As Integer = tmplastleerHA + tmplastfahrerHA + tmplastzusatzHA1 + tmplastzusatzHA2 + tmplastaufbauzusatzHA2
+        Dim tmpges_lastvertVA As Integer = tmplastleerVA + tmplastfahrerVA + tmplastzusatzVA1 + tmplastzusatzVA2 + tmplastzusatzVA3
+        Dim tmpges_lastvertHA As Integer = tmplastleerHA + tmplastfahrerHA + tmplastzusatzHA1 + tmplastzusatzHA2 + tmplastzusatzHA3
         ' The total uses the entered empty weight TextLeerGG, not LeerVA + LeerHA. LabelGG can
         ' therefore differ from LabelVA + LabelHA, and rounding of the separate axle shares adds
         ' to that.
@@ -330,13 +330,13 @@ Partial Public Class Control_2Achs_Normal
         tmpLeer_LS_VG = tmpLeerVA + tmpLeerHA
         Label115.Text = CStr(tmpLeer_LS_VG)
 
-        ' tmpX1 holds the body's front-axle share and tmpX2 its rear-axle share.
-        Dim tmpX1 As Integer = CInt((tmpAufbauGew * tmpAufbauX2) / tmpAufbauWB)
-        Dim tmpX2 As Integer = CInt((tmpAufbauGew * tmpAufbauX1) / tmpAufbauWB)
+        ' tmplastaufbauVA holds the body's front-axle share and tmplastaufbauHA its rear-axle share.
+        Dim tmplastaufbauVA As Integer = CInt((tmpAufbauGew * tmpAufbauX2) / tmpAufbauWB)
+        Dim tmplastaufbauHA As Integer = CInt((tmpAufbauGew * tmpAufbauX1) / tmpAufbauWB)
 
-        Label103.Text = CStr(tmpX1)
-        Label101.Text = CStr(tmpX2)
-        Label73.Text = CStr(tmpX1 + tmpX2)
+        Label103.Text = CStr(tmplastaufbauVA)
+        Label101.Text = CStr(tmplastaufbauHA)
+        Label73.Text = CStr(tmplastaufbauVA + tmplastaufbauHA)
 
 
         'Prüfung, ob Bezeichnung Fahrer eingegeben wurde
