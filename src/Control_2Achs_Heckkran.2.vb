@@ -25,11 +25,11 @@ Partial Public Class Control_2Achs_Heckkran
         Dim Beschreibung1Platz_GW_ges, Beschreibung1Platz_Achsgewicht_VA, Beschreibung1Platz_Achsgewicht_HA, Beschreibung1Platz_x1, Beschreibung1Platz_x2 As Integer
         Dim Beschreibung2Platz_GW_ges, Beschreibung2Platz_Achsgewicht_VA, Beschreibung2Platz_Achsgewicht_HA, Beschreibung2Platz_x1, Beschreibung2Platz_x2 As Integer
         Dim KranPlatz_GW_ges, KranPlatz_Achsgewicht_VA, KranPlatz_Achsgewicht_HA, KranPlatz_x1, KranPlatz_x2 As Integer
-        Dim Aufbauplatz_GW_ges As Integer
+        Dim Summe_FahrerPlatz_GG As Integer
 
-        Dim Summe_FahrerPlatz_VA As Integer
-        Dim Summe_FahrerPlatz_HA As Integer
-        Dim Summe_FahrerPlatz_GG, Summe_Beschreibung1Platz_GG, Summe_Beschreibung2Platz_GG, Summe_KranPlatz_GG As Integer
+        Dim Summe_VA As Integer
+        Dim Summe_HA As Integer
+        Dim Summe_GG, Summe_Beschreibung1Platz_GG, Summe_Beschreibung2Platz_GG, Summe_KranPlatz_GG As Integer
 
         Dim Aufbau_Achsgewicht_VA, Aufbau_Achsgewicht_HA As Integer
 
@@ -62,7 +62,7 @@ Partial Public Class Control_2Achs_Heckkran
         Dim LeerGG As Integer = CInt(TextLeerGG.Text)
         ' Take the total weight from the entered empty weight now. LeerGG is overwritten further
         ' down with LeerVA + LeerHA for display only, and that must not change the total.
-        Dim AufbauGG As Integer = LeerGG
+        Dim LeerGG_Eingabe As Integer = LeerGG
         Dim AufbauGW As Integer = CInt(TextAufbauGew.Text)
         Dim AufbauLaenge As Integer = CInt(TextAufbauLaenge.Text)
         Dim AufbauWB As Integer = CInt(TextAufbauWB.Text)
@@ -107,7 +107,7 @@ Partial Public Class Control_2Achs_Heckkran
             'Gesamtgewicht ausgeben:
             Label113.Text = CStr(FahrerPlatz_GW_ges)
             ' Holds the driver weight. It goes into the total weight below.
-            Aufbauplatz_GW_ges = FahrerPlatz_GW_ges
+            Summe_FahrerPlatz_GG = FahrerPlatz_GW_ges
             'Platzierung ausgeben:
             Label127.Text = "(X1 = " & CStr(FahrerPlatz_x1) & " mm"
             Label132.Text = "X2 = " & FahrerPlatz_x2 & " mm)"
@@ -120,7 +120,7 @@ Partial Public Class Control_2Achs_Heckkran
             Label81.Text = "--- "
             'Gesamtgewicht ausgeben:
             Label113.Text = "--- "
-            Aufbauplatz_GW_ges = 0
+            Summe_FahrerPlatz_GG = 0
             'Platzierung ausgeben:
             Label127.Text = ""
             Label132.Text = ""
@@ -247,20 +247,20 @@ Partial Public Class Control_2Achs_Heckkran
         LabelGG.Font = Font_ergebnis
 
         'Aufbau einrechnen und gesamtes Achsgewicht ausgeben:
-        Summe_FahrerPlatz_VA = AchsGewichtVA + FahrerPlatz_Achsgewicht_VA + Beschreibung1Platz_Achsgewicht_VA + Beschreibung2Platz_Achsgewicht_VA + KranPlatz_Achsgewicht_VA
-        Summe_FahrerPlatz_HA = AchsGewichtHA + FahrerPlatz_Achsgewicht_HA + Beschreibung1Platz_Achsgewicht_HA + Beschreibung2Platz_Achsgewicht_HA + KranPlatz_Achsgewicht_HA
+        Summe_VA = AchsGewichtVA + FahrerPlatz_Achsgewicht_VA + Beschreibung1Platz_Achsgewicht_VA + Beschreibung2Platz_Achsgewicht_VA + KranPlatz_Achsgewicht_VA
+        Summe_HA = AchsGewichtHA + FahrerPlatz_Achsgewicht_HA + Beschreibung1Platz_Achsgewicht_HA + Beschreibung2Platz_Achsgewicht_HA + KranPlatz_Achsgewicht_HA
         ' The total uses the entered empty total, not LeerVA + LeerHA. It can therefore differ
         ' from the sum of both axle loads.
-        Summe_FahrerPlatz_GG = AufbauGG + Aufbauplatz_GW_ges + Summe_Beschreibung1Platz_GG + Summe_Beschreibung2Platz_GG + Summe_KranPlatz_GG + AufbauGW
+        Summe_GG = LeerGG_Eingabe + Summe_FahrerPlatz_GG + Summe_Beschreibung1Platz_GG + Summe_Beschreibung2Platz_GG + Summe_KranPlatz_GG + AufbauGW
 
-        LabelVA.Text = CStr(Summe_FahrerPlatz_VA)
-        LabelHA.Text = CStr(Summe_FahrerPlatz_HA)
-        LabelGG.Text = CStr(Summe_FahrerPlatz_GG)
+        LabelVA.Text = CStr(Summe_VA)
+        LabelHA.Text = CStr(Summe_HA)
+        LabelGG.Text = CStr(Summe_GG)
 
         'Gewichtsdifferenz berechnen und ausgeben:
-        GW_DiffVA = zulVA - Summe_FahrerPlatz_VA
-        GW_DiffHA = zulHA - Summe_FahrerPlatz_HA
-        GW_Diff_GG = zulGG - Summe_FahrerPlatz_GG
+        GW_DiffVA = zulVA - Summe_VA
+        GW_DiffHA = zulHA - Summe_HA
+        GW_Diff_GG = zulGG - Summe_GG
 
         ' The amount is shown without sign. Reserve or excess is shown by the text and colour set
         ' below.
@@ -319,11 +319,11 @@ Partial Public Class Control_2Achs_Heckkran
         'Prozentwerte ausgeben:
         '*********************
         'Achslast VA:
-        AchsProzentVA = Math.Round(Summe_FahrerPlatz_VA * 100 / zulVA, 1)
+        AchsProzentVA = Math.Round(Summe_VA * 100 / zulVA, 1)
         'Achslast HA:
-        AchsProzentHA = Math.Round(Summe_FahrerPlatz_HA * 100 / zulHA, 1)
+        AchsProzentHA = Math.Round(Summe_HA * 100 / zulHA, 1)
         'Gesamtgewicht:
-        GGProzent = Math.Round(Summe_FahrerPlatz_GG * 100 / zulGG, 1)
+        GGProzent = Math.Round(Summe_GG * 100 / zulGG, 1)
 
         'Ergebnisfeld anzeigen:
         LabelProzVA.Font = Font_ergebnis
@@ -350,7 +350,7 @@ Partial Public Class Control_2Achs_Heckkran
         '***************************
         Label78.Text = CStr(LeerVA)
         Label74.Text = CStr(LeerHA)
-        ' Display only. AufbauGG already holds the entered empty total.
+        ' Display only. LeerGG_Eingabe already holds the entered empty total.
         LeerGG = LeerVA + LeerHA
         Label115.Text = CStr(LeerGG)
 
@@ -448,7 +448,7 @@ Partial Public Class Control_2Achs_Heckkran
             ' Minimum front load in kg = Mind_VA_2A percent of the current total weight. Example:
             ' 25 % of 10000 kg gives 2500 kg. It is shown only while it is below the permitted
             ' front load.
-            MindeAchslast_VA = CInt((Einstellung_Mind_VA_2A * Summe_FahrerPlatz_GG) / 100)
+            MindeAchslast_VA = CInt((Einstellung_Mind_VA_2A * Summe_GG) / 100)
             If MindeAchslast_VA < zulVA Then
                 Label69.Text = "(mind. " & CStr(MindeAchslast_VA) & " kg | max. " & CStr(zulVA) & " kg)"
             Else
@@ -458,7 +458,7 @@ Partial Public Class Control_2Achs_Heckkran
             Dim AchsProzentVA_mit_aufbau As Double
             ' This is the front share of the vehicle's own total weight, not of the permitted
             ' front load.
-            AchsProzentVA_mit_aufbau = Math.Round(Summe_FahrerPlatz_VA * 100 / Summe_FahrerPlatz_GG, 1)
+            AchsProzentVA_mit_aufbau = Math.Round(Summe_VA * 100 / Summe_GG, 1)
             If AchsProzentVA_mit_aufbau < CDbl(obj_Einstellungen.GetValue("Integer", New String() {"Mind_VA_2A"})) Then
                 'setzt Icon vor Textfeld:
                 'Setzt Icon in errorProvider, Ausrichtung links, Iconabstand zu Text -15, Fehlermeldung:

@@ -151,7 +151,7 @@ Partial Public Class Control_2Achs_Heckkran
     ''' </summary>
     Private Sub LeerGewichtRechnen(ByVal sender As Object, ByVal e As EventArgs) Handles TextLeerVA.TextChanged, TextLeerHA.TextChanged
         Dim LeerGG, LeerVa, leerHa As Long
-        Dim DeltaBAX As Long
+        Dim LeerGGAlt As Long
 
         'Prüfung der Eingabe
         If TextLeerVA.Text = "" Then
@@ -172,12 +172,12 @@ Partial Public Class Control_2Achs_Heckkran
             Exit Sub
         End If
 
-        DeltaBAX = 0
+        LeerGGAlt = 0
 
         ' This must be read before TextLeerGG is rewritten below. When the total is empty,
-        ' DeltaBAX stays 0, so the first computed total other than 0 clears the results.
+        ' LeerGGAlt stays 0, so the first computed total other than 0 clears the results.
         If TextLeerGG.Text <> "" Then
-            DeltaBAX = CLng(TextLeerGG.Text)
+            LeerGGAlt = CLng(TextLeerGG.Text)
         End If
 
         ' Both texts are numeric here. Adding as Long keeps large entries from overflowing.
@@ -188,7 +188,7 @@ Partial Public Class Control_2Achs_Heckkran
         ' this method.
         TextLeerGG.Text = CStr(LeerGG)
         TextLeerGG.ForeColor = Color.Black
-        If DeltaBAX <> CDbl(TextLeerGG.Text) Then
+        If LeerGGAlt <> CDbl(TextLeerGG.Text) Then
             ClearErgebnis()
         End If
     End Sub
