@@ -40,15 +40,15 @@ Partial Public Class Control_2Achs_Kuehl
         Dim intBeschreibung2GewVA, intBeschreibung2GewHA As Integer
         Dim intKuehlGewHA, intKuehlGewVA As Integer
         Dim intFahrerGewicht, intFahrerX1, intFahrerX2, intFahrerGewHA, intFahrerGewVA As Integer
-        Dim intKuehl_Z, intKuehl_X2 As Integer
+        Dim intKuehl_X1, intKuehl_X2 As Integer
         Dim intLasterhoehung, intLasterhoehungHA, intAufbauZ, intAufbauX2, intAufbauX1 As Integer
         Dim intLadeGG, intLadeVA, intLadeHA As Integer
-        Dim intX1, intZ As Integer
+        Dim intAufbauGewHA, intAufbauGewVA As Integer
         Dim fontBoldLabels As System.Drawing.Font
-        Dim dZulrestVA, dZulrestHA, dZulrestGG As Integer
-        Dim dWertModerado As Double
+        Dim intZulrestVA, intZulrestHA, intZulrestGG As Integer
+        Dim dProzVAvomGG As Double
         Dim dLadeProzVA, dLadeProzHA, dLadeProzGG As Double
-        Dim dUeberhang, intProzUeberhang As Integer
+        Dim intUeberhang, intProzUeberhang As Integer
         Dim intMindVA, intMindestLadeGew_VA As Integer
 
         '****AXLES
@@ -93,12 +93,12 @@ Partial Public Class Control_2Achs_Kuehl
             ' WB is never zero here, because EsFehlenNochDaten rejects an empty or zero wheelbase.
             ' X1 is read only when a weight is given, so a weight with an empty X1 goes to
             ' ErrorHandler.
-            intFahrerGewHA = CInt(intFahrerGewicht * intFahrerX2 / intWB)
-            intFahrerGewVA = CInt(intFahrerGewicht * intFahrerX1 / intWB)
+            intFahrerGewVA = CInt(intFahrerGewicht * intFahrerX2 / intWB)
+            intFahrerGewHA = CInt(intFahrerGewicht * intFahrerX1 / intWB)
 
             'RESULTS on screen
-            Label83.Text = CStr(intFahrerGewHA)
-            Label81.Text = CStr(intFahrerGewVA)
+            Label83.Text = CStr(intFahrerGewVA)
+            Label81.Text = CStr(intFahrerGewHA)
             Label113.Text = CStr(intFahrerGewicht)
 
             intWertGewFahrer = intFahrerGewicht
@@ -107,8 +107,8 @@ Partial Public Class Control_2Achs_Kuehl
             Label132.Text = "X2 = " & CStr(intFahrerX2) & " mm)"
         Else
 
-            intFahrerGewHA = 0
             intFahrerGewVA = 0
+            intFahrerGewHA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -126,12 +126,12 @@ Partial Public Class Control_2Achs_Kuehl
             intBeschreibungGew1 = CInt(TextBeschreibungGew1.Text)
             intBeschreibung1X1 = CInt(TextBeschreibung1X1.Text)
             intBeschreibung1X2 = intWB - intBeschreibung1X1
-            intBeschreibung1GewHA = CInt(intBeschreibungGew1 * intBeschreibung1X2 / intWB)
-            intBeschreibung1GewVA = CInt(intBeschreibungGew1 * intBeschreibung1X1 / intWB)
+            intBeschreibung1GewVA = CInt(intBeschreibungGew1 * intBeschreibung1X2 / intWB)
+            intBeschreibung1GewHA = CInt(intBeschreibungGew1 * intBeschreibung1X1 / intWB)
 
             'RESULTS on screen
-            Label88.Text = CStr(intBeschreibung1GewHA)
-            Label86.Text = CStr(intBeschreibung1GewVA)
+            Label88.Text = CStr(intBeschreibung1GewVA)
+            Label86.Text = CStr(intBeschreibung1GewHA)
             Label111.Text = CStr(intBeschreibungGew1)
 
             intWertFahrzeugequipment1 = intBeschreibungGew1
@@ -140,8 +140,8 @@ Partial Public Class Control_2Achs_Kuehl
             Label131.Text = "X2 = " & CStr(intBeschreibung1X2) & " mm)"
         Else
 
-            intBeschreibung1GewHA = 0
             intBeschreibung1GewVA = 0
+            intBeschreibung1GewHA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
@@ -158,12 +158,12 @@ Partial Public Class Control_2Achs_Kuehl
             intBeschreibungGew2 = CInt(TextBeschreibungGew2.Text)
             intBeschreibung2X1 = CInt(TextBeschreibung2X1.Text)
             intBeschreibung2X2 = intWB - intBeschreibung2X1
-            intBeschreibung2GewHA = CInt(intBeschreibungGew2 * intBeschreibung2X2 / intWB)
-            intBeschreibung2GewVA = CInt(intBeschreibungGew2 * intBeschreibung2X1 / intWB)
+            intBeschreibung2GewVA = CInt(intBeschreibungGew2 * intBeschreibung2X2 / intWB)
+            intBeschreibung2GewHA = CInt(intBeschreibungGew2 * intBeschreibung2X1 / intWB)
 
             'RESULTS on screen
-            Label93.Text = CStr(intBeschreibung2GewHA)
-            Label91.Text = CStr(intBeschreibung2GewVA)
+            Label93.Text = CStr(intBeschreibung2GewVA)
+            Label91.Text = CStr(intBeschreibung2GewHA)
             Label109.Text = CStr(intBeschreibungGew2)
 
             intWertFahrzeugequipment2 = intBeschreibungGew2
@@ -172,8 +172,8 @@ Partial Public Class Control_2Achs_Kuehl
             Label130.Text = "X2 = " & CStr(intBeschreibung2X2) & " mm)"
         Else
 
-            intBeschreibung2GewHA = 0
             intBeschreibung2GewVA = 0
+            intBeschreibung2GewHA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -190,24 +190,24 @@ Partial Public Class Control_2Achs_Kuehl
             intKuehlGewicht = CInt(TextKuehlGewicht.Text)
             ' The cooler arm is Z minus A. For example, Z 500 and A 300 give 200, so X2 = 3800
             ' with WB 4000. A 600 kg unit then splits 570 / 30.
-            intKuehl_Z = CInt(intAufbauZ - CDbl(TextKuehl_A.Text))
-            intKuehl_X2 = intWB - intKuehl_Z
+            intKuehl_X1 = CInt(intAufbauZ - CDbl(TextKuehl_A.Text))
+            intKuehl_X2 = intWB - intKuehl_X1
 
-            intKuehlGewHA = CInt(intKuehlGewicht * intKuehl_X2 / intWB)
-            intKuehlGewVA = CInt(intKuehlGewicht * intKuehl_Z / intWB)
+            intKuehlGewVA = CInt(intKuehlGewicht * intKuehl_X2 / intWB)
+            intKuehlGewHA = CInt(intKuehlGewicht * intKuehl_X1 / intWB)
             'RESULTS on screen
-            Label98.Text = CStr(intKuehlGewHA)
-            Label96.Text = CStr(intKuehlGewVA)
+            Label98.Text = CStr(intKuehlGewVA)
+            Label96.Text = CStr(intKuehlGewHA)
             Label77.Text = CStr(intKuehlGewicht)
 
             intWertKuehleinheit = intKuehlGewicht
 
-            Label124.Text = "(X1 = " & CStr(intKuehl_Z) & " mm"
+            Label124.Text = "(X1 = " & CStr(intKuehl_X1) & " mm"
             Label129.Text = "X2 = " & CStr(intKuehl_X2) & " mm)"
         Else
 
-            intKuehlGewHA = 0
             intKuehlGewVA = 0
+            intKuehlGewHA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
@@ -228,10 +228,10 @@ Partial Public Class Control_2Achs_Kuehl
         LabelHA.Font = fontBoldLabels
         LabelGG.Font = fontBoldLabels
 
-        intLadeVA = intLasterhoehung + intFahrerGewHA + intBeschreibung1GewHA + intBeschreibung2GewHA + intKuehlGewHA
+        intLadeVA = intLasterhoehung + intFahrerGewVA + intBeschreibung1GewVA + intBeschreibung2GewVA + intKuehlGewVA
         ' Each share computed with arm X2 is summed here into intLadeVA, and each share with arm
         ' X1 into intLadeHA. This is the same pairing the body uses at 216-217.
-        intLadeHA = intLasterhoehungHA + intFahrerGewVA + intBeschreibung1GewVA + intBeschreibung2GewVA + intKuehlGewVA
+        intLadeHA = intLasterhoehungHA + intFahrerGewHA + intBeschreibung1GewHA + intBeschreibung2GewHA + intKuehlGewHA
         ' The total uses the full item weights, not the rounded axle shares, so LadeVA + LadeHA
         ' can differ from LadeGG by a few kg. It also uses the entered empty total, not LeerVA +
         ' LeerHA.
@@ -242,26 +242,26 @@ Partial Public Class Control_2Achs_Kuehl
         LabelHA.Text = CStr(intLadeHA)
         LabelGG.Text = CStr(intLadeGG)
 
-        dZulrestVA = intZulVA - intLadeVA
-        dZulrestHA = intZulHA - intLadeHA
-        dZulrestGG = intZulGG - intLadeGG
+        intZulrestVA = intZulVA - intLadeVA
+        intZulrestHA = intZulHA - intLadeHA
+        intZulrestGG = intZulGG - intLadeGG
 
         ' Only the magnitude is shown. The sign is carried by the caption text and colour set
         ' below.
-        Label57.Text = CStr(Math.Abs(dZulrestVA))
-        Label58.Text = CStr(Math.Abs(dZulrestHA))
-        Label64.Text = CStr(Math.Abs(dZulrestGG))
+        Label57.Text = CStr(Math.Abs(intZulrestVA))
+        Label58.Text = CStr(Math.Abs(intZulrestHA))
+        Label64.Text = CStr(Math.Abs(intZulrestGG))
 
         ' A remainder of exactly zero counts as a reserve, not an excess.
-        If dZulrestGG > 0 Then
+        If intZulrestGG > 0 Then
             Label64.ForeColor = System.Drawing.Color.Black
             Label65.ForeColor = System.Drawing.Color.Black
             Label65.Text = "kg Reserve"
-        ElseIf dZulrestGG < 0 Then
+        ElseIf intZulrestGG < 0 Then
             Label64.ForeColor = System.Drawing.Color.Red
             Label65.ForeColor = System.Drawing.Color.Red
             Label65.Text = "kg Überschreitung!"
-        ElseIf dZulrestGG = 0 Then
+        ElseIf intZulrestGG = 0 Then
             Label64.ForeColor = System.Drawing.Color.Black
             Label65.ForeColor = System.Drawing.Color.Black
             Label65.Text = "kg Reserve"
@@ -269,15 +269,15 @@ Partial Public Class Control_2Achs_Kuehl
             Label65.Text = ""
         End If
 
-        If dZulrestVA > 0 Then
+        If intZulrestVA > 0 Then
             Label57.ForeColor = System.Drawing.Color.Black
             Label35.ForeColor = System.Drawing.Color.Black
             Label35.Text = "kg Reserve"
-        ElseIf dZulrestVA < 0 Then
+        ElseIf intZulrestVA < 0 Then
             Label57.ForeColor = System.Drawing.Color.Red
             Label35.ForeColor = System.Drawing.Color.Red
             Label35.Text = "kg Überschreitung!"
-        ElseIf dZulrestVA = 0 Then
+        ElseIf intZulrestVA = 0 Then
             Label57.ForeColor = System.Drawing.Color.Black
             Label35.ForeColor = System.Drawing.Color.Black
             Label35.Text = "kg Reserve"
@@ -285,15 +285,15 @@ Partial Public Class Control_2Achs_Kuehl
             Label35.Text = ""
         End If
 
-        If dZulrestHA > 0 Then
+        If intZulrestHA > 0 Then
             Label58.ForeColor = System.Drawing.Color.Black
             Label53.ForeColor = System.Drawing.Color.Black
             Label53.Text = "kg Reserve"
-        ElseIf dZulrestHA < 0 Then
+        ElseIf intZulrestHA < 0 Then
             Label58.ForeColor = System.Drawing.Color.Red
             Label53.ForeColor = System.Drawing.Color.Red
             Label53.Text = "kg Überschreitung!"
-        ElseIf dZulrestHA = 0 Then
+        ElseIf intZulrestHA = 0 Then
             Label58.ForeColor = System.Drawing.Color.Black
             Label53.ForeColor = System.Drawing.Color.Black
             Label53.Text = "kg Reserve"
@@ -316,10 +316,10 @@ Partial Public Class Control_2Achs_Kuehl
         LabelProzHA.Text = CStr(dLadeProzHA)
         Label119.Text = CStr(dLadeProzGG)
 
-        dUeberhang = intAufbauZ + intAufbauLaenge - intWB
+        intUeberhang = intAufbauZ + intAufbauLaenge - intWB
         ' With Z 500, AL 6000 and WB 4000, the overhang is 2500 mm, which is 62.5 %. CInt rounds
         ' half to even, so the stored value is 62.
-        intProzUeberhang = CInt(dUeberhang * 100 / intWB)
+        intProzUeberhang = CInt(intUeberhang * 100 / intWB)
 
         'RESULTS on screen
         LabelProzUeberhang.Font = fontBoldLabels
@@ -334,12 +334,12 @@ Partial Public Class Control_2Achs_Kuehl
 
         ' The body shares are shown again without the empty loads. Their sum can differ from
         ' intAufbauGewicht by 1 kg, because each share is rounded separately.
-        intZ = CInt(intAufbauGewicht * intAufbauX2 / intWB)
-        intX1 = CInt(intAufbauGewicht * intAufbauX1 / intWB)
+        intAufbauGewVA = CInt(intAufbauGewicht * intAufbauX2 / intWB)
+        intAufbauGewHA = CInt(intAufbauGewicht * intAufbauX1 / intWB)
 
-        Label103.Text = CStr(intZ)
-        Label101.Text = CStr(intX1)
-        Label73.Text = CStr(intZ + intX1)
+        Label103.Text = CStr(intAufbauGewVA)
+        Label101.Text = CStr(intAufbauGewHA)
+        Label73.Text = CStr(intAufbauGewVA + intAufbauGewHA)
 
         ' An empty description falls back to the default caption.
         If TextFahrerBeschreibung.Text = "" Then
@@ -429,8 +429,8 @@ Partial Public Class Control_2Achs_Kuehl
 
             ' This is the actual front-axle share of the loaded total, in percent, compared
             ' against the same Mind_VA_2A value.
-            dWertModerado = Math.Round(intLadeVA * 100 / intLadeGG, 1)
-            If dWertModerado < CDbl(bag.GetValue("Integer", "Mind_VA_2A")) Then
+            dProzVAvomGG = Math.Round(intLadeVA * 100 / intLadeGG, 1)
+            If dProzVAvomGG < CDbl(bag.GetValue("Integer", "Mind_VA_2A")) Then
 
                 ' The minimum-load warning is raised only when the front axle is below its own
                 ' percentage limit.
@@ -439,7 +439,7 @@ Partial Public Class Control_2Achs_Kuehl
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
                     ErrTxtIconsVA.SetError(Label57, _
-                    "Mindest-Vorderachslast unterschritten! (" & CStr(dWertModerado) & "%)" & vbCr & _
+                    "Mindest-Vorderachslast unterschritten! (" & CStr(dProzVAvomGG) & "%)" & vbCr & _
                     "Mindest-Vorderachslast muss mind. " & bag.GetValue("Integer", "Mind_VA_2A") & "% des jeweiligen Fahrzeuggewichtes sein")
 
                     'Make Labels RED
@@ -452,7 +452,7 @@ Partial Public Class Control_2Achs_Kuehl
 
                 Else
                     Label69.ForeColor = System.Drawing.Color.Black
-                    If dZulrestVA >= 0 Then
+                    If intZulrestVA >= 0 Then
                         Label57.ForeColor = System.Drawing.Color.Black
                         Label35.ForeColor = System.Drawing.Color.Black
                     End If
@@ -535,7 +535,7 @@ Partial Public Class Control_2Achs_Kuehl
 
         'data to label drawing
         LabelZeichnungLaenge.Text = "AL = " & CStr(intAufbauLaenge)
-        LabelZeichnungUeberhang.Text = "Überhang = " & CStr(dUeberhang)
+        LabelZeichnungUeberhang.Text = "Überhang = " & CStr(intUeberhang)
         LabelZeichnungWB.Text = "WB = " & CStr(intWB)
         LabelZeichnungX1.Text = "X1 = " & CStr(intAufbauX1)
         LabelZeichnungX2.Text = "X2 = " & CStr(intAufbauX2)
