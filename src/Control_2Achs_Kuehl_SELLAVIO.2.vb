@@ -57,7 +57,7 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
         Dim ErgebnisMasseUeberhang, ErgebnisProzUeberhang As Integer
 
-        Dim Z_VA_GewichtHA, Z_VA_GewichtVA As Integer
+        Dim Aufbau_GewichtHA, Aufbau_GewichtVA As Integer
 
         Dim MindGew_VA, MindGew_VA_Prozent As Integer
 
@@ -106,12 +106,12 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
 
         ' The body's centre of gravity is taken as its middle, Z + AL/2 behind the front axle, and
-        ' X1 is its distance to the rear axle. With WB 4000, AL 6000 and Z 500, X1 = 500. The
+        ' X2 is its distance to the rear axle. With WB 4000, AL 6000 and Z 500, X2 = 500. The
         ' Double result is rounded when stored in the Integer.
-        X1_vorne_Sp = WB_Radstand - (AL_Gesamt / 2 + Z_VA_Sp)
+        X2_hinten_Sp = WB_Radstand - (AL_Gesamt / 2 + Z_VA_Sp)
 
         ' X1 + X2 always equals WB.
-        X2_hinten_Sp = WB_Radstand - X1_vorne_Sp
+        X1_vorne_Sp = WB_Radstand - X2_hinten_Sp
 
 
         ZusaetzlicheGewichteAbfragen()
@@ -292,10 +292,10 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
         '================Berechnung für VA, HA und GG =================
 
-        Last_Aufbau_VA = ((AufbauGew * X1_vorne_Sp) / WB_Radstand) _
+        Last_Aufbau_VA = ((AufbauGew * X2_hinten_Sp) / WB_Radstand) _
                     + LeerVAKraft
 
-        Last_Aufbau_HA = ((AufbauGew * X2_hinten_Sp) / WB_Radstand) + LeerHAKraft
+        Last_Aufbau_HA = ((AufbauGew * X1_vorne_Sp) / WB_Radstand) + LeerHAKraft
 
         Me.LabelVA.Font = FontBold
         Me.LabelHA.Font = FontBold
@@ -402,12 +402,12 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
         Me.Label115.Text = Fahrgest_Gewicht
 
         ' These shares are rounded one by one, so the sum shown can be 1 kg off AufbauGew.
-        Z_VA_GewichtVA = (AufbauGew * X1_vorne_Sp) / WB_Radstand
-        Z_VA_GewichtHA = (AufbauGew * X2_hinten_Sp) / WB_Radstand
+        Aufbau_GewichtVA = (AufbauGew * X2_hinten_Sp) / WB_Radstand
+        Aufbau_GewichtHA = (AufbauGew * X1_vorne_Sp) / WB_Radstand
 
-        Me.Label103.Text = Z_VA_GewichtVA
-        Me.Label101.Text = Z_VA_GewichtHA
-        Me.Label73.Text = Z_VA_GewichtVA + Z_VA_GewichtHA
+        Me.Label103.Text = Aufbau_GewichtVA
+        Me.Label101.Text = Aufbau_GewichtHA
+        Me.Label73.Text = Aufbau_GewichtVA + Aufbau_GewichtHA
 
         If Me.TextFahrerBeschreibung.Text = "" Then
             Me.Label85.Text = "Fahrer:"
@@ -562,8 +562,8 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
         Me.LabelZeichnungUeberhang.Text = "Überhang = " & CStr(ErgebnisMasseUeberhang)
 
         Me.LabelZeichnungWB.Text = "WB = " & CStr(WB_Radstand)
-        Me.LabelZeichnungX1.Text = "X1 = " & CStr(X2_hinten_Sp)
-        Me.LabelZeichnungX2.Text = "X2 = " & CStr(X1_vorne_Sp)
+        Me.LabelZeichnungX1.Text = "X1 = " & CStr(X1_vorne_Sp)
+        Me.LabelZeichnungX2.Text = "X2 = " & CStr(X2_hinten_Sp)
 
         Me.LabelZeichnungZ.Text = "Z = " & CStr(Z_VA_Sp)
 
@@ -573,8 +573,8 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
         Me.LabelZeichnungA1.Text = "A1 = " & TextKuehl_A.Text
 
-        Me.Label118.Text = "(X1 = " & CStr(X2_hinten_Sp) & " mm"
-        Me.Label128.Text = "X2 = " & CStr(X1_vorne_Sp) & " mm)"
+        Me.Label118.Text = "(X1 = " & CStr(X1_vorne_Sp) & " mm"
+        Me.Label128.Text = "X2 = " & CStr(X2_hinten_Sp) & " mm)"
 
 
         ' This marks a finished calculation; the error path sets it to "FALSE".

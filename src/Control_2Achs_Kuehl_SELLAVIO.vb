@@ -185,13 +185,13 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
         ' Keeps the previous body weight so results are cleared only when the recalculated value
         ' differs from it.
-        Dim checkduplicate As Double = 0
+        Dim AufbauGewAlt As Double = 0
         Try
             '.....zusätzliche Gewichte und Schwerpunkte vom Fahrer und allgemeine Gewichtsbeschreibung abfragen
             ZusaetzlicheGewichteAbfragen()
 
             If TextAufbauGew.Text <> "" Then
-                checkduplicate = TextAufbauGew.Text
+                AufbauGewAlt = TextAufbauGew.Text
             End If
 
             ' Four of these fields are checked as non-empty above, and ZusaetzlicheGewichteAbfragen
@@ -216,7 +216,7 @@ Partial Public Class Control_2Achs_Kuehl_SELLAVIO
 
         ' Clearing happens only on a change, so pressing the button again with the same inputs
         ' keeps the shown results.
-        If checkduplicate <> TextAufbauGew.Text Then
+        If AufbauGewAlt <> TextAufbauGew.Text Then
             ClearErgebnis()
         End If
 
