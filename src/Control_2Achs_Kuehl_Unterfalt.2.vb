@@ -32,8 +32,8 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         Dim ZulVA As Integer
         Dim ZulHA As Integer
         Dim ZulGG As Integer
-        Dim LeerGGX1 As Integer
-        Dim LeerGGX2 As Integer
+        Dim LeerVA As Integer
+        Dim LeerHA As Integer
         Dim LeerGG As Integer
         Dim LeerGG1 As Integer
         Dim AufbauGew As Integer
@@ -42,8 +42,8 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         Dim AufbauZ As Integer
         Dim SELLAVIO_Gew As Integer
         Dim SELLAVIO_A As Integer
-        Dim vXA As Integer
-        Dim vXB As Integer
+        Dim AufbauX1 As Integer
+        Dim AufbauX2 As Integer
         Dim Fahrer_VA As Integer
         Dim Fahrer_HA As Integer
         Dim Fahrer_Ges As Integer
@@ -60,10 +60,10 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         Dim AufbauHA As Integer
         Dim AufbauVA1 As Integer
         Dim AufbauHA1 As Integer
-        Dim BerechnungN As Integer
-        Dim GGAuswerten As Integer
-        Dim BerechnungG As Integer
-        Dim Ueberhang_Last As Integer
+        Dim ReserveVA As Integer
+        Dim ReserveHA As Integer
+        Dim ReserveGG As Integer
+        Dim Ueberhang_Laenge As Integer
         Dim Ueberhang_Prozent As Integer
         Dim PercentVA As Double
         Dim PercentHA As Double
@@ -93,8 +93,8 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         ZulHA = CInt(Me.TextZulHA.Text)
         ZulGG = CInt(Me.TextZulGG.Text)
 
-        LeerGGX1 = CInt(Me.TextLeerVA.Text)
-        LeerGGX2 = CInt(Me.TextLeerHA.Text)
+        LeerVA = CInt(Me.TextLeerVA.Text)
+        LeerHA = CInt(Me.TextLeerHA.Text)
         LeerGG = CInt(Me.TextLeerGG.Text)
         LeerGG1 = LeerGG
 
@@ -106,9 +106,9 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         AufbauZ = CInt(Me.TextAufbauZ.Text)
 
         'Hilfsvariable für überhang/Verteilung berechnen
-        vXB = CInt(AufbauWB - (AufbauLaenge / 2 + AufbauZ))
-        ' vXA + vXB always equals WB.
-        vXA = AufbauWB - vXB
+        AufbauX2 = CInt(AufbauWB - (AufbauLaenge / 2 + AufbauZ))
+        ' AufbauX1 + AufbauX2 always equals WB.
+        AufbauX1 = AufbauWB - AufbauX2
 
         'Zusaätzliche Gewichte abfragen (checkboxen)
         ZusaetzlicheGewichteAbfragen()
@@ -222,8 +222,8 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         End If
 
         'Aufbau berechnen
-        AufbauVA = CInt((AufbauGew * vXB) / (AufbauWB) + LeerGGX1)
-        AufbauHA = CInt((AufbauGew * vXA) / (AufbauWB) + LeerGGX2)
+        AufbauVA = CInt((AufbauGew * AufbauX2) / (AufbauWB) + LeerVA)
+        AufbauHA = CInt((AufbauGew * AufbauX1) / (AufbauWB) + LeerHA)
 
         LabelVA.Font = myFont
         LabelHA.Font = myFont
@@ -240,23 +240,23 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         LabelGG.Text = GG
 
         'Ausgabe der überschüssigen oder wieviel noch dazu geladen werden kann
-        BerechnungN = ZulVA - VA
-        GGAuswerten = ZulHA - HA
-        BerechnungG = ZulGG - GG
+        ReserveVA = ZulVA - VA
+        ReserveHA = ZulHA - HA
+        ReserveGG = ZulGG - GG
 
-        Label57.Text = Math.Abs(BerechnungN)
-        Label58.Text = Math.Abs(GGAuswerten)
-        Label64.Text = Math.Abs(BerechnungG)
+        Label57.Text = Math.Abs(ReserveVA)
+        Label58.Text = Math.Abs(ReserveHA)
+        Label64.Text = Math.Abs(ReserveGG)
 
-        If BerechnungG > 0 Then
+        If ReserveGG > 0 Then
             Label64.ForeColor = Black
             Label65.ForeColor = Black
             Label65.Text = "kg Reserve"
-        ElseIf BerechnungG < 0 Then
+        ElseIf ReserveGG < 0 Then
             Label64.ForeColor = Red
             Label65.ForeColor = Red
             Label65.Text = "kg Überschreitung!"
-        ElseIf BerechnungG = 0 Then
+        ElseIf ReserveGG = 0 Then
             Label64.ForeColor = Black
             Label65.ForeColor = Black
             Label65.Text = "kg Reserve"
@@ -264,15 +264,15 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
             Label65.Text = ""
         End If
 
-        If BerechnungN > 0 Then
+        If ReserveVA > 0 Then
             Label57.ForeColor = Black
             Label35.ForeColor = Black
             Label35.Text = "kg Reserve"
-        ElseIf BerechnungN < 0 Then
+        ElseIf ReserveVA < 0 Then
             Label57.ForeColor = Red
             Label35.ForeColor = Red
             Label35.Text = "kg Überschreitung!"
-        ElseIf BerechnungN = 0 Then
+        ElseIf ReserveVA = 0 Then
             Label57.ForeColor = Black
             Label35.ForeColor = Black
             Label35.Text = "kg Reserve"
@@ -280,15 +280,15 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
             Label35.Text = ""
         End If
 
-        If GGAuswerten > 0 Then
+        If ReserveHA > 0 Then
             Label58.ForeColor = Black
             Label53.ForeColor = Black
             Label53.Text = "kg Reserve"
-        ElseIf GGAuswerten < 0 Then
+        ElseIf ReserveHA < 0 Then
             Label58.ForeColor = Red
             Label53.ForeColor = Red
             Label53.Text = "kg Überschreitung!"
-        ElseIf GGAuswerten = 0 Then
+        ElseIf ReserveHA = 0 Then
             Label58.ForeColor = Black
             Label53.ForeColor = Black
             Label53.Text = "kg Reserve"
@@ -309,21 +309,21 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         ' This is how far the body end reaches behind the rear axle, and it is negative if the
         ' body ends ahead of it. Example: 500 + 6000 - 4000 = 2500 mm, which is 62.5 % and rounds
         ' to even as 62.
-        Ueberhang_Last = (AufbauZ + AufbauLaenge) - (AufbauWB)
-        Ueberhang_Prozent = CInt((Ueberhang_Last * 100) / (AufbauWB))
+        Ueberhang_Laenge = (AufbauZ + AufbauLaenge) - (AufbauWB)
+        Ueberhang_Prozent = CInt((Ueberhang_Laenge * 100) / (AufbauWB))
         LabelProzUeberhang.Font = myFont
         LabelProzUeberhang.Text = Ueberhang_Prozent
 
-        Label78.Text = LeerGGX1  'Mittelpunkt VAX
-        Label74.Text = LeerGGX2  'Mittelpunkt HAX
+        Label78.Text = LeerVA  'Mittelpunkt VAX
+        Label74.Text = LeerHA  'Mittelpunkt HAX
         ' LeerGG1 is overwritten only after GG was computed from the entered total empty weight.
         ' The total shown here, front plus rear empty load, can therefore differ from the empty
         ' weight inside GG. Moving this line above GG would change the result.
-        LeerGG1 = LeerGGX1 + LeerGGX2
+        LeerGG1 = LeerVA + LeerHA
         Label115.Text = LeerGG1
         'nur Aufbau ohne die anderen Teile
-        AufbauVA1 = CInt((AufbauGew * vXB) / AufbauWB)
-        AufbauHA1 = CInt((AufbauGew * vXA) / AufbauWB)
+        AufbauVA1 = CInt((AufbauGew * AufbauX2) / AufbauWB)
+        AufbauHA1 = CInt((AufbauGew * AufbauX1) / AufbauWB)
         Label103.Text = AufbauVA1
         Label101.Text = AufbauHA1
         Label73.Text = AufbauVA1 + AufbauHA1
@@ -387,14 +387,14 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         End If
         If DB.GetValue("Boolean", "Check_Mind_VA_2A") = False Then
 
-            Dim MindestVALast As Integer = DB.GetValue("Integer", "Mind_VA_2A")
+            Dim MindestVAProzent As Integer = DB.GetValue("Integer", "Mind_VA_2A")
 
             ' The minimum front axle load is a percentage of the actual gross weight. Example: 25
             ' with GG 7000 gives 1750 kg, which is shown only when it is below ZulVA.
-            Dim MindestVALast2 As Integer = CInt((MindestVALast * GG) / 100)
+            Dim MindestVALast As Integer = CInt((MindestVAProzent * GG) / 100)
 
-            If MindestVALast2 < ZulVA Then
-                Label69.Text = "(mind. " & MindestVALast2 & " kg" & " | max. " & ZulVA & " kg)"
+            If MindestVALast < ZulVA Then
+                Label69.Text = "(mind. " & MindestVALast & " kg" & " | max. " & ZulVA & " kg)"
             Else
                 Label69.Text = "(max. " & ZulVA & " kg)"
             End If
@@ -417,7 +417,7 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
                     Label35.Text = Label35.Text & ", Mindest-VA-Last (" & DB.GetValue("Integer", "Mind_VA_2A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Black
-                    If BerechnungN >= 0 Then
+                    If ReserveVA >= 0 Then
                         Label57.ForeColor = Black
                         Label35.ForeColor = Black
                     End If
@@ -484,16 +484,16 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         Label117.Text = "(max. " & ZulGG & " kg)"
 
         LabelZeichnungLaenge.Text = "AL = " & AufbauLaenge
-        LabelZeichnungUeberhang.Text = "Überhang = " & Ueberhang_Last
+        LabelZeichnungUeberhang.Text = "Überhang = " & Ueberhang_Laenge
         LabelZeichnungWB.Text = "WB = " & AufbauWB
-        LabelZeichnungX1.Text = "X1 = " & vXA
-        LabelZeichnungX2.Text = "X2 = " & vXB
+        LabelZeichnungX1.Text = "X1 = " & AufbauX1
+        LabelZeichnungX2.Text = "X2 = " & AufbauX2
         LabelZeichnungZ.Text = "Z = " & AufbauZ
         LabelZeichnungA2.Text = "A2 = " & Me.TextSELLAVIO_A.Text
         LabelZeichnungA1.Text = "A1 = " & Me.TextKuehl_A.Text
 
-        Label118.Text = "(X1 = " & vXA & " mm"
-        Label128.Text = "X2 = " & vXB & " mm)"
+        Label118.Text = "(X1 = " & AufbauX1 & " mm"
+        Label128.Text = "X2 = " & AufbauX2 & " mm)"
 
         'bei erfolgreichen Berechnunsg TextCheckedBerechnung auf True setzen
 

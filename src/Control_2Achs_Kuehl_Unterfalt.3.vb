@@ -171,10 +171,10 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
         End If
 
         Dim LeerGewicht, LeerVA, LeerHA As Long
-        Dim vorhER As Long = 0
+        Dim LeerGGVorher As Long = 0
         ' The old total is read before it is overwritten, so the change test below can compare
         ' against it.
-        If TextLeerGG.Text <> "" Then vorhER = TextLeerGG.Text
+        If TextLeerGG.Text <> "" Then LeerGGVorher = TextLeerGG.Text
 
         ' Text is converted to Long implicitly; both texts are numeric here.
         LeerVA = TextLeerVA.Text
@@ -189,7 +189,7 @@ Partial Public Class Control_2Achs_Kuehl_Unterfalt
 
         ' Results are only cleared when the sum actually differs, so retyping the same value keeps
         ' the current result table.
-        If (vorhER <> TextLeerGG.Text) Then ClearErgebnis()
+        If (LeerGGVorher <> TextLeerGG.Text) Then ClearErgebnis()
     End Sub
     ''' <summary>
     ''' Copies the user's descriptions into the payload row captions, each followed by a colon.
