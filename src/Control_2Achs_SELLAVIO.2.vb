@@ -57,7 +57,7 @@ Partial Public Class Control_2Achs_SELLAVIO
         Dim cmAufbauLaenge, xAufbauWB As Integer           ' Maße Aufbau: Länge außen und Radstand
         Dim xSELLAVIO_Y, xLBWgeW, xSELLAVIO_X4_2A As Integer          ' Maße SELLAVIO: Breite, Gewicht, A
         Dim iAufbauZ As Integer                            ' Abstand Mitte Vorderachse bis Beginn Aufbau
-        Dim iX2_2A, iX3_2A As Integer                      ' interne Berechnungswerte
+        Dim iX1_2A, iX2_2A As Integer                      ' interne Berechnungswerte
 
         ' CInt rounds fractional text to whole units and raises an error on text it cannot
         ' convert.
@@ -77,13 +77,13 @@ Partial Public Class Control_2Achs_SELLAVIO
         xSELLAVIO_X4_2A = CInt(Me.TextSELLAVIO_A.Text)
         iAufbauZ = CInt(Me.TextAufbauZ.Text)
 
-        ' X3 und X2 hier ermitteln
-        iX3_2A = CInt(xAufbauWB - (cmAufbauLaenge / 2 + iAufbauZ))
-        ' iX3_2A is the distance from the body centre (Z + AL/2) to the rear axle, and iX2_2A is
+        ' X2 und X1 hier ermitteln
+        iX2_2A = CInt(xAufbauWB - (cmAufbauLaenge / 2 + iAufbauZ))
+        ' iX2_2A is the distance from the body centre (Z + AL/2) to the rear axle, and iX1_2A is
         ' the distance from the front axle to that centre. Example: WB 4000, AL 6000, Z 500 give
-        ' iX3_2A = 500 and iX2_2A = 3500. iX3_2A is negative when the body centre lies behind the
+        ' iX2_2A = 500 and iX1_2A = 3500. iX2_2A is negative when the body centre lies behind the
         ' rear axle.
-        iX2_2A = xAufbauWB - iX3_2A
+        iX1_2A = xAufbauWB - iX2_2A
 
         ' Optionale Gewichte abfragen
         ZusaetzlicheGewichteAbfragen()
@@ -105,23 +105,23 @@ Partial Public Class Control_2Achs_SELLAVIO
             FX1_2A = CInt(Me.TextFahrerX1.Text)
             FX2_2A = xAufbauWB - FX1_2A
             ' X2 is the distance from the load to the rear axle, so W * X2 / WB is the share the
-            ' front axle carries. It is kept in the _HA variable and summed into VA_2A. Example:
+            ' front axle carries. It is kept in the _VA variable and summed into VA_2A. Example:
             ' 75 kg at X1 = 500 mm with WB = 4000 mm gives X2 = 3500, front 65.6 → 66 kg and rear
             ' 9.4 → 9 kg. Each share is rounded on its own, so the two can differ from the weight
             ' by 1 kg.
-            FW_LX_2A_HA = CInt(FW_2A * FX2_2A / xAufbauWB)
-            FW_LX_2A_VA = CInt(FW_2A * FX1_2A / xAufbauWB)
+            FW_LX_2A_VA = CInt(FW_2A * FX2_2A / xAufbauWB)
+            FW_LX_2A_HA = CInt(FW_2A * FX1_2A / xAufbauWB)
 
-            Label83.Text = CStr(FW_LX_2A_HA)
-            Label81.Text = CStr(FW_LX_2A_VA)
+            Label83.Text = CStr(FW_LX_2A_VA)
+            Label81.Text = CStr(FW_LX_2A_HA)
             Label113.Text = CStr(FW_2A)
             Fahrer_G_2A = FW_2A
             Label127.Text = "(X1 = " & FX1_2A & " mm"
             Label132.Text = "X2 = " & FX2_2A & " mm)"
 
         Else
-            FW_LX_2A_HA = 0
             FW_LX_2A_VA = 0
+            FW_LX_2A_HA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -134,18 +134,18 @@ Partial Public Class Control_2Achs_SELLAVIO
             Sonst1_FW_2A = CInt(Me.TextBeschreibungGew1.Text)
             Sonst1_FX1_2A = CInt(Me.TextBeschreibung1X1.Text)
             Sonst1_FX2_2A = xAufbauWB - Sonst1_FX1_2A
-            Sonst1_LX_2A_HA = CInt(Sonst1_FW_2A * Sonst1_FX2_2A / xAufbauWB)
-            Sonst1_LX_2A_VA = CInt(Sonst1_FW_2A * Sonst1_FX1_2A / xAufbauWB)
+            Sonst1_LX_2A_VA = CInt(Sonst1_FW_2A * Sonst1_FX2_2A / xAufbauWB)
+            Sonst1_LX_2A_HA = CInt(Sonst1_FW_2A * Sonst1_FX1_2A / xAufbauWB)
 
-            Label88.Text = CStr(Sonst1_LX_2A_HA)
-            Label86.Text = CStr(Sonst1_LX_2A_VA)
+            Label88.Text = CStr(Sonst1_LX_2A_VA)
+            Label86.Text = CStr(Sonst1_LX_2A_HA)
             Label111.Text = CStr(Sonst1_FW_2A)
             Sonst1_G_2A = Sonst1_FW_2A
             Label126.Text = "(X1 = " & Sonst1_FX1_2A & " mm"
             Label131.Text = "X2 = " & Sonst1_FX2_2A & " mm)"
         Else
-            Sonst1_LX_2A_HA = 0
             Sonst1_LX_2A_VA = 0
+            Sonst1_LX_2A_HA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
@@ -158,18 +158,18 @@ Partial Public Class Control_2Achs_SELLAVIO
             Sonst2_FW_2A = CInt(Me.TextBeschreibungGew2.Text)
             Sonst2_FX1_2A = CInt(Me.TextBeschreibung2X1.Text)
             Sonst2_FX2_2A = xAufbauWB - Sonst2_FX1_2A
-            Sonst2_LX_2A_HA = CInt(Sonst2_FW_2A * Sonst2_FX2_2A / xAufbauWB)
-            Sonst2_LX_2A_VA = CInt(Sonst2_FW_2A * Sonst2_FX1_2A / xAufbauWB)
+            Sonst2_LX_2A_VA = CInt(Sonst2_FW_2A * Sonst2_FX2_2A / xAufbauWB)
+            Sonst2_LX_2A_HA = CInt(Sonst2_FW_2A * Sonst2_FX1_2A / xAufbauWB)
 
-            Label93.Text = CStr(Sonst2_LX_2A_HA)
-            Label91.Text = CStr(Sonst2_LX_2A_VA)
+            Label93.Text = CStr(Sonst2_LX_2A_VA)
+            Label91.Text = CStr(Sonst2_LX_2A_HA)
             Label109.Text = CStr(Sonst2_FW_2A)
             Sonst2_G_2A = Sonst2_FW_2A
             Label125.Text = "(X1 = " & Sonst2_FX1_2A & " mm"
             Label130.Text = "X2 = " & Sonst2_FX2_2A & " mm)"
         Else
-            Sonst2_LX_2A_HA = 0
             Sonst2_LX_2A_VA = 0
+            Sonst2_LX_2A_HA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -186,18 +186,18 @@ Partial Public Class Control_2Achs_SELLAVIO
             ' 200, WB 4000 and 500 kg give X1 6300, X2 -2300, front -288 kg and rear 788 kg.
             SELLAVIO_FX1_2A = CInt(iAufbauZ + cmAufbauLaenge - Me.TextSELLAVIO_A.Text)
             SELLAVIO_FX2_2A = xAufbauWB - SELLAVIO_FX1_2A
-            SELLAVIO_LX_2A_HA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX2_2A / xAufbauWB)
-            SELLAVIO_LX_2A_VA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX1_2A / xAufbauWB)
+            SELLAVIO_LX_2A_VA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX2_2A / xAufbauWB)
+            SELLAVIO_LX_2A_HA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX1_2A / xAufbauWB)
 
-            Label98.Text = CStr(SELLAVIO_LX_2A_HA)
-            Label96.Text = CStr(SELLAVIO_LX_2A_VA)
+            Label98.Text = CStr(SELLAVIO_LX_2A_VA)
+            Label96.Text = CStr(SELLAVIO_LX_2A_HA)
             Label77.Text = CStr(SELLAVIO_FW_2A)
             SELLAVIO_G_2A = SELLAVIO_FW_2A
             Label124.Text = "(X1 = " & SELLAVIO_FX1_2A & " mm"
             Label129.Text = "X2 = " & SELLAVIO_FX2_2A & " mm)"
         Else
-            SELLAVIO_LX_2A_HA = 0
             SELLAVIO_LX_2A_VA = 0
+            SELLAVIO_LX_2A_HA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
@@ -209,9 +209,9 @@ Partial Public Class Control_2Achs_SELLAVIO
         ' The body weight is split by the lever rule and added to the empty chassis load. With
         ' 2000 kg and the values above, the front gets 2000 * 500 / 4000 = 250 kg on top of
         ' xLeerVA, and the rear gets 1750 kg on top of zLeerHA.
-        X4_2A_VA = CInt(zAufbauGew * iX3_2A /
+        X4_2A_VA = CInt(zAufbauGew * iX2_2A /
         xAufbauWB + xLeerVA)
-        X4_2A_HA = CInt(zAufbauGew * iX2_2A /
+        X4_2A_HA = CInt(zAufbauGew * iX1_2A /
         xAufbauWB + zLeerHA)
 
 
@@ -220,11 +220,11 @@ Partial Public Class Control_2Achs_SELLAVIO
         LabelHA.Font = Prozent_Schriftgroesse_2A
         LabelGG.Font = Prozent_Schriftgroesse_2A
         ' Alle voneinander getrennt addieren
-        VA_2A = X4_2A_VA + FW_LX_2A_HA + Sonst1_LX_2A_HA + Sonst2_LX_2A_HA + SELLAVIO_LX_2A_HA
-        ' The front total above adds the *_LX_2A_HA shares and this rear total adds the *_LX_2A_VA
+        VA_2A = X4_2A_VA + FW_LX_2A_VA + Sonst1_LX_2A_VA + Sonst2_LX_2A_VA + SELLAVIO_LX_2A_VA
+        ' The front total above adds the *_LX_2A_VA shares and this rear total adds the *_LX_2A_HA
         ' shares. Each pair was computed with the opposite lever arm, so swapping either sum would
         ' put every extra load on the wrong axle.
-        HA_2A = X4_2A_HA + FW_LX_2A_VA + Sonst1_LX_2A_VA + Sonst2_LX_2A_VA + SELLAVIO_LX_2A_VA
+        HA_2A = X4_2A_HA + FW_LX_2A_HA + Sonst1_LX_2A_HA + Sonst2_LX_2A_HA + SELLAVIO_LX_2A_HA
         ' The total uses the entered empty weight TextLeerGG, not xLeerVA + zLeerHA, so it can
         ' differ from VA_2A + HA_2A when those inputs disagree.
         GG_2A = zLeerGG + Fahrer_G_2A + Sonst1_G_2A + Sonst2_G_2A + SELLAVIO_G_2A + zAufbauGew
@@ -362,8 +362,8 @@ Partial Public Class Control_2Achs_SELLAVIO
         Label115.Text = CStr(L_2A_VA)
         ' This is the body share alone, without the empty chassis load, for the breakdown. It is
         ' rounded separately, so it can differ by 1 kg from X4_2A_VA minus xLeerVA.
-        X3_2A_VA = CInt(zAufbauGew * iX3_2A / xAufbauWB)
-        X3_2A_HA = CInt(zAufbauGew * iX2_2A / xAufbauWB)
+        X3_2A_VA = CInt(zAufbauGew * iX2_2A / xAufbauWB)
+        X3_2A_HA = CInt(zAufbauGew * iX1_2A / xAufbauWB)
         Label103.Text = CStr(X3_2A_VA)
         Label101.Text = CStr(X3_2A_HA)
         Label73.Text = CStr(X3_2A_VA + X3_2A_HA)
@@ -571,15 +571,15 @@ Partial Public Class Control_2Achs_SELLAVIO
         Me.LabelZeichnungLaenge.Text = "AL = " & cmAufbauLaenge
         Me.LabelZeichnungUeberhang.Text = "Überhang = " & Ueberhang_2A_d
         Me.LabelZeichnungWB.Text = "WB = " & xAufbauWB
-        ' On the drawing, X1 is the front axle to body centre (iX2_2A) and X2 is the body centre
-        ' to rear axle (iX3_2A).
-        Me.LabelZeichnungX1.Text = "X1 = " & iX2_2A
-        Me.LabelZeichnungX2.Text = "X2 = " & iX3_2A
+        ' On the drawing, X1 is the front axle to body centre (iX1_2A) and X2 is the body centre
+        ' to rear axle (iX2_2A).
+        Me.LabelZeichnungX1.Text = "X1 = " & iX1_2A
+        Me.LabelZeichnungX2.Text = "X2 = " & iX2_2A
         Me.LabelZeichnungZ.Text = "Z = " & iAufbauZ
         Me.LabelZeichnungY.Text = "Y = " & xSELLAVIO_Y
         Me.LabelZeichnungA.Text = "A = " & Me.TextSELLAVIO_A.Text
-        Me.Label118.Text = "(X1 = " & iX2_2A & " mm"
-        Me.Label128.Text = "X2 = " & iX3_2A & " mm)"
+        Me.Label118.Text = "(X1 = " & iX1_2A & " mm"
+        Me.Label128.Text = "X2 = " & iX2_2A & " mm)"
 
         ' Merker setzen, daß eine erfolgreiche Berechnung erfolgt ist
         Me.TextCheckedBerechnung.Text = "TRUE"
