@@ -26,12 +26,12 @@ Partial Public Class Control_2Achs_SELLAVIO
         Dim HA_2A As Integer
         Dim GG_2A As Integer
         Dim Ueberhang_2A As Integer
-        Dim L_2A_VA As Integer
+        Dim L_2A_GG As Integer
         Dim Fahrer_G_2A, Sonst1_G_2A, Sonst2_G_2A, SELLAVIO_G_2A As Integer
-        Dim X3_2A_VA, X4_2A_VA As Integer
-        Dim X3_2A_HA, X4_2A_HA As Integer
+        Dim Aufbau_2A_VA, AufbauLeer_2A_VA As Integer
+        Dim Aufbau_2A_HA, AufbauLeer_2A_HA As Integer
         Dim VA_2A_Prozent As Double
-        Dim Prozent_Schriftgroesse_2A As Drawing.Font
+        Dim Fettschrift_2A As Drawing.Font
 
         ' Fehlerprovider abwischen
         Me.ErrTxtIconsVA.SetError(Me.Label51, "")
@@ -54,8 +54,8 @@ Partial Public Class Control_2Achs_SELLAVIO
         Dim xLeerVA, zLeerHA As Integer                    ' Lasten bei leerem Fahrgestell
         Dim zLeerGG As Integer                             ' Gesamtgewicht Fahrgestell leer
         Dim zAufbauGew As Integer                          ' Gewicht Aufbau + Nutzlast
-        Dim cmAufbauLaenge, xAufbauWB As Integer           ' Maße Aufbau: Länge außen und Radstand
-        Dim xSELLAVIO_Y, xLBWgeW, xSELLAVIO_X4_2A As Integer          ' Maße SELLAVIO: Breite, Gewicht, A
+        Dim iAufbauLaenge, xAufbauWB As Integer           ' Maße Aufbau: Länge außen und Radstand
+        Dim xSELLAVIO_Y, xLBWgeW, xSELLAVIO_A As Integer          ' Maße SELLAVIO: Breite, Gewicht, A
         Dim iAufbauZ As Integer                            ' Abstand Mitte Vorderachse bis Beginn Aufbau
         Dim iX1_2A, iX2_2A As Integer                      ' interne Berechnungswerte
 
@@ -70,15 +70,15 @@ Partial Public Class Control_2Achs_SELLAVIO
         zLeerGG = CInt(Me.TextLeerGG.Text)
 
         zAufbauGew = CInt(Me.TextAufbauGew.Text)
-        cmAufbauLaenge = CInt(Me.TextAufbauLaenge.Text)
+        iAufbauLaenge = CInt(Me.TextAufbauLaenge.Text)
         xAufbauWB = CInt(Me.TextAufbauWB.Text)
         xSELLAVIO_Y = CInt(Me.TextSELLAVIO_Y.Text)
         xLBWgeW = CInt(Me.TextSELLAVIOGewicht.Text)
-        xSELLAVIO_X4_2A = CInt(Me.TextSELLAVIO_A.Text)
+        xSELLAVIO_A = CInt(Me.TextSELLAVIO_A.Text)
         iAufbauZ = CInt(Me.TextAufbauZ.Text)
 
         ' X2 und X1 hier ermitteln
-        iX2_2A = CInt(xAufbauWB - (cmAufbauLaenge / 2 + iAufbauZ))
+        iX2_2A = CInt(xAufbauWB - (iAufbauLaenge / 2 + iAufbauZ))
         ' iX2_2A is the distance from the body centre (Z + AL/2) to the rear axle, and iX1_2A is
         ' the distance from the front axle to that centre. Example: WB 4000, AL 6000, Z 500 give
         ' iX2_2A = 500 and iX1_2A = 3500. iX2_2A is negative when the body centre lies behind the
@@ -90,7 +90,7 @@ Partial Public Class Control_2Achs_SELLAVIO
 
         ' Jetzt Berechnung der Achslasten
         If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Drawing.Font(Me.Label66.Font, FontStyle.Bold)
-        Prozent_Schriftgroesse_2A = fontBoldBerechnung
+        Fettschrift_2A = fontBoldBerechnung
 
         ' Fahrer
         Dim FW_2A, FX1_2A, FX2_2A, Sonst1_FW_2A, Sonst1_FX1_2A, Sonst1_FX2_2A As Integer
@@ -184,7 +184,7 @@ Partial Public Class Control_2Achs_SELLAVIO
             ' usually exceeds WB and X2 turns negative. The lift then takes load off the front
             ' axle and the rear axle carries more than the lift weighs. Example: Z 500, AL 6000, A
             ' 200, WB 4000 and 500 kg give X1 6300, X2 -2300, front -288 kg and rear 788 kg.
-            SELLAVIO_FX1_2A = CInt(iAufbauZ + cmAufbauLaenge - Me.TextSELLAVIO_A.Text)
+            SELLAVIO_FX1_2A = CInt(iAufbauZ + iAufbauLaenge - Me.TextSELLAVIO_A.Text)
             SELLAVIO_FX2_2A = xAufbauWB - SELLAVIO_FX1_2A
             SELLAVIO_LX_2A_VA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX2_2A / xAufbauWB)
             SELLAVIO_LX_2A_HA = CInt(SELLAVIO_FW_2A * SELLAVIO_FX1_2A / xAufbauWB)
@@ -209,22 +209,22 @@ Partial Public Class Control_2Achs_SELLAVIO
         ' The body weight is split by the lever rule and added to the empty chassis load. With
         ' 2000 kg and the values above, the front gets 2000 * 500 / 4000 = 250 kg on top of
         ' xLeerVA, and the rear gets 1750 kg on top of zLeerHA.
-        X4_2A_VA = CInt(zAufbauGew * iX2_2A /
+        AufbauLeer_2A_VA = CInt(zAufbauGew * iX2_2A /
         xAufbauWB + xLeerVA)
-        X4_2A_HA = CInt(zAufbauGew * iX1_2A /
+        AufbauLeer_2A_HA = CInt(zAufbauGew * iX1_2A /
         xAufbauWB + zLeerHA)
 
 
         'Berechnung Label Prozente
-        LabelVA.Font = Prozent_Schriftgroesse_2A
-        LabelHA.Font = Prozent_Schriftgroesse_2A
-        LabelGG.Font = Prozent_Schriftgroesse_2A
+        LabelVA.Font = Fettschrift_2A
+        LabelHA.Font = Fettschrift_2A
+        LabelGG.Font = Fettschrift_2A
         ' Alle voneinander getrennt addieren
-        VA_2A = X4_2A_VA + FW_LX_2A_VA + Sonst1_LX_2A_VA + Sonst2_LX_2A_VA + SELLAVIO_LX_2A_VA
+        VA_2A = AufbauLeer_2A_VA + FW_LX_2A_VA + Sonst1_LX_2A_VA + Sonst2_LX_2A_VA + SELLAVIO_LX_2A_VA
         ' The front total above adds the *_LX_2A_VA shares and this rear total adds the *_LX_2A_HA
         ' shares. Each pair was computed with the opposite lever arm, so swapping either sum would
         ' put every extra load on the wrong axle.
-        HA_2A = X4_2A_HA + FW_LX_2A_HA + Sonst1_LX_2A_HA + Sonst2_LX_2A_HA + SELLAVIO_LX_2A_HA
+        HA_2A = AufbauLeer_2A_HA + FW_LX_2A_HA + Sonst1_LX_2A_HA + Sonst2_LX_2A_HA + SELLAVIO_LX_2A_HA
         ' The total uses the entered empty weight TextLeerGG, not xLeerVA + zLeerHA, so it can
         ' differ from VA_2A + HA_2A when those inputs disagree.
         GG_2A = zLeerGG + Fahrer_G_2A + Sonst1_G_2A + Sonst2_G_2A + SELLAVIO_G_2A + zAufbauGew
@@ -338,35 +338,35 @@ Partial Public Class Control_2Achs_SELLAVIO
         G_2A_d = System.Math.Round(GG_2A * 100 / zZulGG, 1)
 
 
-        LabelProzVA.Font = Prozent_Schriftgroesse_2A
-        LabelProzHA.Font = Prozent_Schriftgroesse_2A
-        Label119.Font = Prozent_Schriftgroesse_2A
+        LabelProzVA.Font = Fettschrift_2A
+        LabelProzHA.Font = Fettschrift_2A
+        Label119.Font = Fettschrift_2A
         LabelProzVA.Text = CStr(VA_2A_d)
         LabelProzHA.Text = CStr(HA_2A_d)
         Label119.Text = CStr(G_2A_d)
 
         ' Rechne prozentualen Anteil des Überhangs am Radstand aus
-        Ueberhang_2A_d = iAufbauZ + cmAufbauLaenge + xSELLAVIO_Y - xAufbauWB
+        Ueberhang_2A_d = iAufbauZ + iAufbauLaenge + xSELLAVIO_Y - xAufbauWB
         ' The overhang runs from the rear axle to the end of the tail lift (Z + AL + Y - WB) and
         ' is stored as a whole-number percentage of WB. Example: 500 + 6000 + 300 - 4000 = 2800
         ' mm, and 2800 * 100 / 4000 = 70 %.
         Ueberhang_2A = System.Math.Round(Ueberhang_2A_d * 100 / xAufbauWB)
-        LabelProzUeberhang.Font = Prozent_Schriftgroesse_2A
+        LabelProzUeberhang.Font = Fettschrift_2A
         LabelProzUeberhang.Text = CStr(Ueberhang_2A)
 
         ' Aufbereitung Zahlen für txt     
         Label78.Text = CStr(xLeerVA)
         Label74.Text = CStr(zLeerHA)
         ' Sum of the two empty axle loads; the total weight uses TextLeerGG instead.
-        L_2A_VA = xLeerVA + zLeerHA
-        Label115.Text = CStr(L_2A_VA)
+        L_2A_GG = xLeerVA + zLeerHA
+        Label115.Text = CStr(L_2A_GG)
         ' This is the body share alone, without the empty chassis load, for the breakdown. It is
-        ' rounded separately, so it can differ by 1 kg from X4_2A_VA minus xLeerVA.
-        X3_2A_VA = CInt(zAufbauGew * iX2_2A / xAufbauWB)
-        X3_2A_HA = CInt(zAufbauGew * iX1_2A / xAufbauWB)
-        Label103.Text = CStr(X3_2A_VA)
-        Label101.Text = CStr(X3_2A_HA)
-        Label73.Text = CStr(X3_2A_VA + X3_2A_HA)
+        ' rounded separately, so it can differ by 1 kg from AufbauLeer_2A_VA minus xLeerVA.
+        Aufbau_2A_VA = CInt(zAufbauGew * iX2_2A / xAufbauWB)
+        Aufbau_2A_HA = CInt(zAufbauGew * iX1_2A / xAufbauWB)
+        Label103.Text = CStr(Aufbau_2A_VA)
+        Label101.Text = CStr(Aufbau_2A_HA)
+        Label73.Text = CStr(Aufbau_2A_VA + Aufbau_2A_HA)
 
         ' Beschreibung aufbereiten
         If Me.TextFahrerBeschreibung.Text = "" Then
@@ -568,7 +568,7 @@ Partial Public Class Control_2Achs_SELLAVIO
         Me.Label68.Text = "(max. " & zZulHA & " kg)"
         Me.Label117.Text = "(max. " & zZulGG & " kg)"
         ' Beschriftung der Achswerte und anderer Maße im Zeichnungs-Label
-        Me.LabelZeichnungLaenge.Text = "AL = " & cmAufbauLaenge
+        Me.LabelZeichnungLaenge.Text = "AL = " & iAufbauLaenge
         Me.LabelZeichnungUeberhang.Text = "Überhang = " & Ueberhang_2A_d
         Me.LabelZeichnungWB.Text = "WB = " & xAufbauWB
         ' On the drawing, X1 is the front axle to body centre (iX1_2A) and X2 is the body centre
