@@ -60,9 +60,9 @@ Partial Public Class Control_2Achs_Sattel
         Dim SattellastGew As Integer
         Dim SattelLaenge As Integer
         Dim SattelWB As Integer
-        Dim Sp2 As Integer
+        Dim ChassisLeer As Integer
 
-        Dim Groesse As System.Drawing.Font
+        Dim FontBold As System.Drawing.Font
 
         Dim Minimale_VA_Last As Integer
         Dim MindVA As Integer
@@ -89,9 +89,9 @@ Partial Public Class Control_2Achs_Sattel
         LeerVA = CInt(TextLeerVA.Text)
         LeerHA = CInt(TextLeerHA.Text)
         LeerGG = CInt(TextLeerGG.Text)
-        ' Sp2 holds the chassis empty weight for the GGG sum below. It is overwritten with LeerVA
-        ' + LeerHA further down, so that sum must come first.
-        Sp2 = LeerGG 'Leergewicht des Chassis
+        ' ChassisLeer holds the chassis empty weight for the GGG sum below. It is overwritten with
+        ' LeerVA + LeerHA further down, so that sum must come first.
+        ChassisLeer = LeerGG 'Leergewicht des Chassis
 
         SattellastGew = CInt(TextAufbauGew.Text)
         SattelLaenge = CInt(TextAufbauLaenge.Text)
@@ -108,7 +108,7 @@ Partial Public Class Control_2Achs_Sattel
 
         'Schriftart deklarieren
         If fontBoldBerechnung Is Nothing Then fontBoldBerechnung = New Font(Label66.Font, FontStyle.Bold)
-        Groesse = fontBoldBerechnung
+        FontBold = fontBoldBerechnung
 
 
         Dim GesFahrer, GesGew1, GesGew2, GesGew3 As Integer
@@ -218,26 +218,26 @@ Partial Public Class Control_2Achs_Sattel
             Label129.Text = ""
         End If
 
-        Dim VA159 As Integer
-        Dim HA159 As Integer
+        Dim SattelLeerVA As Integer
+        Dim SattelLeerHA As Integer
         ' Fifth-wheel share plus empty axle weight. Example: 10000 kg, SP 600, SV 3000, WB 3600
         ' gives 1667 kg front and 8333 kg rear before the empty weights.
-        VA159 = CInt(SattellastGew * FahrzeugLaengeChassis_SP / SattelWB + LeerVA)
-        HA159 = CInt(SattellastGew * FahrzeugLaengeChassis_SV / SattelWB + LeerHA)
+        SattelLeerVA = CInt(SattellastGew * FahrzeugLaengeChassis_SP / SattelWB + LeerVA)
+        SattelLeerHA = CInt(SattellastGew * FahrzeugLaengeChassis_SV / SattelWB + LeerHA)
 
         Dim VAG, HAG As Integer
         Dim GGG As Integer
 
-        LabelVA.Font = Groesse
-        LabelHA.Font = Groesse
-        LabelGG.Font = Groesse
+        LabelVA.Font = FontBold
+        LabelHA.Font = FontBold
+        LabelGG.Font = FontBold
 
         ' The axle sums use the rounded shares. The total below uses the unsplit weights, so VAG +
         ' HAG can differ from GGG.
-        VAG = VA159 + FahrerVA + Gew1VA + Gew2VA + Gew3VA
-        HAG = HA159 + FahrerHA + Gew1HA + Gew2HA + Gew3HA
-        ' Sp2 = Leergewicht des Chassis
-        GGG = Sp2 + GesFahrer + GesGew1 + GesGew2 + GesGew3 + SattellastGew
+        VAG = SattelLeerVA + FahrerVA + Gew1VA + Gew2VA + Gew3VA
+        HAG = SattelLeerHA + FahrerHA + Gew1HA + Gew2HA + Gew3HA
+        ' ChassisLeer = Leergewicht des Chassis
+        GGG = ChassisLeer + GesFahrer + GesGew1 + GesGew2 + GesGew3 + SattellastGew
 
         LabelVA.Text = VAG
         LabelHA.Text = HAG
@@ -314,9 +314,9 @@ Partial Public Class Control_2Achs_Sattel
         PropGG = Round((GGG * 100) / ZulGG, 1)
 
 
-        LabelProzVA.Font = Groesse
-        LabelProzHA.Font = Groesse
-        Label119.Font = Groesse
+        LabelProzVA.Font = FontBold
+        LabelProzHA.Font = FontBold
+        Label119.Font = FontBold
 
         LabelProzVA.Text = PropVA
         LabelProzHA.Text = PropHA
@@ -324,11 +324,11 @@ Partial Public Class Control_2Achs_Sattel
 
         Label78.Text = LeerVA
         Label74.Text = LeerHA
-        ' From here on Sp2 is only used for the display. Its value can differ from the entered
-        ' LeerGG.
-        Sp2 = LeerVA + LeerHA
+        ' From here on ChassisLeer is only used for the display. Its value can differ from the
+        ' entered LeerGG.
+        ChassisLeer = LeerVA + LeerHA
 
-        Label115.Text = Sp2
+        Label115.Text = ChassisLeer
 
         Dim SattellastZur_VA, SattellastZur_HA As Integer
         SattellastZur_VA = CInt(SattellastGew * FahrzeugLaengeChassis_SP / SattelWB)

@@ -198,12 +198,12 @@ TextLeerVA.KeyPress, TextLeerHA.KeyPress
             Exit Sub
         End If
 
-        Dim AufbauGewInt# = 0
+        Dim AufbauGewAlt# = 0
         Try
             ' This runs before the subtraction, which reads all four extra-weight fields.
             ZusaetzlicheGewichteAbfragen()
 
-            If TextAufbauGew.Text <> "" Then AufbauGewInt# = CDbl(TextAufbauGew.Text)
+            If TextAufbauGew.Text <> "" Then AufbauGewAlt# = CDbl(TextAufbauGew.Text)
 
             ' Remaining fifth-wheel load is gross weight minus chassis empty weight and the four extra
             ' weights. For example, 18000 - 7000 - 75 - 200 - 0 - 0 = 10725 kg. The result overwrites
@@ -228,7 +228,7 @@ TextLeerVA.KeyPress, TextLeerHA.KeyPress
         ' Results are cleared only when the new value differs from the old one. Recalculating the
         ' same figure keeps the existing results. An empty field followed by a computed 0 also
         ' keeps them.
-        If AufbauGewInt# <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
+        If AufbauGewAlt# <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
         TextAufbauGew.Focus()
     End Sub
 
