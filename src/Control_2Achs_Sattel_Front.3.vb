@@ -79,14 +79,14 @@ Partial Public Class Control_2Achs_Sattel_Front
             FahrerX_1 = CInt(TextFahrerX1.Text)
             FahrerX_2 = Aufbau_WB - FahrerX_1
 
-            ' Here FahrerW_2 is the front axle share (X2/WB) and FahrerW_1 the rear share. For the
+            ' FahrerW_1 is the front axle share (X2/WB) and FahrerW_2 the rear share. As for the
             ' other weights below, _1 is front and _2 is rear, which is how they are summed into
             ' Var_VA and Var_HA.
-            FahrerW_2 = (F_W * FahrerX_2) / Aufbau_WB
-            FahrerW_1 = (F_W * FahrerX_1) / Aufbau_WB
+            FahrerW_1 = (F_W * FahrerX_2) / Aufbau_WB
+            FahrerW_2 = (F_W * FahrerX_1) / Aufbau_WB
 
-            Label83.Text = FahrerW_2
-            Label81.Text = FahrerW_1
+            Label83.Text = FahrerW_1
+            Label81.Text = FahrerW_2
             Label113.Text = F_W
 
             FahrerGewicht_GG = F_W
@@ -95,8 +95,8 @@ Partial Public Class Control_2Achs_Sattel_Front
             Label132.Text = "X2 = " & FahrerX_2 & " mm)"
 
         Else
-            FahrerW_2 = 0
             FahrerW_1 = 0
+            FahrerW_2 = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -194,8 +194,8 @@ Partial Public Class Control_2Achs_Sattel_Front
         LabelGG.Font = FontNeu
 
         Dim Var_VA, Var_HA, Var_GG As Integer
-        Var_VA = Sattel_VA + FahrerW_2 + Sonst1_W_1 + Sonst2_W_1 + Kran_W_1
-        Var_HA = Sattel_HA + FahrerW_1 + Sonst1_W_2 + Sonst2_W_2 + Kran_W_2
+        Var_VA = Sattel_VA + FahrerW_1 + Sonst1_W_1 + Sonst2_W_1 + Kran_W_1
+        Var_HA = Sattel_HA + FahrerW_2 + Sonst1_W_2 + Sonst2_W_2 + Kran_W_2
         ' This uses the entered Leergewicht, not the sum of the axle empties. LeerGewicht_GG is
         ' only reassigned further down, after this total is built.
         Var_GG = LeerGewicht_GG + FahrerGewicht_GG + Sonst1_GG + Sonst2_GG + Kran_GG + Aufbau_W
