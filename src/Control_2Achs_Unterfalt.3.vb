@@ -43,7 +43,7 @@ Partial Public Class Control_2Achs_Unterfalt
 
         Dim iLeerVA As Integer
         Dim iLeerHA As Integer
-        Dim iLeerAufbau As Integer
+        Dim iLeerGG As Integer
 
         Dim sumGG As Integer ' hier ist nur Ladegewicht von den Koeffizienten abhängig
         Dim sumHA As Integer 'hier ist alles von den Koeffizienten abhängig
@@ -55,11 +55,11 @@ Partial Public Class Control_2Achs_Unterfalt
 
         iLeerVA = CInt(TextLeerVA.Text)
         iLeerHA = CInt(TextLeerHA.Text)
-        iLeerAufbau = CInt(TextLeerGG.Text)
+        iLeerGG = CInt(TextLeerGG.Text)
 
         Dim sumLeer As Integer
 
-        sumLeer = iLeerAufbau
+        sumLeer = iLeerGG
 
         Dim AufbauGew As Integer
         Dim AufbauLaenge As Integer
@@ -353,15 +353,15 @@ Partial Public Class Control_2Achs_Unterfalt
 
         Label115.Text = CStr(sumLeer)
 
-        Dim MultiAufbauVA As Integer
-        Dim MultiAufbauHA As Integer
+        Dim AufbauAnteilVA As Integer
+        Dim AufbauAnteilHA As Integer
 
-        MultiAufbauVA = CInt((AufbauGew * AufbauX2) / AufbauWB)
-        MultiAufbauHA = CInt((AufbauGew * AufbauX1) / AufbauWB)
+        AufbauAnteilVA = CInt((AufbauGew * AufbauX2) / AufbauWB)
+        AufbauAnteilHA = CInt((AufbauGew * AufbauX1) / AufbauWB)
 
-        Label103.Text = CStr(MultiAufbauVA)
-        Label101.Text = CStr(MultiAufbauHA)
-        Label73.Text = CStr(MultiAufbauVA + MultiAufbauHA)
+        Label103.Text = CStr(AufbauAnteilVA)
+        Label101.Text = CStr(AufbauAnteilHA)
+        Label73.Text = CStr(AufbauAnteilVA + AufbauAnteilHA)
 
         'Labels anpassen auf eingegebene Beschreibungstexte...
         If TextFahrerBeschreibung.Text = "" Then
@@ -434,25 +434,25 @@ Partial Public Class Control_2Achs_Unterfalt
             Dim Mind_VA As Integer = CInt(oStg.GetValue("Integer", "Mind_VA_2A"))
             ' The minimum front load is Mind_VA_2A percent of the actual total weight, e.g. 25 %
             ' of 11000 kg = 2750 kg. It is shown only while it is below the permitted front load.
-            Dim Verlust_VA As Integer = CInt(Mind_VA * sumGG / 100)
+            Dim Mind_VA_kg As Integer = CInt(Mind_VA * sumGG / 100)
 
-            If Verlust_VA < iZulVA Then
-                Label69.Text = "(mind. " & CStr(Verlust_VA) & " kg | max. " & CStr(iZulVA) & " kg)"
+            If Mind_VA_kg < iZulVA Then
+                Label69.Text = "(mind. " & CStr(Mind_VA_kg) & " kg | max. " & CStr(iZulVA) & " kg)"
             Else
                 Label69.Text = "(max. " & CStr(iZulVA) & " kg)"
             End If
 
             ' Reelles verhältnis der Vorderlast zu dem Gesamtgewicht
-            Dim VA_2A As Double = Math.Round(sumVA * 100 / sumGG, 1)
+            Dim VA_ProzGG As Double = Math.Round(sumVA * 100 / sumGG, 1)
 
-            If VA_2A < CDbl(oStg.GetValue("Integer", "Mind_VA_2A")) Then
+            If VA_ProzGG < CDbl(oStg.GetValue("Integer", "Mind_VA_2A")) Then
                 ' wenn die "Grenzlast (SUM VA) eingefügt wurde und OHNE die Restlast gerechnet wurde. 
                 ' nun mit Reslast
                 If AchslastProzVA < CDbl(oStg.GetValue("Integer", "VA_2A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
 
-                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & VA_2A & "%)" & vbCr _
+                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & VA_ProzGG & "%)" & vbCr _
                     & "Mindest-Vorderachslast muss mind. " & oStg.GetValue("Integer", "Mind_VA_2A") & "% des jeweiligen Fahrzeuggewichtes sein")
                     Label57.ForeColor = Color.Red
                     Label35.ForeColor = Color.Red
@@ -582,76 +582,76 @@ Fehler:
         'Checkt, ob alle Textboxen für die Berechnung ausgefüllt sind.
         'Liefert TRUE, falls mindesten eine Textbox leer ist und gibt diese aus
 
-        Dim SetFocus As Boolean = False
+        Dim DatenFehlen As Boolean = False
         Dim TextAllMissingData As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
 
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "zul. Achslast Vorderachse" & vbCr
             TextZulVA.Focus()
         End If
         If TextZulHA.Text = "" OrElse CDbl(TextZulHA.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "zul. Achslast Hinterachse" & vbCr
             TextZulHA.Focus()
         End If
         If TextZulGG.Text = "" OrElse CDbl(TextZulGG.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "zul. Gesamtgewicht" & vbCr
             TextZulGG.Focus()
         End If
         If TextLeerVA.Text = "" OrElse CDbl(TextLeerVA.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Fahrgestell leer Vorderachse" & vbCr
             TextLeerVA.Focus()
         End If
         If TextLeerHA.Text = "" OrElse CDbl(TextLeerHA.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Fahrgestell leer Hinterachse" & vbCr
             TextLeerHA.Focus()
         End If
         If TextLeerGG.Text = "" OrElse CDbl(TextLeerGG.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Fahrgestell Leergewicht" & vbCr
             TextLeerGG.Focus()
         End If
         If TextAufbauGew.Text = "" Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Gewicht Nutzlast/Aufbau" & vbCr
             TextAufbauGew.Focus()
         End If
         If TextSELLAVIOGewicht.Text = "" Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Gewicht Ladebordwand" & vbCr
             TextSELLAVIOGewicht.Focus()
         End If
         If TextAufbauLaenge.Text = "" OrElse CDbl(TextAufbauLaenge.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "AL - Aufbaulänge außen" & vbCr
             TextAufbauLaenge.Focus()
         End If
         If TextAufbauZ.Text = "" Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "Z - Mitte VA bis Aufbaubeginn" & vbCr
             TextAufbauZ.Focus()
         End If
         If TextSELLAVIO_A.Text = "" Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "A - Schwerpunkt der Ladebordwand" & vbCr
             TextSELLAVIO_A.Focus()
         End If
 
         If TextAufbauWB.Text = "" OrElse CDbl(TextAufbauWB.Text) = 0 Then
-            SetFocus = True
+            DatenFehlen = True
             TextAllMissingData = TextAllMissingData & "WB - Radstand" & vbCr
             TextAufbauWB.Focus()
         End If
 
-        If SetFocus = True Then
+        If DatenFehlen = True Then
             MessageBox.Show(TextAllMissingData, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
-        Return SetFocus
+        Return DatenFehlen
 
     End Function
 
