@@ -316,23 +316,23 @@ Partial Public Class Control_2Achs_Frontkran
         ''Prozentuale Achslasten berechnen
         ''-----------------------------------------------------------         
 
-        Dim GG_3A_Proz As Double
-        Dim VA_3A_Proz As Double
-        Dim HA_3A_Proz As Double
+        Dim GG_2A_Proz As Double
+        Dim VA_2A_Proz As Double
+        Dim HA_2A_Proz As Double
 
         ' The permissible values cannot be zero here, because EsFehlenNochDaten rejects zero.
         ' Example: 6500 kg on a 7100 kg axle gives 91.5 %.
-        VA_3A_Proz = Round((VA_Real * 100) / Zul_VA, 1)
-        HA_3A_Proz = Round((HA_Real * 100) / Zul_HA, 1)
-        GG_3A_Proz = Round((G_Real * 100) / Zul_GG, 1)
+        VA_2A_Proz = Round((VA_Real * 100) / Zul_VA, 1)
+        HA_2A_Proz = Round((HA_Real * 100) / Zul_HA, 1)
+        GG_2A_Proz = Round((G_Real * 100) / Zul_GG, 1)
 
         LabelProzVA.Font = fontBold
         LabelProzHA.Font = fontBold
         Label119.Font = fontBold
 
-        LabelProzVA.Text = CStr(VA_3A_Proz)
-        LabelProzHA.Text = CStr(HA_3A_Proz)
-        Label119.Text = CStr(GG_3A_Proz)
+        LabelProzVA.Text = CStr(VA_2A_Proz)
+        LabelProzHA.Text = CStr(HA_2A_Proz)
+        Label119.Text = CStr(GG_2A_Proz)
 
         ''Berechnungen Überhang         
         ''-----------------------------------------------------------   
@@ -410,7 +410,7 @@ Partial Public Class Control_2Achs_Frontkran
         If CBool(Settings.GetValue("Boolean", "Check_VA_2A")) = False Then
             ' The limits from the settings are percentages of the permissible values, not
             ' kilograms.
-            If VA_3A_Proz > CDbl(Settings.GetValue("Integer", "VA_2A")) Then
+            If VA_2A_Proz > CDbl(Settings.GetValue("Integer", "VA_2A")) Then
                 LabelVA.ForeColor = Drawing.Color.Red
                 ErrTxtIconsVA.SetIconAlignment(Label51, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsVA.SetIconPadding(Label51, 0)
@@ -444,7 +444,7 @@ Partial Public Class Control_2Achs_Frontkran
             If VA_Mind_Proz < CDbl(Settings.GetValue("Integer", "Mind_VA_2A")) Then
                 ' The minimum-load warning is only raised while the front axle stays below its
                 ' maximum percentage.
-                If VA_3A_Proz < CDbl(Settings.GetValue("Integer", "VA_2A")) Then
+                If VA_2A_Proz < CDbl(Settings.GetValue("Integer", "VA_2A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
                     ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" + CStr(VA_Mind_Proz) + "%)" + Chr(13) + "Mindest-Vorderachslast muss mind. " + Settings.GetValue("Integer", "Mind_VA_2A") + "% des jeweiligen Fahrzeuggewichtes sein")
@@ -467,11 +467,11 @@ Partial Public Class Control_2Achs_Frontkran
         End If
         If CBool(Settings.GetValue("Boolean", "Check_HA_2A")) = False Then
             ' A negative rear axle load is flagged as well as one above the limit.
-            If HA_3A_Proz > CDbl(Settings.GetValue("Integer", "HA_2A")) OrElse HA_3A_Proz < 0 Then
+            If HA_2A_Proz > CDbl(Settings.GetValue("Integer", "HA_2A")) OrElse HA_2A_Proz < 0 Then
                 LabelHA.ForeColor = Drawing.Color.Red
                 ErrTxtIconsHA.SetIconAlignment(Label52, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsHA.SetIconPadding(Label52, 0)
-                If HA_3A_Proz > CDbl(Settings.GetValue("Integer", "Achslasten_2A")) Then
+                If HA_2A_Proz > CDbl(Settings.GetValue("Integer", "Achslasten_2A")) Then
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu groß!")
                 Else
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu niedrig!")
@@ -495,7 +495,7 @@ Partial Public Class Control_2Achs_Frontkran
         End If
 
         If CBool(Settings.GetValue("Boolean", "Check_GG_2A")) = False Then
-            If GG_3A_Proz > CDbl(Settings.GetValue("Integer", "GG_2A")) Then
+            If GG_2A_Proz > CDbl(Settings.GetValue("Integer", "GG_2A")) Then
                 LabelGG.ForeColor = Drawing.Color.Red
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsGG.SetIconPadding(Label120, 0)
