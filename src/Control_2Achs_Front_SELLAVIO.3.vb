@@ -180,8 +180,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
 
         'Nach Durchlauf aller Kontrollen: Falls fehlende Daten vorhanden sind, Fehlermeldung anzeigen
         If (FehlendeDaten) Then
-            Dim Title As String = "AXLE-LOAD 2.0 - fehlende Werte"
-            MessageBox.Show(EingabeText, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(EingabeText, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
         Return FehlendeDaten
@@ -211,8 +210,7 @@ Partial Public Class Control_2Achs_Front_SELLAVIO
             'Zul. Gesamtgewicht ist größer als zul. VA+HA Achslast
             DatenOK = False
             EingabeText = "Zul. Gesamtgewicht kann nicht höher sein als die zul. Achslasten" + vbCr + "der Vorder- und Hinterachse zusammen (max. " + CStr(ZulGGMax) + " kg)"
-            Dim Title As String = "AXLE-LOAD 2.0 - Daten nicht plausibel"
-            MessageBox.Show(EingabeText, Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(EingabeText, "AXLE-LOAD 2.0 - Daten nicht plausibel", MessageBoxButtons.OK, MessageBoxIcon.Error)
             TextZulGG.Focus()
         End If
 
