@@ -8,11 +8,7 @@ Partial Class Control_3Achs_Front_SELLAVIO
     ''' </summary>
     Private Sub ButtonStartCalc_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonStartCalc.Click
 
-        Dim key_windows_forms As String
-
         On Error GoTo ungueltige_eingabedaten
-
-        key_windows_forms = e.ToString ' System.Windows.Forms.MouseEventArgs
 
         ' Error icons and results are reset first, so an early exit below never leaves markers
         ' from an earlier run on screen.
@@ -44,12 +40,10 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Dim L_Sum_SELLAVIO_A As Integer
         Dim AL As Integer
         Dim AG As Integer
-        Dim WBT As Integer
         Dim AufbauA1 As Integer
         Dim AufbauA2 As Integer
         Dim dZtheo As Integer
         Dim Y1 As Integer
-        Dim Y2 As Integer
         Dim Y3 As Integer
         Dim SELLAVIO_Gewicht As Integer
         Dim FB_Gewicht As Integer
@@ -65,16 +59,10 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Dim SELLAVIO_x1 As Integer
         Dim SELLAVIO_x2 As Integer
 
-        Dim Aufruf_Hauptkennwerte_dZ As Integer
-        Dim Aufruf_Hauptkennwerte_WB As Integer
-
         ' Ergebnis-Variablen:
         Dim Fahrzeug_VA_Gewicht As Integer
         Dim Fahrzeug_HA_Gewicht As Integer
         Dim Fahrzeug_GG_Gewicht As Integer
-        Dim Eigengewicht_VA As Integer
-        Dim Eigengewicht_HA As Integer
-        Dim Eigengewicht_GG As Integer
         Dim Reserve_VA As Integer
         Dim Reserve_HA As Integer
         Dim Reserve_GG As Integer
@@ -83,33 +71,11 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Dim Prozent_GG As Double
         Dim Ueberhang As Integer
         Dim Prozent_Ueberhang As Integer
-        Dim Reserve_VA_theor As Integer '        als reeiner Ladungsanteil Vorderachsreserve
-        Dim Reserve_HA_theor As Integer '        als reeiner Ladungsanteil Hinterachsreserve
 
-        ' Final-Ergebnis der Hauptbaugruppen:
-        Dim VA_Sum As Integer
-        Dim HA_Sum As Integer
-        Dim GG_Sum As Integer
-        Dim VA_FB_Sum As Integer
-        Dim HA_FB_Sum As Integer
-        Dim GG_FB_Sum As Integer
-
-        Dim Min_VA_theor As Integer
-        Dim Min_VA_3A As Integer
-        Dim Max_HA_3A As Integer
-        Dim Max_GG_3A As Integer
-        Dim Max_Ueberhang_3A As Integer
-        Dim Prozent_Max_VA As Double
-        Dim Prozent_Max_HA As Double
-        Dim Prozent_Max_GG As Double
         Dim Prozent_Min_VA As Double
-        Dim dZtheo_Reserve As Integer
-        Dim Prozent_dZtheo_Reserve As Integer
 
         Dim dummy_integer As Integer
         Dim dummy_integer2 As Integer
-        Dim dummy_double As Double
-        Dim dummy_double2 As Double
 
         Static x_font As Font
 

@@ -34,7 +34,6 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
         'kann weitergehen
         Dim blnWerteFehlen As Boolean = False
         Dim strWerteFehlen As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim strNutzlastFehlt As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse keeps the empty string away from the numeric comparison. With text present, "= 0"
         ' converts it to a number, so the field must hold numeric text.

@@ -50,7 +50,6 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         ' Fehlermeldung Kozeptionieren
         Dim MsgText As String = "Es fehlen noch folgende Werte für die Berechnung:" + vbCr + vbCr
-        Dim AchslastText As String = "Bei Nutzlast/Aufbau wurde ein " + vbCr + vbCr
 
         ' ZULÄSSIGE ACHSLASTEN PRÜFEN
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then

@@ -6,7 +6,6 @@ Partial Public Class Control_3Achs_Frontkran
         ' CInt of an infinite result and the settings values. L0 clears the results and marks the
         ' calculation as failed.
         On Error GoTo L0
-        Dim Kranstringtook_VA = e.ToString ' oder Hidden Start
         ' The checks further down only ever set error icons and never remove them, so the icons
         ' from the last run are cleared first.
         ErrTxtIconsVA.SetError(Label51, "")

@@ -77,7 +77,6 @@ Partial Public Class Control_3Achs_Frontkran
 
         Dim zwErg As Boolean = False
         Dim zwText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim zwAnzeigTextAufbauGew As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse is needed here: the empty check must run first, because comparing "" with 0 would
         ' try to convert the empty text to a number and throw.

@@ -7,7 +7,6 @@ Partial Public Class Control_3Achs_Heckkran
         ' a zero wheelbase, jumps to ErrHand. ErrHand clears the results and sets the calculation
         ' flag to FALSE.
         On Error GoTo ErrHand
-        Dim sTemp As String = e.ToString
         Dim VA As Integer
         Dim HA As Integer
         Dim GG As Integer

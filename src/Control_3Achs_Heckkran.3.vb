@@ -19,7 +19,6 @@ Partial Public Class Control_3Achs_Heckkran
     Private Function EsFehlenNochDaten() As Boolean
         Dim DatenFehlen As Boolean = False
         Dim FehlerMsg As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim AufbauErrorText As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse keeps an empty string from reaching the numeric comparison. Non-empty text is
         ' converted to a number for "= 0", so text that is not numeric throws InvalidCastException

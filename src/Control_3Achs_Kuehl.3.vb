@@ -15,7 +15,6 @@ Partial Public Class Control_3Achs_Kuehl
         ' sets the calculation to FALSE. This includes conversions inside EsFehlenNochDaten and an
         ' Integer overflow.
         On Error GoTo falscheZahl
-        Dim s As String = e.ToString()
 
         Dim pb As cls_PropertyBag(Of String, String)
         Dim pbfile As String
@@ -582,10 +581,8 @@ falscheZahl:
 
         Dim DatenFehlen As Boolean
         Dim pb_errormessage As String
-        Dim Leergewichtvorhanden As String
 
         pb_errormessage = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Leergewichtvorhanden = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         'Prüfung der leeren TextBoxen
 

@@ -6,7 +6,6 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		' or a zero wheelbase whose division result cannot become an Integer. L0 clears the
 		' results and sets the check flag to FALSE.
 		On Error GoTo L0
-		Dim str = e.ToString()
 		' The checks below only set error icons and never remove them, so the icons from the
 		' previous run are cleared first.
 		ErrTxtIconsVA.SetError(Label51, "")

@@ -6,7 +6,6 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         ' 0, whose NaN or Infinity result cannot convert to Integer. L0 clears the results and
         ' shows the error box.
         On Error GoTo L0
-        Dim DatenFehler1 As String = e.ToString
 
         ' Clear the warning icons first so warnings from an earlier run never stay beside new
         ' results, even when validation below exits early.
@@ -21,7 +20,6 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
 
         Dim Leerpos_VA As Integer
         Dim Leerpos_HA As Integer
-        Dim Leergew_GG_aux As Integer
         Dim Leergew_GG As Integer
         Dim Leergew_VA As Integer
         Dim Leergew_HA As Integer
@@ -61,7 +59,6 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         Leergew_VA = TextLeerVA.Text 'Cint
         Leergew_HA = TextLeerHA.Text 'Cint
         Leergew_GG = TextLeerGG.Text 'Cint
-        Leergew_GG_aux = Leergew_GG
         Aufbaugew = TextAufbauGew.Text 'Cint
         AufbauLaenge = TextAufbauLaenge.Text 'Cint
         TheoRadstand = TextTheoRadstand.Text 'Cint

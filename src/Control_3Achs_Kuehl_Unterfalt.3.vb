@@ -18,7 +18,6 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
     Private Function EsFehlenNochDaten() As Boolean
         Dim ErrVorhanden As Boolean = False
         Dim ErrText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim TextAufbau As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' The empty check must come first: OrElse skips the numeric comparison, and comparing
         ' empty or non-numeric text to 0 makes the implicit conversion throw InvalidCastException.

@@ -6,7 +6,6 @@ Partial Public Class Control_3Achs_Normal
         ' EsFehlenNochDaten. They all end in the same "Keine gültigen Daten" message.
         On Error GoTo ungueltig
 
-        Dim senderType As String = e.ToString()
 
         ' Old error icons are cleared first so none survive a run that stops early.
         ErrTxtIconsVA.SetError(Label51, "")
@@ -569,7 +568,6 @@ ungueltig:
         Dim EsFehlenDaten As Boolean = False
         Dim fehlendeDatenText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
         'Prüfen ob alle relevante Daten eingegeben wurden:
-        Dim headline As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse keeps CDbl from running on empty text, which would throw.
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then

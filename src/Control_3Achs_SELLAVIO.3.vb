@@ -21,7 +21,6 @@ Partial Public Class Control_3Achs_SELLAVIO
     Private Function EsFehlenNochDaten() As Boolean
         EsFehlenNochDaten = False
         Dim txtFehlendeWerte As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim txtLeerwerte As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse keeps CDbl from running on empty text. Non-numeric text still throws here.
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then

@@ -19,9 +19,6 @@ Partial Public Class Control_3Achs_Sattel
         ' rejects.
         On Error GoTo ErrHandler
 
-        Dim ActionString As String
-        ActionString = e.ToString
-
         ' An empty message removes the icon left by a previous run.
         ErrTxtIconsVA.SetError(Label51, "")
         ErrTxtIconsHA.SetError(Label52, "")

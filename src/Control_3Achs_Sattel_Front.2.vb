@@ -6,7 +6,6 @@ Partial Public Class Control_3Achs_Sattel_Front
         ' Fehlerbehandlung. That covers non-numeric text and an empty optional weight field
         ' reaching CDbl.
         On Error GoTo Fehlerbehandlung
-        Dim modus As String = e.ToString
         ' Error icons are only set when a limit is missed, so the ones from the previous run must
         ' be cleared first.
         ErrTxtIconsVA.SetError(Label51, "")

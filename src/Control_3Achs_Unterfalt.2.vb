@@ -9,9 +9,6 @@ Partial Public Class Control_3Achs_Unterfalt
         ' marked FALSE.
         On Error GoTo ProcError
 
-        Dim controlstring As String
-        controlstring = e.ToString()
-
         Dim prozAuflastUeberhang As Integer
         Dim restueberhang As Integer
         Dim fahrerGewicht As Integer
@@ -560,7 +557,6 @@ ProcError:
         EsFehlenNochDaten = False
 
         Dim errorstring As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim addable As String = "Bei Nutzlast/Aufbau wurde ein " & vbCr & vbCr
 
         ' OrElse keeps empty text from being compared with 0. Non-numeric text makes that
         ' comparison throw, which ends in the caller's ProcError.
