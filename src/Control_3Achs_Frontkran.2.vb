@@ -54,7 +54,7 @@ Partial Public Class Control_3Achs_Frontkran
             ' the rest of the wheelbase. With WB 4500, AL 5000, Z 400, Y 1100: X1 = 4000, X2 =
             ' 500.
             X2 = CInt(TheoRadstand - ((AufbauLaenge / 2) + Z + Y))
-            X1 = CInt(TheoRadstand - X2)
+            X1 = TheoRadstand - X2
         End If
         Dim Fahrer1LastVA As Integer
         Dim BB1LastVA As Integer
@@ -303,7 +303,7 @@ Partial Public Class Control_3Achs_Frontkran
         ' limit check compares against.
         UeberhangProz = CInt((Ueberhang * 100) / TheoRadstand)
         LabelProzUeberhang.Font = Font_Plus_Bold
-        LabelProzUeberhang.Text = CInt(UeberhangProz)
+        LabelProzUeberhang.Text = UeberhangProz
 
         'Hier die Leergewichte unter dem Kran anzeigen und verteilen!
         Dim PrintLeerLastX1 As Integer

@@ -236,9 +236,9 @@ Partial Public Class Control_3Achs_Heckkran
 
         ' A positive value is reserve and a negative value is excess. The labels show the absolute
         ' value, and the colour and wording carry the sign.
-        Shortfall_VA = CInt(Zul_VA_allg - VA)
-        Shortfall_HA = CInt(Zul_HA - HA)
-        Shortfall_GG = CInt(Zul_GG - GG)
+        Shortfall_VA = Zul_VA_allg - VA
+        Shortfall_HA = Zul_HA - HA
+        Shortfall_GG = Zul_GG - GG
 
         Label57.Text = CStr(Math.Abs(Shortfall_VA))
         Label58.Text = CStr(Math.Abs(Shortfall_HA))
@@ -309,7 +309,7 @@ Partial Public Class Control_3Achs_Heckkran
         ' The overhang is Z + L + Y beyond the theoretical rear axle, taken as a percentage of the
         ' wheelbase. Example: Z 1000, L 6000, Y 800 and wheelbase 4500 give 3300 mm, which is 73
         ' %.
-        ueb = CInt(Aufbau_Z + L + CInt(Y) - Theo_Radstand)
+        ueb = Aufbau_Z + L + Y - Theo_Radstand
         Dim ueb_proz As Integer = CInt(ueb * 100 / Theo_Radstand)
         LabelProzUeberhang.Font = fontNew
         LabelProzUeberhang.Text = CStr(ueb_proz)

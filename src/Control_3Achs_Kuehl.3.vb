@@ -375,25 +375,25 @@ Partial Public Class Control_3Achs_Kuehl
         If TextFahrerBeschreibung.Text = "" Then
             Label85.Text = "Fahrer:"
         Else
-            Label85.Text = CStr(TextFahrerBeschreibung.Text) & ":"
+            Label85.Text = TextFahrerBeschreibung.Text & ":"
         End If
 
         If TextBeschreibung1.Text = "" Then
             Label90.Text = "Sonstiges 1:"
         Else
-            Label90.Text = CStr(TextBeschreibung1.Text) & ":"
+            Label90.Text = TextBeschreibung1.Text & ":"
         End If
 
         If TextBeschreibung2.Text = "" Then
             Label95.Text = "Sonstiges 2:"
         Else
-            Label95.Text = CStr(TextBeschreibung2.Text) & ":"
+            Label95.Text = TextBeschreibung2.Text & ":"
         End If
 
         If TextKuehlGeraet.Text = "" Then
             Label100.Text = "Kühlgerät:"
         Else
-            Label100.Text = CStr(TextKuehlGeraet.Text) & ":"
+            Label100.Text = TextKuehlGeraet.Text & ":"
         End If
 
 

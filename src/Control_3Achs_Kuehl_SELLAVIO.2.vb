@@ -271,7 +271,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		Dim ProzUeberhang As Integer
 		' The overhang is measured behind the theoretical rear axle. Example: 800 + 6000 + 300 -
 		' 4500 = 2600 mm, which is 58 % of WBT 4500.
-		Ueberhang = CInt(Kuehl_A + AL_Aufbau + LABW_Y - RadstandTheo)
+		Ueberhang = Kuehl_A + AL_Aufbau + LABW_Y - RadstandTheo
 		ProzUeberhang = CInt((Ueberhang * 100) / RadstandTheo)
 		LabelProzUeberhang.Font = F
 		LabelProzUeberhang.Text = ProzUeberhang
@@ -280,7 +280,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		Label78.Text = LeerlastVA
 		Label74.Text = LeerlastHA
 		Leerlast = LeerlastVA + LeerlastHA
-		Label115.Text = CInt(Leerlast)
+		Label115.Text = Leerlast
 
 		'Gewichtsverteilung Aufbau berechnen
 		Dim Gewicht_Aufbau_1, Gewicht_Aufbau_2 As Integer
@@ -291,7 +291,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 
 		' The sum of the two rounded shares can differ from the entered body weight by 1 kg.
-		Label73.Text = CInt(Gewicht_Aufbau_2 + Gewicht_Aufbau_1)
+		Label73.Text = Gewicht_Aufbau_2 + Gewicht_Aufbau_1
 
 
 		'------------------------------------------------------------------------------------------
@@ -446,20 +446,20 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		Label68.Text = "(max. " & ZulGew_HA & " kg)"
 		Label117.Text = "(max. " & Zul_GG & " kg)"
 
-		LabelZeichnungLaenge.Text = "AL = " & CInt(AL_Aufbau)
-		LabelZeichnungUeberhang.Text = "Überhang = " & CInt(Ueberhang)
+		LabelZeichnungLaenge.Text = "AL = " & AL_Aufbau
+		LabelZeichnungUeberhang.Text = "Überhang = " & Ueberhang
 		LabelZeichnungWB.Text = "WB1 = " & TextAufbauWB.Text
 		LabelZeichnungWB2.Text = "WB2=" & TextAufbauWB2.Text
 		LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
-		LabelZeichnungY.Text = "Y = " & CInt(LABW_Y)
+		LabelZeichnungY.Text = "Y = " & LABW_Y
 		LabelZeichnungA2.Text = "A2 = " & TextSELLAVIO_A.Text
 		LabelZeichnungA1.Text = "A1 = " & TextKuehl_A.Text
-		LabelZeichnungX1.Text = "X1 = " & CInt(LKuehl_A1)
-		LabelZeichnungX2.Text = "X2 = " & CInt(LKuehl_A2)
-		LabelZeichnungZ.Text = "Z = " & CInt(Kuehl_A)
+		LabelZeichnungX1.Text = "X1 = " & LKuehl_A1
+		LabelZeichnungX2.Text = "X2 = " & LKuehl_A2
+		LabelZeichnungZ.Text = "Z = " & Kuehl_A
 
-		Label118.Text = "(X1 = " & CInt(LKuehl_A1) & " mm"
-		Label128.Text = "X2 = " & CInt(LKuehl_A2) & " mm)"
+		Label118.Text = "(X1 = " & LKuehl_A1 & " mm"
+		Label128.Text = "X2 = " & LKuehl_A2 & " mm)"
 
 		' The results are now marked as valid. The error path at L0 resets this to FALSE.
 		TextCheckedBerechnung.Text = "TRUE"

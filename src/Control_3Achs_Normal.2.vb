@@ -359,7 +359,7 @@ Partial Public Class Control_3Achs_Normal
         reifenX2 = aufbauGew * link21to20 / radstand
         Label103.Text = reifenX1
         Label101.Text = reifenX2
-        Label73.Text = CInt(reifenX1) + CInt(reifenX2)
+        Label73.Text = reifenX1 + reifenX2
 
         'Gewichtsbeziichnung des Beschreibung 1 - Labels
         If TextFahrerBeschreibung.Text = "" Then

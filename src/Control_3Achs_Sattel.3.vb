@@ -281,9 +281,9 @@ Partial Public Class Control_3Achs_Sattel
         Dim intAuslastung_VA, intAuslastung_HA As Double
         ' The divisors are never zero, because EsFehlenNochDaten rejects zero for the VA, 1st HA
         ' and GG limits. Values are rounded to one decimal: 7000 of 7100 kg gives 98.6.
-        intAuslastung_VA = Math.Round(CDbl(intAsVA * 100 / intZulVA), 1)
-        intAuslastung_HA = Math.Round(CDbl(intAsHA * 100 / CDbl(intZulHATotal)), 1)
-        Dim intAuslastung_GG As Double = Math.Round(CDbl(intGG * 100 / CDbl(intZulGG)), 1)
+        intAuslastung_VA = Math.Round(intAsVA * 100 / intZulVA, 1)
+        intAuslastung_HA = Math.Round(intAsHA * 100 / CDbl(intZulHATotal), 1)
+        Dim intAuslastung_GG As Double = Math.Round(intGG * 100 / CDbl(intZulGG), 1)
 
         LabelProzVA.Font = LabelBoldFont
         LabelProzHA.Font = LabelBoldFont
@@ -386,7 +386,7 @@ Partial Public Class Control_3Achs_Sattel
             Dim s_Auslastung_VA As Double
             ' This is the front share of the total weight in percent, compared with the same
             ' minimum percentage.
-            s_Auslastung_VA = Math.Round(CDbl(intAsVA * 100 / CDbl(intGG)), 1)
+            s_Auslastung_VA = Math.Round(intAsVA * 100 / CDbl(intGG), 1)
             If s_Auslastung_VA < CDbl(gp.GetValue("Integer", "Mind_VA_3A")) Then
                 ' The minimum warning is raised only while front utilisation is below the maximum
                 ' limit, so an overload suppresses it. Its text is appended to the reserve or
