@@ -53,11 +53,9 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         Dim tmp_LeerGewicht_VA_3A As Integer
         Dim tmp_LeerGewicht_HA_3A As Integer
-        Dim tmp_LeerGewicht_VA_ges As Integer
         Dim tmp_LeerGewicht_VA1 As Integer
         Dim tmp_LeerGewicht_HA As Integer
         Dim tmp_LeerGewicht_GG As Integer
-        Dim tmp_LeerGewicht_GG_n As Integer
         Dim tmp_AufbauGewicht As Integer
 
         Dim tmp_AufbauLaenge_3A As Integer
@@ -121,8 +119,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         tmp_Zul_GG_3A = TextZulGG.Text
         tmp_LeerGewicht_VA_3A = TextLeerVA.Text
         tmp_LeerGewicht_HA_3A = TextLeerHA.Text
-        tmp_LeerGewicht_GG_n = TextLeerGG.Text
-        tmp_LeerGewicht_GG = tmp_LeerGewicht_GG_n
+        tmp_LeerGewicht_GG = TextLeerGG.Text
         tmp_AufbauGewicht = TextAufbauGew.Text
         tmp_AufbauLaenge_3A = TextAufbauLaenge.Text
         tmp_WB = TextTheoRadstand.Text
@@ -259,12 +256,10 @@ Partial Public Class Control_3Achs_Front_Unterfalt
             Label129.Text = ""
         End If
 
-        tmp_LeerGewicht_VA_ges = tmp_LeerGewicht_VA_3A
-
         ' Lever rule: the front axle takes the weight times X2/WB. With the example above and a
         ' 3000 kg body, the front gets 333 kg and the rear 2667 kg. WB 0 makes the Double result
         ' infinite or NaN, and assigning that to Integer throws, which ends in L0.
-        tmp_LeerGewicht_VA1 = tmp_AufbauGewicht * tmp_AufbauX2 / tmp_WB + tmp_LeerGewicht_VA_ges
+        tmp_LeerGewicht_VA1 = tmp_AufbauGewicht * tmp_AufbauX2 / tmp_WB + tmp_LeerGewicht_VA_3A
         tmp_LeerGewicht_HA = tmp_AufbauGewicht * tmp_AufbauX1 / tmp_WB + tmp_LeerGewicht_HA_3A
 
         'Labels zum Aufrunden formattieren

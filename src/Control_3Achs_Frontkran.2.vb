@@ -306,8 +306,6 @@ Partial Public Class Control_3Achs_Frontkran
         LabelProzUeberhang.Text = UeberhangProz
 
         'Hier die Leergewichte unter dem Kran anzeigen und verteilen!
-        Dim PrintLeerLastX1 As Integer
-        Dim PrintLeerLastX2 As Integer
         Dim GesamtLeer As Integer
         Dim LeerLastX1 As Integer
         Dim LeerLastX2 As Integer
@@ -320,12 +318,10 @@ Partial Public Class Control_3Achs_Frontkran
         ' uses X2. The shown sum can differ from AufbauGew by 1 kg through the separate rounding.
         LeerLastX1 = CInt((AufbauGew * X2) / TheoRadstand)
         LeerLastX2 = CInt((AufbauGew * X1) / TheoRadstand)
-        PrintLeerLastX1 = LeerLastX1
-        PrintLeerLastX2 = LeerLastX2
-        Label103.Text = PrintLeerLastX1
-        Label101.Text = PrintLeerLastX2
+        Label103.Text = LeerLastX1
+        Label101.Text = LeerLastX2
 
-        Label73.Text = PrintLeerLastX1 + PrintLeerLastX2
+        Label73.Text = LeerLastX1 + LeerLastX2
 
         If (TextFahrerBeschreibung.Text) = "" Then
             Label85.Text = "Fahrer:"

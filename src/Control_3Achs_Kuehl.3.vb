@@ -30,7 +30,6 @@ Partial Public Class Control_3Achs_Kuehl
 
         Dim LeergewichtVA_Err As Integer
         Dim LeergewichtHA_Err As Integer
-        Dim LeergewichtGesamt_Err As Integer
         Dim LeergewichtGesamt As Integer
 
         'Error Provider leer machen
@@ -66,9 +65,7 @@ Partial Public Class Control_3Achs_Kuehl
 
         LeergewichtVA_Err = CInt(TextLeerVA.Text)
         LeergewichtHA_Err = CInt(TextLeerHA.Text)
-        LeergewichtGesamt_Err = CInt(TextLeerGG.Text)
-
-        LeergewichtGesamt = LeergewichtGesamt_Err
+        LeergewichtGesamt = CInt(TextLeerGG.Text)
 
         Dim AufbauGewicht As Integer
         Dim AL As Integer

@@ -20,7 +20,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		Dim Zul_HA_komplett, Zul_HA_NachLaden, Zul_VA, Zul_GG, ZulGew_HA As Integer
 
 
-		Dim LeerlastVA, LeerlastHA, LeerlastGG, Leerlast, RadstandTheo, Gew_Aufbau As Integer
+		Dim LeerlastVA, LeerlastHA, Leerlast, RadstandTheo, Gew_Aufbau As Integer
 		Dim LABW_Y As Integer
 		Dim HebelArmFahrer_1_HA, HebelArmFahrer_2_HA, HebelArmSELLAVIO_HA As Integer
 		Dim AL_Aufbau As Integer
@@ -44,8 +44,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 		LeerlastVA = TextLeerVA.Text
 		LeerlastHA = TextLeerHA.Text
-		LeerlastGG = TextLeerGG.Text
-		Leerlast = LeerlastGG
+		Leerlast = TextLeerGG.Text
 		Gew_Aufbau = TextAufbauGew.Text
 		AL_Aufbau = TextAufbauLaenge.Text
 		RadstandTheo = TextTheoRadstand.Text

@@ -37,7 +37,6 @@ Partial Public Class Control_3Achs_SELLAVIO
         Dim AufbauGewichtHA As Integer
 
 
-        Dim LeergewichtGG As Integer
         Dim LeergewichtSumme As Integer
         Dim LeergewichtVA As Integer
         Dim LeergewichtHA As Integer
@@ -58,7 +57,6 @@ Partial Public Class Control_3Achs_SELLAVIO
         Static f_calculated As Font
         Dim AufbauGewichtZ As Integer
         Dim tempstr_path_and_filename As String
-        Dim tempbool_Datei_Existiert As Boolean
         Dim SettingsDiag_When_Needed As EinstellungenDialog
         Dim HelpIntVar1 As Integer
         Dim HelpIntVar2 As Integer
@@ -87,8 +85,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         Zul_Gesamtgewicht = CInt(TextZulGG.Text)
         LeergewichtVA = CInt(TextLeerVA.Text)
         LeergewichtHA = CInt(TextLeerHA.Text)
-        LeergewichtGG = CInt(TextLeerGG.Text)
-        LeergewichtSumme = LeergewichtGG
+        LeergewichtSumme = CInt(TextLeerGG.Text)
         AufbauGewichtZ = CInt(TextAufbauGew.Text)
         AL = CInt(TextAufbauLaenge.Text)
         WBT = CInt(TextTheoRadstand.Text)
@@ -362,8 +359,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         'Einstellungen laden
         tempstr_path_and_filename = AppDomain.CurrentDomain.BaseDirectory
         tempstr_path_and_filename = tempstr_path_and_filename & "settings.dat"
-        tempbool_Datei_Existiert = IO.File.Exists(tempstr_path_and_filename)
-        If tempbool_Datei_Existiert = False Then  ' Wenn es keine Einstellungsdatei gibt
+        If IO.File.Exists(tempstr_path_and_filename) = False Then  ' Wenn es keine Einstellungsdatei gibt
             SettingsDiag_When_Needed = New EinstellungenDialog
             SettingsDiag_When_Needed.ErzeugeStandardEinstellungsFile(tempstr_path_and_filename) ' Lege sie hiermit an
             SettingsDiag_When_Needed.Dispose()

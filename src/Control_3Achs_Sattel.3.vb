@@ -49,8 +49,7 @@ Partial Public Class Control_3Achs_Sattel
 
         Dim intLeerVA As Integer = CInt(TextLeerVA.Text)
         Dim intLeerHA As Integer = CInt(TextLeerHA.Text)
-        Dim intLeerGG As Integer = CInt(TextLeerGG.Text)
-        Dim intLeerGG_total As Integer = intLeerGG
+        Dim intLeerGG_total As Integer = CInt(TextLeerGG.Text)
 
         Dim intHBGewicht As Integer = CInt(TextAufbauGew.Text)
         Dim intHBZ As Integer = CInt(TextAufbauZ.Text)
@@ -336,14 +335,13 @@ Partial Public Class Control_3Achs_Sattel
 
         'Grenzlasten aus der Einstellungsdatei abrufen und ggf. einpflegen:
         Dim gp As New cls_PropertyBag(Of String, String)
-        Dim datName, datenTxtPfad As String
+        Dim datenTxtPfad As String
 
         'Pfad zur Einstellungsdatei holen:
         datenTxtPfad = AppDomain.CurrentDomain.BaseDirectory
         ' BaseDirectory normally ends with a separator, so plain concatenation points beside the
         ' executable.
-        datName = "settings.dat"
-        datenTxtPfad += datName
+        datenTxtPfad += "settings.dat"
 
         'Standard settings.dat generieren, falls nicht vorhanden:
         Dim oEDlg As EinstellungenDialog

@@ -210,7 +210,6 @@ Partial Public Class Control_3Achs_Sattel
         Dim C As Integer
         Dim D As Integer
         Dim F As Integer
-        Dim X As Integer
 
         If TextTheoRadstand.Text <> "" Then
             ' The old value must still fit in an Integer, otherwise CInt throws here before
@@ -242,9 +241,7 @@ Partial Public Class Control_3Achs_Sattel
             Exit Sub
         End If
 
-        X = CInt((B * F) / (A + B) + D)
-
-        C = X
+        C = CInt((B * F) / (A + B) + D)
 
         TextTheoRadstand.Text = CStr(C)
         'Text für Gesammt_Gewicht Schwarz machen

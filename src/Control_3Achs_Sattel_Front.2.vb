@@ -79,7 +79,6 @@ Partial Public Class Control_3Achs_Sattel_Front
             Label83.Text = SattellastGew_Fahrer_VA
             Label81.Text = SattellastGew_Fahrer_HA
             Label113.Text = gGewicht_Fahrer
-            gGewicht_Fahrer = gGewicht_Fahrer
             Label127.Text = "(X1 = " & FahrerX1 & " mm"
             Label132.Text = "X2 = " & FahrerX2 & " mm)"
         Else
@@ -102,7 +101,6 @@ Partial Public Class Control_3Achs_Sattel_Front
             Label88.Text = SattellastGew_Zusatz1_VA
             Label86.Text = SattellastGew_Zusatz1_HA
             Label111.Text = gGewicht_Zusatz1
-            gGewicht_Zusatz1 = gGewicht_Zusatz1
             Label126.Text = "(X1 = " & Zusatz1X1 & " mm"
             Label131.Text = "X2 = " & Zusatz1X2 & " mm)"
         Else
@@ -127,7 +125,6 @@ Partial Public Class Control_3Achs_Sattel_Front
             Label93.Text = SattellastGew_Zusatz2_VA
             Label91.Text = SattellastGew_Zusatz2_HA
             Label109.Text = gGewicht_Zusatz2
-            gGewicht_Zusatz2 = gGewicht_Zusatz2
             Label125.Text = "(X1 = " & Zusatz2X1 & " mm"
             Label130.Text = "X2 = " & Zusatz2X2 & " mm)"
         Else
@@ -153,7 +150,6 @@ Partial Public Class Control_3Achs_Sattel_Front
             Label98.Text = SattellastGew_Kran_VA
             Label96.Text = SattellastGew_Kran_HA
             Label77.Text = gGewicht_Kran
-            gGewicht_Kran = gGewicht_Kran
             Label124.Text = "(X1 = " & KranX1 & " mm"
             Label129.Text = "X2 = " & KranX2 & " mm)"
         Else
