@@ -20,8 +20,8 @@ Partial Public Class Control_3Achs_Normal
         If EsFehlenNochDaten() Then Exit Sub
         If AlleDatenPlausibel() = False Then Exit Sub
 
-        Dim link22to21 As Integer
-        Dim link21to20 As Integer
+        Dim aufbauX2 As Integer
+        Dim aufbauX1 As Integer
 
         Dim zulHA As Integer
         Dim zulHA2 As Integer
@@ -32,7 +32,7 @@ Partial Public Class Control_3Achs_Normal
         Dim leerVA As Integer
         Dim leerHA As Integer
         Dim leerGG As Integer
-        Dim leergewichtHA As Integer
+        Dim leergewichtGesamt As Integer
 
         Dim aufbauGew As Integer
         Dim aufbauLaenge As Integer
@@ -50,10 +50,10 @@ Partial Public Class Control_3Achs_Normal
         leerVA = CInt(TextLeerVA.Text)
         leerHA = CInt(TextLeerHA.Text)
         leerGG = CInt(TextLeerGG.Text)
-        ' leergewichtHA holds the entered empty chassis weight (leerGG) until the total is summed
-        ' below. It is only overwritten with leerVA + leerHA further down, after the total has
-        ' used it, so keep that order.
-        leergewichtHA = leerGG
+        ' leergewichtGesamt holds the entered empty chassis weight (leerGG) until the total is
+        ' summed below. It is only overwritten with leerVA + leerHA further down, after the total
+        ' has used it, so keep that order.
+        leergewichtGesamt = leerGG
         aufbauGew = CInt(TextAufbauGew.Text)
         aufbauLaenge = CInt(TextAufbauLaenge.Text)
         radstand = CInt(TextTheoRadstand.Text)
@@ -64,17 +64,17 @@ Partial Public Class Control_3Achs_Normal
         If aufbauLaenge = 0 Then
             TextAufbauZ.Text = 0
             aufbauZ = 0
-            link22to21 = 0
-            link21to20 = 0
+            aufbauX2 = 0
+            aufbauX1 = 0
         Else
             'Berechnung des Abstands von der VA bzw. x1 zur 1.HA bzw. x2
             aufbauZ = CInt(TextAufbauZ.Text)
             ' This is the lever arm from the body's centre of gravity to the theoretical rear
             ' axle. With radstand 4500, AL 6000 and Z 1000, the centre lies 4000 from the front
-            ' axle, so link22to21 = 500 and link21to20 = 4000. CInt rounds a .5 half-length to
+            ' axle, so aufbauX2 = 500 and aufbauX1 = 4000. CInt rounds a .5 half-length to
             ' even.
-            link22to21 = CInt(radstand - (aufbauLaenge / 2 + aufbauZ))
-            link21to20 = radstand - link22to21
+            aufbauX2 = CInt(radstand - (aufbauLaenge / 2 + aufbauZ))
+            aufbauX1 = radstand - aufbauX2
         End If
 
 
@@ -87,8 +87,8 @@ Partial Public Class Control_3Achs_Normal
         Dim fahrergewichtEingabe As Integer
         Dim fahrerweg As Integer
         Dim fahrerX2 As Integer
-        Dim fahrergewichtX1y0 As Integer
-        Dim fahrergewichtX2y1 As Integer
+        Dim fahrergewichtHA As Integer
+        Dim fahrergewichtVA As Integer
 
         ' A weight of zero or below counts as absent. Non-numeric text throws and ends at
         ' ungueltig.
@@ -97,23 +97,21 @@ Partial Public Class Control_3Achs_Normal
             fahrerweg = CInt(TextFahrerX1.Text)
             fahrerX2 = radstand - fahrerweg
             ' Lever rule: a load at X1 behind the front axle puts W*(radstand-X1)/radstand on the
-            ' front axle and W*X1/radstand on the rear. Whatever the names say, the X2y1 parts
-            ' feed the front sum and the X1y0 parts feed the rear sum. An 80 kg driver at X1 = 500
-            ' with radstand 4500 gives 71 front and 9 rear. Each part is rounded on its own, so
-            ' the two can sum one off the input. An X1 beyond radstand makes the front share
-            ' negative.
-            fahrergewichtX2y1 = fahrergewichtEingabe * fahrerX2 / radstand
-            fahrergewichtX1y0 = fahrergewichtEingabe * fahrerweg / radstand
-            Label83.Text = fahrergewichtX2y1
-            Label81.Text = fahrergewichtX1y0
+            ' front axle and W*X1/radstand on the rear. An 80 kg driver at X1 = 500 with radstand
+            ' 4500 gives 71 front and 9 rear. Each part is rounded on its own, so the two can sum
+            ' one off the input. An X1 beyond radstand makes the front share negative.
+            fahrergewichtVA = fahrergewichtEingabe * fahrerX2 / radstand
+            fahrergewichtHA = fahrergewichtEingabe * fahrerweg / radstand
+            Label83.Text = fahrergewichtVA
+            Label81.Text = fahrergewichtHA
             Label113.Text = fahrergewichtEingabe
             fahrergewicht = fahrergewichtEingabe
 
             Label127.Text = "(X1 = " & CStr(fahrerweg) & " mm"
             Label132.Text = "X2 = " & CStr(fahrerX2) & " mm)"
         Else
-            fahrergewichtX2y1 = 0
-            fahrergewichtX1y0 = 0
+            fahrergewichtVA = 0
+            fahrergewichtHA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -127,24 +125,24 @@ Partial Public Class Control_3Achs_Normal
         Dim gewicht1Eingabe As Integer
         Dim weg1 As Integer
         Dim X2_1 As Integer
-        Dim gewicht1X1y0 As Integer
-        Dim gewicht1X2y1 As Integer
+        Dim gewicht1HA As Integer
+        Dim gewicht1VA As Integer
 
         If CDbl(TextBeschreibungGew1.Text) > 0 Then
             gewicht1Eingabe = CInt(TextBeschreibungGew1.Text)
             weg1 = CInt(TextBeschreibung1X1.Text)
             X2_1 = radstand - weg1
-            gewicht1X2y1 = gewicht1Eingabe * X2_1 / radstand
-            gewicht1X1y0 = gewicht1Eingabe * weg1 / radstand
-            Label88.Text = gewicht1X2y1
-            Label86.Text = gewicht1X1y0
+            gewicht1VA = gewicht1Eingabe * X2_1 / radstand
+            gewicht1HA = gewicht1Eingabe * weg1 / radstand
+            Label88.Text = gewicht1VA
+            Label86.Text = gewicht1HA
             Label111.Text = gewicht1Eingabe
             gewicht1 = gewicht1Eingabe
             Label126.Text = "(X1 = " & CStr(weg1) & " mm"
             Label131.Text = "X2 = " & CStr(X2_1) & " mm)"
         Else
-            gewicht1X2y1 = 0
-            gewicht1X1y0 = 0
+            gewicht1VA = 0
+            gewicht1HA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
@@ -158,24 +156,24 @@ Partial Public Class Control_3Achs_Normal
         Dim gewicht2Eingabe As Integer
         Dim weg2 As Integer
         Dim X2_2 As Integer
-        Dim gewicht2X1y0 As Integer
-        Dim gewicht2X2y1 As Integer
+        Dim gewicht2HA As Integer
+        Dim gewicht2VA As Integer
 
         If CDbl(TextBeschreibungGew2.Text) > 0 Then
             gewicht2Eingabe = CInt(TextBeschreibungGew2.Text)
             weg2 = CInt(TextBeschreibung2X1.Text)
             X2_2 = radstand - weg2
-            gewicht2X2y1 = gewicht2Eingabe * X2_2 / radstand
-            gewicht2X1y0 = gewicht2Eingabe * weg2 / radstand
-            Label93.Text = gewicht2X2y1
-            Label91.Text = gewicht2X1y0
+            gewicht2VA = gewicht2Eingabe * X2_2 / radstand
+            gewicht2HA = gewicht2Eingabe * weg2 / radstand
+            Label93.Text = gewicht2VA
+            Label91.Text = gewicht2HA
             Label109.Text = gewicht2Eingabe
             gewicht2 = gewicht2Eingabe
             Label125.Text = "(X1 = " & CStr(weg2) & " mm"
             Label130.Text = "X2 = " & CStr(X2_2) & " mm)"
         Else
-            gewicht2X2y1 = 0
-            gewicht2X1y0 = 0
+            gewicht2VA = 0
+            gewicht2HA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -189,24 +187,24 @@ Partial Public Class Control_3Achs_Normal
         Dim gewicht3Eingabe As Integer
         Dim weg3 As Integer
         Dim X2_3 As Integer
-        Dim gewicht3X1y0 As Integer
-        Dim gewicht3X2y1 As Integer
+        Dim gewicht3HA As Integer
+        Dim gewicht3VA As Integer
 
         If CDbl(TextBeschreibungGew3.Text) > 0 Then
             gewicht3Eingabe = CInt(TextBeschreibungGew3.Text)
             weg3 = CInt(TextBeschreibung3X1.Text)
             X2_3 = radstand - weg3
-            gewicht3X2y1 = gewicht3Eingabe * X2_3 / radstand
-            gewicht3X1y0 = gewicht3Eingabe * weg3 / radstand
-            Label98.Text = gewicht3X2y1
-            Label96.Text = gewicht3X1y0
+            gewicht3VA = gewicht3Eingabe * X2_3 / radstand
+            gewicht3HA = gewicht3Eingabe * weg3 / radstand
+            Label98.Text = gewicht3VA
+            Label96.Text = gewicht3HA
             Label77.Text = gewicht3Eingabe
             gewicht3 = gewicht3Eingabe
             Label124.Text = "(X1 = " & CStr(weg3) & " mm"
             Label129.Text = "X2 = " & CStr(X2_3) & " mm)"
         Else
-            gewicht3X2y1 = 0
-            gewicht3X1y0 = 0
+            gewicht3VA = 0
+            gewicht3HA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
@@ -218,14 +216,14 @@ Partial Public Class Control_3Achs_Normal
         'Berechnungen
         '/////////////
         'Verteilung von aufbauGew auf die Achsen
-        Dim auf_aufbauGewX1y0 As Integer
+        Dim aufbauGewVA As Integer
         ' "/" divides as Double. With radstand 0 the quotient is infinite or NaN, and assigning it
         ' to Integer throws, which ends at ungueltig. The chassis load leerVA is added here, so
         ' this value is chassis plus body.
-        auf_aufbauGewX1y0 = aufbauGew * link22to21 / radstand + leerVA
+        aufbauGewVA = aufbauGew * aufbauX2 / radstand + leerVA
 
-        Dim auf_aufbauGewX2y1 As Integer
-        auf_aufbauGewX2y1 = aufbauGew * link21to20 / radstand + leerHA
+        Dim aufbauGewHA As Integer
+        aufbauGewHA = aufbauGew * aufbauX1 / radstand + leerHA
 
         LabelVA.Font = myBold
         LabelHA.Font = myBold
@@ -235,11 +233,11 @@ Partial Public Class Control_3Achs_Normal
         Dim summevorderachs As Integer
         Dim summehinterachse As Integer
         Dim summegesamtgewicht As Integer
-        summevorderachs = auf_aufbauGewX1y0 + fahrergewichtX2y1 + gewicht1X2y1 + gewicht2X2y1 + gewicht3X2y1
-        summehinterachse = auf_aufbauGewX2y1 + fahrergewichtX1y0 + gewicht1X1y0 + gewicht2X1y0 + gewicht3X1y0
+        summevorderachs = aufbauGewVA + fahrergewichtVA + gewicht1VA + gewicht2VA + gewicht3VA
+        summehinterachse = aufbauGewHA + fahrergewichtHA + gewicht1HA + gewicht2HA + gewicht3HA
         ' The total uses the entered weights themselves, not the rounded axle shares, so it can
         ' differ from front plus rear.
-        summegesamtgewicht = leergewichtHA + fahrergewicht + gewicht1 + gewicht2 + gewicht3 + aufbauGew
+        summegesamtgewicht = leergewichtGesamt + fahrergewicht + gewicht1 + gewicht2 + gewicht3 + aufbauGew
 
         LabelVA.Text = summevorderachs
         LabelHA.Text = summehinterachse
@@ -343,23 +341,23 @@ Partial Public Class Control_3Achs_Normal
         LabelProzUeberhang.Text = uberhangProz
 
         'Reifenumfang & Porportion ausrechnen
-        Dim reifenX1 As Integer
-        Dim reifenX2 As Integer
+        Dim aufbauAnteilVA As Integer
+        Dim aufbauAnteilHA As Integer
 
         Label78.Text = leerVA
         Label74.Text = leerHA
         ' This comes after summegesamtgewicht, so the displayed sum of the axle values can differ
         ' from the leerGG used in the total.
-        leergewichtHA = leerVA + leerHA
-        Label115.Text = leergewichtHA
+        leergewichtGesamt = leerVA + leerHA
+        Label115.Text = leergewichtGesamt
 
         ' These are the body-only shares, using the same lever arms as above but without the
         ' chassis loads. Rounding can make their sum differ from aufbauGew by 1 kg.
-        reifenX1 = aufbauGew * link22to21 / radstand
-        reifenX2 = aufbauGew * link21to20 / radstand
-        Label103.Text = reifenX1
-        Label101.Text = reifenX2
-        Label73.Text = reifenX1 + reifenX2
+        aufbauAnteilVA = aufbauGew * aufbauX2 / radstand
+        aufbauAnteilHA = aufbauGew * aufbauX1 / radstand
+        Label103.Text = aufbauAnteilVA
+        Label101.Text = aufbauAnteilHA
+        Label73.Text = aufbauAnteilVA + aufbauAnteilHA
 
         'Gewichtsbeziichnung des Beschreibung 1 - Labels
         If TextFahrerBeschreibung.Text = "" Then
@@ -537,11 +535,11 @@ Partial Public Class Control_3Achs_Normal
 
         LabelZeichnungWB2.Text = "WB2=" & Me.TextAufbauWB2.Text
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
-        LabelZeichnungX1.Text = "X1 = " & CStr(link21to20)
-        LabelZeichnungX2.Text = "X2 = " & CStr(link22to21)
+        LabelZeichnungX1.Text = "X1 = " & CStr(aufbauX1)
+        LabelZeichnungX2.Text = "X2 = " & CStr(aufbauX2)
         LabelZeichnungZ.Text = "Z = " & CStr(aufbauZ)
-        Label118.Text = "(X1 = " & CStr(link21to20) & " mm"
-        Label128.Text = "X2 = " & CStr(link22to21) & " mm)"
+        Label118.Text = "(X1 = " & CStr(aufbauX1) & " mm"
+        Label128.Text = "X2 = " & CStr(aufbauX2) & " mm)"
 
         ' TRUE is set only after every step has run. The error path sets FALSE, while the early
         ' exits above leave the previous value.
