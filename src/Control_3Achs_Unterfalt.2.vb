@@ -21,8 +21,8 @@ Partial Public Class Control_3Achs_Unterfalt
         Dim beschreibung2x1 As Integer
         Dim beschreibung2x2 As Integer
         Dim lbwgewicht As Integer
-        Dim sellavioA As Integer
-        Dim sellavioB As Integer
+        Dim sellavioX1 As Integer
+        Dim sellavioX2 As Integer
         Dim fahrerAuflast_VA As Integer
         Dim fahrerAuflast_HA As Integer
         Dim beschreibung1Auflast_VA As Integer
@@ -34,12 +34,12 @@ Partial Public Class Control_3Achs_Unterfalt
         Dim roundeddifferenzVA As Integer
         Dim roundeddifferenzHA As Integer
         Dim roundeddifferenzGG As Integer
-        Dim za2 As Integer
-        Dim za2VA As Integer
-        Dim za2HA As Integer
-        Dim DezOne As Double
-        Dim DezTwo As Double
-        Dim DezThree As Double
+        Dim aufbauZ As Integer
+        Dim aufbauX1 As Integer
+        Dim aufbauX2 As Integer
+        Dim prozVA As Double
+        Dim prozHA As Double
+        Dim prozGG As Double
         Static PCFontBold As Font
 
         ' Error icons are only set on a breach below and never cleared there, so last run's icons
@@ -92,17 +92,17 @@ Partial Public Class Control_3Achs_Unterfalt
         'Zeichnung
         If aufbauLaenge = 0 Then
             TextAufbauZ.Text = 0
-            za2 = 0
-            za2HA = 0
-            za2VA = 0
+            aufbauZ = 0
+            aufbauX2 = 0
+            aufbauX1 = 0
         Else
-            za2 = TextAufbauZ.Text
+            aufbauZ = TextAufbauZ.Text
             ' Lever rule for the body's centre of gravity at Z + AL/2 behind the front axle. For
-            ' example, with WBT 4000, AL 6000 and Z 500 the centre is at 3500, so za2HA = 500 and
-            ' za2VA = 3500. AL/2 is a Double division, and the result is rounded when stored as an
+            ' example, with WBT 4000, AL 6000 and Z 500 the centre is at 3500, so aufbauX2 = 500 and
+            ' aufbauX1 = 3500. AL/2 is a Double division, and the result is rounded when stored as an
             ' Integer.
-            za2HA = aufbauWbt - ((aufbauLaenge / 2) + za2)
-            za2VA = aufbauWbt - za2HA
+            aufbauX2 = aufbauWbt - ((aufbauLaenge / 2) + aufbauZ)
+            aufbauX1 = aufbauWbt - aufbauX2
         End If
 
         ZusaetzlicheGewichteAbfragen()
@@ -193,19 +193,19 @@ Partial Public Class Control_3Achs_Unterfalt
         'Ladebordwand
         If CDbl(TextSELLAVIOGewicht.Text) > 0 Then
             lbwgewicht = TextSELLAVIOGewicht.Text
-            ' A is measured back from the rear end of the body, so sellavioA is the distance from the
-            ' front axle. With Z 500, AL 6000 and A 300, sellavioA is 6200 and sellavioB is -2200 on WBT
+            ' A is measured back from the rear end of the body, so sellavioX1 is the distance from the
+            ' front axle. With Z 500, AL 6000 and A 300, sellavioX1 is 6200 and sellavioX2 is -2200 on WBT
             ' 4000, so 400 kg gives -220 on VA and 620 on HA.
-            sellavioA = za2 + aufbauLaenge - TextSELLAVIO_A.Text
-            sellavioB = aufbauWbt - sellavioA
-            sellavioAuflast_VA = lbwgewicht * sellavioB / aufbauWbt
-            sellavioAuflast_HA = lbwgewicht * sellavioA / aufbauWbt
+            sellavioX1 = aufbauZ + aufbauLaenge - TextSELLAVIO_A.Text
+            sellavioX2 = aufbauWbt - sellavioX1
+            sellavioAuflast_VA = lbwgewicht * sellavioX2 / aufbauWbt
+            sellavioAuflast_HA = lbwgewicht * sellavioX1 / aufbauWbt
             Label98.Text = sellavioAuflast_VA
             Label96.Text = sellavioAuflast_HA
             Label77.Text = lbwgewicht
             sellavioGewichtBold = lbwgewicht
-            Label124.Text = "(X1 = " & sellavioA & " mm"
-            Label129.Text = "X2 = " & sellavioB & " mm)"
+            Label124.Text = "(X1 = " & sellavioX1 & " mm"
+            Label129.Text = "X2 = " & sellavioX2 & " mm)"
         Else
             sellavioAuflast_VA = 0
             sellavioAuflast_HA = 0
@@ -219,8 +219,8 @@ Partial Public Class Control_3Achs_Unterfalt
 
         'Aufbau/Nutzlast
 
-        auflastAufbauVA = aufbauGewicht * za2HA / aufbauWbt + leer_VA
-        auflastAufbauHA = aufbauGewicht * za2VA / aufbauWbt + leer_HA
+        auflastAufbauVA = aufbauGewicht * aufbauX2 / aufbauWbt + leer_VA
+        auflastAufbauHA = aufbauGewicht * aufbauX1 / aufbauWbt + leer_HA
 
         'Alles fett auf 1 StellenRunden
         LabelVA.Font = PCFontBold
@@ -231,20 +231,20 @@ Partial Public Class Control_3Achs_Unterfalt
         Dim gesamtAuflast_HA As Integer
         gesamtAuflast_VA = auflastAufbauVA + fahrerAuflast_VA + beschreibung1Auflast_VA + beschreibung2Auflast_VA + sellavioAuflast_VA
         gesamtAuflast_HA = auflastAufbauHA + fahrerAuflast_HA + beschreibung1Auflast_HA + beschreibung2Auflast_HA + sellavioAuflast_HA
-        Dim gesamtAufbauGewicht As Integer
+        Dim gesamtAuflast_GG As Integer
 
         ' The total weight uses the entered empty weight (leer_GG), not leer_VA + leer_HA. The GG
         ' total therefore need not equal the sum of the two axle totals.
-        gesamtAufbauGewicht = (gesamtEigen_GG + fahrerGewichtBold + beschreibungGew1Bold + beschreibungGew2Bold + aufbauGewicht + sellavioGewichtBold)
+        gesamtAuflast_GG = (gesamtEigen_GG + fahrerGewichtBold + beschreibungGew1Bold + beschreibungGew2Bold + aufbauGewicht + sellavioGewichtBold)
         LabelVA.Text = gesamtAuflast_VA
         LabelHA.Text = gesamtAuflast_HA
-        LabelGG.Text = gesamtAufbauGewicht
+        LabelGG.Text = gesamtAuflast_GG
 
 
         'differenz
         roundeddifferenzVA = gesamtZugelassen_VA - gesamtAuflast_VA
         roundeddifferenzHA = gesamtZugelassen_HA - gesamtAuflast_HA
-        roundeddifferenzGG = gesamtZugelassen_GG - gesamtAufbauGewicht
+        roundeddifferenzGG = gesamtZugelassen_GG - gesamtAuflast_GG
         Label57.Text = Math.Abs(roundeddifferenzVA)
         Label58.Text = Math.Abs(roundeddifferenzHA)
         Label64.Text = Math.Abs(roundeddifferenzGG)
@@ -300,19 +300,19 @@ Partial Public Class Control_3Achs_Unterfalt
 
 
         'Prozente Bestimmen 
-        DezOne = Math.Round((gesamtAuflast_VA * 100 / gesamtZugelassen_VA), 1)
-        DezTwo = Math.Round((gesamtAuflast_HA * 100 / gesamtZugelassen_HA), 1)
-        DezThree = Math.Round((gesamtAufbauGewicht * 100 / gesamtZugelassen_GG), 1)
+        prozVA = Math.Round((gesamtAuflast_VA * 100 / gesamtZugelassen_VA), 1)
+        prozHA = Math.Round((gesamtAuflast_HA * 100 / gesamtZugelassen_HA), 1)
+        prozGG = Math.Round((gesamtAuflast_GG * 100 / gesamtZugelassen_GG), 1)
         LabelProzVA.Font = PCFontBold
         LabelProzHA.Font = PCFontBold
         Label119.Font = PCFontBold
-        LabelProzVA.Text = DezOne
-        LabelProzHA.Text = DezTwo
-        Label119.Text = DezThree
+        LabelProzVA.Text = prozVA
+        LabelProzHA.Text = prozHA
+        Label119.Text = prozGG
 
 
         'Prozent Überhang
-        restueberhang = za2 + aufbauLaenge - aufbauWbt
+        restueberhang = aufbauZ + aufbauLaenge - aufbauWbt
         prozAuflastUeberhang = ((restueberhang * 100) / aufbauWbt)
 
         LabelProzUeberhang.Font = PCFontBold
@@ -327,8 +327,8 @@ Partial Public Class Control_3Achs_Unterfalt
         Label115.Text = gesamtEigen_GG
 
         'Aufbau/Nutzlast: VA HA GG 
-        auflastAufbauVA = aufbauGewicht * za2HA / aufbauWbt
-        auflastAufbauHA = aufbauGewicht * za2VA / aufbauWbt
+        auflastAufbauVA = aufbauGewicht * aufbauX2 / aufbauWbt
+        auflastAufbauHA = aufbauGewicht * aufbauX1 / aufbauWbt
         Label103.Text = auflastAufbauVA
         Label101.Text = auflastAufbauHA
         Label73.Text = auflastAufbauVA + auflastAufbauHA
@@ -378,10 +378,10 @@ Partial Public Class Control_3Achs_Unterfalt
         Einstellungen.ReadContentsFromFile(file)
 
         ' A Check_ setting of True skips that limit check. The comparison values are percentages,
-        ' compared against DezOne, DezTwo, DezThree or the overhang percent.
+        ' compared against prozVA, prozHA, prozGG or the overhang percent.
         If Einstellungen.GetValue("Boolean", "Check_VA_3A") = False Then
 
-            If DezOne > Einstellungen.GetValue("Integer", "VA_3A") Then
+            If prozVA > Einstellungen.GetValue("Integer", "VA_3A") Then
 
                 LabelVA.ForeColor = System.Drawing.Color.Red
 
@@ -406,7 +406,7 @@ Partial Public Class Control_3Achs_Unterfalt
             Dim mindVA As Integer
             ' The minimum front load is a percent of the total weight. For example, 25 % of 16000
             ' kg gives 4000 kg. It is shown only while it is below the permitted front load.
-            mindVA = integerMindID_VA * gesamtAufbauGewicht / 100
+            mindVA = integerMindID_VA * gesamtAuflast_GG / 100
 
             If mindVA < gesamtZugelassen_VA Then
                 Label69.Text = String.Concat("(mind. ", mindVA, " kg | max. ", gesamtZugelassen_VA, " kg)")
@@ -415,13 +415,13 @@ Partial Public Class Control_3Achs_Unterfalt
             End If
 
             Dim prozAuflastVA_MindID As Double
-            prozAuflastVA_MindID = Math.Round(((gesamtAuflast_VA * 100) / gesamtAufbauGewicht), 1)
+            prozAuflastVA_MindID = Math.Round(((gesamtAuflast_VA * 100) / gesamtAuflast_GG), 1)
 
             If prozAuflastVA_MindID < Einstellungen.GetValue("Integer", "Mind_VA_3A") Then
 
                 ' The minimum-load warning is raised only when the front axle is not already over
                 ' its percent limit.
-                If DezOne < Einstellungen.GetValue("Integer", "VA_3A") Then
+                If prozVA < Einstellungen.GetValue("Integer", "VA_3A") Then
 
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
@@ -456,14 +456,14 @@ Partial Public Class Control_3Achs_Unterfalt
         If Einstellungen.GetValue("Boolean", "Check_HA_3A") = False Then
 
             ' A negative rear percent is flagged as well as one over the limit.
-            If DezTwo > Einstellungen.GetValue("Integer", "HA_3A") OrElse DezTwo < 0 Then
+            If prozHA > Einstellungen.GetValue("Integer", "HA_3A") OrElse prozHA < 0 Then
 
                 LabelHA.ForeColor = System.Drawing.Color.Red
 
                 ErrTxtIconsHA.SetIconAlignment(Label52, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsHA.SetIconPadding(Label52, 0)
 
-                If DezTwo > Einstellungen.GetValue("Integer", "Achslasten_3A") Then
+                If prozHA > Einstellungen.GetValue("Integer", "Achslasten_3A") Then
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu groß!")
                 Else
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu niedrig!")
@@ -499,7 +499,7 @@ Partial Public Class Control_3Achs_Unterfalt
         '----
         If Einstellungen.GetValue("Boolean", "Check_GG_3A") = False Then
 
-            If DezThree > Einstellungen.GetValue("Integer", "GG_3A") Then
+            If prozGG > Einstellungen.GetValue("Integer", "GG_3A") Then
                 LabelGG.ForeColor = System.Drawing.Color.Red
 
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
@@ -524,11 +524,11 @@ Partial Public Class Control_3Achs_Unterfalt
         LabelZeichnungWB2.Text = "WB2=" & TextAufbauWB2.Text
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
         LabelZeichnungA.Text = "A = " & TextSELLAVIO_A.Text
-        LabelZeichnungX1.Text = "X1 = " & za2VA
-        LabelZeichnungX2.Text = "X2 = " & za2HA
-        LabelZeichnungZ.Text = "Z = " & za2
-        Label118.Text = "(X1 = " & za2VA & " mm"
-        Label128.Text = "X2 = " & za2HA & " mm)"
+        LabelZeichnungX1.Text = "X1 = " & aufbauX1
+        LabelZeichnungX2.Text = "X2 = " & aufbauX2
+        LabelZeichnungZ.Text = "Z = " & aufbauZ
+        Label118.Text = "(X1 = " & aufbauX1 & " mm"
+        Label128.Text = "X2 = " & aufbauX2 & " mm)"
         TextCheckedBerechnung.Text = "TRUE"
 
         ' EventArgs.ToString returns the type name. Only a mouse click passes MouseEventArgs, so a

@@ -221,7 +221,7 @@ Partial Public Class Control_3Achs_Unterfalt
             Exit Sub
         End Try
 
-        Dim intNeueWb2 As Integer
+        Dim intNeuerTheoRadstand As Integer
 
         ' If the permitted rear axle loads add up to 0, the result is emptied as for an empty input.
         If intZulHA1 + intZulHA2 = 0 Then Me.TextTheoRadstand.Text = "" : Exit Sub
@@ -229,9 +229,9 @@ Partial Public Class Control_3Achs_Unterfalt
         ' Theoretical wheelbase is the first wheelbase plus the share of the second that the rear
         ' axle 2 carries. Example: HA 9000, HA2 9000, WB2 1350, WB1 3600 gives 9000*1350/18000 +
         ' 3600 = 4275. The / yields a Double, and CInt rounds it half to even.
-        intNeueWb2 = CInt((intZulHA2 * intAufbauwb2) / (intZulHA1 + intZulHA2) + intAufbauWB1)
+        intNeuerTheoRadstand = CInt((intZulHA2 * intAufbauwb2) / (intZulHA1 + intZulHA2) + intAufbauWB1)
 
-        Me.TextTheoRadstand.Text = CStr(intNeueWb2)
+        Me.TextTheoRadstand.Text = CStr(intNeuerTheoRadstand)
         Me.TextTheoRadstand.ForeColor = Color.Black
         ' Writing TextTheoRadstand does not re-enter this handler because it is not in the Handles
         ' list.
