@@ -23,13 +23,13 @@ Partial Public Class Control_3Achs_Kuehl
         Dim ZulLadungVAErr As Integer
         Dim ZulLadungHAErr As Integer
         Dim ZulLadungGGErr As Integer
-        Dim ZulLadungÜberhangErr As Integer
+        Dim ProzUeberhang As Integer
         Dim ProzVA As Double
         Dim ProzHA As Double
         Dim ProzGG As Double
 
-        Dim LeergewichtVA_Err As Integer
-        Dim LeergewichtHA_Err As Integer
+        Dim LeergewichtVA As Integer
+        Dim LeergewichtHA As Integer
         Dim LeergewichtGesamt As Integer
 
         'Error Provider leer machen
@@ -48,7 +48,7 @@ Partial Public Class Control_3Achs_Kuehl
 
         ' Startet das Berechnen
 
-        Dim LadungZurVerfügung_GG As Integer
+        Dim GG_Gesamt As Integer
         Dim ZulLadungVA As Integer
         Dim ZulLadungGG As Integer
         Dim HA_ZulGesamt As Integer
@@ -63,8 +63,8 @@ Partial Public Class Control_3Achs_Kuehl
         ZulLadungVA = CInt(TextZulVA.Text)
         ZulLadungGG = CInt(TextZulGG.Text)
 
-        LeergewichtVA_Err = CInt(TextLeerVA.Text)
-        LeergewichtHA_Err = CInt(TextLeerHA.Text)
+        LeergewichtVA = CInt(TextLeerVA.Text)
+        LeergewichtHA = CInt(TextLeerHA.Text)
         LeergewichtGesamt = CInt(TextLeerGG.Text)
 
         Dim AufbauGewicht As Integer
@@ -94,9 +94,9 @@ Partial Public Class Control_3Achs_Kuehl
 
         ZusaetzlicheGewichteAbfragen()
 
-        Static ThemesLa As Font
+        Static BoldFont As Font
 
-        If ThemesLa Is Nothing Then ThemesLa = New Font(Label66.Font, Drawing.FontStyle.Bold)
+        If BoldFont Is Nothing Then BoldFont = New Font(Label66.Font, Drawing.FontStyle.Bold)
 
         Dim LadungFahrer As Integer
         Dim LadungSonst1 As Integer
@@ -128,7 +128,7 @@ Partial Public Class Control_3Achs_Kuehl
         Dim LadungKuehl_Err As Integer
         Dim NutzlastVA As Integer
         Dim NutzlastHA As Integer
-        Dim frm_Mind_VA_3A As Double
+        Dim ProzVAvomGG As Double
 
         ' A weight of zero or below counts as no load: both shares stay 0 and "---" is shown.
         ' Non-numeric text goes to the error handler.
@@ -245,29 +245,29 @@ Partial Public Class Control_3Achs_Kuehl
         End If
 
         'Achslasten aus Nutzlast/Aufbau und Leergewicht berechnen
-        VA_Nutzlast = CInt(AufbauGewicht * X2 / WBT + LeergewichtVA_Err)
-        HA_Nutzlast = CInt(AufbauGewicht * X1 / WBT + LeergewichtHA_Err)
+        VA_Nutzlast = CInt(AufbauGewicht * X2 / WBT + LeergewichtVA)
+        HA_Nutzlast = CInt(AufbauGewicht * X1 / WBT + LeergewichtHA)
 
         'Achslasten gesamt berechnen
-        LabelVA.Font = ThemesLa
-        LabelHA.Font = ThemesLa
-        LabelGG.Font = ThemesLa
+        LabelVA.Font = BoldFont
+        LabelHA.Font = BoldFont
+        LabelGG.Font = BoldFont
 
         VA_Gesamt = VA_Nutzlast + VA_Fahrer + VA_Sonst1 + VA_Sonst2 + VA_Kuehl
         HA_Gesamt = HA_Nutzlast + HA_Fahrer + HA_Sonst1 + HA_Sonst2 + HA_Kuehl
 
         ' Gesamtgewicht berechnen
-        LadungZurVerfügung_GG = LeergewichtGesamt + LadungFahrer_Err + LadungSonst1_Err + LadungSonst2_Err + LadungKuehl_Err + AufbauGewicht
+        GG_Gesamt = LeergewichtGesamt + LadungFahrer_Err + LadungSonst1_Err + LadungSonst2_Err + LadungKuehl_Err + AufbauGewicht
 
         'Achslasten und Gesamtgewicht eintragen
         LabelVA.Text = CStr(VA_Gesamt)
         LabelHA.Text = CStr(HA_Gesamt)
-        LabelGG.Text = CStr(LadungZurVerfügung_GG)
+        LabelGG.Text = CStr(GG_Gesamt)
 
         'Reserve berechnen ('zulässige Achslast' - 'aktuelle Achslast')
         ZulLadungVAErr = ZulLadungVA - VA_Gesamt
         ZulLadungHAErr = HA_ZulGesamt - HA_Gesamt
-        ZulLadungGGErr = ZulLadungGG - LadungZurVerfügung_GG
+        ZulLadungGGErr = ZulLadungGG - GG_Gesamt
 
         'Differenzen in Labelfelder eintragen
         Label57.Text = CStr(System.Math.Abs(ZulLadungVAErr))
@@ -329,12 +329,12 @@ Partial Public Class Control_3Achs_Kuehl
         'Prozente berechnen und runden
         ProzVA = System.Math.Round((VA_Gesamt * 100) / ZulLadungVA, 1)
         ProzHA = System.Math.Round((HA_Gesamt * 100) / HA_ZulGesamt, 1)
-        ProzGG = System.Math.Round((LadungZurVerfügung_GG * 100) / ZulLadungGG, 1)
+        ProzGG = System.Math.Round((GG_Gesamt * 100) / ZulLadungGG, 1)
 
         'Prozente in Labelfelder eintragen
-        LabelProzVA.Font = ThemesLa
-        LabelProzHA.Font = ThemesLa
-        Label119.Font = ThemesLa
+        LabelProzVA.Font = BoldFont
+        LabelProzHA.Font = BoldFont
+        Label119.Font = BoldFont
         LabelProzVA.Text = CStr(ProzVA)
         LabelProzHA.Text = CStr(ProzHA)
         Label119.Text = CStr(ProzGG)
@@ -348,16 +348,16 @@ Partial Public Class Control_3Achs_Kuehl
         Ueberhang = Z + AL - WBT
 
         'Überhang
-        ZulLadungÜberhangErr = (Ueberhang * 100) / WBT
-        LabelProzUeberhang.Font = ThemesLa
-        LabelProzUeberhang.Text = CStr(ZulLadungÜberhangErr)
+        ProzUeberhang = (Ueberhang * 100) / WBT
+        LabelProzUeberhang.Font = BoldFont
+        LabelProzUeberhang.Text = CStr(ProzUeberhang)
 
         'Leergewichte eintragen
-        Label78.Text = CStr(LeergewichtVA_Err)
-        Label74.Text = CStr(LeergewichtHA_Err)
+        Label78.Text = CStr(LeergewichtVA)
+        Label74.Text = CStr(LeergewichtHA)
         ' From here LeergewichtGesamt holds front plus rear empty weight, so Label115 can differ
         ' from the empty weight used in the total weight.
-        LeergewichtGesamt = LeergewichtVA_Err + LeergewichtHA_Err
+        LeergewichtGesamt = LeergewichtVA + LeergewichtHA
         Label115.Text = CStr(LeergewichtGesamt)
 
         ' This is the body share alone, without empty weights. Each side is rounded on its own, so
@@ -433,7 +433,7 @@ Partial Public Class Control_3Achs_Kuehl
             ' The minimum front axle load in kg is Mind_VA_3A percent of the computed total
             ' weight. For example, 25 % of 18000 kg gives 4500 kg. It is shown only while it is
             ' below the permitted front axle load.
-            Dim int_Mind_VA_3A As Integer = CInt(tmpNumber * LadungZurVerfügung_GG / 100)
+            Dim int_Mind_VA_3A As Integer = CInt(tmpNumber * GG_Gesamt / 100)
 
             'Label mit Fahrzeug-Maximalwert versehen
             If int_Mind_VA_3A < ZulLadungVA Then
@@ -444,9 +444,9 @@ Partial Public Class Control_3Achs_Kuehl
 
             ' This is the front axle share of the actual total weight, not of the permitted load.
             ' Example: 4000 of 18000 kg gives 22.2.
-            frm_Mind_VA_3A = System.Math.Round((VA_Gesamt * 100) / LadungZurVerfügung_GG, 1)
+            ProzVAvomGG = System.Math.Round((VA_Gesamt * 100) / GG_Gesamt, 1)
 
-            If frm_Mind_VA_3A < CDbl(pb.GetValue("Integer", "Mind_VA_3A")) Then
+            If ProzVAvomGG < CDbl(pb.GetValue("Integer", "Mind_VA_3A")) Then
                 ' The minimum warning is raised only while the front axle stays below its own
                 ' percentage limit, so an overloaded front axle does not also get this message.
                 ' Label35 was set fresh above, so the appended text does not pile up over runs.
@@ -454,7 +454,7 @@ Partial Public Class Control_3Achs_Kuehl
 
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
-                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & CStr(frm_Mind_VA_3A) & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & CStr(pb.GetValue("Integer", "Mind_VA_3A")) & "% des jeweiligen Fahrzeuggewichtes sein")
+                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & CStr(ProzVAvomGG) & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & CStr(pb.GetValue("Integer", "Mind_VA_3A")) & "% des jeweiligen Fahrzeuggewichtes sein")
                     Label57.ForeColor = Color.Red
 
                     Label35.ForeColor = Color.Red
@@ -501,7 +501,7 @@ Partial Public Class Control_3Achs_Kuehl
 
         'Wert Überhang überprüfen
         If Not CType(pb.GetValue("Boolean", "Check_Ueberhang_3A"), Boolean) Then
-            If ZulLadungÜberhangErr > CDbl(pb.GetValue("Integer", "Ueberhang_3A")) Then
+            If ProzUeberhang > CDbl(pb.GetValue("Integer", "Ueberhang_3A")) Then
                 LabelZeichnungUeberhang.ForeColor = Color.Red
 
                 ErrTxtIconsUeberhang.SetIconAlignment(Label63, ErrorIconAlignment.MiddleRight)
@@ -577,110 +577,110 @@ falscheZahl:
     Private Function EsFehlenNochDaten() As Boolean
 
         Dim DatenFehlen As Boolean
-        Dim pb_errormessage As String
+        Dim Fehlermeldung As String
 
-        pb_errormessage = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
+        Fehlermeldung = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
 
         'Prüfung der leeren TextBoxen
 
         'Zulässige Achslasten
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "zul. Achslast Vorderachse" & vbCr
+            Fehlermeldung = Fehlermeldung & "zul. Achslast Vorderachse" & vbCr
             TextZulVA.Focus()
         End If
 
         If TextZulHA.Text = "" OrElse CDbl(TextZulHA.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "zul. Achslast 1. Hinterachse" & vbCr
+            Fehlermeldung = Fehlermeldung & "zul. Achslast 1. Hinterachse" & vbCr
             TextZulHA.Focus()
         End If
 
         If TextZulHA2.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "zul. Achslast 2. Hinterachse" & vbCr
+            Fehlermeldung = Fehlermeldung & "zul. Achslast 2. Hinterachse" & vbCr
             TextZulHA2.Focus()
         End If
 
         If TextZulGG.Text = "" OrElse CDbl(TextZulGG.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "zul. Gesamtgewicht" & vbCr
+            Fehlermeldung = Fehlermeldung & "zul. Gesamtgewicht" & vbCr
             TextZulGG.Focus()
         End If
 
         If TextLeerVA.Text = "" OrElse CDbl(TextLeerVA.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Fahrgestell leer Vorderachse" & vbCr
+            Fehlermeldung = Fehlermeldung & "Fahrgestell leer Vorderachse" & vbCr
             TextLeerVA.Focus()
         End If
 
         If TextLeerHA.Text = "" OrElse CDbl(TextLeerHA.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Fahrgestell leer Hinterachsen" & vbCr
+            Fehlermeldung = Fehlermeldung & "Fahrgestell leer Hinterachsen" & vbCr
             TextLeerHA.Focus()
         End If
 
         If TextLeerGG.Text = "" OrElse CDbl(TextLeerGG.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Fahrgestell Leergewicht" & vbCr
+            Fehlermeldung = Fehlermeldung & "Fahrgestell Leergewicht" & vbCr
             TextLeerGG.Focus()
         End If
 
         'Aufbauschwerpunkt
         If TextAufbauWB.Text = "" OrElse CDbl(TextAufbauWB.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "WB1 - Radstand von 1. - 2. Achse" & vbCr
+            Fehlermeldung = Fehlermeldung & "WB1 - Radstand von 1. - 2. Achse" & vbCr
             TextAufbauWB.Focus()
         End If
 
         If TextAufbauWB2.Text = "" OrElse CDbl(TextAufbauWB2.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "WB2 - Radstand von 2. - 3. Achse" & vbCr
+            Fehlermeldung = Fehlermeldung & "WB2 - Radstand von 2. - 3. Achse" & vbCr
             TextAufbauWB2.Focus()
         End If
 
         If TextTheoRadstand.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "WBT - Theoretischer Radstand" & vbCr
+            Fehlermeldung = Fehlermeldung & "WBT - Theoretischer Radstand" & vbCr
             TextTheoRadstand.Focus()
         End If
 
         'Kühlgerät
         If TextKuehlGewicht.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Gewicht des Kühlgerätes" & vbCr
+            Fehlermeldung = Fehlermeldung & "Gewicht des Kühlgerätes" & vbCr
             TextKuehlGewicht.Focus()
         End If
 
         If TextKuehl_A.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "A - Schwerpunkt des Kühlgerätes" & vbCr
+            Fehlermeldung = Fehlermeldung & "A - Schwerpunkt des Kühlgerätes" & vbCr
             TextKuehl_A.Focus()
         End If
 
         'Nutzlast/Aufbau
         If TextAufbauGew.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Gewicht Nutzlast/Aufbau" & vbCr
+            Fehlermeldung = Fehlermeldung & "Gewicht Nutzlast/Aufbau" & vbCr
             TextAufbauGew.Focus()
         End If
 
 
         If TextAufbauLaenge.Text = "" OrElse CDbl(TextAufbauLaenge.Text) = 0 Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "AL - Aufbaulänge außen" & vbCr
+            Fehlermeldung = Fehlermeldung & "AL - Aufbaulänge außen" & vbCr
             TextAufbauLaenge.Focus()
         End If
 
 
         If TextAufbauZ.Text = "" Then
             DatenFehlen = True
-            pb_errormessage = pb_errormessage & "Z - Mitte VA bis Aufbaubeginn" & vbCr
+            Fehlermeldung = Fehlermeldung & "Z - Mitte VA bis Aufbaubeginn" & vbCr
             TextAufbauZ.Focus()
         End If
 
         If DatenFehlen = True Then
-            MessageBox.Show(pb_errormessage, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(Fehlermeldung, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
         Return DatenFehlen
