@@ -51,20 +51,20 @@ Partial Public Class Control_3Achs_Sattel
         Dim intLeerHA As Integer = CInt(TextLeerHA.Text)
         Dim intLeerGG_total As Integer = CInt(TextLeerGG.Text)
 
-        Dim intHBGewicht As Integer = CInt(TextAufbauGew.Text)
-        Dim intHBZ As Integer = CInt(TextAufbauZ.Text)
+        Dim intSattellast As Integer = CInt(TextAufbauGew.Text)
+        Dim intSattelvormass As Integer = CInt(TextAufbauZ.Text)
         Dim intTheoRadstand As Integer = CInt(TextTheoRadstand.Text)
 
         Dim intWB_real As Integer = CInt(TextAufbauWB.Text)
         Dim intWB_real2 As Integer = CInt(TextAufbauWB2.Text)
         ' X1 is the lever of the Sattellast from the front axle: WB1 + WB2 minus the Sattelvormaß.
         ' Example: 3300 + 1350 - 1000 = 3650 mm.
-        Dim intWB_realTotal As Integer = intWB_real + intWB_real2 - intHBZ
+        Dim intX1 As Integer = intWB_real + intWB_real2 - intSattelvormass
         ' X2 is the rest of the theoretical wheelbase: with WBT 3975 and X1 3650 it is 325 mm. If
         ' X1 exceeds WBT, X2 turns negative and the front share below becomes negative.
-        Dim intWB_theo As Integer = intTheoRadstand - intWB_realTotal
+        Dim intX2 As Integer = intTheoRadstand - intX1
 
-        Dim intWB_theo_HA, intWB_theo_VA As Integer
+        Dim intAsSattel_HA, intAsSattel_VA As Integer
 
 
         'Berechnung der zusätzlichen Gewichte:
@@ -73,7 +73,7 @@ Partial Public Class Control_3Achs_Sattel
         Static LabelBoldFont As New System.Drawing.Font(Label66.Font, FontStyle.Bold)
 
         'Fahrer:
-        Dim intFahrAs_HA1, intFahrAs_HA2, intFahrGewicht, intFahrX1, _
+        Dim intFahrAs_HA, intFahrAs_VA, intFahrGewicht, intFahrX1, _
             intFahrX2, intFahrGewicht_Zeichnung As Integer
         ' A weight of zero or less drops the item with zero shares. An empty field makes CDbl
         ' throw and goes to ErrHandler. X2 = WBT - X1, as for the Sattellast.
@@ -83,13 +83,13 @@ Partial Public Class Control_3Achs_Sattel
             intFahrX2 = intTheoRadstand - intFahrX1
 
             ' CInt rounds each share on its own, ties to even, so the two shares can differ from
-            ' the weight by 1 kg. The _HA2 share goes into the front axle total, the _HA1 share
+            ' the weight by 1 kg. The _VA share goes into the front axle total, the _HA share
             ' into the rear axle total.
-            intFahrAs_HA2 = CInt((intFahrGewicht * intFahrX2) / intTheoRadstand)
-            intFahrAs_HA1 = CInt((intFahrGewicht * intFahrX1) / intTheoRadstand)
+            intFahrAs_VA = CInt((intFahrGewicht * intFahrX2) / intTheoRadstand)
+            intFahrAs_HA = CInt((intFahrGewicht * intFahrX1) / intTheoRadstand)
 
-            Label83.Text = CStr(intFahrAs_HA2)
-            Label81.Text = CStr(intFahrAs_HA1)
+            Label83.Text = CStr(intFahrAs_VA)
+            Label81.Text = CStr(intFahrAs_HA)
 
             Label113.Text = CStr(intFahrGewicht)
             intFahrGewicht_Zeichnung = intFahrGewicht
@@ -97,8 +97,8 @@ Partial Public Class Control_3Achs_Sattel
             Label132.Text = "X2 = " & intFahrX2 & " mm)"
 
         Else
-            intFahrAs_HA2 = 0
-            intFahrAs_HA1 = 0
+            intFahrAs_VA = 0
+            intFahrAs_HA = 0
 
             Label83.Text = "--- "
             Label81.Text = "--- "
@@ -110,26 +110,26 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         'Sonstiges 1:
-        Dim intBeschrGew1_AS_HA1, intBeschrGew1_AS_HA2, intBeschrGew1Gew, intBeschrGew1X1, _
+        Dim intBeschrGew1_AS_HA, intBeschrGew1_AS_VA, intBeschrGew1Gew, intBeschrGew1X1, _
             intBeschrGew1X2, intBeschrGew1_Zeichnung As Integer
         If CDbl(TextBeschreibungGew1.Text) > 0 Then
             intBeschrGew1Gew = CInt(TextBeschreibungGew1.Text)
             intBeschrGew1X1 = CInt(TextBeschreibung1X1.Text)
             intBeschrGew1X2 = intTheoRadstand - intBeschrGew1X1
 
-            intBeschrGew1_AS_HA2 = CInt((intBeschrGew1Gew * intBeschrGew1X2) / intTheoRadstand)
-            intBeschrGew1_AS_HA1 = CInt((intBeschrGew1Gew * intBeschrGew1X1) / intTheoRadstand)
+            intBeschrGew1_AS_VA = CInt((intBeschrGew1Gew * intBeschrGew1X2) / intTheoRadstand)
+            intBeschrGew1_AS_HA = CInt((intBeschrGew1Gew * intBeschrGew1X1) / intTheoRadstand)
 
-            Label88.Text = CStr(intBeschrGew1_AS_HA2)
-            Label86.Text = CStr(intBeschrGew1_AS_HA1)
+            Label88.Text = CStr(intBeschrGew1_AS_VA)
+            Label86.Text = CStr(intBeschrGew1_AS_HA)
 
             Label111.Text = CStr(intBeschrGew1Gew)
             intBeschrGew1_Zeichnung = intBeschrGew1Gew
             Label126.Text = "(X1 = " & intBeschrGew1X1 & " mm"
             Label131.Text = "X2 = " & intBeschrGew1X2 & " mm)"
         Else
-            intBeschrGew1_AS_HA2 = 0
-            intBeschrGew1_AS_HA1 = 0
+            intBeschrGew1_AS_VA = 0
+            intBeschrGew1_AS_HA = 0
 
             Label88.Text = "--- "
             Label86.Text = "--- "
@@ -141,26 +141,26 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         'Sonstiges 2:
-        Dim intBeschrGew2_AS_HA1, intBeschrGew2_AS_HA2, intBeschrGew2Gew, intBeschrGew2X1, _
+        Dim intBeschrGew2_AS_HA, intBeschrGew2_AS_VA, intBeschrGew2Gew, intBeschrGew2X1, _
             intBeschrGew2X2, intBeschrGew2_Zeichnung As Integer
         If CDbl(TextBeschreibungGew2.Text) > 0 Then
             intBeschrGew2Gew = CInt(TextBeschreibungGew2.Text)
             intBeschrGew2X1 = CInt(TextBeschreibung2X1.Text)
             intBeschrGew2X2 = intTheoRadstand - intBeschrGew2X1
 
-            intBeschrGew2_AS_HA2 = CInt((intBeschrGew2Gew * intBeschrGew2X2) / intTheoRadstand)
-            intBeschrGew2_AS_HA1 = CInt((intBeschrGew2Gew * intBeschrGew2X1) / intTheoRadstand)
+            intBeschrGew2_AS_VA = CInt((intBeschrGew2Gew * intBeschrGew2X2) / intTheoRadstand)
+            intBeschrGew2_AS_HA = CInt((intBeschrGew2Gew * intBeschrGew2X1) / intTheoRadstand)
 
-            Label93.Text = CStr(intBeschrGew2_AS_HA2)
-            Label91.Text = CStr(intBeschrGew2_AS_HA1)
+            Label93.Text = CStr(intBeschrGew2_AS_VA)
+            Label91.Text = CStr(intBeschrGew2_AS_HA)
 
             Label109.Text = CStr(intBeschrGew2Gew)
             intBeschrGew2_Zeichnung = intBeschrGew2Gew
             Label125.Text = "(X1 = " & intBeschrGew2X1 & " mm"
             Label130.Text = "X2 = " & intBeschrGew2X2 & " mm)"
         Else
-            intBeschrGew2_AS_HA2 = 0
-            intBeschrGew2_AS_HA1 = 0
+            intBeschrGew2_AS_VA = 0
+            intBeschrGew2_AS_HA = 0
 
             Label93.Text = "--- "
             Label91.Text = "--- "
@@ -172,26 +172,26 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         'Sonstiges 3:
-        Dim intBeschrGew3_AS_HA1, intBeschrGew3_AS_HA2, intBeschrGew3Gew, intBeschrGew3X1, _
+        Dim intBeschrGew3_AS_HA, intBeschrGew3_AS_VA, intBeschrGew3Gew, intBeschrGew3X1, _
             intBeschrGew3X2, intBeschrGew3_Zeichnung As Integer
         If CDbl(TextBeschreibungGew3.Text) > 0 Then
             intBeschrGew3Gew = CInt(TextBeschreibungGew3.Text)
             intBeschrGew3X1 = CInt(TextBeschreibung3X1.Text)
             intBeschrGew3X2 = intTheoRadstand - intBeschrGew3X1
 
-            intBeschrGew3_AS_HA2 = CInt((intBeschrGew3Gew * intBeschrGew3X2) / intTheoRadstand)
-            intBeschrGew3_AS_HA1 = CInt((intBeschrGew3Gew * intBeschrGew3X1) / intTheoRadstand)
+            intBeschrGew3_AS_VA = CInt((intBeschrGew3Gew * intBeschrGew3X2) / intTheoRadstand)
+            intBeschrGew3_AS_HA = CInt((intBeschrGew3Gew * intBeschrGew3X1) / intTheoRadstand)
 
-            Label98.Text = CStr(intBeschrGew3_AS_HA2)
-            Label96.Text = CStr(intBeschrGew3_AS_HA1)
+            Label98.Text = CStr(intBeschrGew3_AS_VA)
+            Label96.Text = CStr(intBeschrGew3_AS_HA)
 
             Label77.Text = CStr(intBeschrGew3Gew)
             intBeschrGew3_Zeichnung = intBeschrGew3Gew
             Label124.Text = "(X1 = " & intBeschrGew3X1 & " mm"
             Label129.Text = "X2 = " & intBeschrGew3X2 & " mm)"
         Else
-            intBeschrGew3_AS_HA2 = 0
-            intBeschrGew3_AS_HA1 = 0
+            intBeschrGew3_AS_VA = 0
+            intBeschrGew3_AS_HA = 0
 
             Label98.Text = "--- "
             Label96.Text = "--- "
@@ -203,19 +203,19 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         'Berechnung Achslasten Aufbau (HL Aufbau + AS leer):
-        intWB_theo_VA = CInt((intHBGewicht * intWB_theo) / intTheoRadstand + intLeerVA)
-        intWB_theo_HA = CInt((intHBGewicht * intWB_realTotal) / intTheoRadstand + intLeerHA)
+        intAsSattel_VA = CInt((intSattellast * intX2) / intTheoRadstand + intLeerVA)
+        intAsSattel_HA = CInt((intSattellast * intX1) / intTheoRadstand + intLeerHA)
 
         LabelVA.Font = LabelBoldFont
         LabelHA.Font = LabelBoldFont
         LabelGG.Font = LabelBoldFont
 
         'Berechnung Achslasten total:
-        Dim intAsVA As Integer = intWB_theo_VA + intFahrAs_HA2 + intBeschrGew1_AS_HA2 + intBeschrGew2_AS_HA2 + intBeschrGew3_AS_HA2
-        Dim intAsHA As Integer = intWB_theo_HA + intFahrAs_HA1 + intBeschrGew1_AS_HA1 + intBeschrGew2_AS_HA1 + intBeschrGew3_AS_HA1
+        Dim intAsVA As Integer = intAsSattel_VA + intFahrAs_VA + intBeschrGew1_AS_VA + intBeschrGew2_AS_VA + intBeschrGew3_AS_VA
+        Dim intAsHA As Integer = intAsSattel_HA + intFahrAs_HA + intBeschrGew1_AS_HA + intBeschrGew2_AS_HA + intBeschrGew3_AS_HA
         ' The total adds whole item weights to the entered empty weight, while the axle totals use
         ' rounded shares. VA + HA may therefore differ from GG by a few kg.
-        Dim intGG As Integer = intLeerGG_total + intFahrGewicht_Zeichnung + intBeschrGew1_Zeichnung + intBeschrGew2_Zeichnung + intBeschrGew3_Zeichnung + intHBGewicht
+        Dim intGG As Integer = intLeerGG_total + intFahrGewicht_Zeichnung + intBeschrGew1_Zeichnung + intBeschrGew2_Zeichnung + intBeschrGew3_Zeichnung + intSattellast
 
         LabelVA.Text = CStr(intAsVA)
         LabelHA.Text = CStr(intAsHA)
@@ -277,20 +277,20 @@ Partial Public Class Control_3Achs_Sattel
         End If
 
         'Auslastung in Prozent berechnen und darstellen:
-        Dim intAuslastung_VA, intAuslastung_HA As Double
+        Dim dblAuslastung_VA, dblAuslastung_HA As Double
         ' The divisors are never zero, because EsFehlenNochDaten rejects zero for the VA, 1st HA
         ' and GG limits. Values are rounded to one decimal: 7000 of 7100 kg gives 98.6.
-        intAuslastung_VA = Math.Round(intAsVA * 100 / intZulVA, 1)
-        intAuslastung_HA = Math.Round(intAsHA * 100 / CDbl(intZulHATotal), 1)
-        Dim intAuslastung_GG As Double = Math.Round(intGG * 100 / CDbl(intZulGG), 1)
+        dblAuslastung_VA = Math.Round(intAsVA * 100 / intZulVA, 1)
+        dblAuslastung_HA = Math.Round(intAsHA * 100 / CDbl(intZulHATotal), 1)
+        Dim dblAuslastung_GG As Double = Math.Round(intGG * 100 / CDbl(intZulGG), 1)
 
         LabelProzVA.Font = LabelBoldFont
         LabelProzHA.Font = LabelBoldFont
         Label119.Font = LabelBoldFont
 
-        LabelProzVA.Text = CStr(intAuslastung_VA)
-        LabelProzHA.Text = CStr(intAuslastung_HA)
-        Label119.Text = CStr(intAuslastung_GG)
+        LabelProzVA.Text = CStr(dblAuslastung_VA)
+        LabelProzHA.Text = CStr(dblAuslastung_HA)
+        Label119.Text = CStr(dblAuslastung_GG)
 
         Label78.Text = CStr(intLeerVA)
         Label74.Text = CStr(intLeerHA)
@@ -299,16 +299,16 @@ Partial Public Class Control_3Achs_Sattel
         intLeerGG_total = intLeerVA + intLeerHA
         Label115.Text = CStr(intLeerGG_total)
 
-        Dim intWBHL_HA1, intWBHL_HA2 As Integer
+        Dim intSattel_VA, intSattel_HA As Integer
         ' These are the Sattellast shares without empty loads, shown in the breakdown. Through
         ' rounding, their shown sum may differ from the Sattellast by 1 kg.
-        intWBHL_HA1 = CInt((intHBGewicht * intWB_theo) / intTheoRadstand)
-        intWBHL_HA2 = CInt((intHBGewicht * intWB_realTotal) / intTheoRadstand)
+        intSattel_VA = CInt((intSattellast * intX2) / intTheoRadstand)
+        intSattel_HA = CInt((intSattellast * intX1) / intTheoRadstand)
 
 
-        Label103.Text = CStr(intWBHL_HA1)
-        Label101.Text = CStr(intWBHL_HA2)
-        Label73.Text = CStr(intWBHL_HA1 + intWBHL_HA2)
+        Label103.Text = CStr(intSattel_VA)
+        Label101.Text = CStr(intSattel_HA)
+        Label73.Text = CStr(intSattel_VA + intSattel_HA)
 
 
         ' Empty descriptions fall back to the default captions.
@@ -355,7 +355,7 @@ Partial Public Class Control_3Achs_Sattel
 
         'Bei Berechnung VA zu groß
         If CBool(gp.GetValue("Boolean", "Check_VA_3A")) = False Then
-            If intAuslastung_VA > CDbl(gp.GetValue("Integer", "VA_3A")) Then
+            If dblAuslastung_VA > CDbl(gp.GetValue("Integer", "VA_3A")) Then
                 LabelVA.ForeColor = Color.Red
                 ErrTxtIconsVA.SetIconAlignment(Label51, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsVA.SetIconPadding(Label51, 0)
@@ -381,18 +381,18 @@ Partial Public Class Control_3Achs_Sattel
                 Label69.Text = "(max. " & intZulVA & " kg)"
             End If
 
-            Dim s_Auslastung_VA As Double
+            Dim dblAnteil_VA As Double
             ' This is the front share of the total weight in percent, compared with the same
             ' minimum percentage.
-            s_Auslastung_VA = Math.Round(intAsVA * 100 / CDbl(intGG), 1)
-            If s_Auslastung_VA < CDbl(gp.GetValue("Integer", "Mind_VA_3A")) Then
+            dblAnteil_VA = Math.Round(intAsVA * 100 / CDbl(intGG), 1)
+            If dblAnteil_VA < CDbl(gp.GetValue("Integer", "Mind_VA_3A")) Then
                 ' The minimum warning is raised only while front utilisation is below the maximum
                 ' limit, so an overload suppresses it. Its text is appended to the reserve or
                 ' overload wording already in Label35.
-                If intAuslastung_VA < CDbl(gp.GetValue("Integer", "VA_3A")) Then
+                If dblAuslastung_VA < CDbl(gp.GetValue("Integer", "VA_3A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
-                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & s_Auslastung_VA & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & gp.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
+                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & dblAnteil_VA & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & gp.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
                     Label57.ForeColor = Color.Red
                     Label35.ForeColor = Color.Red
                     Label35.Text &= ", Mindest-VA-Last (" & gp.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
@@ -411,11 +411,11 @@ Partial Public Class Control_3Achs_Sattel
         If CBool(gp.GetValue("Boolean", "Check_HA_3A")) = False Then
             ' A negative utilisation is flagged as well. The message depends on the separate key
             ' Achslasten_3A: above it "zu groß", otherwise "zu niedrig".
-            If intAuslastung_HA > CDbl(gp.GetValue("Integer", "HA_3A")) OrElse intAuslastung_HA < 0 Then
+            If dblAuslastung_HA > CDbl(gp.GetValue("Integer", "HA_3A")) OrElse dblAuslastung_HA < 0 Then
                 LabelHA.ForeColor = Color.Red
                 ErrTxtIconsHA.SetIconAlignment(Label52, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsHA.SetIconPadding(Label52, 0)
-                If intAuslastung_HA > CDbl(gp.GetValue("Integer", "Achslasten_3A")) Then
+                If dblAuslastung_HA > CDbl(gp.GetValue("Integer", "Achslasten_3A")) Then
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu groß!")
                 Else
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu niedrig!")
@@ -430,7 +430,7 @@ Partial Public Class Control_3Achs_Sattel
         End If
         'Bei Berechnung GG zu groß:
         If CBool(gp.GetValue("Boolean", "Check_GG_3A")) = False Then
-            If intAuslastung_GG > CDbl(gp.GetValue("Integer", "GG_3A")) Then
+            If dblAuslastung_GG > CDbl(gp.GetValue("Integer", "GG_3A")) Then
                 LabelGG.ForeColor = Color.Red
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsGG.SetIconPadding(Label120, 0)
@@ -450,11 +450,11 @@ Partial Public Class Control_3Achs_Sattel
         LabelZeichnungWB.Text = "WB1 = " & TextAufbauWB.Text
         LabelZeichnungWB2.Text = "WB2=" & TextAufbauWB2.Text
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
-        LabelZeichnungX1.Text = "X1 = " & intWB_realTotal
-        LabelZeichnungX2.Text = "X2 = " & intWB_theo
-        LabelZeichnungLaenge.Text = "SV = " & intHBZ
-        Label118.Text = "(X1 = " & intWB_realTotal & " mm"
-        Label128.Text = "X2 = " & intWB_theo & " mm)"
+        LabelZeichnungX1.Text = "X1 = " & intX1
+        LabelZeichnungX2.Text = "X2 = " & intX2
+        LabelZeichnungLaenge.Text = "SV = " & intSattelvormass
+        Label118.Text = "(X1 = " & intX1 & " mm"
+        Label128.Text = "X2 = " & intX2 & " mm)"
 
 
         ' This is reached only when every step succeeded; the handler sets FALSE.
@@ -483,74 +483,74 @@ ErrHandler:
     ''' </summary>
     Private Function EsFehlenNochDaten() As Boolean
         'überprüfen, ob alle festen Daten vollständig sind:
-        Dim bolCheckComplete As Boolean = False
+        Dim bolDatenFehlen As Boolean = False
         Dim strBoxText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
 
         ' OrElse keeps CDbl away from empty text; non-numeric text throws into the caller's
         ' handler.
         If TextZulVA.Text = "" OrElse CDbl(TextZulVA.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "zul. Achslast Vorderachse" & vbCr
             TextZulVA.Focus()
         End If
         If TextZulHA.Text = "" OrElse CDbl(TextZulHA.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "zul. Achslast 1. Hinterachse" & vbCr
             TextZulHA.Focus()
         End If
         ' Only emptiness is checked here and for WBT, Sattellast and Sattelvormaß, so zero passes.
         If TextZulHA2.Text = "" Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "zul. Achslast 2. Hinterachse" & vbCr
             TextZulHA2.Focus()
         End If
         If TextZulGG.Text = "" OrElse CDbl(TextZulGG.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "zul. Gesamtgewicht" & vbCr
             TextZulGG.Focus()
         End If
         If TextLeerVA.Text = "" OrElse CDbl(TextLeerVA.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "Fahrgestell leer Vorderachse" & vbCr
             TextLeerVA.Focus()
         End If
         If TextLeerHA.Text = "" OrElse CDbl(TextLeerHA.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "Fahrgestell leer Hinterachsen" & vbCr
             TextLeerHA.Focus()
         End If
         If TextLeerGG.Text = "" OrElse CDbl(TextLeerGG.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "Fahrgestell Leergewicht" & vbCr
             TextLeerGG.Focus()
         End If
         If TextAufbauWB.Text = "" OrElse CDbl(TextAufbauWB.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "WB1 - Radstand von 1. - 2. Achse" & vbCr
             TextAufbauWB.Focus()
         End If
         If TextAufbauWB2.Text = "" OrElse CDbl(TextAufbauWB2.Text) = 0 Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "WB2 - Radstand von 2. - 3. Achse" & vbCr
             TextAufbauWB2.Focus()
         End If
         If TextTheoRadstand.Text = "" Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "WBT - Theoretischer Radstand" & vbCr
             TextTheoRadstand.Focus()
         End If
         If TextAufbauGew.Text = "" Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "Sattellast" & vbCr
             TextAufbauGew.Focus()
         End If
         If TextAufbauZ.Text = "" Then
-            bolCheckComplete = True
+            bolDatenFehlen = True
             strBoxText &= "Sattelvormaß" & vbCr
             TextAufbauZ.Focus()
         End If
 
-        If bolCheckComplete = True Then
+        If bolDatenFehlen = True Then
             MessageBox.Show(strBoxText, "AXLE-LOAD 2.0 - fehlende Werte", _
                 MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return True
