@@ -40,17 +40,17 @@ Partial Public Class Control_3Achs_Sattel_Front
 
         Dim TheoRadstand As Integer = CInt(TextTheoRadstand.Text)
         Dim Kran_Y As Integer = CInt(TextKran_Y.Text)
-        Dim AufbauWB_1, AufbauWB_Radstand_1_2 As Integer
+        Dim AufbauWB_1, AufbauWB_2 As Integer
 
         AufbauWB_1 = CInt(TextAufbauWB.Text)
-        AufbauWB_Radstand_1_2 = CInt(TextAufbauWB2.Text)
+        AufbauWB_2 = CInt(TextAufbauWB2.Text)
 
-        Dim X1_Zusatzgewicht, X2_Zusatzgewicht As Integer
+        Dim X1_Sattellast, X2_Sattellast As Integer
         Dim Kran_Z As Integer = CInt(TextAufbauZ.Text)
         ' Distance of the fifth-wheel load from the front axle: WB1 + WB2 - SV. For example, WB1
         ' 3600, WB2 1350 and SV 600 give X1 = 4350; with WBT 4500, X2 = 150.
-        X1_Zusatzgewicht = AufbauWB_1 + AufbauWB_Radstand_1_2 - AufbauLaenge
-        X2_Zusatzgewicht = TheoRadstand - (X1_Zusatzgewicht)
+        X1_Sattellast = AufbauWB_1 + AufbauWB_2 - AufbauLaenge
+        X2_Sattellast = TheoRadstand - (X1_Sattellast)
 
         ZusaetzlicheGewichteAbfragen()
 
@@ -165,8 +165,8 @@ Partial Public Class Control_3Achs_Sattel_Front
 
         ' WBT is only checked for being empty. A zero gives Infinity or NaN here, CInt throws, and
         ' the run ends in Fehlerbehandlung.
-        Dim Leer_VA_Berechnet As Integer = CInt((AufbauGew * X2_Zusatzgewicht / TheoRadstand) + LeerVA)
-        Dim Leer_HA_Berechnet As Integer = CInt((AufbauGew * X1_Zusatzgewicht / TheoRadstand) + LeerHA)
+        Dim Leer_VA_Berechnet As Integer = CInt((AufbauGew * X2_Sattellast / TheoRadstand) + LeerVA)
+        Dim Leer_HA_Berechnet As Integer = CInt((AufbauGew * X1_Sattellast / TheoRadstand) + LeerHA)
         LabelVA.Font = BoldFont
         LabelHA.Font = BoldFont
         LabelGG.Font = BoldFont
@@ -239,17 +239,17 @@ Partial Public Class Control_3Achs_Sattel_Front
         ' These percentages are of the permitted loads, not of the empty weights, rounded to one
         ' decimal. For example, 7350 * 100 / 8000 = 91.9. EsFehlenNochDaten has already rejected
         ' ZulVA and ZulGG of zero.
-        Dim LeerVA_Prozent As Double = Math.Round(VA * 100 / ZulVA, 1)
-        Dim LeerHA_Prozent As Double = Math.Round(HA * 100 / ZulHAges, 1)
-        Dim LeerGG_Prozent As Double = Math.Round(GG * 100 / ZulGG, 1)
+        Dim VA_Prozent As Double = Math.Round(VA * 100 / ZulVA, 1)
+        Dim HA_Prozent As Double = Math.Round(HA * 100 / ZulHAges, 1)
+        Dim GG_Prozent As Double = Math.Round(GG * 100 / ZulGG, 1)
 
         LabelProzVA.Font = BoldFont
         LabelProzHA.Font = BoldFont
         Label119.Font = BoldFont
 
-        LabelProzVA.Text = LeerVA_Prozent
-        LabelProzHA.Text = LeerHA_Prozent
-        Label119.Text = LeerGG_Prozent
+        LabelProzVA.Text = VA_Prozent
+        LabelProzHA.Text = HA_Prozent
+        Label119.Text = GG_Prozent
 
         Label78.Text = LeerVA
         Label74.Text = LeerHA
@@ -259,8 +259,8 @@ Partial Public Class Control_3Achs_Sattel_Front
         LeerGG = LeerVA + LeerHA
         Label115.Text = LeerGG
 
-        Dim AufbauGew_VA As Integer = CInt(AufbauGew * X2_Zusatzgewicht / TheoRadstand)
-        Dim AufbauGew_HA As Integer = CInt(AufbauGew * X1_Zusatzgewicht / TheoRadstand)
+        Dim AufbauGew_VA As Integer = CInt(AufbauGew * X2_Sattellast / TheoRadstand)
+        Dim AufbauGew_HA As Integer = CInt(AufbauGew * X1_Sattellast / TheoRadstand)
         Label103.Text = AufbauGew_VA
         Label101.Text = AufbauGew_HA
         Label73.Text = AufbauGew_VA + AufbauGew_HA
@@ -308,7 +308,7 @@ Partial Public Class Control_3Achs_Sattel_Front
         ' A True flag in the settings turns this check off. These checks run after the
         ' reserve/overload colouring and overwrite it, so the final colours come from here.
         If Einstellungen.GetValue("Boolean", "Check_VA_3A") = False Then
-            If LeerVA_Prozent > Einstellungen.GetValue("Integer", "VA_3A") Then
+            If VA_Prozent > Einstellungen.GetValue("Integer", "VA_3A") Then
                 LabelVA.ForeColor = Color.Red
                 ErrTxtIconsVA.SetIconAlignment(Label51, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsVA.SetIconPadding(Label51, 0)
@@ -340,7 +340,7 @@ Partial Public Class Control_3Achs_Sattel_Front
             If Prozent_MindVA3A < CDbl(Einstellungen.GetValue("Integer", "Mind_VA_3A")) Then
                 ' The minimum-load warning is raised only while the front axle is under its upper
                 ' limit. When both apply, only the overload mark stays.
-                If LeerVA_Prozent < CDbl(Einstellungen.GetValue("Integer", "VA_3A")) Then
+                If VA_Prozent < CDbl(Einstellungen.GetValue("Integer", "VA_3A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
                     ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & Prozent_MindVA3A & "%)" & Chr(13) & _
@@ -361,12 +361,12 @@ Partial Public Class Control_3Achs_Sattel_Front
         End If
 
         If Einstellungen.GetValue("Boolean", "Check_HA_3A") = False Then
-            If LeerHA_Prozent > CDbl(Einstellungen.GetValue("Integer", "HA_3A")) OrElse LeerHA_Prozent < 0 Then
+            If HA_Prozent > CDbl(Einstellungen.GetValue("Integer", "HA_3A")) OrElse HA_Prozent < 0 Then
                 LabelHA.ForeColor = Color.Red
                 ErrTxtIconsHA.SetIconAlignment(Label52, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsHA.SetIconPadding(Label52, 0)
 
-                If LeerHA_Prozent > CDbl(Einstellungen.GetValue("Integer", "Achslasten_3A")) Then
+                If HA_Prozent > CDbl(Einstellungen.GetValue("Integer", "Achslasten_3A")) Then
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu groß!")
                 Else
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu niedrig!")
@@ -382,7 +382,7 @@ Partial Public Class Control_3Achs_Sattel_Front
 
 
         If Einstellungen.GetValue("Boolean", "Check_GG_3A") = False Then
-            If LeerGG_Prozent > CDbl(Einstellungen.GetValue("Integer", "GG_3A")) Then
+            If GG_Prozent > CDbl(Einstellungen.GetValue("Integer", "GG_3A")) Then
                 LabelGG.ForeColor = Color.Red
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsGG.SetIconPadding(Label120, 0)
@@ -405,11 +405,11 @@ Partial Public Class Control_3Achs_Sattel_Front
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
         LabelZeichnungY.Text = "Y = " & Kran_Y
         LabelZeichnungA.Text = "A = " & TextKran_A.Text
-        LabelZeichnungX1.Text = "X1 = " & X1_Zusatzgewicht
-        LabelZeichnungX2.Text = "X2 = " & X2_Zusatzgewicht
+        LabelZeichnungX1.Text = "X1 = " & X1_Sattellast
+        LabelZeichnungX2.Text = "X2 = " & X2_Sattellast
         LabelZeichnungZ.Text = "Z = " & Kran_Z
-        Label118.Text = "(X1 = " & X1_Zusatzgewicht & " mm"
-        Label128.Text = "X2 = " & X2_Zusatzgewicht & " mm)"
+        Label118.Text = "(X1 = " & X1_Sattellast & " mm"
+        Label128.Text = "X2 = " & X2_Sattellast & " mm)"
 
         ' TRUE marks the shown results as belonging to the current inputs. Fehlerbehandlung sets
         ' FALSE.
