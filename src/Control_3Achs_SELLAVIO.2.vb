@@ -40,11 +40,11 @@ Partial Public Class Control_3Achs_SELLAVIO
         Dim LeergewichtSumme As Integer
         Dim LeergewichtVA As Integer
         Dim LeergewichtHA As Integer
-        Dim Ueberhanglast As Integer
-        Dim ProzUeberhanglast As Integer
+        Dim Ueberhang As Integer
+        Dim ProzUeberhang As Integer
 
 
-        Dim Hilfsvar0 As Integer
+        Dim MindVAProzent As Integer
         Dim MindVAThreshold As Integer
         Dim Prozentueller_Anteil_Mind_VA As Double
         Dim AufbauGewichtX1 As Integer
@@ -54,14 +54,14 @@ Partial Public Class Control_3Achs_SELLAVIO
         Dim Prozentueller_Anteil_HA As Double
         Dim Prozentueller_Anteil_GG As Double
 
-        Static f_calculated As Font
-        Dim AufbauGewichtZ As Integer
+        Static BoldFont As Font
+        Dim AufbauGewicht As Integer
         Dim tempstr_path_and_filename As String
         Dim SettingsDiag_When_Needed As EinstellungenDialog
-        Dim HelpIntVar1 As Integer
-        Dim HelpIntVar2 As Integer
-        Dim HelpIntVar3 As Integer
-        Dim HelpIntVar4 As Integer
+        Dim FahrerGewichtGG As Integer
+        Dim Besch1GewichtGG As Integer
+        Dim Besch2GewichtGG As Integer
+        Dim SELLAVIOGewichtGG As Integer
 
         ' Clearing the error icons first stops warnings from an earlier run staying visible.
         ErrTxtIconsVA.SetError(Me.Label51, "")
@@ -86,7 +86,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         LeergewichtVA = CInt(TextLeerVA.Text)
         LeergewichtHA = CInt(TextLeerHA.Text)
         LeergewichtSumme = CInt(TextLeerGG.Text)
-        AufbauGewichtZ = CInt(TextAufbauGew.Text)
+        AufbauGewicht = CInt(TextAufbauGew.Text)
         AL = CInt(TextAufbauLaenge.Text)
         WBT = CInt(TextTheoRadstand.Text)
         Y = CInt(TextSELLAVIO_Y.Text)
@@ -107,7 +107,7 @@ Partial Public Class Control_3Achs_SELLAVIO
 
         Call ZusaetzlicheGewichteAbfragen()
 
-        If f_calculated Is Nothing Then f_calculated = New Font(Label66.Font, System.Drawing.FontStyle.Bold)
+        If BoldFont Is Nothing Then BoldFont = New Font(Label66.Font, System.Drawing.FontStyle.Bold)
 
         ' Zero or negative weights are skipped and shown as "---". Text that is not a number makes
         ' CDbl fail and goes to the error handler.
@@ -128,7 +128,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label81.Text = FahrerGewichtHA
             Label113.Text = tempint_FahrerGewicht
             ' The full weight is kept for the total weight sum.
-            HelpIntVar1 = tempint_FahrerGewicht
+            FahrerGewichtGG = tempint_FahrerGewicht
             Label127.Text = "(X1 = " & tempint_FahrerX1 & " mm"
             Label132.Text = "X2 = " & tempint_FahrerX2 & " mm)"
         Else
@@ -137,7 +137,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
-            HelpIntVar1 = 0
+            FahrerGewichtGG = 0
             Label127.Text = ""
             Label132.Text = ""
         End If
@@ -155,7 +155,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label88.Text = Besch1GewichtVA
             Label86.Text = Besch1GewichtHA
             Label111.Text = tempint_Besch1Gewicht
-            HelpIntVar2 = tempint_Besch1Gewicht
+            Besch1GewichtGG = tempint_Besch1Gewicht
             Label126.Text = "(X1 = " & tempint_Besch1X1 & " mm"
             Label131.Text = "X2 = " & tempint_Besch1X2 & " mm)"
         Else
@@ -164,7 +164,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
-            HelpIntVar2 = 0
+            Besch1GewichtGG = 0
             Label126.Text = ""
             Label131.Text = ""
         End If
@@ -181,7 +181,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label93.Text = Besch2GewichtVA
             Label91.Text = Besch2GewichtHA
             Label109.Text = tempint_Besch2Gewicht
-            HelpIntVar3 = tempint_Besch2Gewicht
+            Besch2GewichtGG = tempint_Besch2Gewicht
             Label125.Text = "(X1 = " & tempint_Besch2X1 & " mm"
             Label130.Text = "X2 = " & tempint_Besch2X2 & " mm)"
         Else
@@ -190,7 +190,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
-            HelpIntVar3 = 0
+            Besch2GewichtGG = 0
             Label125.Text = ""
             Label130.Text = ""
         End If
@@ -210,7 +210,7 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label98.Text = SELLAVIOGewichtVA
             Label96.Text = SELLAVIOGewichtHA
             Label77.Text = tempint_SELLAVIOGewicht
-            HelpIntVar4 = tempint_SELLAVIOGewicht
+            SELLAVIOGewichtGG = tempint_SELLAVIOGewicht
             Label124.Text = "(X1 = " & tempint_LBWX1 & " mm"
             Label129.Text = "X2 = " & tempint_LBWX2 & " mm)"
         Else
@@ -219,24 +219,24 @@ Partial Public Class Control_3Achs_SELLAVIO
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
-            HelpIntVar4 = 0
+            SELLAVIOGewichtGG = 0
             Label124.Text = ""
             Label129.Text = ""
         End If
 
         ' The front and rear values include the empty-vehicle axle loads on top of the body's
         ' share.
-        AufbauGewichtVA = CInt(AufbauGewichtZ * X2 / WBT + LeergewichtVA)
-        AufbauGewichtHA = CInt(AufbauGewichtZ * X1 / WBT + LeergewichtHA)
-        LabelVA.Font = f_calculated
-        LabelHA.Font = f_calculated
-        LabelGG.Font = f_calculated
+        AufbauGewichtVA = CInt(AufbauGewicht * X2 / WBT + LeergewichtVA)
+        AufbauGewichtHA = CInt(AufbauGewicht * X1 / WBT + LeergewichtHA)
+        LabelVA.Font = BoldFont
+        LabelHA.Font = BoldFont
+        LabelGG.Font = BoldFont
 
         NeueVorderAchsLast = AufbauGewichtVA + FahrerGewichtVA + Besch1GewichtVA + Besch2GewichtVA + SELLAVIOGewichtVA
         NeueHinterAchsLast = AufbauGewichtHA + FahrerGewichtHA + Besch1GewichtHA + Besch2GewichtHA + SELLAVIOGewichtHA
         ' The total adds full entered weights, not the rounded axle shares, so front plus rear can
         ' differ from it by a few kg.
-        NeuesGesamtGewicht = LeergewichtSumme + HelpIntVar1 + HelpIntVar2 + HelpIntVar3 + HelpIntVar4 + AufbauGewichtZ
+        NeuesGesamtGewicht = LeergewichtSumme + FahrerGewichtGG + Besch1GewichtGG + Besch2GewichtGG + SELLAVIOGewichtGG + AufbauGewicht
         LabelVA.Text = CStr(NeueVorderAchsLast)
         LabelHA.Text = CStr(NeueHinterAchsLast)
         LabelGG.Text = CStr(NeuesGesamtGewicht)
@@ -303,9 +303,9 @@ Partial Public Class Control_3Achs_SELLAVIO
         Prozentueller_Anteil_HA = Math.Round(NeueHinterAchsLast * 100 / Zul_Hinterachslast, 1)
         Prozentueller_Anteil_GG = Math.Round(NeuesGesamtGewicht * 100 / Zul_Gesamtgewicht, 1)
 
-        LabelProzVA.Font = f_calculated
-        LabelProzHA.Font = f_calculated
-        Label119.Font = f_calculated
+        LabelProzVA.Font = BoldFont
+        LabelProzHA.Font = BoldFont
+        Label119.Font = BoldFont
 
         LabelProzVA.Text = CStr(Prozentueller_Anteil_VA)
         LabelProzHA.Text = CStr(Prozentueller_Anteil_HA)
@@ -313,11 +313,11 @@ Partial Public Class Control_3Achs_SELLAVIO
 
         ' The overhang runs from the rear reference to the end of the lift. For example, 500 +
         ' 6000 + 200 - 4000 = 2700 mm, and against WBT 4000 that is 67.5, which CInt rounds to 68.
-        Ueberhanglast = Z + AL + Y - WBT
-        ProzUeberhanglast = CInt(Ueberhanglast * 100 / WBT)
+        Ueberhang = Z + AL + Y - WBT
+        ProzUeberhang = CInt(Ueberhang * 100 / WBT)
 
-        LabelProzUeberhang.Font = f_calculated
-        LabelProzUeberhang.Text = CStr(ProzUeberhanglast)
+        LabelProzUeberhang.Font = BoldFont
+        LabelProzUeberhang.Text = CStr(ProzUeberhang)
 
         Label78.Text = CStr(LeergewichtVA)
         Label74.Text = CStr(LeergewichtHA)
@@ -325,8 +325,8 @@ Partial Public Class Control_3Achs_SELLAVIO
         Label115.Text = CStr(LeergewichtSumme)
 
         ' These are recomputed without the empty weights so the body's own split can be shown.
-        AufbauGewichtX2 = CInt(AufbauGewichtZ * X2 / WBT)
-        AufbauGewichtX1 = CInt(AufbauGewichtZ * X1 / WBT)
+        AufbauGewichtX2 = CInt(AufbauGewicht * X2 / WBT)
+        AufbauGewichtX1 = CInt(AufbauGewicht * X1 / WBT)
         Label103.Text = CStr(AufbauGewichtX2)
         Label101.Text = CStr(AufbauGewichtX1)
         Label73.Text = CStr(AufbauGewichtX2 + AufbauGewichtX1)
@@ -387,11 +387,11 @@ Partial Public Class Control_3Achs_SELLAVIO
         End If
 
         If EinstellungsListe.GetValue("Boolean", "Check_Mind_VA_3A") = False Then
-            Hilfsvar0 = CInt(EinstellungsListe.GetValue("Integer", "Mind_VA_3A"))
+            MindVAProzent = CInt(EinstellungsListe.GetValue("Integer", "Mind_VA_3A"))
             ' The minimum front-axle load is a percentage of the new total weight. For example, 25
             ' with 12000 kg gives 3000 kg, which is shown only if it is below the permitted
             ' front-axle load.
-            MindVAThreshold = CInt(Hilfsvar0 * NeuesGesamtGewicht / 100)
+            MindVAThreshold = CInt(MindVAProzent * NeuesGesamtGewicht / 100)
             If MindVAThreshold < Zul_Vorderachslast Then
                 Label69.Text = "(mind. " & CStr(MindVAThreshold) & " kg | max. " & CStr(Zul_Vorderachslast) & " kg)"
             Else
@@ -442,7 +442,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         End If
 
         If EinstellungsListe.GetValue("Boolean", "Check_Ueberhang_3A") = False Then
-            If ProzUeberhanglast > EinstellungsListe.GetValue("Integer", "Ueberhang_3A") Then
+            If ProzUeberhang > EinstellungsListe.GetValue("Integer", "Ueberhang_3A") Then
                 LabelZeichnungUeberhang.ForeColor = System.Drawing.Color.Red
                 ErrTxtIconsUeberhang.SetIconAlignment(Me.Label63, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsUeberhang.SetIconPadding(Me.Label63, 0)
@@ -469,7 +469,7 @@ Partial Public Class Control_3Achs_SELLAVIO
         Label117.Text = "(max. " & CStr(Zul_Gesamtgewicht) & " kg)"
 
         LabelZeichnungLaenge.Text = "AL = " & CStr(AL)
-        LabelZeichnungUeberhang.Text = "Überhang = " & CStr(Ueberhanglast)
+        LabelZeichnungUeberhang.Text = "Überhang = " & CStr(Ueberhang)
         ' These labels show the raw text of the input fields, not parsed values.
         LabelZeichnungWB.Text = "WB1 = " & TextAufbauWB.Text
         LabelZeichnungWB2.Text = "WB2=" & TextAufbauWB2.Text

@@ -251,32 +251,32 @@ Partial Public Class Control_3Achs_SELLAVIO
             ClearErgebnis()
             Exit Sub
         Else
-            Dim intVorkommaErgLnks As Long
-            Dim intNachkommaErg As Long
-            Dim mulVorkommaAlt As Integer = 0
+            Dim lngLeerGG As Long
+            Dim lngLeerHA As Long
+            Dim intLeerGGAlt As Integer = 0
 
             ' The previous sum is read before it is overwritten, so a change can be detected.
             If TextLeerGG.Text <> "" Then
-                mulVorkommaAlt = CInt(TextLeerGG.Text)
+                intLeerGGAlt = CInt(TextLeerGG.Text)
             End If
 
             ' Empty weight = front axle empty + rear axles empty. Example: 6200 + 4800 = 11000.
             ' Non-numeric text, on which CLng throws, leaves the sum empty.
-            Dim intVorkommaZerlegLnks As Long
+            Dim lngLeerVA As Long
             Try
-                intVorkommaZerlegLnks = CLng(TextLeerVA.Text)
-                intNachkommaErg = CLng(TextLeerHA.Text)
+                lngLeerVA = CLng(TextLeerVA.Text)
+                lngLeerHA = CLng(TextLeerHA.Text)
             Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
                 TextLeerGG.Text = ""
                 ClearErgebnis()
                 Exit Sub
             End Try
-            intVorkommaErgLnks = intVorkommaZerlegLnks + intNachkommaErg
-            TextLeerGG.Text = CStr(intVorkommaErgLnks)
+            lngLeerGG = lngLeerVA + lngLeerHA
+            TextLeerGG.Text = CStr(lngLeerGG)
             TextLeerGG.ForeColor = Color.Black
             ' Results are reset only when the sum differs from the previous one. An empty previous
             ' sum counts as 0.
-            If mulVorkommaAlt <> CDbl(TextLeerGG.Text) Then
+            If intLeerGGAlt <> CDbl(TextLeerGG.Text) Then
                 ClearErgebnis()
             End If
         End If

@@ -190,34 +190,34 @@ Partial Public Class Control_3Achs_SELLAVIO
     '==============================================
     Private Sub ButtonAutomGewicht_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         'Prüfen, ob alle Gewichte da sind
-        Dim AllesDa As Boolean = False
+        Dim EtwasFehlt As Boolean = False
         ' Missing field names are appended below this header in the order they are checked.
-        Dim WelcheGrundGewDaBeiFehlen As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
+        Dim FehlendeWerteText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
 
-        ' AllesDa becomes True as soon as one value is missing. Each missing field takes the focus
-        ' in turn, so the last one found (Ladebordwand before Leergewicht before Gesamtgewicht)
-        ' keeps it.
+        ' EtwasFehlt becomes True as soon as one value is missing. Each missing field takes the
+        ' focus in turn, so the last one found (Ladebordwand before Leergewicht before
+        ' Gesamtgewicht) keeps it.
         If TextZulGG.Text = "" Then
-            AllesDa = True
-            WelcheGrundGewDaBeiFehlen = WelcheGrundGewDaBeiFehlen & "Zul. Gesamtgewicht" & vbCr
+            EtwasFehlt = True
+            FehlendeWerteText = FehlendeWerteText & "Zul. Gesamtgewicht" & vbCr
             TextZulGG.Focus()
         End If
         If TextLeerGG.Text = "" Then
-            AllesDa = True
-            WelcheGrundGewDaBeiFehlen = WelcheGrundGewDaBeiFehlen & "Fahrgestell Leergewicht" & vbCr
+            EtwasFehlt = True
+            FehlendeWerteText = FehlendeWerteText & "Fahrgestell Leergewicht" & vbCr
             TextLeerGG.Focus()
         End If
         If TextSELLAVIOGewicht.Text = "" Then
-            AllesDa = True
-            WelcheGrundGewDaBeiFehlen = WelcheGrundGewDaBeiFehlen & "Gewicht Ladebordwand" & vbCr
+            EtwasFehlt = True
+            FehlendeWerteText = FehlendeWerteText & "Gewicht Ladebordwand" & vbCr
             TextSELLAVIOGewicht.Focus()
         End If
 
         'Errorbox
-        If AllesDa = True Then
+        If EtwasFehlt = True Then
             ' Leaving here means the extra-weight fields and the old result stay untouched while
             ' required values are missing.
-            MessageBox.Show(WelcheGrundGewDaBeiFehlen, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(FehlendeWerteText, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
