@@ -16,14 +16,14 @@ Partial Public Class Control_3Achs_Heckkran
         Dim property_bag_cfg As cls_PropertyBag(Of String, String)
         Dim HA_Proz As Double
         Dim VA_Proz As Double
-        Dim HDV_Proz As Double
+        Dim GG_Proz As Double
 
-        Dim w1 As Integer 'Lastverteilungen
-        Dim w2 As Integer
-        Dim wb1 As Integer
-        Dim wb2 As Integer
-        Dim v1 As Integer
-        Dim v2 As Integer
+        Dim Fahrer_HA As Integer 'Lastverteilungen
+        Dim Beschreibung1_HA As Integer
+        Dim Beschreibung2_VA As Integer
+        Dim Beschreibung2_HA As Integer
+        Dim Fahrer_VA As Integer
+        Dim Beschreibung1_VA As Integer
         Dim Kran_VA As Integer
         Dim Kran_HA As Integer
         Dim Basis_VA As Integer
@@ -52,7 +52,7 @@ Partial Public Class Control_3Achs_Heckkran
         Dim Leer_VA As Integer
         Dim Leer_HA As Integer
         Dim Leer_GG As Integer
-        Dim runVar As Integer
+        Dim LeerGesamt As Integer
         Dim Y As Integer
         Dim Aufbau_Gew As Integer
 
@@ -76,7 +76,7 @@ Partial Public Class Control_3Achs_Heckkran
         Leer_VA = CInt(TextLeerVA.Text)
         Leer_HA = CInt(TextLeerHA.Text)
         Leer_GG = CInt(TextLeerGG.Text)
-        runVar = Leer_GG
+        LeerGesamt = Leer_GG
         Aufbau_Gew = CInt(TextAufbauGew.Text)
         L = CInt(TextAufbauLaenge.Text)
         Theo_Radstand = CInt(TextTheoRadstand.Text)
@@ -114,17 +114,17 @@ Partial Public Class Control_3Achs_Heckkran
             ' divided by the wheelbase. Example: 80 kg at X1 = 500 on a 4000 mm wheelbase gives
             ' front 70 and rear 10. CInt rounds each share on its own (to even on .5), so front
             ' plus rear can differ from the weight by 1 kg.
-            v1 = CInt(FahrerGewicht * FahrerX2 / Theo_Radstand)
-            w1 = CInt(FahrerGewicht * FahrerX1 / Theo_Radstand)
-            Label83.Text = CStr(v1)
-            Label81.Text = CStr(w1)
+            Fahrer_VA = CInt(FahrerGewicht * FahrerX2 / Theo_Radstand)
+            Fahrer_HA = CInt(FahrerGewicht * FahrerX1 / Theo_Radstand)
+            Label83.Text = CStr(Fahrer_VA)
+            Label81.Text = CStr(Fahrer_HA)
             Label113.Text = CStr(FahrerGewicht)
             FahrerAnteil = FahrerGewicht
             Label127.Text = "(X1 = " & CStr(FahrerX1) & " mm"
             Label132.Text = "X2 = " & CStr(FahrerX2) & " mm)"
         Else
-            v1 = 0
-            w1 = 0
+            Fahrer_VA = 0
+            Fahrer_HA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -140,17 +140,17 @@ Partial Public Class Control_3Achs_Heckkran
             BeschreibungGew1 = CInt(TextBeschreibungGew1.Text)
             Beschreibung1X1 = CInt(TextBeschreibung1X1.Text)
             Beschreibung1X2 = Theo_Radstand - Beschreibung1X1
-            v2 = CInt(BeschreibungGew1 * Beschreibung1X2 / Theo_Radstand)
-            w2 = CInt(BeschreibungGew1 * Beschreibung1X1 / Theo_Radstand)
-            Label88.Text = CStr(v2)
-            Label86.Text = CStr(w2)
+            Beschreibung1_VA = CInt(BeschreibungGew1 * Beschreibung1X2 / Theo_Radstand)
+            Beschreibung1_HA = CInt(BeschreibungGew1 * Beschreibung1X1 / Theo_Radstand)
+            Label88.Text = CStr(Beschreibung1_VA)
+            Label86.Text = CStr(Beschreibung1_HA)
             Label111.Text = CStr(BeschreibungGew1)
             Beschreibung1Anteil = BeschreibungGew1
             Label126.Text = "(X1 = " & CStr(Beschreibung1X1) & " mm"
             Label131.Text = "X2 = " & CStr(Beschreibung1X2) & " mm)"
         Else
-            v2 = 0
-            w2 = 0
+            Beschreibung1_VA = 0
+            Beschreibung1_HA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
@@ -166,17 +166,17 @@ Partial Public Class Control_3Achs_Heckkran
             BeschreibungGew2 = CInt(TextBeschreibungGew2.Text)
             Beschreibung2X1 = CInt(TextBeschreibung2X1.Text)
             Beschreibung2X2 = Theo_Radstand - Beschreibung2X1
-            wb1 = CInt(BeschreibungGew2 * Beschreibung2X2 / Theo_Radstand)
-            wb2 = CInt(BeschreibungGew2 * Beschreibung2X1 / Theo_Radstand)
-            Label93.Text = CStr(wb1)
-            Label91.Text = CStr(wb2)
+            Beschreibung2_VA = CInt(BeschreibungGew2 * Beschreibung2X2 / Theo_Radstand)
+            Beschreibung2_HA = CInt(BeschreibungGew2 * Beschreibung2X1 / Theo_Radstand)
+            Label93.Text = CStr(Beschreibung2_VA)
+            Label91.Text = CStr(Beschreibung2_HA)
             Label109.Text = CStr(BeschreibungGew2)
             Beschreibung2Anteil = BeschreibungGew2
             Label125.Text = "(X1 = " & CStr(Beschreibung2X1) & " mm"
             Label130.Text = "X2 = " & CStr(Beschreibung2X2) & " mm)"
         Else
-            wb1 = 0
-            wb2 = 0
+            Beschreibung2_VA = 0
+            Beschreibung2_HA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -223,12 +223,12 @@ Partial Public Class Control_3Achs_Heckkran
         LabelHA.Font = fontNew
         LabelGG.Font = fontNew
 
-        VA = Basis_VA + v1 + v2 + wb1 + Kran_VA
-        HA = Basis_HA + w1 + w2 + wb2 + Kran_HA
-        ' GG must be computed while runVar still holds the entered empty gross weight, because
-        ' runVar is reused below for the axle sum. The body weight is added here even when L = 0,
-        ' where it reaches neither axle.
-        GG = runVar + FahrerAnteil + Beschreibung1Anteil + Beschreibung2Anteil + KranAnteil + Aufbau_Gew
+        VA = Basis_VA + Fahrer_VA + Beschreibung1_VA + Beschreibung2_VA + Kran_VA
+        HA = Basis_HA + Fahrer_HA + Beschreibung1_HA + Beschreibung2_HA + Kran_HA
+        ' GG must be computed while LeerGesamt still holds the entered empty gross weight,
+        ' because LeerGesamt is reused below for the axle sum. The body weight is added here even
+        ' when L = 0, where it reaches neither axle.
+        GG = LeerGesamt + FahrerAnteil + Beschreibung1Anteil + Beschreibung2Anteil + KranAnteil + Aufbau_Gew
 
         LabelVA.Text = CStr(VA)
         LabelHA.Text = CStr(HA)
@@ -296,7 +296,7 @@ Partial Public Class Control_3Achs_Heckkran
         ' compared below with whole-number limits from the settings. Example: HA 19500 of 19000
         ' gives 102.6.
         HA_Proz = Math.Round(HA * 100 / Zul_HA, 1)
-        HDV_Proz = Math.Round(GG * 100 / Zul_GG, 1)
+        GG_Proz = Math.Round(GG * 100 / Zul_GG, 1)
 
         LabelProzVA.Font = fontNew
         LabelProzHA.Font = fontNew
@@ -304,7 +304,7 @@ Partial Public Class Control_3Achs_Heckkran
 
         LabelProzVA.Text = CStr(VA_Proz)
         LabelProzHA.Text = CStr(HA_Proz)
-        Label119.Text = CStr(HDV_Proz)
+        Label119.Text = CStr(GG_Proz)
 
         ' The overhang is Z + L + Y beyond the theoretical rear axle, taken as a percentage of the
         ' wheelbase. Example: Z 1000, L 6000, Y 800 and wheelbase 4500 give 3300 mm, which is 73
@@ -316,10 +316,10 @@ Partial Public Class Control_3Achs_Heckkran
 
         Label78.Text = CStr(Leer_VA)
         Label74.Text = CStr(Leer_HA)
-        ' runVar is reused here for display. This axle sum can differ from the entered Leer_GG
+        ' LeerGesamt is reused here for display. This axle sum can differ from the entered Leer_GG
         ' used in GG.
-        runVar = Leer_VA + Leer_HA
-        Label115.Text = CStr(runVar)
+        LeerGesamt = Leer_VA + Leer_HA
+        Label115.Text = CStr(LeerGesamt)
         ' This must stay the same formula as the body share inside Basis_VA and Basis_HA, or the
         ' breakdown will not add up to VA and HA.
         Aufbau_VA = CInt(Aufbau_Gew * X2 / Theo_Radstand)
@@ -477,7 +477,7 @@ Partial Public Class Control_3Achs_Heckkran
         If CBool(property_bag_cfg.GetValue("Boolean", New String() {"Check_GG_3A"})) = False Then
 
 
-            If HDV_Proz > CDbl(property_bag_cfg.GetValue("Integer", New String() {"GG_3A"})) Then
+            If GG_Proz > CDbl(property_bag_cfg.GetValue("Integer", New String() {"GG_3A"})) Then
                 LabelGG.ForeColor = Color.Red
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsGG.SetIconPadding(Label120, 0)
