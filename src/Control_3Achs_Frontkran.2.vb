@@ -56,13 +56,13 @@ Partial Public Class Control_3Achs_Frontkran
             X2 = CInt(TheoRadstand - ((AufbauLaenge / 2) + Z + Y))
             X1 = TheoRadstand - X2
         End If
-        Dim Fahrer1LastVA As Integer
+        Dim FahrerLastVA As Integer
         Dim BB1LastVA As Integer
         Dim BB2LastVA As Integer
-        Dim Kran1LastVA As Integer
-        Dim MaxLastVAmitGewichten As Integer
-        Dim MaxLastHA1mitGewichten As Integer
-        Dim MaxLastHAmind As Integer
+        Dim KranLastVA As Integer
+        Dim IstLastVA As Integer
+        Dim IstLastHA As Integer
+        Dim IstLastGG As Integer
         ZusaetzlicheGewichteAbfragen() 'Sub
 
         'Ergebnisse berechnen!
@@ -72,10 +72,10 @@ Partial Public Class Control_3Achs_Frontkran
         Dim Fahrer_X1 As Integer
         Dim Fahrer_X2 As Integer
 
-        Dim Fahrer2LastVA As Integer
-        Dim BB12LastVA As Integer
-        Dim BB22LastVA As Integer
-        Dim Kran2LastVA As Integer
+        Dim FahrerLastHA As Integer
+        Dim BB1LastHA As Integer
+        Dim BB2LastHA As Integer
+        Dim KranLastHA As Integer
         Dim GeamtGewicht_BB1 As Integer
         Dim BB1_X1 As Integer
         Dim BB1_X2 As Integer
@@ -100,19 +100,19 @@ Partial Public Class Control_3Achs_Frontkran
             ' Lever rule: the front share uses the distance to the rear, and the rear share the
             ' distance to the front. Driver 100 kg, X1 900, WB 4500: X2 3600, front 80 kg, rear 20
             ' kg. Each share is rounded on its own, so the two can differ from the total by 1 kg.
-            Fahrer1LastVA = CInt((GeamtGewicht_Fahrer * Fahrer_X2) / TheoRadstand)
-            Fahrer2LastVA = CInt((GeamtGewicht_Fahrer * Fahrer_X1) / TheoRadstand)
+            FahrerLastVA = CInt((GeamtGewicht_Fahrer * Fahrer_X2) / TheoRadstand)
+            FahrerLastHA = CInt((GeamtGewicht_Fahrer * Fahrer_X1) / TheoRadstand)
 
-            Label83.Text = Fahrer1LastVA
-            Label81.Text = Fahrer2LastVA
+            Label83.Text = FahrerLastVA
+            Label81.Text = FahrerLastHA
             Label113.Text = GeamtGewicht_Fahrer
             GewichtGG_Fahrer = GeamtGewicht_Fahrer
             Label127.Text = "(X1 = " & Fahrer_X1 & " mm"
             Label132.Text = "X2 = " & Fahrer_X2 & " mm)"
 
         Else
-            Fahrer1LastVA = 0
-            Fahrer2LastVA = 0
+            FahrerLastVA = 0
+            FahrerLastHA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -128,10 +128,10 @@ Partial Public Class Control_3Achs_Frontkran
             BB1_X1 = CInt(TextBeschreibung1X1.Text)
             BB1_X2 = TheoRadstand - BB1_X1
             BB1LastVA = CInt((GeamtGewicht_BB1 * BB1_X2) / TheoRadstand)
-            BB12LastVA = CInt((GeamtGewicht_BB1 * BB1_X1) / TheoRadstand)
+            BB1LastHA = CInt((GeamtGewicht_BB1 * BB1_X1) / TheoRadstand)
 
             Label88.Text = BB1LastVA
-            Label86.Text = BB12LastVA
+            Label86.Text = BB1LastHA
             Label111.Text = GeamtGewicht_BB1
             GewichtGG_BB1 = GeamtGewicht_BB1
             Label126.Text = "(X1 = " & BB1_X1 & " mm"
@@ -139,7 +139,7 @@ Partial Public Class Control_3Achs_Frontkran
 
         Else
             BB1LastVA = 0
-            BB12LastVA = 0
+            BB1LastHA = 0
             Label88.Text = "--- "
             Label86.Text = "--- "
             Label111.Text = "--- "
@@ -152,10 +152,10 @@ Partial Public Class Control_3Achs_Frontkran
             BB2_X1 = CInt(TextBeschreibung2X1.Text)
             BB2_X2 = TheoRadstand - BB2_X1
             BB2LastVA = CInt((GeamtGewicht_BB2 * BB2_X2) / TheoRadstand)
-            BB22LastVA = CInt((GeamtGewicht_BB2 * BB2_X1) / TheoRadstand)
+            BB2LastHA = CInt((GeamtGewicht_BB2 * BB2_X1) / TheoRadstand)
 
             Label93.Text = BB2LastVA
-            Label91.Text = BB22LastVA
+            Label91.Text = BB2LastHA
             Label109.Text = GeamtGewicht_BB2
             GewichtGG_BB2 = GeamtGewicht_BB2
             Label125.Text = "(X1 = " & BB2_X1 & " mm"
@@ -163,7 +163,7 @@ Partial Public Class Control_3Achs_Frontkran
 
         Else
             BB2LastVA = 0
-            BB22LastVA = 0
+            BB2LastHA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -179,19 +179,19 @@ Partial Public Class Control_3Achs_Frontkran
             ' 1000 kg: X1 = -500, front 1111 kg, rear -111 kg.
             Kran_X1 = CInt(Z + Y - CDbl(TextKran_A.Text))
             Kran_X2 = TheoRadstand - Kran_X1
-            Kran1LastVA = CInt((GeamtGewicht_Kran * Kran_X2) / TheoRadstand)
-            Kran2LastVA = CInt((GeamtGewicht_Kran * Kran_X1) / TheoRadstand)
+            KranLastVA = CInt((GeamtGewicht_Kran * Kran_X2) / TheoRadstand)
+            KranLastHA = CInt((GeamtGewicht_Kran * Kran_X1) / TheoRadstand)
 
-            Label98.Text = Kran1LastVA
-            Label96.Text = Kran2LastVA
+            Label98.Text = KranLastVA
+            Label96.Text = KranLastHA
             Label77.Text = GeamtGewicht_Kran
             GewichtGG_Kran = GeamtGewicht_Kran
             Label124.Text = "(X1 = " & Kran_X1 & " mm"
             Label129.Text = "X2 = " & Kran_X2 & " mm)"
 
         Else
-            Kran1LastVA = 0
-            Kran2LastVA = 0
+            KranLastVA = 0
+            KranLastHA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
@@ -211,21 +211,21 @@ Partial Public Class Control_3Achs_Frontkran
         LabelVA.Font = Font_Plus_Bold
         LabelHA.Font = Font_Plus_Bold
         LabelGG.Font = Font_Plus_Bold
-        MaxLastVAmitGewichten = Achse_Aufbau_X2 + Fahrer1LastVA + BB1LastVA + BB2LastVA + Kran1LastVA
-        MaxLastHA1mitGewichten = Achse_Aufbau_X1 + Fahrer2LastVA + BB12LastVA + BB22LastVA + Kran2LastVA
-        ' Despite its name, MaxLastHAmind holds the total vehicle weight. It is built from LeerGG,
-        ' not LeerVA + LeerHA, so the two axle sums need not add up to it.
-        MaxLastHAmind = LeerGG + GewichtGG_Fahrer + GewichtGG_BB1 + GewichtGG_BB2 + GewichtGG_Kran + AufbauGew
-        LabelVA.Text = MaxLastVAmitGewichten
-        LabelHA.Text = MaxLastHA1mitGewichten
-        LabelGG.Text = MaxLastHAmind
+        IstLastVA = Achse_Aufbau_X2 + FahrerLastVA + BB1LastVA + BB2LastVA + KranLastVA
+        IstLastHA = Achse_Aufbau_X1 + FahrerLastHA + BB1LastHA + BB2LastHA + KranLastHA
+        ' IstLastGG holds the total vehicle weight. It is built from LeerGG, not LeerVA + LeerHA,
+        ' so the two axle sums need not add up to it.
+        IstLastGG = LeerGG + GewichtGG_Fahrer + GewichtGG_BB1 + GewichtGG_BB2 + GewichtGG_Kran + AufbauGew
+        LabelVA.Text = IstLastVA
+        LabelHA.Text = IstLastHA
+        LabelGG.Text = IstLastGG
 
         Dim IstReserveVA As Integer
         Dim IstReserveHA As Integer
         Dim IstReserveGG As Integer
-        IstReserveVA = MaxLastVA - MaxLastVAmitGewichten
-        IstReserveHA = MaxLastHApaar - MaxLastHA1mitGewichten
-        IstReserveGG = MaxLastGG - MaxLastHAmind
+        IstReserveVA = MaxLastVA - IstLastVA
+        IstReserveHA = MaxLastHApaar - IstLastHA
+        IstReserveGG = MaxLastGG - IstLastGG
         ' Only the amount is shown. Whether it is a reserve or an overrun is carried by the text
         ' and colour set just below.
         Label57.Text = Math.Abs(IstReserveVA)
@@ -282,10 +282,10 @@ Partial Public Class Control_3Achs_Frontkran
         Dim IstProzGG As Double
 
         ' Load as a percentage of the permitted limit, rounded to one decimal.
-        IstProzVA = Math.Round(((MaxLastVAmitGewichten) * 100) / MaxLastVA, 1)
+        IstProzVA = Math.Round(((IstLastVA) * 100) / MaxLastVA, 1)
 
-        IstProzHA = Math.Round(((MaxLastHA1mitGewichten * 100) / (MaxLastHApaar)), 1)
-        IstProzGG = Math.Round(((MaxLastHAmind) * 100) / MaxLastGG, 1)
+        IstProzHA = Math.Round(((IstLastHA * 100) / (MaxLastHApaar)), 1)
+        IstProzGG = Math.Round(((IstLastGG) * 100) / MaxLastGG, 1)
 
         LabelProzVA.Font = Font_Plus_Bold
         LabelProzHA.Font = Font_Plus_Bold
@@ -307,21 +307,21 @@ Partial Public Class Control_3Achs_Frontkran
 
         'Hier die Leergewichte unter dem Kran anzeigen und verteilen!
         Dim GesamtLeer As Integer
-        Dim LeerLastX1 As Integer
-        Dim LeerLastX2 As Integer
+        Dim AufbauLastVA As Integer
+        Dim AufbauLastHA As Integer
         Label78.Text = LeerVA
         Label74.Text = LeerHA
         GesamtLeer = LeerVA + LeerHA
         Label115.Text = GesamtLeer
 
-        ' Body weight alone, without empty axle loads. LeerLastX1 is the front share because it
-        ' uses X2. The shown sum can differ from AufbauGew by 1 kg through the separate rounding.
-        LeerLastX1 = CInt((AufbauGew * X2) / TheoRadstand)
-        LeerLastX2 = CInt((AufbauGew * X1) / TheoRadstand)
-        Label103.Text = LeerLastX1
-        Label101.Text = LeerLastX2
+        ' Body weight alone, without empty axle loads. AufbauLastVA is the front share because
+        ' it uses X2. The shown sum can differ from AufbauGew by 1 kg through the separate rounding.
+        AufbauLastVA = CInt((AufbauGew * X2) / TheoRadstand)
+        AufbauLastHA = CInt((AufbauGew * X1) / TheoRadstand)
+        Label103.Text = AufbauLastVA
+        Label101.Text = AufbauLastHA
 
-        Label73.Text = LeerLastX1 + LeerLastX2
+        Label73.Text = AufbauLastVA + AufbauLastHA
 
         If (TextFahrerBeschreibung.Text) = "" Then
             Label85.Text = "Fahrer:"
@@ -342,7 +342,7 @@ Partial Public Class Control_3Achs_Frontkran
         End If
 
         'Grenzwerte auf überschreitung prüfen und ggf. Fehlertext anzeigen! 
-        Dim MitTB As New cls_PropertyBag(Of String, String)
+        Dim Einstellungen As New cls_PropertyBag(Of String, String)
         ' The settings file is created with defaults if it is missing. It is read again on every
         ' calculation, so edited limits apply at the next click.
         Dim settingspath = System.AppDomain.CurrentDomain.BaseDirectory
@@ -353,16 +353,16 @@ Partial Public Class Control_3Achs_Frontkran
             myEDialo.ErzeugeStandardEinstellungsFile(settingspath)
             myEDialo.Dispose()
         End If
-        MitTB.ReadContentsFromFile(settingspath)
+        Einstellungen.ReadContentsFromFile(settingspath)
         Dim Grenze_ProzCheck_VA As Boolean
         Dim Grenze_ProzCheck_HA As Boolean
         Dim Grenze_UeberhangCheck As Boolean
         Dim Grenze_ProzCheck_GG As Boolean
 
         'vorderachsgrenzwerte prüfen
-        Grenze_ProzCheck_VA = CBool(MitTB.GetValue("Boolean", "Check_VA_3A")) 'ueberprüfe ob ich VA Werte überhaupt prüfen will!
+        Grenze_ProzCheck_VA = CBool(Einstellungen.GetValue("Boolean", "Check_VA_3A")) 'ueberprüfe ob ich VA Werte überhaupt prüfen will!
         If Not Grenze_ProzCheck_VA Then
-            If IstProzVA > CDbl(MitTB.GetValue("Integer", "VA_3A")) Then 'Vorderachsgrenze
+            If IstProzVA > CDbl(Einstellungen.GetValue("Integer", "VA_3A")) Then 'Vorderachsgrenze
                 LabelVA.ForeColor = Color.Red
                 ErrTxtIconsVA.SetIconAlignment(Label51, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsVA.SetIconPadding(Label51, 0)
@@ -377,12 +377,12 @@ Partial Public Class Control_3Achs_Frontkran
         End If
 
         '3c. Mindest- Vorderachslast prüfen
-        Grenze_ProzCheck_VA = CBool(MitTB.GetValue("Boolean", "Check_Mind_VA_3A")) 'ueberprüfe ob ich VA Werte überhaupt prüfen will!
+        Grenze_ProzCheck_VA = CBool(Einstellungen.GetValue("Boolean", "Check_Mind_VA_3A")) 'ueberprüfe ob ich VA Werte überhaupt prüfen will!
         If Grenze_ProzCheck_VA = False Then
-            Dim Mindest_VA_Last As Integer = CInt(MitTB.GetValue("Integer", "Mind_VA_3A")) 'Mindestlast von VA bezogen auf GG in %!
+            Dim Mindest_VA_Last As Integer = CInt(Einstellungen.GetValue("Integer", "Mind_VA_3A")) 'Mindestlast von VA bezogen auf GG in %!
             ' The minimum front load is a percentage of the total vehicle weight. 30 % of 20000 kg
             ' = 6000 kg. The minimum is only shown if it lies below the front limit.
-            Dim Mindest_VA_Last_KG As Integer = CInt((Mindest_VA_Last * MaxLastHAmind / 100))
+            Dim Mindest_VA_Last_KG As Integer = CInt((Mindest_VA_Last * IstLastGG / 100))
             If Mindest_VA_Last_KG < MaxLastVA Then
                 Label69.Text = "(mind. " & Mindest_VA_Last_KG & " kg | max. " & MaxLastVA & " kg)"
             Else
@@ -390,18 +390,18 @@ Partial Public Class Control_3Achs_Frontkran
             End If
             ' Front load as a share of the total weight. 5800 kg of 20000 kg = 29.0 %, which is
             ' below a 30 % minimum.
-            Dim Mindest_VA_Last_Prozent As Double = Math.Round(((MaxLastVAmitGewichten * 100) / MaxLastHAmind), 1)
-            If Mindest_VA_Last_Prozent < CDbl(MitTB.GetValue("Integer", "Mind_VA_3A")) Then
+            Dim Mindest_VA_Last_Prozent As Double = Math.Round(((IstLastVA * 100) / IstLastGG), 1)
+            If Mindest_VA_Last_Prozent < CDbl(Einstellungen.GetValue("Integer", "Mind_VA_3A")) Then
                 ' The minimum warning is only raised while the front is below its upper percentage
                 ' limit.
-                If IstProzVA < CDbl(MitTB.GetValue("Integer", "VA_3A")) Then
+                If IstProzVA < CDbl(Einstellungen.GetValue("Integer", "VA_3A")) Then
                     ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
                     ErrTxtIconsVA.SetIconPadding(Label57, -15)
-                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & Mindest_VA_Last_Prozent & "%)" & ControlChars.Cr & "Mindest-Vorderachslast muss mind. " & MitTB.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
+                    ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & Mindest_VA_Last_Prozent & "%)" & ControlChars.Cr & "Mindest-Vorderachslast muss mind. " & Einstellungen.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
                     Label57.ForeColor = Color.Red
                     Label35.ForeColor = Color.Red
                     ' This appends to the reserve text set above, so it must run after that block.
-                    Label35.Text = Label35.Text & ", Mindest-VA-Last (" & MitTB.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
+                    Label35.Text = Label35.Text & ", Mindest-VA-Last (" & Einstellungen.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
                 Else
                     Label69.ForeColor = Color.Black
                 End If
@@ -414,17 +414,17 @@ Partial Public Class Control_3Achs_Frontkran
         End If
 
         'hinterachsgrenzwerte prüfen
-        Grenze_ProzCheck_HA = CBool(MitTB.GetValue("Boolean", "Check_HA_3A")) 'ueberprüfe ob ich HAWerte überhaupt prüfen will!
+        Grenze_ProzCheck_HA = CBool(Einstellungen.GetValue("Boolean", "Check_HA_3A")) 'ueberprüfe ob ich HAWerte überhaupt prüfen will!
         If Not Grenze_ProzCheck_HA Then
             ' A negative rear percentage is also flagged, for example when the crane sits well
             ' ahead of the front axle.
-            If IstProzHA > CDbl(MitTB.GetValue("Integer", "HA_3A")) OrElse IstProzHA < 0 Then 'Hinterechsgrenze
+            If IstProzHA > CDbl(Einstellungen.GetValue("Integer", "HA_3A")) OrElse IstProzHA < 0 Then 'Hinterechsgrenze
                 LabelHA.ForeColor = Color.Red
                 ErrTxtIconsHA.SetIconAlignment(Label52, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsHA.SetIconPadding(Label52, 0)
                 ' The wording is picked by comparing against the separate Achslasten_3A setting.
                 ' Anything not above it is reported as too low.
-                If IstProzHA > CDbl(MitTB.GetValue("Integer", "Achslasten_3A")) Then
+                If IstProzHA > CDbl(Einstellungen.GetValue("Integer", "Achslasten_3A")) Then
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu groß!")
                 Else
                     ErrTxtIconsHA.SetError(Label52, "Hinterachslast zu niedrig!")
@@ -440,9 +440,9 @@ Partial Public Class Control_3Achs_Frontkran
         End If
 
         'Überhang prüfen und Anzeigen
-        Grenze_UeberhangCheck = CBool(MitTB.GetValue("Boolean", "Check_Ueberhang_3A")) 'Überhang überprüfn?
+        Grenze_UeberhangCheck = CBool(Einstellungen.GetValue("Boolean", "Check_Ueberhang_3A")) 'Überhang überprüfn?
         If Grenze_UeberhangCheck = False Then
-            If UeberhangProz > CDbl(MitTB.GetValue("Integer", "Ueberhang_3A")) Then 'Ueberhang
+            If UeberhangProz > CDbl(Einstellungen.GetValue("Integer", "Ueberhang_3A")) Then 'Ueberhang
                 LabelZeichnungUeberhang.ForeColor = Color.Red
                 ErrTxtIconsUeberhang.SetIconAlignment(Label63, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsUeberhang.SetIconPadding(Label63, 0)
@@ -451,9 +451,9 @@ Partial Public Class Control_3Achs_Frontkran
         End If
 
         'Gesamtgewicht auf Überschreitung prüfen
-        Grenze_ProzCheck_GG = CBool(MitTB.GetValue("Boolean", "Check_GG_3A")) 'ueberprüfe ob ich GG Wert überhaupt prüfen will!
+        Grenze_ProzCheck_GG = CBool(Einstellungen.GetValue("Boolean", "Check_GG_3A")) 'ueberprüfe ob ich GG Wert überhaupt prüfen will!
         If Not Grenze_ProzCheck_GG Then
-            If IstProzGG > CDbl(MitTB.GetValue("Integer", "GG_3A")) Then 'gesamtgewicht ALLES!
+            If IstProzGG > CDbl(Einstellungen.GetValue("Integer", "GG_3A")) Then 'gesamtgewicht ALLES!
                 LabelGG.ForeColor = Color.Red
                 ErrTxtIconsGG.SetIconAlignment(Label120, ErrorIconAlignment.MiddleRight)
                 ErrTxtIconsGG.SetIconPadding(Label120, 0)

@@ -180,28 +180,28 @@ Partial Public Class Control_3Achs_Frontkran
 #Region "ButtonAutomGewicht"
     Private Sub ButtonAutomGewicht_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         'Pflichtwerte prüfen
-        Dim boolAchsenlastenLoeschen As Boolean = False
+        Dim boolWerteFehlen As Boolean = False
         Dim Msgtext As String = "Es fehlen noch folgende Werte für die Berechnung:" & Chr(13) & Chr(13)
         ' Only emptiness is checked. Each missing field takes focus in turn, so focus ends on the
         ' last missing one in the order total, unladen, crane.
         If TextZulGG.Text = "" Then
-            boolAchsenlastenLoeschen = True
+            boolWerteFehlen = True
             Msgtext = Msgtext & "Zul. Gesamtgewicht" & Chr(13)
             TextZulGG.Focus()
         End If
         If TextLeerGG.Text = "" Then
-            boolAchsenlastenLoeschen = True
+            boolWerteFehlen = True
             Msgtext = Msgtext & "Fahrgestell Leergewicht" & Chr(13)
             TextLeerGG.Focus()
         End If
         If TextKranGewicht.Text = "" Then
-            boolAchsenlastenLoeschen = True
+            boolWerteFehlen = True
             Msgtext = Msgtext & "Gewicht des Krans" & Chr(13)
             TextKranGewicht.Focus()
         End If
         ' All missing fields are gathered into one message before aborting, instead of one message
         ' per field.
-        If boolAchsenlastenLoeschen = True Then
+        If boolWerteFehlen = True Then
             System.Windows.Forms.MessageBox.Show(Msgtext, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
