@@ -17,29 +17,29 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		If AlleDatenPlausibel() = False Then Exit Sub
 		'----------------------------------------------------------------------------------------
 
-		Dim Zul_HA_komplett, Zul_HA_NachLaden, Zul_VA, Zul_GG, ZulGew_HA As Integer
+		Dim Zul_HA1, Zul_HA2, Zul_VA, Zul_GG, ZulGew_HA As Integer
 
 
 		Dim LeerlastVA, LeerlastHA, Leerlast, RadstandTheo, Gew_Aufbau As Integer
 		Dim LABW_Y As Integer
-		Dim HebelArmFahrer_1_HA, HebelArmFahrer_2_HA, HebelArmSELLAVIO_HA As Integer
+		Dim LastSonstiges_HA, LastKuehl_HA, LastSELLAVIO_HA As Integer
 		Dim AL_Aufbau As Integer
-		Dim LKuehl_A1, LKuehl_A2, Kuehl_A As Integer
+		Dim LAufbau_X1, LAufbau_X2, Aufbau_Z As Integer
 
 
 
-		Dim LastFahrer_Vorderachse, LastFahrer_Hinterachse, Gewicht_Aufbau_HA, Gewicht_Aufbau_VA As Integer
-		Dim Gewicht_Aufbau_HA_1, Gewicht_Aufbau_HA_2, Gewicht_Aufbau_HA_ges As Integer
+		Dim LastFahrer_HA, LastFahrer_VA, Gewicht_Aufbau_HA, Gewicht_Aufbau_VA As Integer
+		Dim LastSonstiges_VA, LastKuehl_VA, LastSELLAVIO_VA As Integer
 		Dim ZusatzGew_Fahrer, ZusatzGew_Sonstiges, ZusatzGew_Kuehl, ZusatzGew_SELLAVIO As Integer
 
 
 		' The implicit String-to-Integer conversion rounds fractional input. Text that is not a
 		' number raises an error and jumps to L0.
-		Zul_HA_komplett = TextZulHA.Text
-		Zul_HA_NachLaden = TextZulHA2.Text
+		Zul_HA1 = TextZulHA.Text
+		Zul_HA2 = TextZulHA2.Text
 		Zul_VA = TextZulVA.Text
 		' The permitted rear load is the sum of both rear axles, e.g. 11500 + 7500 = 19000 kg.
-		ZulGew_HA = Zul_HA_komplett + Zul_HA_NachLaden
+		ZulGew_HA = Zul_HA1 + Zul_HA2
 		Zul_GG = TextZulGG.Text
 
 		LeerlastVA = TextLeerVA.Text
@@ -53,16 +53,16 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		'Gewichtverteilung des Aufbaus (Schwerpunktverlagerung...)
 		If AL_Aufbau = 0 Then
 			TextAufbauZ.Text = 0
-			Kuehl_A = 0
-			LKuehl_A2 = 0
-			LKuehl_A1 = 0
+			Aufbau_Z = 0
+			LAufbau_X2 = 0
+			LAufbau_X1 = 0
 		Else
-			Kuehl_A = TextAufbauZ.Text
+			Aufbau_Z = TextAufbauZ.Text
 			' The body's centre of gravity sits Z + AL/2 behind the front axle. Example: WBT 4500,
-			' AL 6000, Z 800 gives A2 = 4500 - 3800 = 700 and A1 = 3800. AL/2 is a Double, so an
+			' AL 6000, Z 800 gives X2 = 4500 - 3800 = 700 and X1 = 3800. AL/2 is a Double, so an
 			' odd AL is rounded when stored.
-			LKuehl_A2 = RadstandTheo - (AL_Aufbau / 2 + Kuehl_A)
-			LKuehl_A1 = RadstandTheo - LKuehl_A2
+			LAufbau_X2 = RadstandTheo - (AL_Aufbau / 2 + Aufbau_Z)
+			LAufbau_X1 = RadstandTheo - LAufbau_X2
 		End If
 
 		'Zusätzliche Gewichte abfragen
@@ -81,17 +81,17 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 			' Example: 80 kg at X1 = 500 on WBT 4500 gives 80*4000/4500 = 71 and 80*500/4500 = 9.
 			' The X2-weighted value is added to the front-axle total at 174 and the X1-weighted
 			' one to the rear total at 175.
-			LastFahrer_Hinterachse = (Gewicht_Fahrer * LFahrer_2) / RadstandTheo
-			LastFahrer_Vorderachse = (Gewicht_Fahrer * LFahrer_1) / RadstandTheo
-			Label83.Text = LastFahrer_Hinterachse
-			Label81.Text = LastFahrer_Vorderachse
+			LastFahrer_VA = (Gewicht_Fahrer * LFahrer_2) / RadstandTheo
+			LastFahrer_HA = (Gewicht_Fahrer * LFahrer_1) / RadstandTheo
+			Label83.Text = LastFahrer_VA
+			Label81.Text = LastFahrer_HA
 			Label113.Text = Gewicht_Fahrer
 			ZusatzGew_Fahrer = Gewicht_Fahrer
 			Label127.Text = "(X1 = " & LFahrer_1 & " mm"
 			Label132.Text = "X2 = " & LFahrer_2 & " mm)"
 		Else
-			LastFahrer_Hinterachse = 0
-			LastFahrer_Vorderachse = 0
+			LastFahrer_VA = 0
+			LastFahrer_HA = 0
 			Label83.Text = "--- "
 			Label81.Text = "--- "
 			Label113.Text = "--- "
@@ -102,19 +102,19 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 		If TextBeschreibungGew1.Text > 0 Then
 			Dim Gewicht_Sonstiges As Integer = TextBeschreibungGew1.Text
-			Dim L_Aufbau_1 As Integer = TextBeschreibung1X1.Text
-			Dim L_Aufbau_3 As Integer = RadstandTheo - L_Aufbau_1
-			Gewicht_Aufbau_HA_1 = (Gewicht_Sonstiges * L_Aufbau_3) / RadstandTheo
-			HebelArmFahrer_1_HA = (Gewicht_Sonstiges * L_Aufbau_1) / RadstandTheo
-			Label88.Text = Gewicht_Aufbau_HA_1
-			Label86.Text = HebelArmFahrer_1_HA
+			Dim L_Sonstiges_1 As Integer = TextBeschreibung1X1.Text
+			Dim L_Sonstiges_2 As Integer = RadstandTheo - L_Sonstiges_1
+			LastSonstiges_VA = (Gewicht_Sonstiges * L_Sonstiges_2) / RadstandTheo
+			LastSonstiges_HA = (Gewicht_Sonstiges * L_Sonstiges_1) / RadstandTheo
+			Label88.Text = LastSonstiges_VA
+			Label86.Text = LastSonstiges_HA
 			Label111.Text = Gewicht_Sonstiges
 			ZusatzGew_Sonstiges = Gewicht_Sonstiges
-			Label126.Text = "(X1 = " & L_Aufbau_1 & " mm"
-			Label131.Text = "X2 = " & L_Aufbau_3 & " mm)"
+			Label126.Text = "(X1 = " & L_Sonstiges_1 & " mm"
+			Label131.Text = "X2 = " & L_Sonstiges_2 & " mm)"
 		Else
-			Gewicht_Aufbau_HA_1 = 0
-			HebelArmFahrer_1_HA = 0
+			LastSonstiges_VA = 0
+			LastSonstiges_HA = 0
 			Label88.Text = "--- "
 			Label86.Text = "--- "
 			Label111.Text = "--- "
@@ -127,19 +127,19 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 			Dim Gewicht_Kuehl As Integer = TextKuehlGewicht.Text
 			' The cooling unit sits A1 ahead of the body front. If A1 > Z, X1 is negative and the
 			' rear share comes out negative, so the front axle carries more than the unit weight.
-			Dim L_Kuehl_1 As Integer = Kuehl_A - TextKuehl_A.Text
+			Dim L_Kuehl_1 As Integer = Aufbau_Z - TextKuehl_A.Text
 			Dim L_Kuehl_2 As Integer = RadstandTheo - L_Kuehl_1
-			Gewicht_Aufbau_HA_2 = (Gewicht_Kuehl * L_Kuehl_2) / RadstandTheo
-			HebelArmFahrer_2_HA = (Gewicht_Kuehl * L_Kuehl_1) / RadstandTheo
-			Label93.Text = Gewicht_Aufbau_HA_2
-			Label91.Text = HebelArmFahrer_2_HA
+			LastKuehl_VA = (Gewicht_Kuehl * L_Kuehl_2) / RadstandTheo
+			LastKuehl_HA = (Gewicht_Kuehl * L_Kuehl_1) / RadstandTheo
+			Label93.Text = LastKuehl_VA
+			Label91.Text = LastKuehl_HA
 			Label109.Text = Gewicht_Kuehl
 			ZusatzGew_Kuehl = Gewicht_Kuehl
 			Label125.Text = "(X1 = " & L_Kuehl_1 & " mm"
 			Label130.Text = "X2 = " & L_Kuehl_2 & " mm)"
 		Else
-			Gewicht_Aufbau_HA_2 = 0
-			HebelArmFahrer_2_HA = 0
+			LastKuehl_VA = 0
+			LastKuehl_HA = 0
 			Label93.Text = "--- "
 			Label91.Text = "--- "
 			Label109.Text = "--- "
@@ -152,19 +152,19 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 			Dim Gewicht_SELLAVIO As Integer = TextSELLAVIOGewicht.Text
 			' The tail lift sits A2 in front of the body rear end. If X1 exceeds WBT, X2 is
 			' negative and the lift unloads the front axle.
-			Dim L_SELLAVIO_1 As Integer = Kuehl_A + AL_Aufbau - TextSELLAVIO_A.Text
+			Dim L_SELLAVIO_1 As Integer = Aufbau_Z + AL_Aufbau - TextSELLAVIO_A.Text
 			Dim L_SELLAVIO_2 As Integer = RadstandTheo - L_SELLAVIO_1
-			Gewicht_Aufbau_HA_ges = (Gewicht_SELLAVIO * L_SELLAVIO_2) / RadstandTheo
-			HebelArmSELLAVIO_HA = (Gewicht_SELLAVIO * L_SELLAVIO_1) / RadstandTheo
-			Label98.Text = Gewicht_Aufbau_HA_ges
-			Label96.Text = HebelArmSELLAVIO_HA
+			LastSELLAVIO_VA = (Gewicht_SELLAVIO * L_SELLAVIO_2) / RadstandTheo
+			LastSELLAVIO_HA = (Gewicht_SELLAVIO * L_SELLAVIO_1) / RadstandTheo
+			Label98.Text = LastSELLAVIO_VA
+			Label96.Text = LastSELLAVIO_HA
 			Label77.Text = Gewicht_SELLAVIO
 			ZusatzGew_SELLAVIO = Gewicht_SELLAVIO
 			Label124.Text = "(X1 = " & L_SELLAVIO_1 & " mm"
 			Label129.Text = "X2 = " & L_SELLAVIO_2 & " mm)"
 		Else
-			Gewicht_Aufbau_HA_ges = 0
-			HebelArmSELLAVIO_HA = 0
+			LastSELLAVIO_VA = 0
+			LastSELLAVIO_HA = 0
 			Label98.Text = "--- "
 			Label96.Text = "--- "
 			Label77.Text = "--- "
@@ -175,15 +175,15 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 
 		'Gewichtsverteilung Aufbau berechnen
-		Gewicht_Aufbau_VA = (Gew_Aufbau * LKuehl_A2) / RadstandTheo + LeerlastVA
-		Gewicht_Aufbau_HA = (Gew_Aufbau * LKuehl_A1) / RadstandTheo + LeerlastHA
+		Gewicht_Aufbau_VA = (Gew_Aufbau * LAufbau_X2) / RadstandTheo + LeerlastVA
+		Gewicht_Aufbau_HA = (Gew_Aufbau * LAufbau_X1) / RadstandTheo + LeerlastHA
 		LabelVA.Font = F
 		LabelHA.Font = F
 		LabelGG.Font = F
 
 		Dim LastVAges, LastHAges, LastGGges As Integer
-		LastVAges = Gewicht_Aufbau_VA + LastFahrer_Hinterachse + Gewicht_Aufbau_HA_1 + Gewicht_Aufbau_HA_2 + Gewicht_Aufbau_HA_ges
-		LastHAges = Gewicht_Aufbau_HA + LastFahrer_Vorderachse + HebelArmFahrer_1_HA + HebelArmFahrer_2_HA + HebelArmSELLAVIO_HA
+		LastVAges = Gewicht_Aufbau_VA + LastFahrer_VA + LastSonstiges_VA + LastKuehl_VA + LastSELLAVIO_VA
+		LastHAges = Gewicht_Aufbau_HA + LastFahrer_HA + LastSonstiges_HA + LastKuehl_HA + LastSELLAVIO_HA
 		' The total uses the entered empty weight plus every additional weight, including those
 		' left at 0.
 		LastGGges = Leerlast + ZusatzGew_Fahrer + ZusatzGew_Sonstiges + ZusatzGew_Kuehl + ZusatzGew_SELLAVIO + Gew_Aufbau
@@ -270,7 +270,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		Dim ProzUeberhang As Integer
 		' The overhang is measured behind the theoretical rear axle. Example: 800 + 6000 + 300 -
 		' 4500 = 2600 mm, which is 58 % of WBT 4500.
-		Ueberhang = Kuehl_A + AL_Aufbau + LABW_Y - RadstandTheo
+		Ueberhang = Aufbau_Z + AL_Aufbau + LABW_Y - RadstandTheo
 		ProzUeberhang = CInt((Ueberhang * 100) / RadstandTheo)
 		LabelProzUeberhang.Font = F
 		LabelProzUeberhang.Text = ProzUeberhang
@@ -283,8 +283,8 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 
 		'Gewichtsverteilung Aufbau berechnen
 		Dim Gewicht_Aufbau_1, Gewicht_Aufbau_2 As Integer
-		Gewicht_Aufbau_2 = (Gew_Aufbau * LKuehl_A2) / RadstandTheo
-		Gewicht_Aufbau_1 = (Gew_Aufbau * LKuehl_A1) / RadstandTheo
+		Gewicht_Aufbau_2 = (Gew_Aufbau * LAufbau_X2) / RadstandTheo
+		Gewicht_Aufbau_1 = (Gew_Aufbau * LAufbau_X1) / RadstandTheo
 		Label103.Text = Gewicht_Aufbau_2
 		Label101.Text = Gewicht_Aufbau_1
 
@@ -375,14 +375,14 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 				Label69.Text = "(max. " & Zul_VA & " kg)"
 			End If
 
-			Dim ProzVA_3Achs_Kuehl_SELLAVIO As Double = Math.Round((LastVAges * 100) / LastGGges, 1)
+			Dim ProzVAvomGG As Double = Math.Round((LastVAges * 100) / LastGGges, 1)
 
 			' Aus settings auslesen, ob Fehlermeldung angezeigt werden soll (siehe dazu auch settingsdialog)
-			If ProzVA_3Achs_Kuehl_SELLAVIO < objProperty_Bag.GetValue("Integer", "Mind_VA_3A") Then
+			If ProzVAvomGG < objProperty_Bag.GetValue("Integer", "Mind_VA_3A") Then
 				If ProzVA < objProperty_Bag.GetValue("Integer", "VA_3A") Then
 					ErrTxtIconsVA.SetIconAlignment(Label57, ErrorIconAlignment.MiddleLeft)
 					ErrTxtIconsVA.SetIconPadding(Label57, -15)
-					ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & ProzVA_3Achs_Kuehl_SELLAVIO & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & objProperty_Bag.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
+					ErrTxtIconsVA.SetError(Label57, "Mindest-Vorderachslast unterschritten! (" & ProzVAvomGG & "%)" & vbCr & "Mindest-Vorderachslast muss mind. " & objProperty_Bag.GetValue("Integer", "Mind_VA_3A") & "% des jeweiligen Fahrzeuggewichtes sein")
 					Label57.ForeColor = Color.Red
 					Label35.ForeColor = Color.Red
 					Label35.Text = Label35.Text & ", Mindest-VA-Last (" & objProperty_Bag.GetValue("Integer", "Mind_VA_3A") & "% vom GG) nicht erreicht!"
@@ -453,12 +453,12 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
 		LabelZeichnungY.Text = "Y = " & LABW_Y
 		LabelZeichnungA2.Text = "A2 = " & TextSELLAVIO_A.Text
 		LabelZeichnungA1.Text = "A1 = " & TextKuehl_A.Text
-		LabelZeichnungX1.Text = "X1 = " & LKuehl_A1
-		LabelZeichnungX2.Text = "X2 = " & LKuehl_A2
-		LabelZeichnungZ.Text = "Z = " & Kuehl_A
+		LabelZeichnungX1.Text = "X1 = " & LAufbau_X1
+		LabelZeichnungX2.Text = "X2 = " & LAufbau_X2
+		LabelZeichnungZ.Text = "Z = " & Aufbau_Z
 
-		Label118.Text = "(X1 = " & LKuehl_A1 & " mm"
-		Label128.Text = "X2 = " & LKuehl_A2 & " mm)"
+		Label118.Text = "(X1 = " & LAufbau_X1 & " mm"
+		Label128.Text = "X2 = " & LAufbau_X2 & " mm)"
 
 		' The results are now marked as valid. The error path at L0 resets this to FALSE.
 		TextCheckedBerechnung.Text = "TRUE"

@@ -17,15 +17,15 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
     ''' Prüft, ob alle notewendigen Werte für die Berechnung vorhanden sind
     ''' </summary>
     Private Function EsFehlenNochDaten() As Boolean
-        Dim Zwischenspeicher As Boolean
+        Dim DatenFehlen As Boolean
         Dim Antwort As String
-        Zwischenspeicher = False
+        DatenFehlen = False
         Antwort = "Es fehlen noch folgende Werte für die Berechnung:" + vbCr + vbCr
 
         ' Comparing Text with 0 converts the text to a number, and non-numeric text throws
         ' InvalidCastException. OrElse keeps an empty string from reaching that conversion.
         If TextZulVA.Text = "" OrElse TextZulVA.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "zul. Achslast Vorderachse" + vbCr
             ' Each missing field takes the focus in turn, so the cursor ends on the last missing
             ' field in this order. Reordering the checks changes which field is focused.
@@ -33,7 +33,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         End If
 
         If TextZulHA.Text = "" OrElse TextZulHA.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "zul. Achslast 1. Hinterachse" + vbCr
             TextZulHA.Focus()
         End If
@@ -41,111 +41,111 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         ' Only emptiness is checked here, so 0 passes for this field and for every other field
         ' below that is only compared with "".
         If TextZulHA2.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "zul. Achslast 2. Hinterachse" + vbCr
             TextZulHA2.Focus()
         End If
 
         If TextZulGG.Text = "" OrElse TextZulGG.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "zul. Gesamtgewicht" + vbCr
             TextZulGG.Focus()
         End If
 
         If TextLeerVA.Text = "" OrElse TextLeerVA.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Fahrgestell leer Vorderachse" + vbCr
             TextLeerVA.Focus()
         End If
 
         If TextLeerHA.Text = "" OrElse TextLeerHA.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Fahrgestell leer Hinterachsen" + vbCr
             TextLeerHA.Focus()
         End If
 
         If TextLeerGG.Text = "" OrElse TextLeerGG.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Fahrgestell Leergewicht" + vbCr
             TextLeerGG.Focus()
         End If
 
         If TextAufbauWB.Text = "" OrElse TextAufbauWB.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "WB1 - Radstand von 1. - 2. Achse" + vbCr
             TextAufbauWB.Focus()
         End If
 
         If TextAufbauWB2.Text = "" OrElse TextAufbauWB2.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "WB2 - Radstand von 2. - 3. Achse" + vbCr
             TextAufbauWB2.Focus()
         End If
 
         If TextTheoRadstand.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "WBT - Theoretischer Radstand" + vbCr
             TextTheoRadstand.Focus()
         End If
 
 
         If TextKuehlGewicht.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Gewicht Kühlgerät" + vbCr
             TextKuehlGewicht.Focus()
         End If
 
         If TextKuehl_A.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "A1 - Schwerpunkt des Kühlgerätes" + vbCr
             TextKuehl_A.Focus()
         End If
 
         If TextSELLAVIOGewicht.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Gewicht Ladebordwand" + vbCr
             TextSELLAVIOGewicht.Focus()
         End If
 
         If TextSELLAVIO_A.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "A2 - Schwerpunkt der Ladebordwand" + vbCr
             TextSELLAVIO_A.Focus()
         End If
 
         If TextSELLAVIO_Y.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Y - Breite der Ladebordwand" + vbCr
             TextSELLAVIO_Y.Focus()
         End If
 
         If TextAufbauGew.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Gewicht Nutzlast/Aufbau" + vbCr
             TextAufbauGew.Focus()
         End If
 
         If TextAufbauLaenge.Text = "" OrElse TextAufbauLaenge.Text = 0 Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "AL - Aufbaulänge außen" + vbCr
             TextAufbauLaenge.Focus()
         End If
 
         If TextAufbauZ.Text = "" Then
-            Zwischenspeicher = True
+            DatenFehlen = True
             Antwort = Antwort + "Z - Mitte VA bis Aufbaubeginn" + vbCr
             TextAufbauZ.Focus()
         End If
 
         ' One message lists every missing value, each on its own line through vbCr.
-        If Zwischenspeicher Then
+        If DatenFehlen Then
             MessageBox.Show(Antwort, _
                             "AXLE-LOAD 2.0 - fehlende Werte", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
         ' True means at least one value is missing.
-        Return Zwischenspeicher
+        Return DatenFehlen
 
     End Function
 
@@ -159,7 +159,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         Antwort = ""
 
         Dim ZulaessigeVA, ZulaessigeHA1, ZulaessigeHA2, ZulaessigeGG As Integer
-        Dim ZulaessigeHA As Integer
+        Dim ZulaessigeSumme As Integer
 
         ' These implicit conversions throw on empty or non-numeric text, so all four fields must
         ' hold numbers before this check runs.
@@ -167,15 +167,15 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         ZulaessigeHA1 = TextZulHA.Text
         ZulaessigeHA2 = TextZulHA2.Text
         ZulaessigeGG = TextZulGG.Text
-        ZulaessigeHA = ZulaessigeVA + ZulaessigeHA1 + ZulaessigeHA2
+        ZulaessigeSumme = ZulaessigeVA + ZulaessigeHA1 + ZulaessigeHA2
 
         ' Equality passes. Example: VA 7100, HA1 11500 and HA2 11500 allow up to 30100 kg, so a
         ' total of 32000 fails and 30100 passes.
         If ZulaessigeGG > (ZulaessigeVA + ZulaessigeHA1 + ZulaessigeHA2) Then
             DatenPlausibel = False
-            ' ZulaessigeHA holds the same sum as the condition above and is only used in this
+            ' ZulaessigeSumme holds the same sum as the condition above and is only used in this
             ' message.
-            Antwort = "Zul. Gesamtgewicht kann nicht höher sein als die zul. Achslasten" + vbCr + "der Vorder- und Hinterachse zusammen (max. " + CStr(ZulaessigeHA) + " kg)"
+            Antwort = "Zul. Gesamtgewicht kann nicht höher sein als die zul. Achslasten" + vbCr + "der Vorder- und Hinterachse zusammen (max. " + CStr(ZulaessigeSumme) + " kg)"
             MessageBox.Show(Antwort, _
                             "AXLE-LOAD 2.0 - Daten nicht plausibel", _
                             MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -313,22 +313,22 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
             WertOrigin = CInt(TextLeerGG.Text)
         End If
 
-        Dim ZwiSpeicher1, ZwiSpeicher2, ZwiSpeicher3 As Long
+        Dim LeerVA, LeerHA, LeerGG As Long
         ' Both boxes must hold numeric text or the assignment throws, which leaves the total
         ' empty. Example: 4200 + 3800 gives 8000.
         Try
-            ZwiSpeicher1 = TextLeerVA.Text
-            ZwiSpeicher2 = TextLeerHA.Text
+            LeerVA = TextLeerVA.Text
+            LeerHA = TextLeerHA.Text
         Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
             TextLeerGG.Text = ""
             ClearErgebnis()
             Exit Sub
         End Try
-        ZwiSpeicher3 = ZwiSpeicher1 + ZwiSpeicher2
+        LeerGG = LeerVA + LeerHA
 
         ' Writing TextLeerGG does not re-enter this handler, because it listens only to the two
         ' axle boxes.
-        TextLeerGG.Text = CStr(ZwiSpeicher3)
+        TextLeerGG.Text = CStr(LeerGG)
         TextLeerGG.ForeColor = Color.Black
 
         ' Moving 100 from VA to HA leaves the total unchanged, so the results stay. Retyping the
@@ -377,16 +377,16 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
             WertOrigin = CInt(TextTheoRadstand.Text)
         End If
 
-        Dim ZaehlerTheoRadstand As Double
+        Dim TheoRadstand As Double
 
-        Dim ZulHintenKleiner, ZulHintenGroesser As Integer
-        Dim AchslastWB, AchslastWB2 As Integer
+        Dim ZulHA1, ZulHA2 As Integer
+        Dim WB1, WB2 As Integer
         ' Text that is not a number leaves WBT empty, as an empty input does.
         Try
-            AchslastWB = TextAufbauWB.Text
-            AchslastWB2 = TextAufbauWB2.Text
-            ZulHintenKleiner = TextZulHA.Text
-            ZulHintenGroesser = TextZulHA2.Text
+            WB1 = TextAufbauWB.Text
+            WB2 = TextAufbauWB2.Text
+            ZulHA1 = TextZulHA.Text
+            ZulHA2 = TextZulHA2.Text
         Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
             TextTheoRadstand.Text = ""
             Exit Sub
@@ -396,15 +396,15 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         ' loads. Example: WB1 3600, WB2 1350, HA1 11500, HA2 11500 gives 3600 + 675 = 4275. The
         ' product before "/" is Integer arithmetic and the division makes it Double. If HA1 + HA2
         ' is 0, WBT stays empty.
-        If ZulHintenKleiner + ZulHintenGroesser = 0 Then
+        If ZulHA1 + ZulHA2 = 0 Then
             TextTheoRadstand.Text = ""
             Exit Sub
         End If
-        ZaehlerTheoRadstand = ZulHintenGroesser * AchslastWB2 / (ZulHintenKleiner + ZulHintenGroesser) + AchslastWB
+        TheoRadstand = ZulHA2 * WB2 / (ZulHA1 + ZulHA2) + WB1
 
         ' CInt rounds halves to the even neighbour, so 4274.5 becomes 4274 and 4275.5 becomes
         ' 4276.
-        TextTheoRadstand.Text = CStr(CInt(ZaehlerTheoRadstand))
+        TextTheoRadstand.Text = CStr(CInt(TheoRadstand))
         TextTheoRadstand.ForeColor = Color.Black
 
         If WertOrigin <> CDbl(TextTheoRadstand.Text) Then
