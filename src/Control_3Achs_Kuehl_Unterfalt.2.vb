@@ -32,8 +32,8 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         Dim HAGes As Integer
         Dim TheoRadstand As Integer
         Dim AufbauZ As Integer
-        Dim X1 As Integer
         Dim X2 As Integer
+        Dim X1 As Integer
         Dim Aufbaugew As Integer
         Dim VA, HA, GG As Integer
         Dim Reserve_VA, Reserve_HA, Reserve_GG As Integer
@@ -43,8 +43,8 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         Dim VA_3A As Integer
         Dim VA_3A_Abs As Integer
         Dim VA_3A_Mind As Double
-        Dim Leer_AufbauX1 As Integer
-        Dim Leer_AufbauX2 As Integer
+        Dim Aufbau_VA As Integer
+        Dim Aufbau_HA As Integer
 
         'Zulaessige Achslast HA
         Zul_HA1 = TextZulHA.Text 'Cint
@@ -66,19 +66,18 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         If AufbauLaenge <> 0 Then
             AufbauZ = TextAufbauZ.Text
             ' Z is measured from the front axle to the front of the body, so the body's centre
-            ' sits at Z + AL/2. Here X1 is the distance from that centre to the theoretical rear
-            ' axle and X2 the distance from the front axle. This is the reverse of the X1/X2 used
-            ' for the other loads, and the drawing labels below swap them back. Example: WB 4500,
-            ' AL 6000, Z 1000 gives X1 = 500 and X2 = 4000.
-            X1 = TheoRadstand - (AufbauLaenge / 2 + AufbauZ)
-            X2 = TheoRadstand - X1
+            ' sits at Z + AL/2. Here X2 is the distance from that centre to the theoretical rear
+            ' axle and X1 the distance from the front axle, as for the other loads. Example: WB
+            ' 4500, AL 6000, Z 1000 gives X2 = 500 and X1 = 4000.
+            X2 = TheoRadstand - (AufbauLaenge / 2 + AufbauZ)
+            X1 = TheoRadstand - X2
         Else
             ' A body length of 0 forces Z to 0 and X1 = X2 = 0, so the body weight adds nothing to
             ' either axle load.
             TextAufbauZ.Text = 0
             AufbauZ = 0
-            X1 = 0
             X2 = 0
+            X1 = 0
         End If
 
         ZusaetzlicheGewichteAbfragen()
@@ -198,8 +197,8 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         End If
 
         ' Body front share = 2000 × 500 / 4500 = 222 kg for the example above, rear 1778 kg.
-        Leerpos_VA = Aufbaugew * X1 / TheoRadstand + Leergew_VA 'Cint
-        Leerpos_HA = Aufbaugew * X2 / TheoRadstand + Leergew_HA 'Cint
+        Leerpos_VA = Aufbaugew * X2 / TheoRadstand + Leergew_VA 'Cint
+        Leerpos_HA = Aufbaugew * X1 / TheoRadstand + Leergew_HA 'Cint
         LabelVA.Font = Ergebnissfont
         LabelHA.Font = Ergebnissfont
         LabelGG.Font = Ergebnissfont
@@ -298,12 +297,12 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         Leergew_GG = Leergew_VA + Leergew_HA
         Label115.Text = Leergew_GG
 
-        Leer_AufbauX1 = Aufbaugew * X1 / TheoRadstand
-        Leer_AufbauX2 = Aufbaugew * X2 / TheoRadstand
-        Label103.Text = Leer_AufbauX1
-        Label101.Text = Leer_AufbauX2
+        Aufbau_VA = Aufbaugew * X2 / TheoRadstand
+        Aufbau_HA = Aufbaugew * X1 / TheoRadstand
+        Label103.Text = Aufbau_VA
+        Label101.Text = Aufbau_HA
         ' Can differ from the body weight by 1 kg because each share is rounded on its own.
-        Label73.Text = Leer_AufbauX1 + Leer_AufbauX2
+        Label73.Text = Aufbau_VA + Aufbau_HA
 
         'Beschriftungen ändern
         If TextFahrerBeschreibung.Text = "" Then Label85.Text = "Fahrer:" Else Label85.Text = TextFahrerBeschreibung.Text & ":"
@@ -432,12 +431,11 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
         LabelZeichnungA2.Text = "A2 = " & TextSELLAVIO_A.Text
         LabelZeichnungA1.Text = "A1 = " & TextKuehl_A.Text
-        ' Swapped on purpose: the drawing uses the same X1/X2 meaning as the extra loads.
-        LabelZeichnungX1.Text = "X1 = " & X2
-        LabelZeichnungX2.Text = "X2 = " & X1
+        LabelZeichnungX1.Text = "X1 = " & X1
+        LabelZeichnungX2.Text = "X2 = " & X2
         LabelZeichnungZ.Text = "Z = " & AufbauZ
-        Label118.Text = "(X1 = " & X2 & " mm"
-        Label128.Text = "X2 = " & X1 & " mm)"
+        Label118.Text = "(X1 = " & X1 & " mm"
+        Label128.Text = "X2 = " & X2 & " mm)"
         ' Set only after a complete calculation. Any error sets "FALSE" at L0.
         TextCheckedBerechnung.Text = "TRUE"
         ' This relies on ToString returning the type name. Only a call made with mouse event args

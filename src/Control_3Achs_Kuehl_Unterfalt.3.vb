@@ -145,18 +145,18 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
         Dim ErrText As String = ""
         Dim MaxGewicht As Integer
 
-        Dim Gewicht, ZulVAVA, ZulHA1HA1, ZulHA2HA2 As Integer
+        Dim Gewicht, ZulVA, ZulHA1, ZulHA2 As Integer
 
-        ZulVAVA = TextZulVA.Text
-        ZulHA1HA1 = TextZulHA.Text
-        ZulHA2HA2 = TextZulHA2.Text
+        ZulVA = TextZulVA.Text
+        ZulHA1 = TextZulHA.Text
+        ZulHA2 = TextZulHA2.Text
         Gewicht = TextZulGG.Text
 
-        MaxGewicht = ZulVAVA + ZulHA1HA1 + ZulHA2HA2
+        MaxGewicht = ZulVA + ZulHA1 + ZulHA2
 
         ' Equal is allowed. For example, loads 7100 + 11500 + 7500 = 26100 kg, so a gross weight
         ' of 26100 passes and 26101 fails.
-        If Gewicht > ZulVAVA + ZulHA1HA1 + ZulHA2HA2 Then
+        If Gewicht > ZulVA + ZulHA1 + ZulHA2 Then
             Plausibel = False
             ErrText = "Zul. Gesamtgewicht kann nicht höher sein als die zul. Achslasten" & vbCr & _
                       "der Vorder- und Hinterachse zusammen (max. " & MaxGewicht & " kg)"
