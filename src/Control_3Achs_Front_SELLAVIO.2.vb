@@ -37,27 +37,27 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Dim L_VA As Integer
         Dim L_HA As Integer
         Dim L_GG As Integer
-        Dim L_Sum_SELLAVIO_A As Integer
+        Dim L_GG_Eingabe As Integer
         Dim AL As Integer
         Dim AG As Integer
-        Dim AufbauA1 As Integer
-        Dim AufbauA2 As Integer
+        Dim AufbauGewicht As Integer
+        Dim AufbauZ As Integer
         Dim dZtheo As Integer
         Dim Y1 As Integer
-        Dim Y3 As Integer
+        Dim Y2 As Integer
         Dim SELLAVIO_Gewicht As Integer
-        Dim FB_Gewicht As Integer
-        Dim Kran_Gewicht As Integer
-        Dim Beschreibung_Gewicht As Integer
+        Dim FB_VA As Integer
+        Dim Kran_VA As Integer
+        Dim Beschreibung_VA As Integer
 
-        Dim FB_x1 As Integer
-        Dim FB_x2 As Integer
-        Dim Beschreibung_x1 As Integer
-        Dim Beschreibung_x2 As Integer
-        Dim Kran_x1 As Integer
-        Dim Kran_x2 As Integer
-        Dim SELLAVIO_x1 As Integer
-        Dim SELLAVIO_x2 As Integer
+        Dim FB_HA As Integer
+        Dim FB_GG As Integer
+        Dim Beschreibung_HA As Integer
+        Dim Beschreibung_GG As Integer
+        Dim Kran_HA As Integer
+        Dim Kran_GG As Integer
+        Dim SELLAVIO_HA As Integer
+        Dim SELLAVIO_GG As Integer
 
         ' Ergebnis-Variablen:
         Dim Fahrzeug_VA_Gewicht As Integer
@@ -74,8 +74,8 @@ Partial Class Control_3Achs_Front_SELLAVIO
 
         Dim Prozent_Min_VA As Double
 
-        Dim dummy_integer As Integer
-        Dim dummy_integer2 As Integer
+        Dim Aufbau_VA As Integer
+        Dim Aufbau_HA As Integer
 
         Static x_font As Font
 
@@ -92,30 +92,30 @@ Partial Class Control_3Achs_Front_SELLAVIO
         L_GG = CInt(TextLeerGG.Text)
         ' The entered empty total is kept here because L_GG is overwritten later with L_VA + L_HA
         ' for display; moving that line above this one would change the total weight.
-        L_Sum_SELLAVIO_A = L_GG
+        L_GG_Eingabe = L_GG
 
-        AufbauA1 = CInt(TextAufbauGew.Text)
+        AufbauGewicht = CInt(TextAufbauGew.Text)
         A = CInt(TextAufbauLaenge.Text)
         dZtheo = CInt(TextTheoRadstand.Text)
         Y1 = CInt(TextKran_Y.Text)      ' = Schürzenspielraum bei Kran
-        Y3 = CInt(TextSELLAVIO_Y.Text)       ' = Wandstärke der SELLAVIO
+        Y2 = CInt(TextSELLAVIO_Y.Text)       ' = Wandstärke der SELLAVIO
         SELLAVIO_Gewicht = CInt(TextSELLAVIOGewicht.Text)   ' = SELLAVIO-Gewicht
         AL = CInt(TextSELLAVIO_A.Text)       ' AL bei 3 Achs: Abstand Ladebordwand bis zur Deichselaufstandsfläche
 
-        ' With no body length the body gets no axle share, but AufbauA1 is still added to the
+        ' With no body length the body gets no axle share, but AufbauGewicht is still added to the
         ' total weight.
         If A = 0 Then
             TextAufbauZ.Text = CStr(0)
-            AufbauA2 = 0
+            AufbauZ = 0
             x2 = 0
             x1 = 0
         Else
-            AufbauA2 = CInt(TextAufbauZ.Text)
+            AufbauZ = CInt(TextAufbauZ.Text)
             ' The body's centre lies Z + Y1 + A/2 behind the front axle. x1 is that distance, and
             ' x2 is the rest up to the theoretical wheelbase. Example: dZtheo 4000, A 6000, Z 500,
             ' Y1 100 gives x1 3600 and x2 400. A/2 is a Double, so an odd A is rounded on storing,
             ' not truncated.
-            x2 = dZtheo - (A / 2 + AufbauA2 + Y1)
+            x2 = dZtheo - (A / 2 + AufbauZ + Y1)
             x1 = dZtheo - x2
         End If
 
@@ -129,43 +129,43 @@ Partial Class Control_3Achs_Front_SELLAVIO
         If x_font Is Nothing Then x_font = New Font(Label66.Font, FontStyle.Bold)
 
         Dim FB_gew As Integer
-        Dim FB_x1_gew As Integer
-        Dim FB_x2_gew As Integer
+        Dim FB_X1 As Integer
+        Dim FB_X2 As Integer
         Dim Beschreibung_gew As Integer
-        Dim Beschreibung_x1_gew As Integer
-        Dim Beschreibung_x2_gew As Integer
+        Dim Beschreibung_X1 As Integer
+        Dim Beschreibung_X2 As Integer
         Dim Kran_gew As Integer
-        Dim Kran_x1_gew As Integer
-        Dim Kran_x2_gew As Integer
+        Dim Kran_X1 As Integer
+        Dim Kran_X2 As Integer
         Dim SELLAVIO_gew As Integer
-        Dim SELLAVIO_x1_gew As Integer
-        Dim SELLAVIO_x2_gew As Integer
+        Dim SELLAVIO_X1 As Integer
+        Dim SELLAVIO_X2 As Integer
 
         ' Fahrer
         If CDbl(TextFahrerGewicht.Text) > 0 Then
             FB_gew = CInt(TextFahrerGewicht.Text)
-            FB_x1_gew = CInt(TextFahrerX1.Text)
+            FB_X1 = CInt(TextFahrerX1.Text)
             ' Lever rule: the front axle carries weight * (distance to theoretical rear axle) /
             ' dZtheo, and the rear carries the remainder. Example: 80 kg at X1 500, dZtheo 4000
             ' gives 70 kg front and 10 kg rear. Each share is rounded on its own, so front + rear
             ' can differ from the weight by 1 kg.
-            FB_x2_gew = dZtheo - FB_x1_gew
-            FB_Gewicht = FB_gew * FB_x2_gew / dZtheo
-            FB_x1 = FB_gew * FB_x1_gew / dZtheo
-            Label83.Text = CStr(FB_Gewicht)
-            Label81.Text = CStr(FB_x1)
+            FB_X2 = dZtheo - FB_X1
+            FB_VA = FB_gew * FB_X2 / dZtheo
+            FB_HA = FB_gew * FB_X1 / dZtheo
+            Label83.Text = CStr(FB_VA)
+            Label81.Text = CStr(FB_HA)
             Label113.Text = CStr(FB_gew)
             ' The full item weight goes into the total weight, not a share.
-            FB_x2 = FB_gew
-            Label127.Text = "(X1 = " & CStr(FB_x1_gew) & " mm"
-            Label132.Text = "X2 = " & CStr(FB_x2_gew) & " mm)"
+            FB_GG = FB_gew
+            Label127.Text = "(X1 = " & CStr(FB_X1) & " mm"
+            Label132.Text = "X2 = " & CStr(FB_X2) & " mm)"
         Else
-            FB_Gewicht = 0
-            FB_x1 = 0
+            FB_VA = 0
+            FB_HA = 0
             Label83.Text = "---" & " "
             Label81.Text = "---" & " "
             Label113.Text = "---" & " "
-            FB_x2 = 0
+            FB_GG = 0
             Label127.Text = ""
             Label132.Text = ""
         End If
@@ -173,23 +173,23 @@ Partial Class Control_3Achs_Front_SELLAVIO
         ' Beschreibung 1
         If CDbl(TextBeschreibungGew1.Text) > 0 Then
             Beschreibung_gew = CInt(TextBeschreibungGew1.Text)
-            Beschreibung_x1_gew = CInt(TextBeschreibung1X1.Text)
-            Beschreibung_x2_gew = dZtheo - Beschreibung_x1_gew
-            Beschreibung_Gewicht = Beschreibung_gew * Beschreibung_x2_gew / dZtheo
-            Beschreibung_x1 = Beschreibung_gew * Beschreibung_x1_gew / dZtheo
-            Label88.Text = CStr(Beschreibung_Gewicht)
-            Label86.Text = CStr(Beschreibung_x1)
+            Beschreibung_X1 = CInt(TextBeschreibung1X1.Text)
+            Beschreibung_X2 = dZtheo - Beschreibung_X1
+            Beschreibung_VA = Beschreibung_gew * Beschreibung_X2 / dZtheo
+            Beschreibung_HA = Beschreibung_gew * Beschreibung_X1 / dZtheo
+            Label88.Text = CStr(Beschreibung_VA)
+            Label86.Text = CStr(Beschreibung_HA)
             Label111.Text = CStr(Beschreibung_gew)
-            Beschreibung_x2 = Beschreibung_gew
-            Label126.Text = "(X1 = " & CStr(Beschreibung_x1_gew) & " mm"
-            Label131.Text = "X2 = " & CStr(Beschreibung_x2_gew) & " mm)"
+            Beschreibung_GG = Beschreibung_gew
+            Label126.Text = "(X1 = " & CStr(Beschreibung_X1) & " mm"
+            Label131.Text = "X2 = " & CStr(Beschreibung_X2) & " mm)"
         Else
-            Beschreibung_Gewicht = 0
-            Beschreibung_x1 = 0
+            Beschreibung_VA = 0
+            Beschreibung_HA = 0
             Label88.Text = "---" & " "
             Label86.Text = "---" & " "
             Label111.Text = "---" & " "
-            Beschreibung_x2 = 0
+            Beschreibung_GG = 0
             Label126.Text = ""
             Label131.Text = ""
         End If
@@ -200,24 +200,24 @@ Partial Class Control_3Achs_Front_SELLAVIO
             ' The crane sits A1 ahead of the body start (Z + Y1 behind the front axle). If A1
             ' exceeds Z + Y1, X1 turns negative: the crane is ahead of the front axle, the front
             ' share exceeds the crane weight, and the rear share is negative.
-            Kran_x1_gew = AufbauA2 + Y1 - CDbl(TextKran_A.Text)
+            Kran_X1 = AufbauZ + Y1 - CDbl(TextKran_A.Text)
 
-            Kran_x2_gew = dZtheo - Kran_x1_gew
-            Kran_Gewicht = Kran_gew * Kran_x2_gew / dZtheo
-            Kran_x1 = Kran_gew * Kran_x1_gew / dZtheo
-            Label93.Text = CStr(Kran_Gewicht)
-            Label91.Text = CStr(Kran_x1)
+            Kran_X2 = dZtheo - Kran_X1
+            Kran_VA = Kran_gew * Kran_X2 / dZtheo
+            Kran_HA = Kran_gew * Kran_X1 / dZtheo
+            Label93.Text = CStr(Kran_VA)
+            Label91.Text = CStr(Kran_HA)
             Label109.Text = CStr(Kran_gew)
-            Kran_x2 = Kran_gew
-            Label125.Text = "(X1 = " & CStr(Kran_x1_gew) & " mm"
-            Label130.Text = "X2 = " & CStr(Kran_x2_gew) & " mm)"
+            Kran_GG = Kran_gew
+            Label125.Text = "(X1 = " & CStr(Kran_X1) & " mm"
+            Label130.Text = "X2 = " & CStr(Kran_X2) & " mm)"
         Else
-            Kran_Gewicht = 0
-            Kran_x1 = 0
+            Kran_VA = 0
+            Kran_HA = 0
             Label93.Text = "---" & " "
             Label91.Text = "---" & " "
             Label109.Text = "---" & " "
-            Kran_x2 = 0
+            Kran_GG = 0
             Label125.Text = ""
             Label130.Text = ""
         End If
@@ -228,46 +228,46 @@ Partial Class Control_3Achs_Front_SELLAVIO
             ' The tail lift is placed A2 in front of the body end. Beyond dZtheo, X2 turns
             ' negative, so it unloads the front axle and loads the rear by more than its own
             ' weight.
-            SELLAVIO_x1_gew = AufbauA2 + Y1 + A - CDbl(TextSELLAVIO_A.Text)
-            SELLAVIO_x2_gew = dZtheo - SELLAVIO_x1_gew
-            SELLAVIO_Gewicht = SELLAVIO_gew * SELLAVIO_x2_gew / dZtheo
-            SELLAVIO_x1 = SELLAVIO_gew * SELLAVIO_x1_gew / dZtheo
+            SELLAVIO_X1 = AufbauZ + Y1 + A - CDbl(TextSELLAVIO_A.Text)
+            SELLAVIO_X2 = dZtheo - SELLAVIO_X1
+            SELLAVIO_Gewicht = SELLAVIO_gew * SELLAVIO_X2 / dZtheo
+            SELLAVIO_HA = SELLAVIO_gew * SELLAVIO_X1 / dZtheo
             Label98.Text = CStr(SELLAVIO_Gewicht)
-            Label96.Text = CStr(SELLAVIO_x1)
+            Label96.Text = CStr(SELLAVIO_HA)
             Label77.Text = CStr(SELLAVIO_gew)
-            SELLAVIO_x2 = SELLAVIO_gew
-            Label124.Text = "(X1 = " & CStr(SELLAVIO_x1_gew) & " mm"
-            Label129.Text = "X2 = " & CStr(SELLAVIO_x2_gew) & " mm)"
+            SELLAVIO_GG = SELLAVIO_gew
+            Label124.Text = "(X1 = " & CStr(SELLAVIO_X1) & " mm"
+            Label129.Text = "X2 = " & CStr(SELLAVIO_X2) & " mm)"
         Else
             SELLAVIO_Gewicht = 0
-            SELLAVIO_x1 = 0
+            SELLAVIO_HA = 0
             Label98.Text = "---" & " "
             Label96.Text = "---" & " "
             Label77.Text = "---" & " "
-            SELLAVIO_x2 = 0
+            SELLAVIO_GG = 0
             Label124.Text = ""
             Label129.Text = ""
         End If
 
         ' 3) Zusammenfassung in Hauptgruppen und Output:
 
-        AG = AufbauA1 * x2 / dZtheo + L_VA ' Aufbau-Eigengewicht
+        AG = AufbauGewicht * x2 / dZtheo + L_VA ' Aufbau-Eigengewicht
         ' From here on AL holds the rear share of the body plus the empty rear axle load. The
         ' value read from TextSELLAVIO_A earlier is no longer in it.
-        AL = AufbauA1 * x1 / dZtheo + L_HA
+        AL = AufbauGewicht * x1 / dZtheo + L_HA
 
         LabelVA.Font = x_font
         LabelHA.Font = x_font
         LabelGG.Font = x_font
 
         ' Fahrzeuggewicht mit Kranlast:
-        Fahrzeug_VA_Gewicht = AG + FB_Gewicht + Beschreibung_Gewicht + Kran_Gewicht + SELLAVIO_Gewicht
-        Fahrzeug_HA_Gewicht = AL + FB_x1 + Beschreibung_x1 + Kran_x1 + SELLAVIO_x1
+        Fahrzeug_VA_Gewicht = AG + FB_VA + Beschreibung_VA + Kran_VA + SELLAVIO_Gewicht
+        Fahrzeug_HA_Gewicht = AL + FB_HA + Beschreibung_HA + Kran_HA + SELLAVIO_HA
         ' The total comes from full weights and the entered empty total, not from the two axle
         ' sums. It matches VA + HA only when that empty total equals L_VA + L_HA, up to rounding.
-        Fahrzeug_GG_Gewicht = L_Sum_SELLAVIO_A _
-                              + FB_x2 + Beschreibung_x2 + Kran_x2 + SELLAVIO_x2 _
-                              + AufbauA1
+        Fahrzeug_GG_Gewicht = L_GG_Eingabe _
+                              + FB_GG + Beschreibung_GG + Kran_GG + SELLAVIO_GG _
+                              + AufbauGewicht
 
         LabelVA.Text = CStr(Fahrzeug_VA_Gewicht)
         LabelHA.Text = CStr(Fahrzeug_HA_Gewicht)
@@ -346,7 +346,7 @@ Partial Class Control_3Achs_Front_SELLAVIO
         Label119.Text = CStr(Prozent_GG)
 
         ' Überhang:
-        Ueberhang = AufbauA2 + Y1 + A + Y3 - dZtheo
+        Ueberhang = AufbauZ + Y1 + A + Y2 - dZtheo
         ' This is stored as Integer, so it is rounded. Example: overhang 2650 at dZtheo 4000 gives
         ' 66.25, shown as 66.
         Prozent_Ueberhang = Ueberhang * 100 / dZtheo
@@ -360,11 +360,11 @@ Partial Class Control_3Achs_Front_SELLAVIO
         L_GG = L_VA + L_HA        ' Eigengewicht der Achse
         Label115.Text = CStr(L_GG)        ' Eigengewicht der Achse
         ' These are the body shares without empty axle weights, the same terms as in AG and AL.
-        dummy_integer = AufbauA1 * x2 / dZtheo
-        dummy_integer2 = AufbauA1 * x1 / dZtheo
-        Label103.Text = CStr(dummy_integer)
-        Label101.Text = CStr(dummy_integer2)
-        Label73.Text = CStr(dummy_integer + dummy_integer2)
+        Aufbau_VA = AufbauGewicht * x2 / dZtheo
+        Aufbau_HA = AufbauGewicht * x1 / dZtheo
+        Label103.Text = CStr(Aufbau_VA)
+        Label101.Text = CStr(Aufbau_HA)
+        Label73.Text = CStr(Aufbau_VA + Aufbau_HA)
 
 
         ' Achtung: Theotischer Reserve NUR mit Aufbauen-Gewicht (also nicht das Gewicht des Fahrzeugs verwenden!)
@@ -529,12 +529,12 @@ Partial Class Control_3Achs_Front_SELLAVIO
         LabelZeichnungWB2.Text = "WB2=" & TextAufbauWB2.Text
         LabelZeichnungWBT.Text = "WBT = " & TextTheoRadstand.Text
         LabelZeichnungY1.Text = "Y1=" & CStr(Y1)
-        LabelZeichnungY2.Text = "Y2=" & CStr(Y3)
+        LabelZeichnungY2.Text = "Y2=" & CStr(Y2)
         LabelZeichnungA2.Text = "A2 = " & TextSELLAVIO_A.Text
         LabelZeichnungA1.Text = "A1 = " & TextKran_A.Text
         LabelZeichnungX1.Text = "X1 = " & CStr(x1)
         LabelZeichnungX2.Text = "X2 = " & CStr(x2)
-        LabelZeichnungZ.Text = "Z = " & CStr(AufbauA2)
+        LabelZeichnungZ.Text = "Z = " & CStr(AufbauZ)
 
         ' bei ExtremLasten (wg. Kranlast):
         Label118.Text = "(X1 = " & CStr(x1) & " mm"

@@ -140,7 +140,7 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
 
         Dim MussError As Boolean = False
         Dim MussErrorText As String = "Es fehlen noch folgende Werte für die Berechnung:" & vbCr & vbCr
-        Dim AufbauGewichtText As Double = 0
+        Dim AufbauGewichtAlt As Double = 0
 
         ' Every check runs so the message lists all missing values at once. Focus ends on the last
         ' missing field checked. Driver and extra weight are not required because
@@ -177,8 +177,8 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
             ZusaetzlicheGewichteAbfragen()
 
             If TextAufbauGew.Text = "" Then
-                AufbauGewichtText = 0
-            Else : AufbauGewichtText = CDbl(TextAufbauGew.Text)
+                AufbauGewichtAlt = 0
+            Else : AufbauGewichtAlt = CDbl(TextAufbauGew.Text)
             End If
 
             ' Example: 26000 - 11000 - 150 - 0 - 1800 - 700 = 12350 kg left for body or payload.
@@ -200,7 +200,7 @@ Partial Public Class Control_3Achs_Front_SELLAVIO
 
         ' The result is cleared only when the calculated weight differs from the one entered
         ' before. Pressing the button again with the same inputs keeps it.
-        If AufbauGewichtText <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
+        If AufbauGewichtAlt <> CDbl(TextAufbauGew.Text) Then ClearErgebnis()
         TextAufbauGew.Focus()
     End Sub
     ''' <summary>
