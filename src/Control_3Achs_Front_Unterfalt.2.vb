@@ -68,28 +68,28 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         Dim tmp_Kran_Y As Integer
         Dim tmp_SELLAVIO_Anbau_Ende As Integer
 
-        Dim tmp_Fahrer_mm As Integer
+        Dim tmp_Fahrer_Gewicht As Integer
         Dim tmp_Fahrer_X1 As Integer
         Dim tmp_Fahrer_X2 As Integer
-        Dim tmp_Fahrer_V1 As Integer
-        Dim tmp_Fahrer_A2 As Integer
+        Dim tmp_Fahrer_VA As Integer
+        Dim tmp_Fahrer_HA As Integer
 
-        Dim tmp_Beschreibung1_V1 As Integer
-        Dim tmp_Beschreibung1_A2 As Integer
+        Dim tmp_Beschreibung1_VA As Integer
+        Dim tmp_Beschreibung1_HA As Integer
         Dim tmp_Beschreibung1_X1 As Integer
         Dim tmp_Beschreibung1_X2 As Integer
-        Dim tmp_Beschreibung1_mm As Integer
+        Dim tmp_Beschreibung1_Gewicht As Integer
 
         Dim tmp_Kran_X1 As Integer
         Dim tmp_Kran_X2 As Integer
-        Dim tmp_Kran_V1 As Integer
-        Dim tmp_Kran_A2 As Integer
-        Dim tmp_Kran_mm As Integer
+        Dim tmp_Kran_VA As Integer
+        Dim tmp_Kran_HA As Integer
+        Dim tmp_Kran_Gewicht As Integer
 
         Dim tmp_LBWA2_X1 As Integer
         Dim tmp_LBWA2_X2 As Integer
-        Dim tmp_LBWA2_V1 As Integer
-        Dim tmp_LBWA2_mm As Integer
+        Dim tmp_LBWA2_VA As Integer
+        Dim tmp_LBWA2_HA As Integer
 
         Dim tmp_Last_VA_3A As Integer
         Dim tmp_Last_VA_3A_Check As Double
@@ -151,24 +151,24 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         ' CDbl throws on empty or non-numeric text, which leads to L0.
         If CDbl(TextFahrerGewicht.Text) > 0 Then
-            tmp_Fahrer_mm = TextFahrerGewicht.Text
+            tmp_Fahrer_Gewicht = TextFahrerGewicht.Text
             tmp_Fahrer_X1 = TextFahrerX1.Text
             tmp_Fahrer_X2 = tmp_WB - tmp_Fahrer_X1
             ' Weight times lever arm is multiplied as Integer before the division, so a very large
             ' product overflows and ends in L0. Each share is rounded to Integer on its own, so
             ' the two shares can differ from the weight by 1 kg. For example, 1 kg at mid
             ' wheelbase gives 0 and 0.
-            tmp_Fahrer_V1 = tmp_Fahrer_mm * tmp_Fahrer_X2 / tmp_WB
-            tmp_Fahrer_A2 = tmp_Fahrer_mm * tmp_Fahrer_X1 / tmp_WB
-            Label83.Text = tmp_Fahrer_V1
-            Label81.Text = tmp_Fahrer_A2
-            Label113.Text = tmp_Fahrer_mm
+            tmp_Fahrer_VA = tmp_Fahrer_Gewicht * tmp_Fahrer_X2 / tmp_WB
+            tmp_Fahrer_HA = tmp_Fahrer_Gewicht * tmp_Fahrer_X1 / tmp_WB
+            Label83.Text = tmp_Fahrer_VA
+            Label81.Text = tmp_Fahrer_HA
+            Label113.Text = tmp_Fahrer_Gewicht
 
             Label127.Text = "(X1 = " & tmp_Fahrer_X1 & " mm"
             Label132.Text = "X2 = " & tmp_Fahrer_X2 & " mm)"
         Else
-            tmp_Fahrer_V1 = 0
-            tmp_Fahrer_A2 = 0
+            tmp_Fahrer_VA = 0
+            tmp_Fahrer_HA = 0
             Label83.Text = "--- "
             Label81.Text = "--- "
             Label113.Text = "--- "
@@ -177,20 +177,20 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         End If
 
         If CDbl(TextBeschreibungGew1.Text) > 0 Then
-            tmp_Beschreibung1_mm = TextBeschreibungGew1.Text
+            tmp_Beschreibung1_Gewicht = TextBeschreibungGew1.Text
             tmp_Beschreibung1_X1 = TextBeschreibung1X1.Text
             tmp_Beschreibung1_X2 = tmp_WB - tmp_Beschreibung1_X1
-            tmp_Beschreibung1_V1 = tmp_Beschreibung1_mm * tmp_Beschreibung1_X2 / tmp_WB
-            tmp_Beschreibung1_A2 = tmp_Beschreibung1_mm * tmp_Beschreibung1_X1 / tmp_WB
-            Label88.Text = tmp_Beschreibung1_V1
-            Label86.Text = tmp_Beschreibung1_A2
-            Label111.Text = tmp_Beschreibung1_mm
+            tmp_Beschreibung1_VA = tmp_Beschreibung1_Gewicht * tmp_Beschreibung1_X2 / tmp_WB
+            tmp_Beschreibung1_HA = tmp_Beschreibung1_Gewicht * tmp_Beschreibung1_X1 / tmp_WB
+            Label88.Text = tmp_Beschreibung1_VA
+            Label86.Text = tmp_Beschreibung1_HA
+            Label111.Text = tmp_Beschreibung1_Gewicht
 
             Label126.Text = "(X1 = " & tmp_Beschreibung1_X1 & " mm"
             Label131.Text = "X2 = " & tmp_Beschreibung1_X2 & " mm)"
         Else
-            tmp_Beschreibung1_V1 = 0
-            tmp_Beschreibung1_A2 = 0
+            tmp_Beschreibung1_VA = 0
+            tmp_Beschreibung1_HA = 0
 
             Label88.Text = "--- "
             Label86.Text = "--- "
@@ -203,22 +203,22 @@ Partial Public Class Control_3Achs_Front_Unterfalt
 
         'Kran auf Unterfahrt
         If CDbl(TextKranGewicht.Text) > 0 Then
-            tmp_Kran_mm = TextKranGewicht.Text
+            tmp_Kran_Gewicht = TextKranGewicht.Text
             ' The crane sits A1 ahead of the body start, which is Z + Y behind the front axle.
             ' TextKran_A.Text is converted implicitly because Option Strict is Off.
             tmp_Kran_X1 = tmp_AufbauZ + tmp_Kran_Y - TextKran_A.Text
             tmp_Kran_X2 = tmp_WB - tmp_Kran_X1
-            tmp_Kran_V1 = tmp_Kran_mm * tmp_Kran_X2 / tmp_WB
-            tmp_Kran_A2 = tmp_Kran_mm * tmp_Kran_X1 / tmp_WB
-            Label93.Text = tmp_Kran_V1
-            Label91.Text = tmp_Kran_A2
-            Label109.Text = tmp_Kran_mm
+            tmp_Kran_VA = tmp_Kran_Gewicht * tmp_Kran_X2 / tmp_WB
+            tmp_Kran_HA = tmp_Kran_Gewicht * tmp_Kran_X1 / tmp_WB
+            Label93.Text = tmp_Kran_VA
+            Label91.Text = tmp_Kran_HA
+            Label109.Text = tmp_Kran_Gewicht
 
             Label125.Text = "(X1 = " & tmp_Kran_X1 & " mm"
             Label130.Text = "X2 = " & tmp_Kran_X2 & " mm)"
         Else
-            tmp_Kran_V1 = 0
-            tmp_Kran_A2 = 0
+            tmp_Kran_VA = 0
+            tmp_Kran_HA = 0
             Label93.Text = "--- "
             Label91.Text = "--- "
             Label109.Text = "--- "
@@ -234,17 +234,17 @@ Partial Public Class Control_3Achs_Front_Unterfalt
             ' the lift's own weight, so the lift unloads the front axle.
             tmp_LBWA2_X1 = tmp_SELLAVIO_Anbau_Ende - TextSELLAVIO_A.Text
             tmp_LBWA2_X2 = tmp_WB - tmp_LBWA2_X1
-            tmp_LBWA2_V1 = tmp_SELLAVIOGewicht * tmp_LBWA2_X2 / tmp_WB
-            tmp_LBWA2_mm = tmp_SELLAVIOGewicht * tmp_LBWA2_X1 / tmp_WB
-            Label98.Text = tmp_LBWA2_V1
-            Label96.Text = tmp_LBWA2_mm
+            tmp_LBWA2_VA = tmp_SELLAVIOGewicht * tmp_LBWA2_X2 / tmp_WB
+            tmp_LBWA2_HA = tmp_SELLAVIOGewicht * tmp_LBWA2_X1 / tmp_WB
+            Label98.Text = tmp_LBWA2_VA
+            Label96.Text = tmp_LBWA2_HA
             Label77.Text = tmp_SELLAVIOGewicht
 
             Label124.Text = "(X1 = " & tmp_LBWA2_X1 & " mm"
             Label129.Text = "X2 = " & tmp_LBWA2_X2 & " mm)"
         Else
-            tmp_LBWA2_V1 = 0
-            tmp_LBWA2_mm = 0
+            tmp_LBWA2_VA = 0
+            tmp_LBWA2_HA = 0
             Label98.Text = "--- "
             Label96.Text = "--- "
             Label77.Text = "--- "
@@ -268,11 +268,11 @@ Partial Public Class Control_3Achs_Front_Unterfalt
         LabelGG.Font = BoldFont
 
         'Leergewicht für Gesamtgewicht aufaddieren
-        tmp_Last_VA_3A = tmp_LeerGewicht_VA1 + tmp_Fahrer_V1 + tmp_Beschreibung1_V1 + tmp_Kran_V1 + tmp_LBWA2_V1
-        tmp_Last_HA_3A = tmp_LeerGewicht_HA + tmp_Fahrer_A2 + tmp_Beschreibung1_A2 + tmp_Kran_A2 + tmp_LBWA2_mm
+        tmp_Last_VA_3A = tmp_LeerGewicht_VA1 + tmp_Fahrer_VA + tmp_Beschreibung1_VA + tmp_Kran_VA + tmp_LBWA2_VA
+        tmp_Last_HA_3A = tmp_LeerGewicht_HA + tmp_Fahrer_HA + tmp_Beschreibung1_HA + tmp_Kran_HA + tmp_LBWA2_HA
         ' The total uses the empty weight entered in TextLeerGG, while the axle loads use the
         ' entered front and rear empty loads. The two need not agree.
-        tmp_Last_GG_3A = tmp_LeerGewicht_GG + tmp_Fahrer_mm + tmp_Beschreibung1_mm + tmp_Kran_mm + tmp_SELLAVIOGewicht + tmp_AufbauGewicht
+        tmp_Last_GG_3A = tmp_LeerGewicht_GG + tmp_Fahrer_Gewicht + tmp_Beschreibung1_Gewicht + tmp_Kran_Gewicht + tmp_SELLAVIOGewicht + tmp_AufbauGewicht
 
         ' AUSGABE
         LabelVA.Text = tmp_Last_VA_3A

@@ -199,13 +199,13 @@ Partial Public Class Control_3Achs_Front_Unterfalt
             MessageBox.Show(FehlendeWerteCode, "AXLE-LOAD 2.0 - fehlende Werte", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
 
-            Dim BerechneteLast As Double = 0
+            Dim AufbauGewichtAlt As Double = 0
             Try
                 'Ist im Feld zusätzliche Gewichte nur "" bzw. 0 eingegeben, hole Fahrer und Gewicht Fahrer und setze auf 0 da nicht "" erlaubt
                 ZusaetzlicheGewichteAbfragen()
 
                 If Not TextAufbauGew.Text = "" Then
-                    BerechneteLast = CDbl(TextAufbauGew.Text)
+                    AufbauGewichtAlt = CDbl(TextAufbauGew.Text)
                 End If
 
                 ' Remaining weight = permissible total minus empty chassis, driver, additional weight,
@@ -230,7 +230,7 @@ Partial Public Class Control_3Achs_Front_Unterfalt
                 ' The value from before the recalculation is compared with the new text, so
                 ' results are cleared only when the remaining weight actually changed. Pressing
                 ' the button again with unchanged inputs keeps the results.
-                If Not BerechneteLast = TextAufbauGew.Text Then
+                If Not AufbauGewichtAlt = TextAufbauGew.Text Then
                     ClearErgebnis()
                 End If
 
