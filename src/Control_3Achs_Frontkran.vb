@@ -123,7 +123,7 @@ Partial Public Class Control_3Achs_Frontkran
     '########################################## BLOCK 4 ###################################
 
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Frontkran_Load(ByVal sender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' The date is converted to text with the current culture's short date format.
         TextDatum.Text = DateTime.Today
         TextKunde.Focus()

@@ -101,7 +101,7 @@ Partial Public Class Control_3Achs_Heckkran
     ''' The date is set in code, which raises no KeyPress, so loading does not mark the input as
     ''' changed; the flag is then reset explicitly.
     ''' </summary>
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Heckkran_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TextDatum.Text = Date.Today
         TextKunde.Focus()
         CheckBoxSpeichern.Checked = False

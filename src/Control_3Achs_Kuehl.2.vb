@@ -121,7 +121,7 @@ Partial Public Class Control_3Achs_Kuehl
     ' ******************************************************************************************************************************************
     ' ******************************************************************************************************************************************
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Kuehl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' Setting Text in code raises no KeyPress, so the save flag is not touched; it is then
         ' reset to unchecked.

@@ -86,7 +86,7 @@ Partial Public Class Control_3Achs_Kuehl_SELLAVIO
         End Select
     End Sub
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Kuehl_SELLAVIO_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Today carries no time part, so the implicit conversion to text shows only the date.
         TextDatum.Text = DateTime.Today
         TextKunde.Focus()

@@ -101,7 +101,7 @@ Partial Public Class Control_3Achs_Kuehl_Unterfalt
     End Sub
 
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Kuehl_Unterfalt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The date is turned into text using the current culture format.
         TextDatum.Text = Today
         TextKunde.Focus()

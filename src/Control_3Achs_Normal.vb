@@ -91,7 +91,7 @@ Partial Public Class Control_3Achs_Normal
         End Select
     End Sub
     'Formular Initialisieren
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The date is converted to text in the current culture's date format.
         TextDatum.Text = DateTime.Today

@@ -129,7 +129,7 @@ Partial Public Class Control_3Achs_SELLAVIO
 
     'Sonstige Ereignisse
     '===============================================
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_SELLAVIO_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Setting Text from code raises no KeyPress, so filling in the date does not mark the
         ' sheet as changed.
         TextDatum.Text = Date.Today

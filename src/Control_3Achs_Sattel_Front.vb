@@ -134,7 +134,7 @@ Partial Public Class Control_3Achs_Sattel_Front
     ''' Setting Text from code raises no KeyPress, so filling in the date does not mark the data as
     ''' changed. The checkbox is reset afterwards in any case.
     ''' </summary>
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Sattel_Front_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TextDatum.Text = Date.Today
         TextKunde.Focus()
         CheckBoxSpeichern.Checked = False

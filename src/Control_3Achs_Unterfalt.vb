@@ -118,7 +118,7 @@ Partial Public Class Control_3Achs_Unterfalt
 
     End Sub
 
-    Private Sub Control_2Achs_Normal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Control_3Achs_Unterfalt_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         TextDatum.Text = Date.Today
         TextKunde.Focus()
