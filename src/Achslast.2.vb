@@ -1,4 +1,0 @@
-Partial Public Class Achslast
-    Inherits System.Windows.Forms.Form
-
-End Class
