@@ -336,7 +336,7 @@ Partial Public Class Achslast
         Me.ToolStripButton2.Image = CType(resources.GetObject("ToolStripButton2.Image"), System.Drawing.Image)
         Me.ToolStripButton2.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.ToolStripButton2.Name = "ToolStripButton2"
-        Me.ToolStripButton2.Size = New System.Drawing.Size(LOGPIXELSY, 22)
+        Me.ToolStripButton2.Size = New System.Drawing.Size(90, 22)
         Me.ToolStripButton2.Text = "Einstellungen"
         '
         'ToolStripSeparator4
