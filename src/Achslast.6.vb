@@ -114,7 +114,7 @@ Partial Public Class Achslast
         'While loop to go through all objects
         While objList.Count <> 0
             'Grab the first object of the List
-            aktControl = CType(objList(0), Control)
+            aktControl = objList(0)
             'Remove the first object so we dont go through it twice
             objList.RemoveAt(0)
             'Add any children to the List
@@ -371,7 +371,7 @@ Partial Public Class Achslast
         'While loop to go through all objects
         While objList.Count <> 0
             'Grab the first object of the List
-            aktControl = CType(objList(0), Control)
+            aktControl = objList(0)
             'Remove the first object so we dont go through it twice
             objList.RemoveAt(0)
             'Add any children to the List
@@ -402,7 +402,7 @@ Partial Public Class Achslast
         'While loop to go through all objects
         While objList.Count <> 0
             'Grab the first object of the List
-            aktControl = CType(objList(0), Control)
+            aktControl = objList(0)
             'Remove the first object so we dont go through it twice
             objList.RemoveAt(0)
             'Add any children to the List
@@ -546,7 +546,7 @@ Partial Public Class Achslast
         'While loop to go through all objects
         While objList.Count <> 0
             'Grab the first object of the List
-            aktControl = CType(objList(0), Control)
+            aktControl = objList(0)
             'Remove the first object so we dont go through it twice
             objList.RemoveAt(0)
             'Add any children to the List
