@@ -213,7 +213,7 @@ Partial Public Class Achslast
 	''' </summary>
 	Private Sub ErzeugeNeueTabPage(ByVal Berechnungsart As Integer)
 		Dim Bezeichnung As String
-		Dim Padding As New Point
+		Dim Mindestgroesse As New Point
 		Dim Zeichenflaeche As New UserControl
 		Dim neueTabPage As New TabPage
 		Dim iResWidth As Integer
@@ -276,8 +276,8 @@ Partial Public Class Achslast
 		Bezeichnung = "Unbenannt"
 		SchreibeTitelInHauptfenster(Bezeichnung)
 		neueTabPage = New TabPage(Bezeichnung)
-		Padding.X = 990
-		Padding.Y = 660
+		Mindestgroesse.X = 990
+		Mindestgroesse.Y = 660
 		' Clears the start view's background before the tabs are shown.
 		Me.BackgroundImage = Nothing
 		Me.BackColor = Color.FromName("ControlLight")
@@ -295,7 +295,7 @@ Partial Public Class Achslast
 
 		Zeichenflaeche.AutoScroll = True
 		' Scrollbars appear when the page is smaller than 990 x 660.
-		Zeichenflaeche.AutoScrollMinSize = Padding
+		Zeichenflaeche.AutoScrollMinSize = Mindestgroesse
 		neueTabPage.BorderStyle = BorderStyle.None
 		RegisterKarte.SelectedTab = neueTabPage
 		RegisterKarte.SelectedTab.Name = "Unbenannt"

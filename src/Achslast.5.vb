@@ -25,7 +25,7 @@ Partial Public Class Achslast
         Dim Okay As Boolean = False
         ' This is set only when a known Berechnungsart is read. It decides whether the open counts
         ' as successful and whether the file goes into the recent list.
-        Dim ChBoxBerechnung As Boolean = False
+        Dim BerechnungsartErkannt As Boolean = False
 
         If IchBraucheDialog Then
             ' Cancelling the dialog returns without a message and without creating a tab.
@@ -83,171 +83,171 @@ Partial Public Class Achslast
                             ' the window title is built from it.
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(1)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(2)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Heckkran"
                             Achslast.ErzeugeNeueTabPage(3)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Frontkran"
                             Achslast.ErzeugeNeueTabPage(4)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Kuehl"
                             Achslast.ErzeugeNeueTabPage(5)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Kuehl_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(6)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Kuehl_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(7)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Front_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(9)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Front_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(8)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Sattel"
                             Achslast.ErzeugeNeueTabPage(10)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "2_Achs_Sattel_Front"
                             Achslast.ErzeugeNeueTabPage(11)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Normal"
                             Achslast.ErzeugeNeueTabPage(12)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(14)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(13)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Heckkran"
                             Achslast.ErzeugeNeueTabPage(15)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Kuehl"
                             Achslast.ErzeugeNeueTabPage(17)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Frontkran"
                             Achslast.ErzeugeNeueTabPage(16)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Kuehl_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(18)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Kuehl_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(19)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Front_SELLAVIO"
                             Achslast.ErzeugeNeueTabPage(20)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Front_Unterfalt"
                             Achslast.ErzeugeNeueTabPage(21)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Sattel"
                             Achslast.ErzeugeNeueTabPage(22)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case "3_Achs_Sattel_Front"
                             Achslast.ErzeugeNeueTabPage(23)
                             Achslast.SchreibeRegisterkartenBeschriftung(DateiName)
                             Achslast.RegisterKarte.SelectedTab.Name = DateiName
                             Achslast.SchreibeTitelInHauptfenster(Achslast.RegisterKarte.SelectedTab.Name)
-                            ChBoxBerechnung = True
+                            BerechnungsartErkannt = True
 
                         Case Else
-                            ChBoxBerechnung = False
+                            BerechnungsartErkannt = False
                             ' With an unknown type no tab is created and nothing is added to the
                             ' recent list. The closing error message is also skipped, because Exit
                             ' Sub leaves before the label.
@@ -512,7 +512,7 @@ Partial Public Class Achslast
 
         ' This Exit Sub is the only normal way out after reading. If no recognised Berechnungsart
         ' was read, the code runs on into the error message below.
-        If ChBoxBerechnung = True Then
+        If BerechnungsartErkannt = True Then
             Achslast.AddToRecentList(DateiName)
             Achslast.SetMenuRecentFiles()
             Exit Sub
