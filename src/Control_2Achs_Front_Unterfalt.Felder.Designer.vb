@@ -1,6 +1,68 @@
 Partial Class Control_2Achs_Front_Unterfalt
     Inherits System.Windows.Forms.UserControl
 
+    Friend WithEvents Label110 As Label
+    Friend WithEvents Label90 As Label
+    Friend WithEvents Label111 As Label
+    Friend WithEvents Label89 As Label
+    Friend WithEvents Label112 As Label
+    Friend WithEvents Label88 As Label
+    Friend WithEvents Label113 As Label
+    Friend WithEvents Label87 As Label
+    Friend WithEvents Label114 As Label
+    Friend WithEvents Label86 As Label
+    Friend WithEvents Label115 As Label
+    Friend WithEvents Label95 As Label
+    Friend WithEvents Label116 As Label
+    Friend WithEvents Label94 As Label
+    Friend WithEvents Label117 As Label
+    Friend WithEvents Label93 As Label
+    Friend WithEvents LabelGG As Label
+    Friend WithEvents Label92 As Label
+    Friend WithEvents Label91 As Label
+    Friend WithEvents Label120 As Label
+    Friend WithEvents Label100 As Label
+    Friend WithEvents Label99 As Label
+    Friend WithEvents Label98 As Label
+    Friend WithEvents Label97 As Label
+    Friend WithEvents Label96 As Label
+    Friend WithEvents Label105 As Label
+    Friend WithEvents Label104 As Label
+    Friend WithEvents Label103 As Label
+    Friend WithEvents Label60 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents CheckBoxSpeichern As System.Windows.Forms.CheckBox
+    Friend WithEvents TextAufbauArt As System.Windows.Forms.TextBox
+    Friend WithEvents LabelZeichnungA1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents TextDatum As System.Windows.Forms.TextBox
+    Friend WithEvents TextFzg As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents TextKunde As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents LabelDatum As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Label102 As System.Windows.Forms.Label
+    Friend WithEvents Label58 As System.Windows.Forms.Label
+    Friend WithEvents Label101 As System.Windows.Forms.Label
+    Friend WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents Label53 As System.Windows.Forms.Label
+    Friend WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents TextBeschreibung1X1 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents TextBeschreibungGew1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBeschreibung1 As System.Windows.Forms.TextBox
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents TextAufbauWB As System.Windows.Forms.TextBox
+    Friend WithEvents TextKranGewicht As System.Windows.Forms.TextBox
+    Friend WithEvents Label140 As System.Windows.Forms.Label
+    Friend WithEvents Label141 As System.Windows.Forms.Label
+    Friend WithEvents Label142 As System.Windows.Forms.Label
+    Friend WithEvents TextKran As System.Windows.Forms.TextBox
     Friend WithEvents TextAufbauGew As System.Windows.Forms.TextBox
     Friend WithEvents Label21 As System.Windows.Forms.Label
     Friend WithEvents Label18 As System.Windows.Forms.Label
@@ -72,5 +134,4 @@ Partial Class Control_2Achs_Front_Unterfalt
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents Label81 As System.Windows.Forms.Label
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-
 End Class

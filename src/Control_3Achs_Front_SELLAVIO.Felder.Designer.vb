@@ -1,6 +1,64 @@
 Partial Class Control_3Achs_Front_SELLAVIO
     Inherits System.Windows.Forms.UserControl
 
+    Friend WithEvents LabelZeichnungY1 As System.Windows.Forms.Label
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents TextKranGewicht As System.Windows.Forms.TextBox
+    Friend WithEvents Label22 As System.Windows.Forms.Label
+    Friend WithEvents TextKran As System.Windows.Forms.TextBox
+    Friend WithEvents TextKran_A As System.Windows.Forms.TextBox
+    Friend WithEvents Label145 As System.Windows.Forms.Label
+    Friend WithEvents Label135 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents TextKran_Y As System.Windows.Forms.TextBox
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label134 As System.Windows.Forms.Label
+    Friend WithEvents Label144 As System.Windows.Forms.Label
+    Friend WithEvents Label146 As System.Windows.Forms.Label
+    Friend WithEvents Label147 As System.Windows.Forms.Label
+    Friend WithEvents Label148 As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungA1 As System.Windows.Forms.Label
+    Friend WithEvents TextTheoRadstand As System.Windows.Forms.TextBox
+    Friend WithEvents Label143 As System.Windows.Forms.Label
+    Friend WithEvents Label141 As System.Windows.Forms.Label
+    Friend WithEvents Label142 As System.Windows.Forms.Label
+    Friend WithEvents TextAufbauWB2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label138 As System.Windows.Forms.Label
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents Label140 As System.Windows.Forms.Label
+    Friend WithEvents TextAufbauWB As System.Windows.Forms.TextBox
+    Friend WithEvents Label136 As System.Windows.Forms.Label
+    Friend WithEvents TextZulHA2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label137 As System.Windows.Forms.Label
+    Friend WithEvents Label133 As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungWBT As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungWB2 As System.Windows.Forms.Label
+    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents TextCheckedBerechnung As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents ButtonStartCalc As System.Windows.Forms.Button
+    Friend WithEvents Label48 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungWB As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungUeberhang As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungX2 As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungX1 As System.Windows.Forms.Label
+    Friend WithEvents LabelProzUeberhang As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungZ As System.Windows.Forms.Label
+    Friend WithEvents LabelZeichnungLaenge As System.Windows.Forms.Label
+    Friend WithEvents TextLeerVA As System.Windows.Forms.TextBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents TextBeschreibung1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextFahrerBeschreibung As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
     Friend WithEvents Label102 As System.Windows.Forms.Label
     Friend WithEvents Label58 As System.Windows.Forms.Label
     Friend WithEvents Label101 As System.Windows.Forms.Label
@@ -75,5 +133,4 @@ Partial Class Control_3Achs_Front_SELLAVIO
     Friend WithEvents Label111 As System.Windows.Forms.Label
     Friend WithEvents Label89 As System.Windows.Forms.Label
     Friend WithEvents Label112 As System.Windows.Forms.Label
-
 End Class
