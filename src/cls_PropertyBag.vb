@@ -8,7 +8,7 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
     Private tOverride As Boolean
 
     <System.NonSerialized()> Private pContents As String
-    <System.NonSerialized()> Private binForm As New BinaryFormatter
+    <System.NonSerialized()> Private binForm As New BinaryFormatter With {.Binder = New cls_BagBinder}
     <System.NonSerialized()> Private mStream As New MemoryStream
 
     Public Sub RemoveKey(ByVal key As UserTypeNode, ByVal ParamArray Nodes() As UserTypeNode)
@@ -360,6 +360,20 @@ Public Class cls_PropertyBag(Of UserTypeValue, UserTypeNode)
         Public Sub New(ByVal vName As UserTypeNode)
             Node = vName
         End Sub
+
+    End Class
+
+    ' A contents file holds only the bag, its hash tables and their keys and values (strings and
+    ' other primitives need no binding): any other type in the file is refused before it is made.
+    Private Class cls_BagBinder
+        Inherits System.Runtime.Serialization.SerializationBinder
+
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As System.Type
+            For Each t As System.Type In New System.Type() {GetType(cls_PropertyBag(Of UserTypeValue, UserTypeNode)), GetType(cls_NHashTable), GetType(Hashtable)}
+                If t.FullName = typeName Then Return t
+            Next
+            Throw New System.Runtime.Serialization.SerializationException("Die Datei enthält einen unerwarteten Typ: " & typeName)
+        End Function
 
     End Class
 

@@ -26,6 +26,17 @@ Public Class SettingsTests
             ' VA 5434 of 7100 kg is 76.5 %: over the stored 70 %, under the default 100 %.
             Assert.Equal("5434", c.LabelVA.Text)
             Assert.Equal(Drawing.Color.Red, c.LabelVA.ForeColor)
+            ' The file just stored, with a type added that the program never stores, is refused as a whole.
+            Dim Bag As New cls_PropertyBag(Of String, String)
+            Bag.ReadContentsFromFile(AppDomain.CurrentDomain.BaseDirectory & "settings.dat")
+            Bag.GetNodeValuesAsHash("FirmenName").Add("Liste", New ArrayList)
+            Bag.SaveContentsToFile(AppDomain.CurrentDomain.BaseDirectory & "settings.dat")
+            Dim Gelesen As New cls_PropertyBag(Of String, String)
+            Using d As New Dialoge(Sub(f) f.DialogResult = DialogResult.OK)
+                Gelesen.ReadContentsFromFile(AppDomain.CurrentDomain.BaseDirectory & "settings.dat")
+                Assert.Equal({": Die Datei enthält einen unerwarteten Typ: System.Collections.ArrayList"}, d.Gesehen)
+            End Using
+            Assert.False(Gelesen.ExistNode("FirmenName"))
         Finally
             IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory & "settings.dat")
         End Try
